@@ -1,0 +1,505 @@
+Imports TELVOTORAddin
+
+Partial Public Class ModuleProgram
+    Inherits System.Windows.Forms.Form
+
+    'ゾーン毎の実行中、一時停止、停止中を示す
+    Enum TypeCtrlStatus As Integer
+        ptnRUN = 0
+        ptnSTOP = 1
+        ptnTEST1 = 2
+        ptnTEST2 = 3
+    End Enum
+
+    Private Structure CommType
+        Friend Type As Integer
+        Friend AdrList() As IYSS_Host.CommList
+    End Structure
+
+    Private Enum CommTypes
+        GetDPData
+        DispParameter
+    End Enum
+
+    Private Function PartsSheetCountCheck(ByVal Sinfos() As ITELDATOR.SheetInfo, ByVal Pinfos() As ITELDATOR.PartsInfo, ByVal CheckSheet As ITELDATOR.TypeSheet, Optional ByVal SubFlg As Boolean = False) As Boolean
+        Dim i As Integer
+        Dim PartsInfos() As ITELDATOR.PartsInfo
+        Dim SubCount As Integer
+        Dim MaxNo As Integer
+        Dim SheetInfos() As ITELDATOR.SheetInfo = _ProgramData.SheetInfos
+        PartsInfos = _ProgramData.PartsInfos
+        Dim SheetNo As Integer
+
+        If CheckSheet = ITELDATOR.TypeSheet.SUB3_CSCPR Then
+            ' Only the first CSCPR sheet in the incoming set is checked; if there is none, SheetNo
+            ' stays 0 and the test is against an existing CSCPR sheet numbered 0.
+            For i = 0 To Sinfos.Length - 1
+                If Sinfos(i).SheetType = ITELDATOR.TypeSheet.SUB3_CSCPR Then
+                    SheetNo = Sinfos(i).SheetNo
+                    Exit For
+                End If
+            Next
+            For i = 0 To SheetInfos.Length - 1
+                If SheetInfos(i).SheetType = ITELDATOR.TypeSheet.SUB3_CSCPR And SheetInfos(i).SheetNo = SheetNo Then
+                    Return False
+                End If
+            Next
+        Else
+            MaxNo = 0
+            For i = 0 To SheetInfos.Length - 1
+                If SheetInfos(i).SheetType = CheckSheet And SheetInfos(i).SheetNo > MaxNo Then
+                    MaxNo = SheetInfos(i).SheetNo
+                End If
+            Next
+            If SubFlg Then
+                SubCount = 0
+                For i = 0 To Sinfos.Length - 1
+                    If Sinfos(i).SheetType = CheckSheet Then
+                        SubCount = SubCount + 1
+                    End If
+                Next
+                MaxNo = MaxNo + SubCount
+            End If
+            If SubFlg Then
+                ' With SubFlg the incoming sheets of this type are counted into MaxNo, so reaching
+                ' the limit exactly is allowed; without it one free number above the current
+                ' maximum is needed. E.g. existing max 3 and two incoming: limit 5 passes, limit 4
+                ' fails.
+                If _ProgramData(CheckSheet) < MaxNo Then
+                    Return False
+                End If
+            ElseIf _ProgramData(CheckSheet) <= MaxNo Then
+                Return False
+            End If
+        End If
+        Return True
+    End Function
+
+    Public Sub PartsSheetUse(ByVal SheetInfos() As ITELDATOR.SheetInfo, ByVal PartsInfos() As ITELDATOR.PartsInfo, ByVal PartsKind As ITELDATOR.TypeSheet, ByRef AddMessage() As String)
+        ' -1 skips renumbering and makes PartsUse replace the program.
+        If PartsKind <> -1 Then
+            PartsUse_ChangeSubProgramNo(SheetInfos, PartsInfos, PartsKind, AddMessage)
+        End If
+        PartsUse(SheetInfos, PartsInfos, PartsKind)
+    End Sub
+
+    Private Sub PartsUse(ByVal Sinfos() As ITELDATOR.SheetInfo, ByVal Pinfos() As ITELDATOR.PartsInfo, ByVal CheckSheet As ITELDATOR.TypeSheet)
+        Dim j As Integer
+        Dim PartsInfos() As ITELDATOR.PartsInfo = _ProgramData.PartsInfos
+        Dim SheetInfos() As ITELDATOR.SheetInfo = _ProgramData.SheetInfos
+        Dim OldsheetCount As Integer = Me.Program_Sheets.TabCount
+
+        Me.SuspendLayout()
+
+        Me.ViewArea.SuspendLayout()
+        Me.Program_Sheets.SuspendLayout()
+        Me.Program_Pages.SuspendLayout()
+        Me.Program_Page.SuspendLayout()
+        Me.Program_Page.Page_Panel1.SuspendLayout()
+        Me.Program_Page.Page_Panel2.SuspendLayout()
+
+        ' -1 replaces the program's sheets and parts outright instead of merging.
+        If CheckSheet = -1 Then
+            _ProgramData.SheetInfos = Sinfos
+            _ProgramData.PartsInfos = Pinfos
+        Else
+            If CheckSheet = ITELDATOR.TypeSheet.MAIN Then
+                'NEW
+                ReDim Preserve SheetInfos(SheetInfos.Length + Sinfos.Length - 2)
+                For j = 1 To Sinfos.Length - 1
+                    ' _ProgramData.SheetInfos still holds the pre-merge array until the assignment
+                    ' below, so its Length is the old count and points at the first free slot.
+                    SheetInfos(_ProgramData.SheetInfos.Length + j - 1) = Sinfos(j)
+                Next
+                ' The incoming main sheet contributes only its first title, added as one more
+                ' entry in the existing main sheet's titles.
+                ReDim Preserve SheetInfos(0).Title(SheetInfos(0).Title.Length)
+                SheetInfos(0).Title(SheetInfos(0).Title.Length - 1) = Sinfos(0).Title(0)
+            Else
+                'NEW
+                ReDim Preserve SheetInfos(SheetInfos.Length + Sinfos.Length - 1)
+                For j = 0 To Sinfos.Length - 1
+                    SheetInfos(_ProgramData.SheetInfos.Length + j) = Sinfos(j)
+                Next
+            End If
+            _ProgramData.SheetInfos = SheetInfos
+
+            'NEW
+            ReDim Preserve PartsInfos(PartsInfos.Length + Pinfos.Length - 1)
+            For j = 0 To Pinfos.Length - 1
+                PartsInfos(_ProgramData.PartsInfos.Length + j) = Pinfos(j)
+            Next
+            _ProgramData.PartsInfos = PartsInfos
+        End If
+
+        Me.Program_Page.Page_Panel2.ResumeLayout(False)
+        Me.Program_Page.Page_Panel1.ResumeLayout(False)
+        Me.Program_Page.ResumeLayout(False)
+        Me.Program_Pages.ResumeLayout(False)
+        Me.Program_Sheets.ResumeLayout(False)
+
+        Me.ViewArea.ResumeLayout(False)
+        Me.ResumeLayout(False)
+
+        '----------------------------
+        _selectedIndexChangedSheet = False
+        ' _selectedIndexChangedSheet is False only while the tabs are rebuilt from the merged
+        ' data.
+        Me.Program_Sheets.SheetTabSet(_ProgramData)
+        _selectedIndexChangedSheet = True
+
+        ' Clearing the selection first makes the next assignment a real change even when the index
+        ' is the same, so SelectedIndexChanged fires.
+        Me.Program_Sheets.SelectedIndex = -1
+        If CheckSheet = ITELDATOR.TypeSheet.MAIN Then
+            Me.Program_Sheets.SelectedIndex = 0
+            ' The last page is the one just added for the merged main sheet.
+            Me.Program_Pages.SelectedIndex = Me.Program_Pages.TabCount - 1
+        ElseIf CheckSheet = -1 Then
+            Me.Program_Sheets.SelectedIndex = 0
+            Me.Program_Pages.SelectedIndex = 0
+        Else
+            Dim SheetKey As String = Nothing
+            Dim i As Integer
+            Dim SheetName As String
+            Dim CheckSheetLen As Integer
+            If CheckSheet = ITELDATOR.TypeSheet.SUB1 Then
+                SheetName = "SUB@"
+            ElseIf CheckSheet = ITELDATOR.TypeSheet.SUB2 Then
+                SheetName = "SSUB@"
+            ElseIf CheckSheet = ITELDATOR.TypeSheet.SUB3_CSCPR Then
+                SheetName = "SUB@CSCPR"
+            Else
+                SheetName = "SUB@SIMPR"
+            End If
+            CheckSheetLen = SheetName.Length
+            For i = 0 To Sinfos.Length - 1
+                If Sinfos(i).SheetType = CheckSheet Then
+                    SheetKey = Sinfos(i).SheetNo.ToString
+                    Exit For
+                End If
+            Next
+
+
+            If Not IsNothing(SheetKey) Then
+                For i = 0 To Me.Program_Sheets.TabPages.Count - 1
+                    If Strings.Left(Program_Sheets.TabPages.Item(i).Text, CheckSheetLen).Equals(SheetName) Then
+                        ' Sheets of type 4 are selected by name prefix alone; other types also
+                        ' need the sheet number after the name.
+                        If CheckSheet = 4 Then
+                            Me.Program_Sheets.SelectedIndex = i
+                        Else
+                            ' Mid$ is 1-based and IndexOf 0-based, hence the + 1; e.g. "SSUB@12"
+                            ' gives start 0 + 5 + 1 = 6 and reads "12".
+                            If Mid$(Me.Program_Sheets.TabPages.Item(i).Text, Me.Program_Sheets.TabPages.Item(i).Text.IndexOf(SheetName) + CheckSheetLen + 1, SheetKey.Length).Equals(SheetKey) Then
+                                Me.Program_Sheets.SelectedIndex = i
+                            End If
+                        End If
+                    End If
+                Next
+            End If
+        End If
+        Me._ChangedPartsInfo()
+    End Sub
+
+    Private Sub PartsMessageAdd(ByRef AddMessage() As String, ByVal SheetType As ITELDATOR.TypeSheet, ByVal No1 As Integer, ByVal No2 As Integer)
+        Dim SheetKey1 As String = "@SUB1@"
+        Dim SheetKey2 As String = "@SUB2@"
+        Dim SheetName As String
+        If SheetType = ITELDATOR.TypeSheet.SUB1 Then
+            SheetName = "SUB@"
+        ElseIf SheetType = ITELDATOR.TypeSheet.SUB2 Then
+            SheetName = "SSUB@"
+        ElseIf SheetType = ITELDATOR.TypeSheet.SUB3_CSCPR Then
+            SheetName = "SUB@CSCPR"
+        Else
+            SheetName = "SUB@SIMPR"
+        End If
+
+        If IsNothing(AddMessage) Then
+            Dim Message As String = My.Resources.Msg_PartsAdd
+            ' ReDim Preserve on Nothing creates a one-element array, so the first message starts
+            ' the list.
+            ReDim Preserve AddMessage(0)
+            AddMessage(AddMessage.Length - 1) = Message
+        Else
+            Dim Message As String = My.Resources.Msg_PartsAdd
+            ReDim Preserve AddMessage(AddMessage.Length)
+            AddMessage(AddMessage.Length - 1) = Message
+        End If
+        ' SELF messages carry only the sheet name, without numbers.
+        If SheetType = ITELDATOR.TypeSheet.SELF Then
+            AddMessage(AddMessage.Length - 1) = Replace(AddMessage(AddMessage.Length - 1), SheetKey1, SheetName)
+            AddMessage(AddMessage.Length - 1) = Replace(AddMessage(AddMessage.Length - 1), SheetKey2, SheetName)
+        Else
+            AddMessage(AddMessage.Length - 1) = Replace(AddMessage(AddMessage.Length - 1), SheetKey1, SheetName & No1.ToString)
+            ' No2 arrives already advanced past the new number, so subtracting 1 gives the number
+            ' just assigned; e.g. sheet 2 renumbered to 5 comes in as 6 and prints 5.
+            AddMessage(AddMessage.Length - 1) = Replace(AddMessage(AddMessage.Length - 1), SheetKey2, SheetName & (No2 - 1).ToString)
+        End If
+    End Sub
+
+    Private Sub SubNoChange(ByRef sh() As ITELDATOR.SheetInfo, ByRef Sinfos() As ITELDATOR.SheetInfo, ByRef Pinfos() As ITELDATOR.PartsInfo, ByRef CheckSheet As ITELDATOR.TypeSheet, ByRef AddMessage() As String, ByVal SubFlg As Boolean)
+        Dim SubNo As Integer
+        Dim i As Integer
+        Dim j As Integer
+        Dim MainNo As Integer = 0
+        Dim SubadNo As Integer = 200
+        Dim OldSubNo As Integer
+        Dim SheetName As String
+
+        If CheckSheet = ITELDATOR.TypeSheet.SUB3_CSCPR Then
+            ' CSCPR numbers are only 1 or 2: 2 when the open program already has CSCPR sheet 1.
+            SubNo = 1
+            SheetName = "SUB@"
+            For i = 0 To sh.Length - 1
+                If sh(i).SheetType = CheckSheet And sh(i).SheetNo = 1 Then
+                    SubNo = 2
+                    Exit For
+                End If
+            Next
+        Else
+            If CheckSheet = ITELDATOR.TypeSheet.SUB2 Then
+                ' SSUB numbers begin above 200 and SUB numbers above 0, each one past the highest
+                ' existing number of that type; e.g. existing SUB 1 and 3 make the incoming ones
+                ' 4, 5, ...
+                SubNo = SubadNo
+                SheetName = "SSUB@"
+            Else
+                SubNo = MainNo
+                SheetName = "SUB@"
+            End If
+            For i = 0 To sh.Length - 1
+                If sh(i).SheetType = CheckSheet And sh(i).SheetNo > SubNo Then
+                    SubNo = sh(i).SheetNo
+                End If
+            Next
+            SubNo = SubNo + 1
+        End If
+        For i = 0 To Sinfos.Length - 1
+            If Sinfos(i).SheetType = CheckSheet Then
+                OldSubNo = Sinfos(i).SheetNo
+                Sinfos(i).SheetNo = SubNo
+                SubNo = SubNo + 1
+
+                For j = 0 To Pinfos.Length - 1
+                    ' Parts move with their sheet by matching its old number.
+                    If Pinfos(j).SheetType = CheckSheet And Pinfos(j).SheetNO = OldSubNo Then
+                        Pinfos(j).SheetNO = Sinfos(i).SheetNo
+                    End If
+                    If SubFlg Then
+                        '※ISPR/CSPRが使用する"PR@SUBxNo.xxx"形式のKeyの番号も変更する
+                        If IsNothing(Pinfos(j).KeyName) = False Then
+                            If Pinfos(j).KeyName.Equals(SheetName.ToString & OldSubNo) Or Pinfos(j).KeyName.Equals("IF" & SheetName.ToString & OldSubNo) Or Pinfos(j).KeyName.Equals("GT" & SheetName.ToString & OldSubNo) Then
+                                ' Keeps the text up to and including the first "@" and appends the
+                                ' new number, e.g. "IFSUB@3" becomes "IFSUB@7"; only exact key
+                                ' matches are rewritten.
+                                Pinfos(j).KeyName = Strings.Left(Pinfos(j).KeyName, Pinfos(j).KeyName.IndexOf("@") + 1) & Sinfos(i).SheetNo
+                            End If
+                        End If
+                    End If
+                Next
+                PartsMessageAdd(AddMessage, CheckSheet, OldSubNo, SubNo)
+            End If
+        Next
+    End Sub
+
+    Private Sub PartsUse_ChangeSubProgramNo(ByRef SInfos() As ITELDATOR.SheetInfo, ByRef PInfos() As ITELDATOR.PartsInfo, ByVal CheckSheet As ITELDATOR.TypeSheet, ByRef AddMessage() As String)
+        Dim i, j As Integer
+        Dim MainNo As Integer = 0
+        Dim SubadNo As Integer = 200
+        Dim OrderNo As Integer = 0
+        Dim SheetNo As Integer = 0
+        Dim PageCount As Integer
+        Dim CurProgramData As ProgramData
+        Dim sh() As ITELDATOR.SheetInfo
+        Dim pa() As ITELDATOR.PartsInfo
+
+        ' The numbering starts from this copy of the open program; SheetSelect below acts on the
+        ' copy rather than on _ProgramData.
+        CurProgramData = _ProgramData.Clone
+
+        sh = CurProgramData.SheetInfos
+        pa = CurProgramData.PartsInfos
+
+        If CheckSheet = ITELDATOR.TypeSheet.MAIN Then
+            CurProgramData.SheetSelect(ITELDATOR.TypeSheet.MAIN, 1)
+            PageCount = CurProgramData.PageCount
+            For j = 0 To PInfos.Length - 1
+                ' Incoming main parts are placed on the page after the existing main-sheet pages;
+                ' parts with PageIndex -1 keep it.
+                If PInfos(j).SheetType = ITELDATOR.TypeSheet.MAIN And PInfos(j).PageIndex <> -1 Then
+                    PInfos(j).PageIndex = PageCount
+                End If
+            Next
+
+            Dim SubFlg As Boolean = False
+            Dim SsubFlg As Boolean = False
+
+            '孫ブロックがすでに設定されていれば孫ブロックの番号変更
+            If SInfos.Length > 1 Then
+                ' Index 0 is the incoming main sheet, so the scan for SUB and SSUB sheets starts
+                ' at 1.
+                For j = 1 To SInfos.Length - 1
+                    If SubFlg And SsubFlg Then Exit For
+                    If SInfos(j).SheetType = ITELDATOR.TypeSheet.SUB1 Then SubFlg = True
+                    If SInfos(j).SheetType = ITELDATOR.TypeSheet.SUB2 Then SsubFlg = True
+                Next
+                If SubFlg Then
+                    SubNoChange(sh, SInfos, PInfos, ITELDATOR.TypeSheet.SUB1, AddMessage, True)
+                End If
+                If SsubFlg Then
+                    SubNoChange(sh, SInfos, PInfos, ITELDATOR.TypeSheet.SUB2, AddMessage, True)
+                End If
+            End If
+
+        Else
+            If CheckSheet = ITELDATOR.TypeSheet.SUB3_CSCPR Then
+                For j = 0 To SInfos.Length - 1
+                    If SInfos(j).SheetType = ITELDATOR.TypeSheet.SUB3_CSCPR Then
+                        ' CSCPR sheets keep their number; passing SheetNo + 1 makes both
+                        ' placeholders show that same number once 1 is subtracted.
+                        PartsMessageAdd(AddMessage, CheckSheet, SInfos(j).SheetNo, SInfos(j).SheetNo + 1)
+                        Exit For
+                    End If
+                Next
+            Else
+                SubNoChange(sh, SInfos, PInfos, CheckSheet, AddMessage, False)
+            End If
+
+            '孫ブロックがすでに設定されていれば孫ブロックの番号変更
+            If SInfos.Length > 1 Then
+                ' With more than one incoming sheet, SSUB sheets are renumbered and their keys
+                ' rewritten after the other types.
+                SubNoChange(sh, SInfos, PInfos, ITELDATOR.TypeSheet.SUB2, AddMessage, True)
+            End If
+        End If
+
+        If pa.Length > 0 Then
+            ' The offset is one less than the next free part ID, so an incoming ID 1 becomes that
+            ' free ID; e.g. NewPartsID 51 gives offset 50 and incoming ID 3 becomes 53.
+            SheetNo = CurProgramData.NewPartsID - 1
+            If SheetNo > 0 Then
+                If CheckSheet = ITELDATOR.TypeSheet.MAIN Then
+                    For i = 0 To pa.Length - 1
+                        If pa(i).SheetType = ITELDATOR.TypeSheet.MAIN Then
+                            If pa(i).Order > OrderNo Then
+                                OrderNo = pa(i).Order
+                            End If
+                        End If
+                    Next
+                End If
+
+                For i = 0 To PInfos.Length - 1
+                    PInfos(i).PartsID = PInfos(i).PartsID + SheetNo
+                    Dim k As Integer
+                    If IsNothing(PInfos(i).PartsIDIn) = False AndAlso PInfos(i).PartsIDIn.Length > 0 Then
+                        For k = 0 To PInfos(i).PartsIDIn.Length - 1
+                            ' -1 marks an unconnected link and stays -1; every other link is
+                            ' shifted by the same offset as PartsID so connections inside the
+                            ' merged set still match.
+                            If PInfos(i).PartsIDIn(k) <> -1 Then
+                                PInfos(i).PartsIDIn(k) = PInfos(i).PartsIDIn(k) + SheetNo
+                            End If
+                        Next
+                    End If
+
+                    If IsNothing(PInfos(i).PartsIDPara) = False AndAlso PInfos(i).PartsIDPara.Length > 0 Then
+                        For k = 0 To PInfos(i).PartsIDPara.Length - 1
+                            If PInfos(i).PartsIDPara(k) <> -1 Then
+                                PInfos(i).PartsIDPara(k) = PInfos(i).PartsIDPara(k) + SheetNo
+                            End If
+                        Next
+                    End If
+                    ' Incoming main parts with a nonzero order run after the highest existing main
+                    ' order, e.g. max 12 turns order 3 into 15; order 0 is left as is. For other
+                    ' sheet types OrderNo stays 0 and orders do not change.
+                    If PInfos(i).SheetType = ITELDATOR.TypeSheet.MAIN And PInfos(i).Order <> 0 Then
+                        PInfos(i).Order = PInfos(i).Order + OrderNo
+                    End If
+                Next
+            End If
+        End If
+    End Sub
+
+    '警告除外
+    Private Sub ExclusionWarningToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As EventArgs) Handles ExclusionWarningToolStripMenuItem.Click
+        _MyOwner.CancelProgramWarningCheck = ExclusionWarningToolStripMenuItem.Checked
+    End Sub
+    Private Sub OptionToolStripMenuItem_DropDownOpening(ByVal sender As Object, ByVal e As System.EventArgs) Handles OptionToolStripMenuItem.DropDownOpening
+        ' Syncs the check mark with the owner's setting each time the menu opens.
+        ExclusionWarningToolStripMenuItem.Checked = _MyOwner.CancelProgramWarningCheck
+    End Sub
+
+    'プログラムのモニタ変数の値を表示するためのメニュー
+    Private Sub ShowInsideValueToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ShowInsideValueToolStripMenuItem.Click
+        ShowValueMode(ShowInsideValueToolStripMenuItem.Checked)
+        _CommRequestTime = Now
+    End Sub
+
+    ''' <summary>
+    ''' モニタ変数の表示内容を設定します
+    ''' </summary>
+    ''' <param name="value">trueの場合はHost内部の値を表示、Falseの場合はスケーリング後の値を表示</param>
+    Public Sub ShowValueMode(ByVal value As Boolean)
+        If value Then
+            Me.Text = ThisFormTitle & My.Resources.ShowModeMsg_Inside
+        Else
+            Me.Text = ThisFormTitle & My.Resources.ShowModeMsg_Scaling
+        End If
+        MyOwner.MonitorvalueType = value
+    End Sub
+
+    Private Function GetScalingHiValue(ByVal DPType As IYSS_Host.TE_PARA_DP) As Single
+        Dim i As Integer
+        Select Case DPType
+            Case IYSS_Host.TE_PARA_DP.DP_TEMP, _
+                 IYSS_Host.TE_PARA_DP.DP_PRESS, _
+                 IYSS_Host.TE_PARA_DP.DP_FLOW, _
+                 IYSS_Host.TE_PARA_DP.DP_POSTION, _
+                 IYSS_Host.TE_PARA_DP.DP_FORCE, _
+                 IYSS_Host.TE_PARA_DP.DP_NONE
+                ' These types always scale 0 to 100; other types take their range from DP_List.
+                Return 100
+            Case Else
+                ' DP_List must be set before a type outside the fixed list is asked for, since
+                ' UBound fails on Nothing; an unlisted type gives 0.
+                For i = 0 To UBound(DP_List)
+                    If DPType = DP_List(i).DPType Then
+                        Return DP_List(i).ScalingHi
+                    End If
+                Next
+        End Select
+        Return 0
+    End Function
+
+    Private Function GetScalingLoValue(ByVal DPType As IYSS_Host.TE_PARA_DP) As Single
+        Dim i As Integer
+        Select Case DPType
+            Case IYSS_Host.TE_PARA_DP.DP_TEMP, _
+                 IYSS_Host.TE_PARA_DP.DP_PRESS, _
+                 IYSS_Host.TE_PARA_DP.DP_FLOW, _
+                 IYSS_Host.TE_PARA_DP.DP_POSTION, _
+                 IYSS_Host.TE_PARA_DP.DP_FORCE, _
+                 IYSS_Host.TE_PARA_DP.DP_NONE
+                Return 0
+            Case Else
+                ' Same lookup as GetScalingHiValue; an unlisted type gives a low value of 0.
+                For i = 0 To UBound(DP_List)
+                    If DPType = DP_List(i).DPType Then
+                        Return DP_List(i).ScalingLo
+                    End If
+                Next
+        End Select
+        Return 0
+    End Function
+
+    Public Delegate Sub ChangedUndoRedoEventHandler(ByVal bCanUndo As Boolean, ByVal bCanRedo As Boolean)
+
+    Public Delegate Sub PartsFileSaveDialogEventHandler(ByRef Saveflg As Boolean, ByRef PartsFilePath As String, ByVal PartsKind As IYSS_Host.PartsKind)
+    Public Delegate Sub PartsFileSaveEventHandler(ByVal SavePath As String, ByVal PartsStruct As IYSS_Host.PartsStruct, ByVal SheetInfo() As ITELDATOR.SheetInfo, ByVal PartsInfo() As ITELDATOR.PartsInfo)
+
+    Public Delegate Sub ShowCommentWindowEventHandler(ByRef Ret As DialogResult, ByVal test As String)
+
+
+End Class

@@ -85,7 +85,7 @@ Partial Public Class TrendGraph
     ''' Returns one sample, at position Count, taken across every series for tuning. Slot i of the
     ''' result comes from series i.
     ''' </summary>
-    Public ReadOnly Property TuningGraphData(ByVal Count As Integer) As structGraphdata()
+    Public Property TuningGraphData(ByVal Count As Integer) As structGraphdata()
 
         Get
 
@@ -104,6 +104,9 @@ Partial Public Class TrendGraph
             Return TuningData
 
         End Get
+        Set(ByVal value As structGraphdata())
+            SetTuningGraphData(Count, value)
+        End Set
     End Property
 
 

@@ -376,7 +376,7 @@ Partial Public Class TrendGraph
         Dim oldestTestData As structGraphdata = Graphdata(0, GraphDataCount)
         ' The full redraw runs only once the newest sample, at index GraphDataCount, is later than
         ' the window end. Otherwise only DrawCheckedGraph runs.
-        If CDate(oldestTestData.GetTime) > CDate(graphEndTime) Or ReadCycleChange = True Then
+        If Not IsNothing(oldestTestData.GetTime) AndAlso CDate(oldestTestData.GetTime) > CDate(graphEndTime) Or ReadCycleChange = True Then
             ReadCycleChange = False
             ' drawPictGraph draws into PictureBoxArea.Image, so a new image must be in place after
             ' this Dispose and before drawing.

@@ -1,13 +1,13 @@
 Imports System.Text
 
 Public Class BrisaFen
-    Private FOCUSBOX As Integer
+    Private Const FOCUSBOX As Integer = 7
     Private Const PADDINGSIZE As Integer = 5
     Private Const TEXTMARGIN As Integer = 0
     Private Const CanInputBytes As Integer = 160
 
     Private _Focused As Boolean
-    Private _MyScale As SizeF
+    Private _MyScale As SizeF = New SizeF(1, 1)
     Private _Location As Point
 
     Private Sub _Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Input_Mask.Click
@@ -72,6 +72,10 @@ Public Class BrisaFen
             Input_Area.Text = TextData
             Input_Area.SelectionStart = startPosition
         End If
+    End Sub
+
+    Public Sub New()
+        InitializeComponent()
     End Sub
 
     Public Sub New(ByVal parent As Control, ByVal name As String, ByVal location As Point)

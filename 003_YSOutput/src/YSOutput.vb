@@ -1,4 +1,4 @@
-Imports YSSAddin.IYSS_Host
+Imports YSSAddin
 
 Public Class YSOutput
 
@@ -98,6 +98,10 @@ Public Class YSOutput
 
 #Region "コンストラクタ"
 
+    Public Sub New()
+        InitializeComponent()
+    End Sub
+
     Public Sub New(ByVal parent As Control, ByVal name As String, ByVal location As Point)
         Me.New()
 
@@ -123,11 +127,11 @@ Public Class YSOutput
 
 #Region "クラス変数"
     Private _IsSmallSize As Boolean
-    Private _TerminalType As TypeTerminal
+    Private _TerminalType As TypeTerminal = TypeTerminal.EnableSwitchRegisterTerminal
     Private _DRegisterInfo As DRegisterInfo
     Private _OrderViewMode As Boolean
-    Private _PointColor() As Boolean
-    Private _MyScale As SizeF
+    Private _PointColor(OutputIO.InputEN) As Boolean
+    Private _MyScale As SizeF = New SizeF(1, 1)
     Private _Location As Point
 #End Region
 

@@ -263,7 +263,7 @@ Public Class YspParaDllBridge
 
 #Region "IYSS_Addin YSSアドイン"
 
-    Public ReadOnly Property Description As String Implements YSSAddin.IYSS_Addin.Description
+    Public ReadOnly Property Description As String Implements YSSAddin.IYSS_YSP.Description
         Get
             ' Requires an AssemblyTitleAttribute on this assembly. Without one
             ' GetCustomAttribute gives Nothing, and reading Title then throws.
@@ -278,7 +278,7 @@ Public Class YspParaDllBridge
     ''' Host is only stored here. It is Nothing until the host sets it, and ExistPARA_VER
     ''' depends on it.
     ''' </summary>
-    Public Property Host As YSSAddin.IYSS_Host Implements YSSAddin.IYSS_Addin.Host
+    Public Property Host As YSSAddin.IYSS_Host Implements YSSAddin.IYSS_YSP.Host
         Get
             Return _host
         End Get
@@ -287,7 +287,7 @@ Public Class YspParaDllBridge
         End Set
     End Property
 
-    Public ReadOnly Property Name As String Implements YSSAddin.IYSS_Addin.Name
+    Public ReadOnly Property Name As String Implements YSSAddin.IYSS_YSP.Name
         Get
             Dim asm As System.Reflection.Assembly = _
     System.Reflection.Assembly.GetExecutingAssembly()
@@ -298,7 +298,7 @@ Public Class YspParaDllBridge
         End Get
     End Property
 
-    Public ReadOnly Property Version As String Implements YSSAddin.IYSS_Addin.Version
+    Public ReadOnly Property Version As String Implements YSSAddin.IYSS_YSP.Version
         Get
             Dim asm As System.Reflection.Assembly = _
     System.Reflection.Assembly.GetExecutingAssembly()
@@ -1138,7 +1138,7 @@ Public Class YspParaDllBridge
     ''' </summary>
     ''' <returns>PARA_VER　物がない場合は空白を返す</returns>
     ''' <remarks></remarks>
-    Public Function GetLatestPARA_VER() As String
+    Public Function GetLatestPARA_VER() As String Implements YSSAddin.IYSS_YSP.GetLatestPARA_VER
 
         ' Scans the Table folder beside the running executable. For an add-in that is the host
         ' program's folder, not the folder of this assembly.

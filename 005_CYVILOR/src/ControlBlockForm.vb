@@ -1,4 +1,4 @@
-Imports TELVOTORAddin
+Imports YSSAddin
 
 Public Class ControlBlockForm
     Public Delegate Sub ControlBlockFormActivateEventHandler()
@@ -14,7 +14,7 @@ Public Class ControlBlockForm
     ''' <remarks></remarks>
     Event TabSelectedIndexChanged As TabSelectedIndexChangedEventHandler
 
-    Private Const XML_PATH As String = "TELVOTORSetting.xml" '設定ファイル
+    Private Const XML_PATH As String = "YSSSetting.xml" '設定ファイル
     Private Const XML_NODE As String = "ControlBlock" 'XMLのデータノード
     Private XML_ATTR As String
 
@@ -164,14 +164,14 @@ Public Class ControlBlockForm
 
         '---タブページテキスト設定
         Select Case ControlFunc
-            Case IYSS_Host.ControlFunction.BSC
+            Case IYSS_Host.ControlFunction.SingleLoopControl
                 tabCnt = 2
                 tabText(1) = My.Resources.CONTROLBLOCK_TAB_BSC1
                 tabText(0) = My.Resources.CONTROLBLOCK_TAB_OUTPUT
                 tabTag(1) = _pngIndex_BSC
                 tabTag(0) = _pngIndex_IO
 
-            Case IYSS_Host.ControlFunction.ETHERCAT_BSC
+            Case IYSS_Host.ControlFunction.TwoLoopControl
                 ' EtherCAT BSC has two pages that both show the BSC diagram.
                 tabCnt = 3
                 tabText(1) = My.Resources.CONTROLBLOCK_TAB_BSC1
@@ -181,21 +181,21 @@ Public Class ControlBlockForm
                 tabTag(2) = _pngIndex_BSC
                 tabTag(0) = _pngIndex_IO
 
-            Case IYSS_Host.ControlFunction.CSC
+            Case IYSS_Host.ControlFunction.CascadeControl
                 tabCnt = 2
                 tabText(1) = My.Resources.CONTROLBLOCK_TAB_CSC
                 tabText(0) = My.Resources.CONTROLBLOCK_TAB_OUTPUT
                 tabTag(1) = _pngIndex_CSC
                 tabTag(0) = _pngIndex_IO
 
-            Case IYSS_Host.ControlFunction.SSC
+            Case IYSS_Host.ControlFunction.SelectorControl
                 tabCnt = 2
                 tabText(1) = My.Resources.CONTROLBLOCK_TAB_SSC
                 tabText(0) = My.Resources.CONTROLBLOCK_TAB_OUTPUT
                 tabTag(1) = _pngIndex_SSC
                 tabTag(0) = _pngIndex_IO
 
-            Case IYSS_Host.ControlFunction.None
+            Case IYSS_Host.ControlFunction.NoUseControl
                 tabCnt = 1
                 tabText(0) = My.Resources.CONTROLBLOCK_TAB_OUTPUT
                 tabTag(0) = _pngIndex_IO

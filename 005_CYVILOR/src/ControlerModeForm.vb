@@ -113,11 +113,11 @@ Public Class ControlerModeForm
 		' These enum values replace the designer's string tags, so the handlers can cast Tag
 		' straight to ControlFunction. Keep each tag matched to its button's position in
 		' _radioButton.
-		_radioButton(0).Tag = YSSAddin.IYSS_Host.ControlFunction.ControlSingle
-		_radioButton(1).Tag = YSSAddin.IYSS_Host.ControlFunction.Control2Loop
-		_radioButton(2).Tag = YSSAddin.IYSS_Host.ControlFunction.ControlCascade
-		_radioButton(3).Tag = YSSAddin.IYSS_Host.ControlFunction.ControlSelector
-		_radioButton(4).Tag = YSSAddin.IYSS_Host.ControlFunction.None
+		_radioButton(0).Tag = YSSAddin.IYSS_Host.ControlFunction.SingleLoopControl
+		_radioButton(1).Tag = YSSAddin.IYSS_Host.ControlFunction.TwoLoopControl
+		_radioButton(2).Tag = YSSAddin.IYSS_Host.ControlFunction.CascadeControl
+		_radioButton(3).Tag = YSSAddin.IYSS_Host.ControlFunction.SelectorControl
+		_radioButton(4).Tag = YSSAddin.IYSS_Host.ControlFunction.NoUseControl
 		
 		For i As Integer = 0 To _radioButton.Length - 1
 			' All five buttons share these handlers and tell themselves apart by their Tag.
@@ -140,15 +140,15 @@ Public Class ControlerModeForm
 		Dim rdo As RadioButton = CType(sender, RadioButton)
         Dim str As String
         Select Case CInt(rdo.Tag)
-            Case YSSAddin.IYSS_Host.ControlFunction.ControlSingle
+            Case YSSAddin.IYSS_Host.ControlFunction.SingleLoopControl
                 str = My.Resources.DESC_CTR_SINGLE
-            Case YSSAddin.IYSS_Host.ControlFunction.Control2Loop
+            Case YSSAddin.IYSS_Host.ControlFunction.TwoLoopControl
                 str = My.Resources.DESC_CTR_2LOOP
-            Case YSSAddin.IYSS_Host.ControlFunction.ControlCascade
+            Case YSSAddin.IYSS_Host.ControlFunction.CascadeControl
                 str = My.Resources.DESC_CTR_CAS
-            Case YSSAddin.IYSS_Host.ControlFunction.ControlSelector
+            Case YSSAddin.IYSS_Host.ControlFunction.SelectorControl
                 str = My.Resources.DESC_CTR_SELECTOR
-            Case YSSAddin.IYSS_Host.ControlFunction.None
+            Case YSSAddin.IYSS_Host.ControlFunction.NoUseControl
                 str = My.Resources.DESC_CTR_NOTHING
             ' A tag outside the five values clears the label.
             Case Else
@@ -177,15 +177,15 @@ Public Class ControlerModeForm
     Private Sub ControlerModeForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim i As Integer = 0
         Select Case Me.ControlFunc
-            Case YSSAddin.IYSS_Host.ControlFunction.ControlSingle '単ループ制御
+            Case YSSAddin.IYSS_Host.ControlFunction.SingleLoopControl '単ループ制御
                 i = 0
-            Case YSSAddin.IYSS_Host.ControlFunction.Control2Loop '2ループ制御
+            Case YSSAddin.IYSS_Host.ControlFunction.TwoLoopControl '2ループ制御
                 i = 1
-            Case YSSAddin.IYSS_Host.ControlFunction.ControlCascade 'カスケード制御
+            Case YSSAddin.IYSS_Host.ControlFunction.CascadeControl 'カスケード制御
                 i = 2
-            Case YSSAddin.IYSS_Host.ControlFunction.ControlSelector 'セレクタ制御
+            Case YSSAddin.IYSS_Host.ControlFunction.SelectorControl 'セレクタ制御
                 i = 3
-            Case YSSAddin.IYSS_Host.ControlFunction.None '制御機能なし
+            Case YSSAddin.IYSS_Host.ControlFunction.NoUseControl '制御機能なし
                 i = 4
             Case Else
                 ' If ControlFunc is none of the five values, no button is checked. OK then leaves
@@ -271,31 +271,31 @@ Public Class ControlerModeForm
 #Region "  1:単ループ制御Checked変更した時処理  "
     Private Sub RadioButton1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton1.CheckedChanged
         ' This runs when the button is unchecked as well as when it is checked.
-        _SelectedCtrlFunc = YSSAddin.IYSS_Host.ControlFunction.ControlSingle
+        _SelectedCtrlFunc = YSSAddin.IYSS_Host.ControlFunction.SingleLoopControl
     End Sub
 #End Region
 
 #Region "  2:2ループ制御Checked変更した時処理  "
     Private Sub RadioButton2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton2.CheckedChanged
-        _SelectedCtrlFunc = YSSAddin.IYSS_Host.ControlFunction.Control2Loop
+        _SelectedCtrlFunc = YSSAddin.IYSS_Host.ControlFunction.TwoLoopControl
     End Sub
 #End Region
 
 #Region "  3:ｶｽｹｰﾄﾞ制御Checked変更した時処理  "
     Private Sub RadioButton3_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton3.CheckedChanged
-        _SelectedCtrlFunc = YSSAddin.IYSS_Host.ControlFunction.ControlCascade
+        _SelectedCtrlFunc = YSSAddin.IYSS_Host.ControlFunction.CascadeControl
     End Sub
 #End Region
 
 #Region "  4:ｾﾚｸﾀ制御Checked変更した時処理  "
     Private Sub RadioButton4_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton4.CheckedChanged
-        _SelectedCtrlFunc = YSSAddin.IYSS_Host.ControlFunction.ControlSelector
+        _SelectedCtrlFunc = YSSAddin.IYSS_Host.ControlFunction.SelectorControl
     End Sub
 #End Region
 
 #Region "  0:制御機能なしChecked変更した時処理  "
     Private Sub RadioButton5_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton5.CheckedChanged
-        _SelectedCtrlFunc = YSSAddin.IYSS_Host.ControlFunction.None
+        _SelectedCtrlFunc = YSSAddin.IYSS_Host.ControlFunction.NoUseControl
     End Sub
 #End Region
 
@@ -307,15 +307,15 @@ Public Class ControlerModeForm
 
         ' A value outside the five cases leaves str empty, which clears the label.
         Select Case ControlerMode
-            Case YSSAddin.IYSS_Host.ControlFunction.ControlSingle
+            Case YSSAddin.IYSS_Host.ControlFunction.SingleLoopControl
                 str = My.Resources.DESC_CTR_SINGLE
-            Case YSSAddin.IYSS_Host.ControlFunction.Control2Loop
+            Case YSSAddin.IYSS_Host.ControlFunction.TwoLoopControl
                 str = My.Resources.DESC_CTR_2LOOP
-            Case YSSAddin.IYSS_Host.ControlFunction.ControlCascade
+            Case YSSAddin.IYSS_Host.ControlFunction.CascadeControl
                 str = My.Resources.DESC_CTR_CAS
-            Case YSSAddin.IYSS_Host.ControlFunction.ControlSelector
+            Case YSSAddin.IYSS_Host.ControlFunction.SelectorControl
                 str = My.Resources.DESC_CTR_SELECTOR
-            Case YSSAddin.IYSS_Host.ControlFunction.None
+            Case YSSAddin.IYSS_Host.ControlFunction.NoUseControl
                 str = My.Resources.DESC_CTR_NOTHING
         End Select
 

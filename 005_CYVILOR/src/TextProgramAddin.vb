@@ -22,14 +22,14 @@ Public Class TextProgramAddin
     Private _isRun As Boolean = False
     Private _isActive As Boolean
     Private _maxsize As Integer
-    Private _parameterdata() As ParamData
+    Private _parameterdata() As ICYVILOR.ParamData
     Private _textdata() As String
     Dim blnForceFormClose As Boolean
     Dim TxtpgModified As Boolean = False
 
     Public Property COMP_VER As String = "" Implements YSSAddin.ICYVILOR.COMP_VER
     Private _Userprogname As String
-    Public ReadOnly Property Description() As String Implements YSSAddin.IYS_AddIn.Description
+    Public ReadOnly Property Description() As String Implements YSSAddin.ICYVILOR.Description
         Get
             Dim obj As Assembly = System.Reflection.Assembly.GetExecutingAssembly
             Dim titleAttr As AssemblyTitleAttribute = _
@@ -39,7 +39,7 @@ Public Class TextProgramAddin
         End Get
     End Property
 
-    Public Property Host() As YSSAddin.IYSS_Host Implements YSSAddin.IYS_AddIn.Host
+    Public Property Host() As YSSAddin.IYSS_Host Implements YSSAddin.ICYVILOR.Host
         Get
             Return _host
         End Get
@@ -48,7 +48,7 @@ Public Class TextProgramAddin
         End Set
     End Property
 
-    Public ReadOnly Property Name() As String Implements YSSAddin.IYS_AddIn.Name
+    Public ReadOnly Property Name() As String Implements YSSAddin.ICYVILOR.Name
         Get
             Dim axAsm As Assembly = System.Reflection.Assembly.GetExecutingAssembly
             Return axAsm.ManifestModule.Name
@@ -56,20 +56,20 @@ Public Class TextProgramAddin
 
     End Property
 
-    Public ReadOnly Property Version() As String Implements YSSAddin.IYS_AddIn.Version
+    Public ReadOnly Property Version() As String Implements YSSAddin.ICYVILOR.Version
         Get
             Dim axAsm As Assembly = System.Reflection.Assembly.GetExecutingAssembly
             Return axAsm.GetName.Version.ToString
         End Get
     End Property
 
-    Public ReadOnly Property IsRun As Boolean Implements YSSAddin.IYS_AddIn.IsRun
+    Public ReadOnly Property IsRun As Boolean Implements YSSAddin.ICYVILOR.IsRun
         Get
             Return _isRun
         End Get
     End Property
 
-    Public Property IsActive() As Boolean Implements YSSAddin.IYS_AddIn.IsActive
+    Public Property IsActive() As Boolean Implements YSSAddin.ICYVILOR.IsActive
         Get
             Return _isActive
         End Get
@@ -87,19 +87,19 @@ Public Class TextProgramAddin
         End Set
     End Property
 
-    Public ReadOnly Property VisibleTextProgramWindow As Boolean Implements YSSAddin.ICYVILOR.VisibleTextProgramWindow
+    Public ReadOnly Property VisibleTextProgramWindow As Boolean
         Get
             Return Not (IsNothing(_txtprgForm))
         End Get
     End Property
 
-    Public ReadOnly Property VisibleControlBlockWindow As Boolean Implements YSSAddin.ICYVILOR.VisibleControlBlockWindow
+    Public ReadOnly Property VisibleControlBlockWindow As Boolean
         Get
             Return Not (IsNothing(_ctrblockForm))
         End Get
     End Property
 
-    Public ReadOnly Property VisibleControlModeWindow As Boolean Implements YSSAddin.ICYVILOR.VisibleControlModeWindow
+    Public ReadOnly Property VisibleControlModeWindow As Boolean
         Get
             Return Not (IsNothing(_ctrmodeForm))
         End Get
@@ -133,7 +133,7 @@ Public Class TextProgramAddin
         End Set
     End Property
 
-    Public Property XMLData() As YSSAddin.ICYVILOR.ParamData() Implements YSSAddin.ICYVILOR.XMLData
+    Public Property XMLData() As YSSAddin.ICYVILOR.ParamData()
         Get
             Return _parameterdata
         End Get
@@ -143,7 +143,7 @@ Public Class TextProgramAddin
     End Property
 
     Public Event GetSaveFileName(ByRef FileName As String) Implements YSSAddin.ICYVILOR.GetSaveFileName
-    Public Event ControlFuncFix(ByVal status As YSSAddin.ICYVILOR.ModiStatusType, ByVal isTypeMenuEnabled As Boolean) Implements YSSAddin.ICYVILOR.ControlFuncFix
+    Public Event ControlFuncFix(ByVal ControlFunc As YSSAddin.IYSS_Host.ControlFunction) Implements YSSAddin.ICYVILOR.ControlFuncFix
     Public Event TextProgramDataCompileCheck As YSSAddin.ICYVILOR.TextProgramDataCompileCheckEventHandler Implements YSSAddin.ICYVILOR.TextProgramDataCompileCheck
     Public Event ShowCompileErrorList(ByVal PrgType As YSSAddin.IYSS_Host.ProgramType) Implements YSSAddin.ICYVILOR.ShowCompileErrorList
 
@@ -232,7 +232,7 @@ Public Class TextProgramAddin
                 Else
                     ' With no editor open, a mode other than BSC1 makes the next editor start as
                     ' modified, through TxtpgModified in ShowTextProgramForm.
-                    If ControlFunc <> IYSS_Host.ControlFunction.BSC1 Then TxtpgModified = True
+                    If ControlFunc <> IYSS_Host.ControlFunction.SingleLoopControl Then TxtpgModified = True
                 End If
                 ShowTextProgramForm()
 
@@ -260,7 +260,7 @@ Public Class TextProgramAddin
         _txtprgForm.Invoke(New SetFocusDelegate(AddressOf RichTextBox2_SetFocus))
     End Sub
 
-    Public Sub ShowTextProgramForm()
+    Public Sub ShowTextProgramForm() Implements YSSAddin.ICYVILOR.ShowTextProgramForm
 
         _isRun = True
         If IsNothing(_txtprgForm) Then
@@ -438,7 +438,7 @@ Public Class TextProgramAddin
     ''' Drops "0" characters until the first digit is kept; non-digits do not end the suppression.
     ''' "00120" gives "120", "0A05" gives "A5", and "000" gives an empty string.
     ''' </summary>
-    Public Function ZeroSuppress(ByVal inData As String) As String
+    Public Function ZeroSuppress(ByVal inData As String) As String Implements YSSAddin.ICYVILOR.ZeroSuppress
         Dim blnNonZero As Boolean
         Dim i, length As Integer
         Dim result As String = ""
@@ -517,10 +517,10 @@ Public Class TextProgramAddin
 
     ''' <summary>
     ''' Runs the checks in a fixed order and stops at the first that returns False: control mode,
-    ''' single-byte characters, compressed size, compile, and then the user program name for SaveAs
+    ''' single-byte characters, compressed size, compile, and then the user program name for FileSave
     ''' only. ExistError is only ever set to True, so the caller must reset it.
     ''' </summary>
-    Public Function ModifiedCheck(ByVal ChkType As YSSAddin.ICYVILOR.ModiChkType, ByRef ExistError As Boolean, ByVal MsgTitle As String, Optional ByVal CancelUserProgramnameCheck As Boolean = False, Optional ByVal DownloadTextData() As String = Nothing, Optional ByVal DownloadControlFunc As IYSS_Host.ControlFunction = IYSS_Host.ControlFunction.BSC1) As Boolean Implements YSSAddin.ICYVILOR.ModifiedCheck
+    Public Function ModifiedCheck(ByVal ChkType As YSSAddin.ICYVILOR.ModiChkType, ByRef ExistError As Boolean, ByVal MsgTitle As String, Optional ByVal CancelUserProgramnameCheck As Boolean = False, Optional ByVal DownloadTextData() As String = Nothing, Optional ByVal DownloadControlFunc As IYSS_Host.ControlFunction = IYSS_Host.ControlFunction.SingleLoopControl) As Boolean Implements YSSAddin.ICYVILOR.ModifiedCheck
         Dim IsDownload As Boolean = ChkType = ICYVILOR.ModiChkType.Download
         Dim TextData() As String
         Dim CtrlFunc As IYSS_Host.ControlFunction
@@ -540,7 +540,7 @@ Public Class TextProgramAddin
         If Not Check_Size(TextData, IsDownload, ExistError, MsgTitle) Then Return False
         If Not Check_Compile(TextData, ChkType, ExistError, MsgTitle) Then Return False
         If CancelUserProgramnameCheck Then Return True
-        If ChkType = ICYVILOR.ModiChkType.SaveAs Then
+        If ChkType = ICYVILOR.ModiChkType.FileSave Then
             If Host.Check_Userprogramname(_Userprogname) Then
                 Return True
             Else
@@ -553,7 +553,7 @@ Public Class TextProgramAddin
     End Function
 
     ''' <summary>
-    ''' On a compile error, Download fails outright. SaveAs asks first: Yes shows the error list and
+    ''' On a compile error, Download fails outright. FileSave asks first: Yes shows the error list and
     ''' fails, No lets the check pass. Any other check type keeps Ret at Yes, so the list is shown
     ''' and the check fails without a question.
     ''' </summary>
@@ -567,13 +567,13 @@ Public Class TextProgramAddin
                 Return False
             Else
                 Dim Ret As MsgBoxResult = MsgBoxResult.Yes
-                If ChkType = ICYVILOR.ModiChkType.SaveAs Then
+                If ChkType = ICYVILOR.ModiChkType.FileSave Then
                     Ret = MsgBox(My.Resources.MSG_COMPILEERROR, (MsgBoxStyle.Question Or MsgBoxStyle.YesNo), MsgTitle)
                 End If
 
                 If Ret = MsgBoxResult.Yes Then
-                    ' The error list is always requested for the LD program type.
-                    RaiseEvent ShowCompileErrorList(IYSS_Host.ProgramType.LD)
+                    ' The error list is always requested for the text program type.
+                    RaiseEvent ShowCompileErrorList(IYSS_Host.ProgramType.Text)
                     Return False
                 End If
             End If
@@ -698,13 +698,13 @@ Public Class TextProgramAddin
 
         Select Case temp
             Case "BSC1"
-                ret_ct = IYSS_Host.ControlFunction.BSC1
+                ret_ct = IYSS_Host.ControlFunction.SingleLoopControl
             Case "BSC2"
-                ret_ct = IYSS_Host.ControlFunction.BSC2
+                ret_ct = IYSS_Host.ControlFunction.TwoLoopControl
             Case "CSC"
-                ret_ct = IYSS_Host.ControlFunction.CSC
+                ret_ct = IYSS_Host.ControlFunction.CascadeControl
             Case "SSC"
-                ret_ct = IYSS_Host.ControlFunction.SSC
+                ret_ct = IYSS_Host.ControlFunction.SelectorControl
             Case Else
                 Return ControlFunc
         End Select
@@ -713,16 +713,16 @@ Public Class TextProgramAddin
         ' so any mode name in a NONE program returns a value other than ControlFunc.
         ct(1) = ""
         Select Case ControlFunc
-            Case IYSS_Host.ControlFunction.BSC1
+            Case IYSS_Host.ControlFunction.SingleLoopControl
                 ct(0) = "BSC1"
-            Case IYSS_Host.ControlFunction.BSC2
+            Case IYSS_Host.ControlFunction.TwoLoopControl
                 ct(0) = "BSC1"
                 ct(1) = "BSC2"
-            Case IYSS_Host.ControlFunction.CSC
+            Case IYSS_Host.ControlFunction.CascadeControl
                 ct(0) = "CSC"
-            Case IYSS_Host.ControlFunction.SSC
+            Case IYSS_Host.ControlFunction.SelectorControl
                 ct(0) = "SSC"
-            Case IYSS_Host.ControlFunction.NONE
+            Case IYSS_Host.ControlFunction.NoUseControl
                 ct(0) = ""
             Case Else
                 Return ControlFunc
@@ -739,7 +739,7 @@ Public Class TextProgramAddin
 
     End Function
 
-    Public Function GetFileName() As String Implements YSSAddin.ICYVILOR.GetFileName
+    Public Function GetFileName() As String
 
         Dim filename As String = ""
         RaiseEvent GetSaveFileName(filename)

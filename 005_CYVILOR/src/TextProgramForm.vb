@@ -141,10 +141,16 @@ Public Class TextProgramForm
             _Data.Rtf(TabControl1.SelectedIndex) = RichTextBox2.Rtf
             ReDim wkData(_Data.Rtf.Length - 1)
 
+            ' Mono's RichTextBox adds a line break on each RTF round trip: the trip is tried once, the
+            ' break it adds is taken off each page, and the page shown is read as it stands.
+            wkRtf.Text = "A" : wkRtf.Rtf = wkRtf.Rtf
+            Dim AddedLf As Boolean = (wkRtf.Text <> "A")
             For DataIndex = 0 To _Data.Rtf.Length - 1
                 wkRtf.Rtf = _Data.Rtf(DataIndex)
                 wkData(DataIndex) = wkRtf.Text
+                If AddedLf AndAlso wkData(DataIndex).EndsWith(vbLf) Then wkData(DataIndex) = wkData(DataIndex).Substring(0, wkData(DataIndex).Length - 1)
             Next
+            wkData(TabControl1.SelectedIndex) = RichTextBox2.Text
             Return wkData
 
         End Get
@@ -951,7 +957,9 @@ Public Class TextProgramForm
         If TextColor = System.Drawing.Color.Black Then
             Dim WdStr As String
             WdStr = RichTextBox2.SelectedText
-            RichTextBox2.SelectedText = WdStr.ToUpper
+            ' Writing the text raises TextChanged again on Mono, which colours the line anew; a word
+            ' already in upper case is left as it is, so that the nesting ends.
+            If WdStr <> WdStr.ToUpper Then RichTextBox2.SelectedText = WdStr.ToUpper
         End If
 
         Return True
@@ -1592,9 +1600,9 @@ Public Class TextProgramForm
         OptionType = ""
         FindPath = ""
         If String.IsNullOrEmpty(COMP_VER) Then
-            Command = _host.GetCompilePath(IYSS_Host.GetFile.FilePathSystemInstruc, "", FindPath, True)
+            Command = _host.GetCompilePath(IYSS_Host.GetFile.CompFile, "", FindPath, True)
         Else
-            Command = _host.GetCompilePath(IYSS_Host.GetFile.FilePathSystemInstruc, Me.COMP_VER, FindPath, False)
+            Command = _host.GetCompilePath(IYSS_Host.GetFile.CompFile, Me.COMP_VER, FindPath, False)
         End If
         xmlData = New System.Xml.XmlTextReader(Command)
         While xmlData.Read()
@@ -1797,7 +1805,7 @@ Public Class TextProgramForm
 
         ' NowSaveFlg stays set for the whole duration of the check.
         NowSaveFlg = True
-        If MyOwner.ModifiedCheck(YSSAddin.ICYVILOR.ModiChkType.programCheck, BlIsChange, Me.Text, False, Nothing, CType(1, IYSS_Host.ControlFunction)) Then
+        If MyOwner.ModifiedCheck(YSSAddin.ICYVILOR.ModiChkType.PGErrChk, BlIsChange, Me.Text, False, Nothing, CType(1, IYSS_Host.ControlFunction)) Then
             If Not BlIsChange Then
                 MsgBox(My.Resources.MSG_PROGRAMCHECK_OK, MsgBoxStyle.Information, Me.Text)
             End If
@@ -1817,8 +1825,12 @@ Public Class TextProgramForm
     Private Sub Application_Idle(ByVal sender As Object, ByVal e As System.EventArgs)
         Me.NumLockToolStripStatusLabel.Enabled = Control.IsKeyLocked(Keys.NumLock)
         Me.CapsLockToolStripStatusLabel.Enabled = Control.IsKeyLocked(Keys.CapsLock)
-        ' The label is enabled when the Insert toggle is off.
-        Me.InsertToolStripStatusLabel.Enabled = Not Control.IsKeyLocked(Keys.Insert)
+        ' The label is enabled when the Insert toggle is off. Mono reads only CapsLock, NumLock and
+        ' ScrollLock and throws for Insert; the label (hidden by Load) then stays as it is.
+        Try
+            Me.InsertToolStripStatusLabel.Enabled = Not Control.IsKeyLocked(Keys.Insert)
+        Catch ex As NotSupportedException
+        End Try
     End Sub
 
     Private Sub MenuStrip1_ItemClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles MenuStrip1.ItemClicked

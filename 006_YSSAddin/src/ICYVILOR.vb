@@ -112,6 +112,7 @@ Public Interface ICYVILOR
 		Download
 		PGErrChk
 		FileSave
+		PreFilePath = 100		'host only (VELNORIA)
 	End Enum
 
 	Structure ParamData

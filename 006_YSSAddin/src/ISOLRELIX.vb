@@ -87,6 +87,7 @@ Public Interface ISOLRELIX
         English
         Japanese
         Chinese
+        TypeWriten = 100    'host only (VELNORIA)
     End Enum
 
 

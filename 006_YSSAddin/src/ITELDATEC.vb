@@ -29,6 +29,9 @@ Public Interface ITELDATEC
         SLMCE = 3
         SCMS = 4
         SPLR = 5
+        usp_special = 6                         'host only (VELNORIA)
+        RelVer9_3n = 7                          'host only (VELNORIA)
+        Rel_Vo_Ver2 = 8                         'host only (VELNORIA)
     End Enum
 
 

@@ -153,6 +153,13 @@ Public Interface ITELDATOR
         TypeComment         '注釈
         TypePagePrev        'ページ戻り
         TypePageNext        'ページ送り
+        T_CALL = 100                'host only (VELNORIA)
+        T_CALLP = 101               'host only (VELNORIA)
+        e_TypeExtraction = 102      'host only (VELNORIA)
+        e_TypeGeneral = 103         'host only (VELNORIA)
+        e_TypeNone = 104            'host only (VELNORIA)
+        e_TypeOther = 105           'host only (VELNORIA)
+        e_TypeSubsequentOut = 106   'host only (VELNORIA)
     End Enum
     ''' <summary>
     ''' Layout record of one part on a programming sheet. It is a structure, so an element read out
@@ -251,6 +258,7 @@ Public Interface ITELDATOR
         Download
         PgErrChk
         FileSave
+        PreFilePath = 100   'host only (VELNORIA)
     End Enum
 
 

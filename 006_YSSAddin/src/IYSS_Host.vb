@@ -145,6 +145,30 @@ Public Interface IYSS_Host
     Function SaveCSV(ByVal headerCollection As System.Windows.Forms.ListView.ColumnHeaderCollection, ByVal saveItems As System.Windows.Forms.ListView.ListViewItemCollection) As Boolean
     Sub ReloadWorkRegisterInformation()
     Sub ReloadWorkModuleInfo()
+    ' Members the host (MDIParent) implements with these signatures.
+    Property CommSet() As IYSS_Host.uCommSet
+    Function COMP_VERCheck(ByVal argModel As IYSS_Host.YS_Model, ByVal argCtrlMode As IYSS_Host.ControllerModes, ByRef argCOMPVER As String, ByVal COMP_VERMode As IYSS_Host.COMP_VERMode, ByRef Path_MOD As String, Optional ByRef argUSED_COMPVER As String = "", Optional ByRef argUSED_MODVER As String = "") As Boolean
+    Sub ConvYSData(ByVal FilePath As String, ByVal convertType As ITELDATEC.Convert_Type, Optional ByVal DLLVer As String = "", Optional ByVal RomType As ITELDATEC.Rom_Type = ITELDATEC.Rom_Type.SLPCA, Optional ByVal DataPosition As Int32 = 0)
+    Sub SetConvData(ByVal ParameterData() As ITELDATEC.ParameterChangeList, ByVal YSModel As ITELDATEC.YS_Model, ByVal YSControl As IYSS_Host.ControllerModes, ByVal textData As String, ByVal ControlMode As IYSS_Host.ControlFunction, ByVal HDData() As String, ByVal PCmt() As String, ByVal KCmt() As String, ByVal FilePath As String, ByVal ProgramName As String, ByVal Comm1 As Integer, ByVal convertType As ITELDATEC.Convert_Type, Optional ByVal DLLVer As String = "", Optional ByVal romType As ITELDATEC.Rom_Type = ITELDATEC.Rom_Type.SLPCA)
+    Function ShowSetUpVersion(ByVal ConvFilePath As String, ByVal convType As ITELDATEC.Convert_Type, Optional ByVal RomType As ITELDATEC.Rom_Type = ITELDATEC.Rom_Type.SLPCA, Optional ByVal DataPosition As Integer = 0) As Boolean
+    Sub CheckEnd(ByVal AppEnd As Boolean)
+    Function GetVersionCombinationList() As System.Collections.Generic.List(Of IYSS_YSP.VersionCombination)
+    Sub SetPasswordLevel(ByVal isLowLevelPassword As Boolean, ByVal UserprogramPassword As String)
+    Function DecordBinaryData_Check(ByVal Blen As Byte(), ByRef CustomName As String()) As Boolean
+    Sub ShowModuleProgramForm(ByVal WindowType As ITELDATOR.ModuleWindowType, Optional ByVal USE_PARA_VER As String = "", Optional ByVal USE_COMP_VER As String = "", Optional ByVal CtrlStatus As Integer = 0, Optional ByVal ModuleXMLPath As String = "")
+    Sub InitializeModuleData()
+    Sub ShowControlBlockMonitorForm(ByVal ControlFunc As IYSS_Host.ControlFunction, ByVal USE_PARA_VER As String)
+    Sub ShowRegisterMonitorForm(ByVal USE_PARA_VER As String)
+    Sub ShowTuningForm(ByVal USE_PARA_VER As String)
+    Function GetSpecialKeyName(ByVal PartsData As ITELDATOR.PartsInfo) As String
+    Sub ActivateDataSheetForm()
+    Sub ShowDataSheetForm(ByVal DefaultPage As IELLEZA.DataSheetDefaultPage)
+    Sub ShowParameterForm()
+    Sub ParameterDataFix(ByVal Parameter() As IELLEZA.Parameter, ByRef FileSaved As Boolean, ByVal ModifiedCancel As Boolean)
+    Function GetParamRangeByName(ByVal SName As String, ByRef Hi As Double, ByRef Lo As Double, Optional ByVal DLLVersion As String = "") As Integer
+    Sub PrintPreview()
+    ReadOnly Property GetPrintInfoData() As ITELDATOR.PrintInfo
+    Function GetPrintInfoData_AtPage(ByVal aSheetType As ITELDATOR.TypeSheet, ByVal aSheetNo As Integer, ByVal aPageIndex As Integer) As ITELDATOR.PrintInfo
 
 #Region "構造体"
 
@@ -219,6 +243,8 @@ Public Interface IYSS_Host
         Front               'フロント接続
         RS485               'RS485
         Ethernet            'Ethernet
+        ExpanOP = 100       'host only (VELNORIA)
+        OnlineFirmOP = 101  'host only (VELNORIA)
     End Enum
 
     'フロント・RSの場合の通信の設定
@@ -340,6 +366,7 @@ Public Interface IYSS_Host
         OPEN = 4        'ポートのオープンエラー
         STOP_REQUEST = 5 'ユーザーによる強制停止
         UNDIFINED_ERR = 999
+        LOADMODE_ERR = 100 'host only (VELNORIA)
     End Enum
 
     'CommStatus
@@ -410,6 +437,105 @@ Public Interface IYSS_Host
         Check_Download = 64                 'チェックガイドダウンロード
         Check_Upload = 65                   'チェックガイドアップロード
         Check_Erase = 66                    'チェックガイド内容消去
+        ConnectCableCheck = 100             'host only (VELNORIA)
+        NFC32SystemCheck = 101              'host only (VELNORIA)
+        ReloadSystemData = 102              'host only (VELNORIA)
+        ParameterDataUserProgram = 103      'host only (VELNORIA)
+        ALLUPLOAD = 104 'host only (VELNORIA)
+        ALLUPLOAD_END = 105 'host only (VELNORIA)
+        ALL_DOWNLOAD = 106 'host only (VELNORIA)
+        AutoEventParameterDataRead = 107 'host only (VELNORIA)
+        AutoNativeProgramCodeRead = 108 'host only (VELNORIA)
+        AutoParametarDataRead = 109 'host only (VELNORIA)
+        CNTRTYPE_DOWNLOAD = 110 'host only (VELNORIA)
+        COMMUNICATION = 111 'host only (VELNORIA)
+        CONTMODE_UPLOAD = 112 'host only (VELNORIA)
+        Check_DownLoad_PARAMETER_EVENT_PROGRAM = 113 'host only (VELNORIA)
+        Check_NonUse1700Rom = 114 'host only (VELNORIA)
+        Check_UpLoad_PARAMETER_EVENT_PROGRAM = 115 'host only (VELNORIA)
+        Check_Use1700Rom = 116 'host only (VELNORIA)
+        Compare1700Rom = 117 'host only (VELNORIA)
+        Compare1700Rom9 = 118 'host only (VELNORIA)
+        Compare1700RomAndParameter = 119 'host only (VELNORIA)
+        CompareRom1700 = 120 'host only (VELNORIA)
+        CompareRom1700AndParameter = 121 'host only (VELNORIA)
+        CompareRom1700Rom9 = 122 'host only (VELNORIA)
+        Compile_And_Restore1700Rom = 123 'host only (VELNORIA)
+        DOWNCHECK_OPEN = 124 'host only (VELNORIA)
+        DOWNLOAD = 125 'host only (VELNORIA)
+        DOWNLOAD_ONLY = 126 'host only (VELNORIA)
+        DownLoad_Event_FROM_FRONT = 127 'host only (VELNORIA)
+        DownLoad_ParameterBlock_FROM_FRONT = 128 'host only (VELNORIA)
+        DownLoad_UserProgram_INITIALIZE_FROM_FRONT = 129 'host only (VELNORIA)
+        DownLoad_UserProgram_STB_FROM_FRONT = 130 'host only (VELNORIA)
+        DownLoad_UserProgram_STB_UPLOAD_CHECK_FROM_FRONT = 131 'host only (VELNORIA)
+        DownLoad_UserProgram_UPLOADER_CHECK_FROM_FRONT = 132 'host only (VELNORIA)
+        DownLoad_UserProgram_UPLOADER_FROM_FRONT = 133 'host only (VELNORIA)
+        DownloadAll = 134 'host only (VELNORIA)
+        DownloadAssembler = 135 'host only (VELNORIA)
+        DownloadControl1700 = 136 'host only (VELNORIA)
+        DownloadMachineLanguage = 137 'host only (VELNORIA)
+        DownloadRom1700 = 138 'host only (VELNORIA)
+        DownloadSystem = 139 'host only (VELNORIA)
+        DownloadSystemAndControlStart = 140 'host only (VELNORIA)
+        DwonloadRom1700AndControlStart = 141 'host only (VELNORIA)
+        FrontPort_AUTO_BAUTSCAN = 142 'host only (VELNORIA)
+        FrontPort_AUTO_BAUTSCAN_BAORATE39000 = 143 'host only (VELNORIA)
+        FrontPort_BAUTSCAN = 144 'host only (VELNORIA)
+        FrontPort_BAUTSCAN_BAORATE39000 = 145 'host only (VELNORIA)
+        GetCurrentParameterData = 146 'host only (VELNORIA)
+        HOLD消去確認 = 147 'host only (VELNORIA)
+        INITIAL = 148 'host only (VELNORIA)
+        LOAD = 149 'host only (VELNORIA)
+        LOAD_OPEN = 150 'host only (VELNORIA)
+        NAVI = 151 'host only (VELNORIA)
+        NewData = 152 'host only (VELNORIA)
+        PREF = 153 'host only (VELNORIA)
+        PROG_DOWNLOAD = 154 'host only (VELNORIA)
+        PWD_AGING = 155 'host only (VELNORIA)
+        PWD_BURN_IN_TEST = 156 'host only (VELNORIA)
+        PWD_CONTROLLER_RW_READ = 157 'host only (VELNORIA)
+        PWD_CONTROLLER_RW_WRITE = 158 'host only (VELNORIA)
+        PWD_DIAG = 159 'host only (VELNORIA)
+        PWD_DOWNLOAD = 160 'host only (VELNORIA)
+        PWD_LVIEW = 161 'host only (VELNORIA)
+        PWD_PRIVILEGE_DEL = 162 'host only (VELNORIA)
+        PWD_PRIVILEGE_SET = 163 'host only (VELNORIA)
+        PWD_RW = 164 'host only (VELNORIA)
+        PWD_TEST = 165 'host only (VELNORIA)
+        PWD_VIEW_SIM = 166 'host only (VELNORIA)
+        Restore1700Rom = 167 'host only (VELNORIA)
+        Transmit_LadderProgram = 168 'host only (VELNORIA)
+        UPCHECK = 169 'host only (VELNORIA)
+        UPCHECK_OPEN = 170 'host only (VELNORIA)
+        UPGRADE = 171 'host only (VELNORIA)
+        UPLOAD = 172 'host only (VELNORIA)
+        UpLoadAllEvent = 173 'host only (VELNORIA)
+        UpLoadAllEventTimed = 174 'host only (VELNORIA)
+        UpLoadAllModuleProgramMode1 = 175 'host only (VELNORIA)
+        UpLoadAllModuleProgramMode2 = 176 'host only (VELNORIA)
+        UpLoadAllParameter = 177 'host only (VELNORIA)
+        UpLoadAllParameterTimed = 178 'host only (VELNORIA)
+        UpLoadMasterPROG = 179 'host only (VELNORIA)
+        UpLoadProcessCntrlDataOnce = 180 'host only (VELNORIA)
+        UpLoad_Event_OFF = 181 'host only (VELNORIA)
+        UpLoad_WIndow = 182 'host only (VELNORIA)
+        UploadAll = 183 'host only (VELNORIA)
+        UploadModulEvent = 184 'host only (VELNORIA)
+        Upload_Parameter_To_Event_Connect = 185 'host only (VELNORIA)
+        Upload_UserPrgram_INITIALIZE = 186 'host only (VELNORIA)
+        Upload_UserPrgram_STB = 187 'host only (VELNORIA)
+        Upload_UserPrgram_STB_UPLOAD_OFF = 188 'host only (VELNORIA)
+        Upload_UserPrgram_UPLOADER = 189 'host only (VELNORIA)
+        WriteThenCheck = 190 'host only (VELNORIA)
+        アップロード = 191 'host only (VELNORIA)
+        抜取検査 = 192 'host only (VELNORIA)
+        画面操作_オート = 193 'host only (VELNORIA)
+        画面操作_手動 = 194 'host only (VELNORIA)
+        画面操作_通常 = 195 'host only (VELNORIA)
+        編集 = 196 'host only (VELNORIA)
+        編集_その他 = 197 'host only (VELNORIA)
+        自動_単動 = 198 'host only (VELNORIA)
     End Enum
 
     ''' <summary>バージョンの判断基準</summary>
@@ -417,6 +543,9 @@ Public Interface IYSS_Host
         CommA = 0       'ｺﾝﾊﾟｲﾙ版数:1.00A
         CommB = 1       'ｺﾝﾊﾟｲﾙ版数:1.00B
         CommElse = 2    'その他
+        None = 100      'host only (VELNORIA): version check without comm mode
+        Read = 101      'host only (VELNORIA)
+        Write = 102     'host only (VELNORIA)
     End Enum
 
     'バージョンの判断基準には構造体を所属したほうが良いと考え作成 シーケンス関連
@@ -464,6 +593,8 @@ Public Interface IYSS_Host
         Comm_CheckStart = 18            '"チェックボタン起動"
         Comm_CheckDownload = 19         '"チェックボタンダウンロード"
         Comm_CheckUpload = 20           '"チェックボタンアップロード"
+        YSPFile_Close = 100             'host only (VELNORIA)
+        FirmwareFile_ChangeReadOnly = 101 'host only (VELNORIA)
     End Enum
 
     'COMP_VER
@@ -487,11 +618,26 @@ Public Interface IYSS_Host
         Comm_CheckStart = 11            '"チェックボタン起動"
         Comm_CheckDownload = 12         '"チェックボタンダウンロード"
         Comm_CheckUpload = 13           '"チェックボタンアップロード"
+        SysDownload = 100               'host only (VELNORIA)
+        FirmwareFile_Upload = 101       'host only (VELNORIA)
+        NCD_CompileFile = 102           'host only (VELNORIA)
+        AGING_MODE = 103 'host only (VELNORIA)
+        ALL = 104 'host only (VELNORIA)
+        BURN_IN_TEST_MODE = 105 'host only (VELNORIA)
+        CONTROLLER_MODE = 106 'host only (VELNORIA)
+        CompModuleRead = 107 'host only (VELNORIA)
+        LVIEW_MODE = 108 'host only (VELNORIA)
+        PES_OK = 109 'host only (VELNORIA)
+        PIDTEST_MODE = 110 'host only (VELNORIA)
+        SIM_VIEW_MODE = 111 'host only (VELNORIA)
+        S_COMP = 112 'host only (VELNORIA)
     End Enum
 
     Enum GetFile
         CompFile = 0
         ModPFile = 1
+        COH = 100                   'host only (VELNORIA)
+        InstalledFilePath = 101     'host only (VELNORIA)
     End Enum
 
     ''' <summary>"制御の種類"</summary>
@@ -505,6 +651,11 @@ Public Interface IYSS_Host
         TwoLoopControl = 2              '"2ﾙｰﾌﾟ制御"
         CascadeControl = 3              '"カスケード制御"
         SelectorControl = 4             '"セレクタ制御"
+        SetData = 100                   'host only (VELNORIA)
+        StepCtrl = 101                  'host only (VELNORIA)
+        SigTrace = 102                  'host only (VELNORIA)
+        RS232CFilter = 103              'host only (VELNORIA)
+        FileOpen = 104                  'host only (VELNORIA)
     End Enum
 
     ''' <summary>"制御モード"</summary>
@@ -513,6 +664,9 @@ Public Interface IYSS_Host
         SingleMode = 1                  '"単一"
         CascadeMode = 2                 '"カスケード"
         SelectorMode = 3                '"セレクタ"
+        Non = -1                        'host only (VELNORIA): not set
+        CONTROLLER = 100 'host only (VELNORIA)
+        Offline = 101 'host only (VELNORIA)
     End Enum
 
     Enum TimeExchange
@@ -589,6 +743,19 @@ Public Interface IYSS_Host
         YS1310 = 3      'YS1300インテリYS1310
         YS1350 = 4      'YS1300インテリYS1350
         YS1360 = 5      'YS1300インテリYS1360
+        NHM7 = 100      'host only (VELNORIA)
+        NHM12 = 101     'host only (VELNORIA)
+        GP = 102 'host only (VELNORIA)
+        YS1000 = 103 'host only (VELNORIA)
+        YS1020 = 104 'host only (VELNORIA)
+        YS1050 = 105 'host only (VELNORIA)
+        YS1500N = 106 'host only (VELNORIA)
+        YS1500Y = 107 'host only (VELNORIA)
+        YS830 = 108 'host only (VELNORIA)
+        YSL = 109 'host only (VELNORIA)
+        YSM = 110 'host only (VELNORIA)
+        YS_1_2_3_A = 111 'host only (VELNORIA)
+        YS_1_2_3_B = 112 'host only (VELNORIA)
     End Enum
 
     ''' <summary>YSタイプ</summary>

@@ -8,7 +8,7 @@ Public Class DataSheetForm
     Private _owner As Class1
     Private _modified As Boolean
     Private _datasheetdata As YSSAddin.IELLEZA.DataSheetData
-    Private _defaultpage As YSSAddin.IELLEZA.DataSheetDefaultPage = YSSAddin.IELLEZA.DataSheetDefaultPage.FileInfo
+    Private _defaultpage As YSSAddin.IELLEZA.DataSheetDefaultPage = YSSAddin.IELLEZA.DataSheetDefaultPage.FileInformation
     Private TextEditCtrl As DataGridViewTextBoxEditingControl = Nothing
     Private ActiveTextBox As TextBox
 
@@ -174,8 +174,8 @@ Public Class DataSheetForm
             ChangeInputMode(_InputMode)
 
 
-            If MyOwner.Model <> YSSAddin.IYSS_Host.YS_Model.YS_MODEL_COMMX Or _
-                MyOwner.ControllerMode <> YSSAddin.IYSS_Host.ControllerModes.MODE_HENDLING Then
+            If MyOwner.Model <> YSSAddin.IYSS_Host.YS_Model.YS1700 Or _
+                MyOwner.ControllerMode <> YSSAddin.IYSS_Host.ControllerModes.ProgramableMode Then
                 ' Removing index 2 twice drops the third and fourth tabs, because the fourth
                 ' shifts down to index 2 after the first removal. Both remain only for the COMMX
                 ' model in handling mode.
@@ -236,21 +236,21 @@ Public Class DataSheetForm
         MyOwner.IsDataSheetActive = True
         ' The module window entry appears only for function-block programs, and only when the host
         ' reports that window as shown.
-        If MyOwner.Host.GetProgramingType() = YSSAddin.IYSS_Host.ProgramType.FUNCTION_BLOCK Then
-            MenuBAR_View_ModuleWindow.Visible = MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.TYPE_MODULE)
+        If MyOwner.Host.GetProgramingType() = YSSAddin.IYSS_Host.ProgramType.Modules Then
+            MenuBAR_View_ModuleWindow.Visible = MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.ModuleWindow)
         Else
             MenuBAR_View_ModuleWindow.Visible = False
         End If
 
         ' The parts window entry is always hidden here, but its checked state is still synced.
         MenuBAR_View_PartsWindow.Visible = False
-        MenuBAR_View_RegisterWindow.Visible = MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.TYPE_REGISTER)
+        MenuBAR_View_RegisterWindow.Visible = MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.RegisterWindow)
 
 
-        MenuBAR_View_FileWindow.Checked = MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.TYPE_FILE)
-        MenuBAR_View_PartsWindow.Checked = MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.TYPE_PARTS)
-        MenuBAR_View_ModuleWindow.Checked = MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.TYPE_MODULE)
-        MenuBAR_View_RegisterWindow.Checked = MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.TYPE_REGISTER)
+        MenuBAR_View_FileWindow.Checked = MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.FileWindow)
+        MenuBAR_View_PartsWindow.Checked = MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.PartsWindow)
+        MenuBAR_View_ModuleWindow.Checked = MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.ModuleWindow)
+        MenuBAR_View_RegisterWindow.Checked = MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.RegisterWindow)
 
 
         MenuBAR_View_ToolBar.Checked = MyOwner.Host.ToolBar_Visible
@@ -450,18 +450,18 @@ Public Class DataSheetForm
     Private Sub MenuBAR_View_FileWindow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuBAR_View_FileWindow.Click
         ' Each View item pushes its checked state to the host. The Activated handler reads the
         ' host state back when the form is activated.
-        MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.TYPE_FILE) = MenuBAR_View_FileWindow.Checked
+        MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.FileWindow) = MenuBAR_View_FileWindow.Checked
     End Sub
 
     Private Sub MenuBAR_View_PartsWindow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuBAR_View_PartsWindow.Click
-        MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.TYPE_PARTS) = MenuBAR_View_PartsWindow.Checked
+        MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.PartsWindow) = MenuBAR_View_PartsWindow.Checked
     End Sub
     Private Sub MenuBAR_View_ModuleWindow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuBAR_View_ModuleWindow.Click
-        MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.TYPE_MODULE) = MenuBAR_View_ModuleWindow.Checked
+        MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.ModuleWindow) = MenuBAR_View_ModuleWindow.Checked
     End Sub
 
     Private Sub MenuBAR_View_RegisterWindow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuBAR_View_RegisterWindow.Click
-        MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.TYPE_REGISTER) = MenuBAR_View_RegisterWindow.Checked
+        MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.RegisterWindow) = MenuBAR_View_RegisterWindow.Checked
     End Sub
 
     Private Sub MenuBAR_View_ToolBar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuBAR_View_ToolBar.Click
@@ -554,7 +554,7 @@ Public Class DataSheetForm
             selectControl.SelectedText = ""
         End If
     End Sub
-    Private Sub Undo()
+    Friend Sub Undo()
         Dim selectControl As TextBox
 
         selectControl = GetActiveTextControl()

@@ -103,9 +103,9 @@ Public Class ParameterForm
 
         ' The module window item is shown only for module programs. The parts window item is
         ' always hidden, but its checked state is still synced.
-        If (MyOwner.Host.GetProgramingType() = YSSAddin.IYSS_Host.ProgramType.Module_Program) Then
+        If (MyOwner.Host.GetProgramingType() = YSSAddin.IYSS_Host.ProgramType.Modules) Then
             'モジュールプログラムの場合,メニューの表示状態を
-            MenuBAR_View_ModuleWindow.Visible = MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.SW_Module)
+            MenuBAR_View_ModuleWindow.Visible = MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.ModuleWindow)
         Else
             'レジスタープログラムの場合は非表示
             MenuBAR_View_ModuleWindow.Visible = False
@@ -113,13 +113,13 @@ Public Class ParameterForm
         MenuBAR_View_PartsWindow.Visible = False
 
         'メニューアイテムの表示状態の設定
-        MenuBAR_View_RegisterWindow.Visible = MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.SW_Register)
+        MenuBAR_View_RegisterWindow.Visible = MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.RegisterWindow)
 
         'メニューアイテムにチェック
-        MenuBAR_View_FileWindow.Checked = MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.SW_File)
-        MenuBAR_View_PartsWindow.Checked = MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.SW_Part)
-        MenuBAR_View_ModuleWindow.Checked = MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.SW_Module)
-        MenuBAR_View_RegisterWindow.Checked = MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.SW_Register)
+        MenuBAR_View_FileWindow.Checked = MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.FileWindow)
+        MenuBAR_View_PartsWindow.Checked = MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.PartsWindow)
+        MenuBAR_View_ModuleWindow.Checked = MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.ModuleWindow)
+        MenuBAR_View_RegisterWindow.Checked = MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.RegisterWindow)
         MenuBAR_View_ToolBar.Checked = MyOwner.Host.ToolBar_Visible
         MenuBAR_View_StatusBar.Checked = MyOwner.Host.StatusBar_Visible
 
@@ -149,8 +149,8 @@ Public Class ParameterForm
     Private Sub ParameterForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Timer1.Stop()
 
-        If ((MyOwner.Model = YSSAddin.IYSS_Host.YS_Model.YHP_XXW) And _
-            (MyOwner.ControllerMode = YSSAddin.IYSS_Host.ControllerModes.Port2)) Then
+        If ((MyOwner.Model = YSSAddin.IYSS_Host.YS_Model.YS1700) And _
+            (MyOwner.ControllerMode = YSSAddin.IYSS_Host.ControllerModes.ProgramableMode)) Then
             'Ｗタイプ、Pモードの場合
             ButtonP.Visible = True
             ButtonK.Visible = True
@@ -206,31 +206,31 @@ Public Class ParameterForm
     End Sub
 
     Private Sub ButtonP_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonP.Click
-        MyOwner.ShowDataSheetForm(YSSAddin.IELLEZA.DataSheetDefaultPage.PointData)
+        MyOwner.ShowDataSheetForm(YSSAddin.IELLEZA.DataSheetDefaultPage.PParameterComment)
     End Sub
 
     Private Sub ButtonK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonK.Click
-        MyOwner.ShowDataSheetForm(YSSAddin.IELLEZA.DataSheetDefaultPage.Kdata)
+        MyOwner.ShowDataSheetForm(YSSAddin.IELLEZA.DataSheetDefaultPage.KParameterComment)
     End Sub
 
     '表示>パラメータウィンドウ
     Private Sub MenuBAR_View_FileWindow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuBAR_View_FileWindow.Click
-        MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.SW_File) = MenuBAR_View_FileWindow.Checked
+        MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.FileWindow) = MenuBAR_View_FileWindow.Checked
     End Sub
 
     '表示>パートウィンドウ
     Private Sub MenuBAR_View_PartsWindow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuBAR_View_PartsWindow.Click
-        MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.SW_Part) = MenuBAR_View_PartsWindow.Checked
+        MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.PartsWindow) = MenuBAR_View_PartsWindow.Checked
     End Sub
 
     '表示>モジュールウィンドウ
     Private Sub MenuBAR_View_ModuleWindow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuBAR_View_ModuleWindow.Click
-        MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.SW_Module) = MenuBAR_View_ModuleWindow.Checked
+        MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.ModuleWindow) = MenuBAR_View_ModuleWindow.Checked
     End Sub
 
     '表示>レジスターウィンドウ
     Private Sub MenuBAR_View_RegisterWindow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuBAR_View_RegisterWindow.Click
-        MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.SW_Register) = MenuBAR_View_RegisterWindow.Checked
+        MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.RegisterWindow) = MenuBAR_View_RegisterWindow.Checked
     End Sub
 
     '表示>ツールバー
@@ -455,7 +455,7 @@ Public Class ParameterForm
 
             For ix3 = 0 To p.Length - 1
                 Cells = New DataGridViewTextBoxCell()
-                If p(ix3).ParaType = YSSAddin.IYSS_Host.TE_PARA_TYPE.TE_SEL_Type Then
+                If p(ix3).ParaType = YSSAddin.IYSS_Host.TE_PARA_TYPE.type_SELECT Then
                     Cells = New DataGridViewComboBoxCell()
                 End If
                 ' The template must be set before Rows.Add so that this row's value cell gets the
@@ -466,11 +466,11 @@ Public Class ParameterForm
                 .Rows(ix3).HeaderCell.Value = p(ix3).ParaMark
 
                 Select Case p(ix3).ParaType
-                    Case YSSAddin.IYSS_Host.TE_PARA_TYPE.TE_ASC_Type
+                    Case YSSAddin.IYSS_Host.TE_PARA_TYPE.type_STRING
                         '文字列型の場合、そのまま表示
                         .Item(GridCol.COL_VALUE, ix3).Value = p(ix3).ParaData
-                    Case YSSAddin.IYSS_Host.TE_PARA_TYPE.TE_SEL_Type, _
-                         YSSAddin.IYSS_Host.TE_PARA_TYPE.TE_swi_Type
+                    Case YSSAddin.IYSS_Host.TE_PARA_TYPE.type_SELECT, _
+                         YSSAddin.IYSS_Host.TE_PARA_TYPE.type_BIT
                         'コンボボックスの場合、コンボボックスにデータ追加
                         ComboCell = New DataGridViewComboBoxCell()
                         ' ParaNumSelect is the last item index, so the list holds ParaNumSelect +
@@ -592,7 +592,7 @@ Public Class ParameterForm
         End If
     End Sub
 
-    Private Sub Undo()
+    Friend Sub Undo()
         Dim theControl As TextBox = GetActiveTextControl()
 
         If (IsNothing(theControl)) Then Exit Sub
@@ -717,7 +717,7 @@ Public Class ParameterForm
         Dim CellTextBox As DataGridViewTextBoxEditingControl
         Dim TE_FormatInfo As Integer
         Dim DecimalPoint As Integer
-        Dim Result As YSSAddin.IYSS_Host.ReturnCode
+        Dim Result As Integer
         Dim Sign As Integer
         Dim DispData As Integer
         Dim wkAnd As Integer
@@ -731,10 +731,10 @@ Public Class ParameterForm
         Dim GridRowIdx As Integer = DataGridView1.CurrentRow.Index
 
         Select Case GridInfo(GridRowIdx).ParaType
-            Case YSSAddin.IYSS_Host.TE_PARA_TYPE.TE_SEL_Type, _
-                 YSSAddin.IYSS_Host.TE_PARA_TYPE.TE_swi_Type
+            Case YSSAddin.IYSS_Host.TE_PARA_TYPE.type_SELECT, _
+                 YSSAddin.IYSS_Host.TE_PARA_TYPE.type_BIT
                 'コンボボックスの場合、処理しない
-            Case YSSAddin.IYSS_Host.TE_PARA_TYPE.TE_ASC_Type
+            Case YSSAddin.IYSS_Host.TE_PARA_TYPE.type_STRING
                 'ASCIIデータの場合、キー入力をチェック
                 If Not ((Asc(e.KeyChar) >= 32 And Asc(e.KeyChar) <= 126) Or _
                         Asc(e.KeyChar) = 8) Then   '8:Back Space
@@ -749,7 +749,7 @@ Public Class ParameterForm
                 '小数点以下の桁数を求める
                 DecimalPoint = GridInfo(GridRowIdx).ParaDecimalPoint
                 '入力データのチェック
-                Result = MyOwner.Host.NumKeyPressCheck(Asc(e.KeyChar), YSSAddin.IYSS_Host.InputType.Realtime, CellTextBox.Text, CellTextBox.SelectionStart, CellTextBox.SelectionLength, Sign, DecimalPoint)
+                Result = MyOwner.Host.NumKeyPressCheck(Asc(e.KeyChar), YSSAddin.IYSS_Host.InputType.Num_BS_Minus_Piriod, CellTextBox.Text, CellTextBox.SelectionStart, CellTextBox.SelectionLength, Sign, DecimalPoint)
                 ' A zero result means the host did not accept the key as numeric input. Only
                 ' hexadecimal rows may still take A–F or a–f; every other row drops the key.
                 If Result = 0 Then
@@ -847,10 +847,10 @@ Public Class ParameterForm
         wkStr = New System.Text.StringBuilder
 
         Select Case GridInfo(GridRowIdx).ParaType
-            Case YSSAddin.IYSS_Host.TE_PARA_TYPE.TE_SEL_Type, _
-                 YSSAddin.IYSS_Host.TE_PARA_TYPE.TE_swi_Type
+            Case YSSAddin.IYSS_Host.TE_PARA_TYPE.type_SELECT, _
+                 YSSAddin.IYSS_Host.TE_PARA_TYPE.type_BIT
                 'コンボボックスの場合、処理しない
-            Case YSSAddin.IYSS_Host.TE_PARA_TYPE.TE_ASC_Type
+            Case YSSAddin.IYSS_Host.TE_PARA_TYPE.type_STRING
                 'ASCIIデータの場合、キー入力をチェック
                 Call Check_TypeString(sender, _Parameter(GroupIndex).ParaDisp(DispIndex).ParaInfo(DataGridView1.CurrentRow.Index))
             Case Else
@@ -923,14 +923,14 @@ Public Class ParameterForm
         EditRowIdx = e.RowIndex
 
         Select Case GridInfo(GridRowIdx).ParaType
-            Case YSSAddin.IYSS_Host.TE_PARA_TYPE.TE_SEL_Type, _
-                 YSSAddin.IYSS_Host.TE_PARA_TYPE.TE_swi_Type
+            Case YSSAddin.IYSS_Host.TE_PARA_TYPE.type_SELECT, _
+                 YSSAddin.IYSS_Host.TE_PARA_TYPE.type_BIT
                 ComboCell = DataGridView1(e.ColumnIndex, e.RowIndex)
                 ComboCell.Style.Alignment = DataGridViewContentAlignment.MiddleLeft
                 ' The controller takes the item index, not its text. For example, the third item
                 ' gives "2"; text not in the list gives "-1".
                 DispData = ComboCell.Items.IndexOf(e.FormattedValue).ToString
-            Case YSSAddin.IYSS_Host.TE_PARA_TYPE.TE_ASC_Type
+            Case YSSAddin.IYSS_Host.TE_PARA_TYPE.type_STRING
                 ' Text values are padded with spaces to the maximum length. For example, "AB" with
                 ' a maximum of 4 becomes "AB  ". The padding counts characters, not bytes.
                 DispData = e.FormattedValue.ToString.PadRight(GridInfo(GridRowIdx).ParaMaxByteLength, " "c)
@@ -970,7 +970,7 @@ Public Class ParameterForm
             Exit Sub
         End If
 
-        If GridInfo(GridRowIdx).ParaType <> YSSAddin.IYSS_Host.TE_PARA_TYPE.TE_ASC_Type Then
+        If GridInfo(GridRowIdx).ParaType <> YSSAddin.IYSS_Host.TE_PARA_TYPE.type_STRING Then
             '数字型
             If Not IsNumeric(DispData) Then
                 KeyErr = True
@@ -995,8 +995,8 @@ Public Class ParameterForm
 
                     e.Cancel = False
 
-                    If GridInfo(GridRowIdx).ParaType = YSSAddin.IYSS_Host.TE_PARA_TYPE.TE_SEL_Type Or _
-                        GridInfo(GridRowIdx).ParaType = YSSAddin.IYSS_Host.TE_PARA_TYPE.TE_swi_Type Then
+                    If GridInfo(GridRowIdx).ParaType = YSSAddin.IYSS_Host.TE_PARA_TYPE.type_SELECT Or _
+                        GridInfo(GridRowIdx).ParaType = YSSAddin.IYSS_Host.TE_PARA_TYPE.type_BIT Then
 
                         FrmCombo = DataGridView1.EditingControl
                         FrmCombo.SelectedIndex = Integer.Parse(DispData)
@@ -1004,7 +1004,7 @@ Public Class ParameterForm
                         ' reads back with CInt.
                         _Parameter(GroupIndex).ParaDisp(DispIndex).ParaInfo(e.RowIndex).ParaData = Trim(DispData)
 
-                    ElseIf GridInfo(GridRowIdx).ParaType = YSSAddin.IYSS_Host.TE_PARA_TYPE.TE_ASC_Type Then
+                    ElseIf GridInfo(GridRowIdx).ParaType = YSSAddin.IYSS_Host.TE_PARA_TYPE.type_STRING Then
                         CType(sender, DataGridView).EditingControl.Text = DispData
                         _Parameter(GroupIndex).ParaDisp(DispIndex).ParaInfo(e.RowIndex).ParaData = DispData
                     Else
@@ -1038,8 +1038,8 @@ Public Class ParameterForm
         ' next keystroke replaces it.
         If e.Cancel = True Then
             'データをグリッドに戻す。
-            If GridInfo(GridRowIdx).ParaType = YSSAddin.IYSS_Host.TE_PARA_TYPE.TE_SEL_Type Or _
-                GridInfo(GridRowIdx).ParaType = YSSAddin.IYSS_Host.TE_PARA_TYPE.TE_swi_Type Then
+            If GridInfo(GridRowIdx).ParaType = YSSAddin.IYSS_Host.TE_PARA_TYPE.type_SELECT Or _
+                GridInfo(GridRowIdx).ParaType = YSSAddin.IYSS_Host.TE_PARA_TYPE.type_BIT Then
                 CType(sender, DataGridView).EditingControl.Text = GridInfo(GridRowIdx).ParaData
                 GrdCombo = DataGridView1.EditingControl
                 GrdCombo.SelectedIndex = Integer.Parse(GridInfo(GridRowIdx).ParaData)

@@ -71,7 +71,7 @@ Public Class DataSetWindow
 
 
     Private Sub DataUpDate()
-        If _DReg.DataType = YSSAddin.IYSS_Host.TE_PARA_TYPE.これより下はすべてテキスト Then
+        If _DReg.DataType = YSSAddin.IYSS_Host.TE_PARA_TYPE.type_SELECT Then
             With ComboBoxData
                 .Text = _SetData
                 .Enabled = True
@@ -141,7 +141,7 @@ Public Class DataSetWindow
         Label1.Text = _DReg.DRegInfo.sDRegMark
         ComboBoxData.Enabled = False
         TextBoxData.Enabled = False
-        If _DReg.DataType = YSSAddin.IYSS_Host.TE_PARA_TYPE.これより下はすべてテキスト Then
+        If _DReg.DataType = YSSAddin.IYSS_Host.TE_PARA_TYPE.type_SELECT Then
             With ComboBoxData
                 DTypeFlg = DataType.ComboBox
                 TextBoxData.Visible = False
@@ -166,7 +166,7 @@ Public Class DataSetWindow
     End Sub
 
     Private Sub DataSetWindow_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
-        If _DReg.DataType = YSSAddin.IYSS_Host.TE_PARA_TYPE.これより下はすべてテキスト Then
+        If _DReg.DataType = YSSAddin.IYSS_Host.TE_PARA_TYPE.type_SELECT Then
             With ComboBoxData
                 .Focus()
             End With
@@ -188,7 +188,7 @@ Public Class DataSetWindow
     ''' </summary>
     Public Sub ChangeEnabled()
 
-        If _DReg.DataType = YSSAddin.IYSS_Host.TE_PARA_TYPE.これより下はすべてテキスト Then
+        If _DReg.DataType = YSSAddin.IYSS_Host.TE_PARA_TYPE.type_SELECT Then
             With ComboBoxData
                 .Enabled = True
             End With

@@ -85,7 +85,7 @@ Public Class MonitorPlugin
 
     End Property
 
-    Public Property USE_PARA_VER() As String
+    Public Property USE_PARA_VER() As String Implements YSSAddin.ISYVEVIA.USE_PARA_VER
         Set(ByVal Value As String)
             _USE_PARA_VER = Value
         End Set
@@ -211,58 +211,58 @@ Public Class MonitorPlugin
         ' Every reply goes to the register monitor whenever it is running; otherwise it goes to
         ' the tuning form.
         Select Case CommReceive.SourceId_Kbn
-            Case YSSAddin.IYSS_Host.SourceType.CommWrite
+            Case RegisterMonitor.CommTypes.CommCycle
                 If _RegisterRun Then
                     _regsterForm.CommReturn(CommReceive)
                 Else
                     _tuningForm.CommReturn(CommReceive)
                 End If
-            Case YSSAddin.IYSS_Host.SourceType.Open
+            Case RegisterMonitor.CommTypes.WindowOpen
                 If _RegisterRun Then
                     _regsterForm.CommReturnOpen(CommReceive)
                 Else
                     _tuningForm.CommReturnOpen(CommReceive)
                 End If
-            ' CommWriteErr is consumed here with no action. VB Case blocks do not fall through, so
+            ' DregGrid is consumed here with no action. VB Case blocks do not fall through, so
             ' it never reaches MoveMode.
-            Case YSSAddin.IYSS_Host.SourceType.CommWriteErr
-            Case YSSAddin.IYSS_Host.SourceType.MoveMode
+            Case RegisterMonitor.CommTypes.DregGrid
+            Case RegisterMonitor.CommTypes.MoveModeButton
                 If _RegisterRun Then
                     _regsterForm.Recieved_MoveMode(CommReceive)
                 Else
                     _tuningForm.Recieved_MoveMode(CommReceive)
                 End If
-            Case YSSAddin.IYSS_Host.SourceType.Status
+            Case RegisterMonitor.CommTypes.CtlStatusWrite
                 If _RegisterRun Then
                     _regsterForm.Recieved_Status(CommReceive)
                 Else
                     _tuningForm.Recieved_Status(CommReceive)
                 End If
-            Case YSSAddin.IYSS_Host.SourceType.RegisterDataGridWrite
+            Case RegisterMonitor.CommTypes.DataGridWrite
                 If _RegisterRun Then
                     _regsterForm.Recived_DataGridWrite(CommReceive)
                 Else
                     _tuningForm.Recived_DataGridWrite(CommReceive)
                 End If
-            Case YSSAddin.IYSS_Host.SourceType.GetDP
+            Case RegisterMonitor.CommTypes.GetDPData
                 If _RegisterRun Then
                     _regsterForm.Recived_GetDP(CommReceive)
                 Else
                     _tuningForm.Recived_GetDP(CommReceive)
                 End If
-            Case YSSAddin.IYSS_Host.SourceType.GetControlFacilit
+            Case RegisterMonitor.CommTypes.GetControlFacilit
                 If _RegisterRun Then
                     _regsterForm.Recived_GetControlFacilit(CommReceive)
                 Else
                     _tuningForm.Recived_GetControlFacilit(CommReceive)
                 End If
-            Case YSSAddin.IYSS_Host.SourceType.DataSetWindowRead
+            Case RegisterMonitor.CommTypes.DataGrieRead
                 If _RegisterRun Then
                     _regsterForm.Recived_DataSetWindowRead(CommReceive)
                 Else
                     _tuningForm.Recived_DataSetWindowRead(CommReceive)
                 End If
-            Case YSSAddin.IYSS_Host.SourceType.CTLStatusRead
+            Case RegisterMonitor.CommTypes.CtlStatusRead
                 If _RegisterRun Then
                     _regsterForm.Recived_CTLStatusRead(CommReceive)
                 Else
@@ -324,7 +324,7 @@ Public Class MonitorPlugin
     Public Property MonitorvalueType(ByVal MonitorType As YSSAddin.IYSS_Host.MonitorType) As Boolean Implements YSSAddin.ISYVEVIA.MonitorvalueType
         Get
             Select Case MonitorType
-                Case YSSAddin.IYSS_Host.MonitorType.TuningBar
+                Case YSSAddin.IYSS_Host.MonitorType.Tuning
                     Return _T_MonitorvalueType
                 Case YSSAddin.IYSS_Host.MonitorType.RegisterMonitor
                     Return _R_MonitorvalueType
@@ -334,7 +334,7 @@ Public Class MonitorPlugin
 
         Set(ByVal value As Boolean)
             Select Case MonitorType
-                Case YSSAddin.IYSS_Host.MonitorType.TuningBar
+                Case YSSAddin.IYSS_Host.MonitorType.Tuning
                     _T_MonitorvalueType = value
                 Case YSSAddin.IYSS_Host.MonitorType.RegisterMonitor
                     _R_MonitorvalueType = value

@@ -11,7 +11,7 @@ Public Class RegisterMonitor
         Friend MMStartAdr As Integer
         Friend MMSize As Integer
     End Structure
-    Private Enum CommTypes
+    Friend Enum CommTypes
         CommCycle               'CommCycle
         WindowOpen              '領域書き込み
         DregGrid                '選択レギスターデータグリッドのデータ領域読み込み
@@ -202,7 +202,7 @@ Public Class RegisterMonitor
         ToolStripProgressBar1.Value = 10
 
         ' Restores the inside-value setting the owner saved for the register window.
-        ShowInsideValueToolStripMenuItem.Checked = MyOwner.MonitorvalueType(YSSAddin.IYSS_Host.MonitorType.Register)
+        ShowInsideValueToolStripMenuItem.Checked = MyOwner.MonitorvalueType(YSSAddin.IYSS_Host.MonitorType.RegisterMonitor)
         PartsData.ShowValueMode(ShowInsideValueToolStripMenuItem.Checked)
     End Sub
 
@@ -305,8 +305,8 @@ Public Class RegisterMonitor
         Dim data1 As Integer
 
         _CommType(CommTypes.DataGridWrite).AdrList(0) = _CommType(CommTypes.DregGrid).AdrList(DataGridTable(DataSetIndex))
-        If _CommType(CommTypes.DataGridWrite).AdrList(0).DataType <> PartsData.PartsData.DataType.string Then
-            If _CommType(CommTypes.DataGridWrite).AdrList(0).DataType = PartsData.PartsData.DataType.selectStr Then
+        If _CommType(CommTypes.DataGridWrite).AdrList(0).DataType <> YSSAddin.IYSS_Host.TE_PARA_TYPE.type_STRING Then
+            If _CommType(CommTypes.DataGridWrite).AdrList(0).DataType = YSSAddin.IYSS_Host.TE_PARA_TYPE.type_SELECT Then
                 ' Select parameters are written as the index of the matching option text.
                 For i As Integer = 0 To UBound(Dreg(DataSetIndex).SelectStr)
                     If Dreg(DataSetIndex).SelectStr(i).Equals(ReturnDataset) Then
@@ -404,11 +404,11 @@ Public Class RegisterMonitor
         ' 10:00:00 give 10:00:01 even when the tick fires late.
         If NextTime <= Now Then
             NextTime = NextTime.AddMilliseconds(ReadCycle)
-            ' A read still unanswered when the next cycle is due shows the error icon and skips
+            ' A read still unanswered when the next cycle is due shows the delay icon and skips
             ' that cycle. While the window is inactive or the communication form is open, NextTime
             ' still advances, so those reads are skipped rather than queued.
             If (RecComplete = False) Then
-                CType(MdiParent, YSSAddin.IYSS_Host).SetCommStatusICON(ToolStripStatusLabelCommStatus, YSSAddin.IYSS_Host.CommStatusICON.Com_Err)
+                CType(MdiParent, YSSAddin.IYSS_Host).SetCommStatusICON(ToolStripStatusLabelCommStatus, YSSAddin.IYSS_Host.CommStatusICON.CommStatus_Delay)
             ElseIf _ActivateWindow = False Then
             ElseIf _Activate_CommunicationForm = True Then      'CommunicationWindow起動中
             Else
@@ -518,14 +518,14 @@ Public Class RegisterMonitor
     Private CommRequest As YSSAddin.IYSS_Host.uCommRequest
     Private Sub RequestCommand(ByVal CommType As CommType, Optional ByVal byteData() As Byte = Nothing)
         With CommRequest
-            .SourceId = YSSAddin.IYSS_Host.CommSource.SYVEVIA_RegisterWindow
+            .SourceId = YSSAddin.IYSS_Host.CommSourceIDType.RegisterMonitorForm
             .SourceId_Kbn = CommType.Type
             .Address = ""                           'IYSS_HOST用にnullにする
         End With
-        Dim function_code As YSSAddin.IYSS_Host.CommFuncCode = YSSAddin.IYSS_Host.CommFuncCode.READ_DATA_REGISTER
+        Dim function_code As YSSAddin.IYSS_Host.CommFuncCode = YSSAddin.IYSS_Host.CommFuncCode.SGET_RANDOM
         Select Case CommType.Type       '処理する内容によって、TPA_COMMに渡す内容が異なる
             Case CommTypes.CtlStatusWrite
-                function_code = YSSAddin.IYSS_Host.CommFuncCode.WRITE_DATA_REGISTER
+                function_code = YSSAddin.IYSS_Host.CommFuncCode.SSET_RANDOM
                 With CommRequest.uDRWrite
                     .lDataCnt = CommType.AdrList.Length
                     ReDim .lDRNo(.lDataCnt - 1)
@@ -536,7 +536,7 @@ Public Class RegisterMonitor
                     Next
                 End With
             Case CommTypes.MoveModeButton
-                function_code = YSSAddin.IYSS_Host.CommFuncCode.WRITE_DATA_REGISTER
+                function_code = YSSAddin.IYSS_Host.CommFuncCode.SSET_RANDOM
                 With CommRequest.uDRWrite
                     .lDataCnt = CommType.AdrList.Length
                     ReDim .lDRNo(.lDataCnt - 1)
@@ -546,13 +546,13 @@ Public Class RegisterMonitor
                     Next
                 End With
             Case CommTypes.DataGridWrite
-                function_code = YSSAddin.IYSS_Host.CommFuncCode.WRITE_DATA_REGISTER
+                function_code = YSSAddin.IYSS_Host.CommFuncCode.SSET_RANDOM
                 With CommRequest.uDRWrite
                     .lDataCnt = CommType.AdrList.Length
                     ReDim .lDRNo(.lDataCnt - 1)
                     For i As Integer = 0 To CommType.AdrList.Length - 1
                         .lDRNo(i) = CommType.AdrList(i).DRegNum
-                        If CommType.AdrList(i).DataType = PartsData.PartsData.DataType.string Then
+                        If CommType.AdrList(i).DataType = YSSAddin.IYSS_Host.TE_PARA_TYPE.type_STRING Then
                             .byteDRData = byteData
                         Else
                             .byteDRData = byteData
@@ -563,7 +563,7 @@ Public Class RegisterMonitor
             Case CommTypes.GetControlFacilit
                 ' This read addresses monitor memory by start address and word count instead of by
                 ' register numbers.
-                function_code = YSSAddin.IYSS_Host.CommFuncCode.READ_MONITOR_MEMORY
+                function_code = YSSAddin.IYSS_Host.CommFuncCode.SGET_MEMORY
                 CommRequest.uMMRead.lStartAddress = CommType.MMStartAdr        'モニタメモリー開始アドレス 2228228=0x220A04
                 CommRequest.uMMRead.lDataCnt = CommType.MMSize                             'ワードデータ数上限：30
             Case Else
@@ -585,7 +585,7 @@ Public Class RegisterMonitor
             .CommSet = CommSet
         End With
         MyOwner.CommRequested(CommRequest)
-        CType(_mdi, YSSAddin.IYSS_Host).SetCommStatusICON(ToolStripStatusLabelCommStatus, YSSAddin.IYSS_Host.CommStatusICON.Com_Doing)
+        CType(_mdi, YSSAddin.IYSS_Host).SetCommStatusICON(ToolStripStatusLabelCommStatus, YSSAddin.IYSS_Host.CommStatusICON.CommStatus_ON)
     End Sub
 
     'YS1000設定ファイル検索キー
@@ -866,15 +866,15 @@ Stp_Repeat:
 
         If DP_Num = -1 Then
             Select Case DPType                      'type=-1：DP=DPType型 
-                Case YSSAddin.IYSS_Host.TE_PARA_DP.DP0
+                Case YSSAddin.IYSS_Host.TE_PARA_DP.dp_0
                     DP_Num = 0
-                Case YSSAddin.IYSS_Host.TE_PARA_DP.DP1
+                Case YSSAddin.IYSS_Host.TE_PARA_DP.dp_1
                     DP_Num = 1
-                Case YSSAddin.IYSS_Host.TE_PARA_DP.DP2
+                Case YSSAddin.IYSS_Host.TE_PARA_DP.dp_2
                     DP_Num = 2
-                Case YSSAddin.IYSS_Host.TE_PARA_DP.DP3
+                Case YSSAddin.IYSS_Host.TE_PARA_DP.dp_3
                     DP_Num = 3
-                Case YSSAddin.IYSS_Host.TE_PARA_DP.DP4
+                Case YSSAddin.IYSS_Host.TE_PARA_DP.dp_4
                     DP_Num = 4
                 Case Else
                     DP_Num = 5
@@ -948,11 +948,11 @@ Stp_Repeat:
                     If Not IsNothing(Dreg(_CommType(CommTypes.CommCycle).AdrList(RDAddress).RegisterIndex).DRegInfo.KeyName) Then
                         If Dreg(_CommType(CommTypes.CommCycle).AdrList(RDAddress).RegisterIndex).DRegInfo.KeyName.Equals(_CommType(CommTypes.CommCycle).AdrList(RDAddress).KeyName) Then        'データグリッド
                             _GridData.IsFloat = _CommType(CommTypes.CommCycle).AdrList(RDAddress).IsFloat
-                            If _CommType(CommTypes.CommCycle).AdrList(RDAddress).DataType = PartsData.PartsData.DataType.selectStr Then
+                            If _CommType(CommTypes.CommCycle).AdrList(RDAddress).DataType = YSSAddin.IYSS_Host.TE_PARA_TYPE.type_SELECT Then
                                 ' For select parameters nData is the option index into the texts
                                 ' stored for the row.
                                 _GridData.RegistorData = Dreg(_CommType(CommTypes.CommCycle).AdrList(RDAddress).RegisterIndex).SelectStr(_CommType(CommTypes.CommCycle).AdrList(RDAddress).nData)
-                            ElseIf _CommType(CommTypes.CommCycle).AdrList(RDAddress).DataType = PartsData.PartsData.DataType.string Then
+                            ElseIf _CommType(CommTypes.CommCycle).AdrList(RDAddress).DataType = YSSAddin.IYSS_Host.TE_PARA_TYPE.type_STRING Then
                                 _GridData.RegistorData = _CommType(CommTypes.CommCycle).AdrList(RDAddress).Data
                             ElseIf _CommType(CommTypes.CommCycle).AdrList(RDAddress).IsFloat Then
                                 _GridData.FData = _CommType(CommTypes.CommCycle).AdrList(RDAddress).fData
@@ -979,7 +979,7 @@ Stp_Repeat:
             ' sent.
             ReDim Preserve _CommType(CommTypes.CommCycle).AdrList(ListCount - 1)
             DataCount = DataCount + 1
-            _mdi.SetCommStatusICON(ToolStripStatusLabelCommStatus, YSSAddin.IYSS_Host.CommStatusICON.Com_OK)
+            _mdi.SetCommStatusICON(ToolStripStatusLabelCommStatus, YSSAddin.IYSS_Host.CommStatusICON.CommStatus_ON)
         Else
             ' After a failed read, the next tick requests again at once instead of waiting a full
             ' cycle.
@@ -1078,7 +1078,7 @@ Stp_Repeat:
             ' Reads LoopDataSelectStruct and LoopDataParam back from PartsData, so it must follow
             ' the assignments above.
             CommWriteSet()
-            _mdi.SetCommStatusICON(ToolStripStatusLabelCommStatus, YSSAddin.IYSS_Host.CommStatusICON.Com_OK)
+            _mdi.SetCommStatusICON(ToolStripStatusLabelCommStatus, YSSAddin.IYSS_Host.CommStatusICON.CommStatus_ON)
             RecComplete = True
             ' From here on, control status changes are written, and RegisterClosing saves the grid
             ' and stops communication.
@@ -1130,7 +1130,7 @@ Stp_Repeat:
     Public Sub Recived_GetDP(ByVal CommReceive As YSSAddin.IYSS_Host.uCommReceive)
         Dim CommlistNum As Integer
         Dim DplstCount As Integer
-        If CommReceive.Errcd = YSSAddin.IYSS_Host.RSSEQ_ERR.OK Then
+        If CommReceive.Errcd = YSSAddin.IYSS_Host.RSSEQ_ERR.ERR_NOTHING Then
             SetReturnData(CommReceive, CommTypes.GetDPData)
 
             CommlistNum = 0                     'commlistのIndex取得
@@ -1203,7 +1203,7 @@ Stp_Repeat:
 
     Dim ControlF As MonitorPlugin.ControlFacilit
     Public Sub Recived_GetControlFacilit(ByVal CommReceive As YSSAddin.IYSS_Host.uCommReceive)
-        If CommReceive.Errcd = YSSAddin.IYSS_Host.RSSEQ_ERR.OK Then
+        If CommReceive.Errcd = YSSAddin.IYSS_Host.RSSEQ_ERR.ERR_NOTHING Then
             ToolStripProgressBar1.Value = 50
             ' ControlRead decodes ControlF from the monitor memory data read by GetControlFacilit.
             ControlF = MyOwner.ControlRead(CommReceive.MMRecvData)
@@ -1244,9 +1244,9 @@ Stp_Repeat:
             ' The reply is dropped if the dialog has closed in the meantime.
             If _DataSetWindow_IsRun Then
                 SetReturnData(CommReceive, CommTypes.DataGrieRead)
-                If _CommType(CommTypes.DataGrieRead).AdrList(0).DataType = PartsData.PartsData.DataType.selectStr Then
+                If _CommType(CommTypes.DataGrieRead).AdrList(0).DataType = YSSAddin.IYSS_Host.TE_PARA_TYPE.type_SELECT Then
                     _DataSetWindow.SetRegisterData = Dreg(_CommType(CommTypes.DataGrieRead).AdrList(0).RegisterIndex).SelectStr(_CommType(CommTypes.DataGrieRead).AdrList(0).nData)
-                ElseIf _CommType(CommTypes.DataGrieRead).AdrList(0).DataType = PartsData.PartsData.DataType.string Then
+                ElseIf _CommType(CommTypes.DataGrieRead).AdrList(0).DataType = YSSAddin.IYSS_Host.TE_PARA_TYPE.type_STRING Then
                     _DataSetWindow.SetRegisterData = _CommType(CommTypes.DataGrieRead).AdrList(0).Data
                 ElseIf _CommType(CommTypes.DataGrieRead).AdrList(0).IsFloat Then
                     _DataSetWindow.SetRegisterData = GetFloatString(_CommType(CommTypes.DataGrieRead).AdrList(0).fData.ToString)
@@ -1421,7 +1421,7 @@ Stp_Repeat:
         _CommType(Dnm).AdrList(Z).DP = GetDP_FromDPType(_CommType(Dnm).AdrList(Z).TE_PARA_DP)
         _CommType(Dnm).AdrList(Z).DataType = _mdi.GetPType(_CommType(Dnm).AdrList(Z).PNo, USE_PARA_VER)
         Dreg(index2).DataType = _CommType(Dnm).AdrList(Z).DataType
-        If _CommType(Dnm).AdrList(Z).DataType = PartsData.PartsData.DataType.selectStr Then
+        If _CommType(Dnm).AdrList(Z).DataType = YSSAddin.IYSS_Host.TE_PARA_TYPE.type_SELECT Then
             ' Option texts are kept per row because replies for select parameters carry only the
             ' option index.
             Dreg(index2).SelectStr = _mdi.GetParaSelectionByName(Dreg(index2).DRegInfo.KeyName, USE_PARA_VER)
@@ -1454,7 +1454,7 @@ Stp_Repeat:
     End Sub
 
     Private Sub RegisterWindowToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles RegisterWindowToolStripMenuItem.Click
-        MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.Register) = RegisterWindowToolStripMenuItem.Checked
+        MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.RegisterWindow) = RegisterWindowToolStripMenuItem.Checked
     End Sub
 
     Private Sub DataReadCycleToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DataReadCycleToolStripMenuItem.Click
@@ -1466,16 +1466,16 @@ Stp_Repeat:
         ' Setting NextTime to now makes the next tick re-read, so the grid redraws in the new mode
         ' at once.
         NextTime = Now
-        MyOwner.MonitorvalueType(YSSAddin.IYSS_Host.MonitorType.Register) = ShowInsideValueToolStripMenuItem.Checked
+        MyOwner.MonitorvalueType(YSSAddin.IYSS_Host.MonitorType.RegisterMonitor) = ShowInsideValueToolStripMenuItem.Checked
     End Sub
 
     Private Function GetScalingHiValue(ByVal DPType As YSSAddin.IYSS_Host.TE_PARA_DP) As Single
         ' DP0 to DP5 use a fixed 0 to 100 range, other types use the controller's scaling read at
         ' opening, and a type not found gives 0.
         Select Case DPType
-            Case YSSAddin.IYSS_Host.TE_PARA_DP.DP0, YSSAddin.IYSS_Host.TE_PARA_DP.DP1, _
-                    YSSAddin.IYSS_Host.TE_PARA_DP.DP2, YSSAddin.IYSS_Host.TE_PARA_DP.DP3, _
-                    YSSAddin.IYSS_Host.TE_PARA_DP.DP4, YSSAddin.IYSS_Host.TE_PARA_DP.DP5
+            Case YSSAddin.IYSS_Host.TE_PARA_DP.dp_0, YSSAddin.IYSS_Host.TE_PARA_DP.dp_1, _
+                    YSSAddin.IYSS_Host.TE_PARA_DP.dp_2, YSSAddin.IYSS_Host.TE_PARA_DP.dp_3, _
+                    YSSAddin.IYSS_Host.TE_PARA_DP.dp_4, YSSAddin.IYSS_Host.TE_PARA_DP.dp_5
                 Return 100
             Case Else
                 For i As Integer = 0 To UBound(DPParam)
@@ -1487,9 +1487,9 @@ Stp_Repeat:
 
     Private Function GetScalingLoValue(ByVal DPType As YSSAddin.IYSS_Host.TE_PARA_DP) As Single
         Select Case DPType
-            Case YSSAddin.IYSS_Host.TE_PARA_DP.DP0, YSSAddin.IYSS_Host.TE_PARA_DP.DP1, _
-                    YSSAddin.IYSS_Host.TE_PARA_DP.DP2, YSSAddin.IYSS_Host.TE_PARA_DP.DP3, _
-                    YSSAddin.IYSS_Host.TE_PARA_DP.DP4, YSSAddin.IYSS_Host.TE_PARA_DP.DP5
+            Case YSSAddin.IYSS_Host.TE_PARA_DP.dp_0, YSSAddin.IYSS_Host.TE_PARA_DP.dp_1, _
+                    YSSAddin.IYSS_Host.TE_PARA_DP.dp_2, YSSAddin.IYSS_Host.TE_PARA_DP.dp_3, _
+                    YSSAddin.IYSS_Host.TE_PARA_DP.dp_4, YSSAddin.IYSS_Host.TE_PARA_DP.dp_5
                 Return 0
             Case Else
                 For i As Integer = 0 To UBound(DPParam)

@@ -347,7 +347,7 @@ Public Class TuningForm
             _CommType(7).AdrList(_CommType(7).AdrList.Length - 1) = _CommType(8).AdrList(i)
         Next
         ToolStripProgressBar1.Value = 10
-        ShowInsideValueToolStripMenuItem.Checked = MyOwner.MonitorvalueType(YSSAddin.IYSS_Host.MonitorType.TuningMonitor)
+        ShowInsideValueToolStripMenuItem.Checked = MyOwner.MonitorvalueType(YSSAddin.IYSS_Host.MonitorType.Tuning)
         PartsData1.ShowValueMode(ShowInsideValueToolStripMenuItem.Checked)
     End Sub
     ''' <summary>
@@ -505,7 +505,7 @@ Public Class TuningForm
             ' A read is still outstanding, so no new request is sent. A row with blank values and
             ' the current time is stored instead, which keeps one CSV row per cycle.
             If RecComplete = False Then
-                _mdi.SetCommStatusICON(ToolStripStatusLabelCommStatus, YSSAddin.IYSS_Host.CommStatusICON.TimeOver)
+                _mdi.SetCommStatusICON(ToolStripStatusLabelCommStatus, YSSAddin.IYSS_Host.CommStatusICON.CommStatus_Delay)
                 ' Flushes a full buffer before storing, so this blank row cannot land past the
                 ' 65000-row limit.
                 Call AutoSaveCheck()
@@ -577,9 +577,9 @@ Public Class TuningForm
                         FS.WriteLine("No,Model,Address,LOOP,CTL,CNT,TAG,UNIT,SCDP")
                     Case Is = 5
                         For i = 0 To COL
-                            If CommSetProperty.CommType = YSSAddin.IYSS_Host.CommunicationType.TCP Then
+                            If CommSetProperty.CommType = YSSAddin.IYSS_Host.CommunicationType.Ethernet Then
                                 IPADD = SaveCommData.IPADD1 & "." & SaveCommData.IPADD2 & "." & SaveCommData.IPADD3 & "." & SaveCommData.IPADD4
-                            ElseIf CommSetProperty.CommType = YSSAddin.IYSS_Host.CommunicationType.SIO Then
+                            ElseIf CommSetProperty.CommType = YSSAddin.IYSS_Host.CommunicationType.RS485 Then
                                 IPADD = SaveCommData.ADRS
                             End If
                             FS.WriteLine("No." + (i + 1).ToString + "," + _LoopDataOpen(0).ShapecCode + "," + IPADD + "," + (i + 1).ToString + "," + _LoopDataOpen(0).ControlerMode _
@@ -795,13 +795,13 @@ Public Class TuningForm
         ' and when parsing fails the current value is read back into the window instead of
         ' writing.
         Select Case _CommType(6).AdrList(0).DataType
-            Case YSSAddin.IYSS_Host.TE_PARA_TYPE.PTYP_SElE
+            Case YSSAddin.IYSS_Host.TE_PARA_TYPE.type_SELECT
                 For i As Integer = 0 To UBound(Dreg(DataSetIndex).SelectStr)
                     If Dreg(DataSetIndex).SelectStr(i).Equals(ReturnDataset) Then
                         SendData = BitConverter.GetBytes(i)
                     End If
                 Next
-            Case YSSAddin.IYSS_Host.TE_PARA_TYPE.PTYP_ASCII
+            Case YSSAddin.IYSS_Host.TE_PARA_TYPE.type_STRING
             Case Else
                 If _CommType(6).AdrList(0).IsFloat Then
                     Dim value1 As Single
@@ -957,7 +957,7 @@ Public Class TuningForm
         _CommType(DCT).AdrList(index).DP = GetDP_FromDPType(_CommType(DCT).AdrList(index).TE_PARA_DP)
         _CommType(DCT).AdrList(index).DataType = _mdi.GetPType(_CommType(DCT).AdrList(index).PNo, USE_PARA_VER)
         Dreg(index2).DataType = _CommType(DCT).AdrList(index).DataType
-        If _CommType(DCT).AdrList(index).DataType = YSSAddin.IYSS_Host.TE_PARA_TYPE.PTYP_SElE Then
+        If _CommType(DCT).AdrList(index).DataType = YSSAddin.IYSS_Host.TE_PARA_TYPE.type_SELECT Then
             Dreg(index2).SelectStr = _mdi.GetParaSelectionByName(Dreg(index2).DRegInfo.KeyName, USE_PARA_VER)
         End If
         With _CommType(DCT).AdrList(index)
@@ -999,15 +999,15 @@ Public Class TuningForm
         Dim x As Integer
         Dim y As Integer
         Dim FuncCode As YSSAddin.IYSS_Host.CommFuncCode
-        CommRequest.SourceId = enumSourceId.SourceVELNORIA
+        CommRequest.SourceId = YSSAddin.IYSS_Host.CommSourceIDType.TuningForm
         ' Tags the request with the list's CommTypes value.
         CommRequest.SourceId_Kbn = CommType.Type
         CommRequest.Address = ""
 
-        FuncCode = YSSAddin.IYSS_Host.CommFuncCode.NOT_USED
+        FuncCode = YSSAddin.IYSS_Host.CommFuncCode.SGET_RANDOM
         Select Case CommType.Type
             Case CommTypes.CtlStatusWrite
-                FuncCode = YSSAddin.IYSS_Host.CommFuncCode.Write
+                FuncCode = YSSAddin.IYSS_Host.CommFuncCode.SSET_RANDOM
                 CommRequest.uDRWrite.lDataCnt = CommType.AdrList.Length
                 ReDim CommRequest.uDRWrite.lDRNo(CommRequest.uDRWrite.lDataCnt - 1)
                 For j = 0 To CommType.AdrList.Length - 1
@@ -1015,7 +1015,7 @@ Public Class TuningForm
                     CommRequest.uDRWrite.byteDRData = byteData
                 Next
             Case CommTypes.MoveModeButton
-                FuncCode = YSSAddin.IYSS_Host.CommFuncCode.Write
+                FuncCode = YSSAddin.IYSS_Host.CommFuncCode.SSET_RANDOM
                 CommRequest.uDRWrite.lDataCnt = CommType.AdrList.Length
                 ReDim CommRequest.uDRWrite.lDRNo(CommRequest.uDRWrite.lDataCnt - 1)
                 For k = 0 To CommType.AdrList.Length - 1
@@ -1023,20 +1023,20 @@ Public Class TuningForm
                     CommRequest.uDRWrite.byteDRData = byteData
                 Next
             Case CommTypes.DataGridWrite
-                FuncCode = YSSAddin.IYSS_Host.CommFuncCode.Write
+                FuncCode = YSSAddin.IYSS_Host.CommFuncCode.SSET_RANDOM
                 CommRequest.uDRWrite.lDataCnt = CommType.AdrList.Length
                 ReDim CommRequest.uDRWrite.lDRNo(CommRequest.uDRWrite.lDataCnt - 1)
 
                 For x = 0 To CommType.AdrList.Length - 1
                     CommRequest.uDRWrite.lDRNo(x) = CommType.AdrList(x).DRegNum
-                    If CommType.AdrList(x).DataType = YSSAddin.IYSS_Host.TE_PARA_TYPE.PTYP_ASCII Then
+                    If CommType.AdrList(x).DataType = YSSAddin.IYSS_Host.TE_PARA_TYPE.type_STRING Then
                         CommRequest.uDRWrite.byteDRData = byteData
                     Else
                         CommRequest.uDRWrite.byteDRData = byteData
                     End If
                 Next
             Case CommTypes.GetControlFacilit
-                FuncCode = YSSAddin.IYSS_Host.CommFuncCode.MMread
+                FuncCode = YSSAddin.IYSS_Host.CommFuncCode.SGET_MEMORY
                 CommRequest.uMMRead.lStartAddress = CommType.MMStartAdr
                 CommRequest.uMMRead.lDataCnt = CommType.MMSize
             Case Else
@@ -1054,7 +1054,7 @@ Public Class TuningForm
         CommRequest.TimeOutVal = 1500 ' 200 → 1500 に変更 2013/09/19 障害情報 No.234 /No.235 対応
         CommRequest.CommSet = CommSet
         MyOwner.CommRequested(CommRequest)
-        _mdi.SetCommStatusICON(ToolStripStatusLabelCommStatus, YSSAddin.IYSS_Host.CommStatusICON.Wait)
+        _mdi.SetCommStatusICON(ToolStripStatusLabelCommStatus, YSSAddin.IYSS_Host.CommStatusICON.CommStatus_ON)
     End Sub
     ''' <summary>
     ''' 各CommTypeへ初期データセット
@@ -1276,15 +1276,15 @@ Public Class TuningForm
         Next
         If ans = -1 Then
             Select Case DPType
-                Case YSSAddin.IYSS_Host.TE_PARA_DP.DP_0
+                Case YSSAddin.IYSS_Host.TE_PARA_DP.dp_0
                     ans = 0
-                Case YSSAddin.IYSS_Host.TE_PARA_DP.DP_1
+                Case YSSAddin.IYSS_Host.TE_PARA_DP.dp_1
                     ans = 1
-                Case YSSAddin.IYSS_Host.TE_PARA_DP.DP_2
+                Case YSSAddin.IYSS_Host.TE_PARA_DP.dp_2
                     ans = 2
-                Case YSSAddin.IYSS_Host.TE_PARA_DP.DP_3
+                Case YSSAddin.IYSS_Host.TE_PARA_DP.dp_3
                     ans = 3
-                Case YSSAddin.IYSS_Host.TE_PARA_DP.DP_4
+                Case YSSAddin.IYSS_Host.TE_PARA_DP.dp_4
                     ans = 4
                 Case Else
                     ans = 5
@@ -1369,7 +1369,7 @@ Public Class TuningForm
     ''' <para>コモンリペア呼び出し【OpenReturn】</para>
     ''' </remarks>
     Public Sub CommReturn(ByVal CommReceive As YSSAddin.IYSS_Host.uCommReceive)
-        If CommReceive.Errcd = YSSAddin.IYSS_Host.RSSEQ_ERR.RSSEQ_NORMAL Then 'レスポンス正常完了
+        If CommReceive.Errcd = YSSAddin.IYSS_Host.RSSEQ_ERR.ERR_NOTHING Then 'レスポンス正常完了
             NowGetTime = Format(DateTime.Now, TimeFormat)
             Call SetReturnData(CommReceive, 0)
             'データグリッド新規項目追加時の処理
@@ -1417,11 +1417,11 @@ Public Class TuningForm
                     If IsNothing(Dreg(_CommType(0).AdrList(i).RegisterIndex).DRegInfo.KeyName) Then Continue For
                     If Dreg(_CommType(0).AdrList(i).RegisterIndex).DRegInfo.KeyName.Equals(_CommType(0).AdrList(i).KeyName) Then
                         _GridData.IsFloat = _CommType(0).AdrList(i).IsFloat
-                        If _CommType(0).AdrList(i).DataType = YSSAddin.IYSS_Host.TE_PARA_TYPE.PTYP_SElE Then
+                        If _CommType(0).AdrList(i).DataType = YSSAddin.IYSS_Host.TE_PARA_TYPE.type_SELECT Then
                             ' For selection types nData is an index into the row's selection
                             ' strings.
                             _GridData.RegistorData = Dreg(_CommType(0).AdrList(i).RegisterIndex).SelectStr(_CommType(0).AdrList(i).nData)
-                        ElseIf _CommType(0).AdrList(i).DataType = YSSAddin.IYSS_Host.TE_PARA_TYPE.PTYP_ASCII Then
+                        ElseIf _CommType(0).AdrList(i).DataType = YSSAddin.IYSS_Host.TE_PARA_TYPE.type_STRING Then
                             _GridData.RegistorData = _CommType(0).AdrList(i).Data
                         ElseIf _CommType(0).AdrList(i).IsFloat Then
                             _GridData.FData = _CommType(0).AdrList(i).fData
@@ -1465,7 +1465,7 @@ Public Class TuningForm
             ReDim Preserve _CommType(0).AdrList(ListCount - 1)
             DataCount = DataCount + 1
             Call AutoSaveCheck()
-            _mdi.SetCommStatusICON(ToolStripStatusLabelCommStatus, YSSAddin.IYSS_Host.CommStatusICON.Execution)
+            _mdi.SetCommStatusICON(ToolStripStatusLabelCommStatus, YSSAddin.IYSS_Host.CommStatusICON.CommStatus_ON)
         Else
             ' After a failed read the next tick retries at once instead of waiting a full cycle.
             NextTime = Now
@@ -1502,7 +1502,7 @@ Public Class TuningForm
     ''' </summary>
     ''' <param name="commReceive"></param>
     Public Sub CommReturnOpen(ByVal commReceive As YSSAddin.IYSS_Host.uCommReceive)
-        If commReceive.Errcd = YSSAddin.IYSS_Host.RSSEQ_ERR.RSSEQ_NORMAL Then
+        If commReceive.Errcd = YSSAddin.IYSS_Host.RSSEQ_ERR.ERR_NOTHING Then
             ToolStripProgressBar1.Value = 90
             SetReturnData(commReceive, 1)
             ReDim Preserve _scaleminmax.ScaleMax(1)
@@ -1627,7 +1627,7 @@ Public Class TuningForm
 
             Call CommWriteSet()
             mdi = DirectCast(Me.MdiParent, YSSAddin.IYSS_Host)
-            mdi.SetCommStatusICON(ToolStripStatusLabelCommStatus, YSSAddin.IYSS_Host.CommStatusICON.Execution)
+            mdi.SetCommStatusICON(ToolStripStatusLabelCommStatus, YSSAddin.IYSS_Host.CommStatusICON.CommStatus_ON)
             RecComplete = True
             ' Unlocks TuningClosing and control-status writes, which are ignored until the open
             ' sequence has finished.
@@ -1719,7 +1719,7 @@ Public Class TuningForm
     ''' <para>初回データ通信時Adrs群を書き換える為List<Int>データ群にセット</para>
     ''' </remarks>
     Public Sub Recived_GetDP(ByVal CommReceive As YSSAddin.IYSS_Host.uCommReceive)
-        If CommReceive.Errcd = YSSAddin.IYSS_Host.RSSEQ_ERR.RSSEQ_NORMAL Then
+        If CommReceive.Errcd = YSSAddin.IYSS_Host.RSSEQ_ERR.ERR_NOTHING Then
             Call SetReturnData(CommReceive, CommTypes.GetDPData)
             Dim j As Integer
             Dim i As Integer = 0
@@ -1805,7 +1805,7 @@ Public Class TuningForm
     ''' シェイブコード、制御形態を調べLoop2がOFFなのかを判断後この処理に流す
     ''' </remarks>
     Public Sub Recived_GetControlFacilit(ByVal CommReceive As YSSAddin.IYSS_Host.uCommReceive)
-        If CommReceive.Errcd = YSSAddin.IYSS_Host.RSSEQ_ERR.RSSEQ_NORMAL Then
+        If CommReceive.Errcd = YSSAddin.IYSS_Host.RSSEQ_ERR.ERR_NOTHING Then
             ControlF = MyOwner.ControlRead(CommReceive.MMRecvData)
             PartsData1.SetControlFacilit = ControlF
             TrendGraph1.SetControlFacilit = ControlF
@@ -1856,14 +1856,14 @@ Public Class TuningForm
     End Sub
 
     Public Sub Recived_DataSetWindowRead(ByVal CommReceive As YSSAddin.IYSS_Host.uCommReceive)
-        If CommReceive.Errcd = YSSAddin.IYSS_Host.RSSEQ_ERR.RSSEQ_NORMAL Then
+        If CommReceive.Errcd = YSSAddin.IYSS_Host.RSSEQ_ERR.ERR_NOTHING Then
             If DataSetWindowIsRun Then
                 Call SetReturnData(CommReceive, CommTypes.DataGrieRead)
                 ' Selection, ASCII, float and scaled-integer values are shown the same way as in
                 ' the grid.
-                If _CommType(10).AdrList(0).DataType = YSSAddin.IYSS_Host.TE_PARA_TYPE.PTYP_SElE Then
+                If _CommType(10).AdrList(0).DataType = YSSAddin.IYSS_Host.TE_PARA_TYPE.type_SELECT Then
                     _DataSetWindow.SetRegisterData = Dreg(_CommType(10).AdrList(0).RegisterIndex).SelectStr(_CommType(10).AdrList(0).nData)
-                ElseIf _CommType(10).AdrList(0).DataType = YSSAddin.IYSS_Host.TE_PARA_TYPE.PTYP_ASCII Then
+                ElseIf _CommType(10).AdrList(0).DataType = YSSAddin.IYSS_Host.TE_PARA_TYPE.type_STRING Then
                     _DataSetWindow.SetRegisterData = _CommType(10).AdrList(0).Data
                 ElseIf _CommType(10).AdrList(0).IsFloat Then
                     _DataSetWindow.SetRegisterData = GetFloatString(_CommType(10).AdrList(0).fData.ToString)
@@ -1878,7 +1878,7 @@ Public Class TuningForm
         RecComplete = True
     End Sub
     Public Sub Recived_CTLStatusRead(ByVal CommReceive As YSSAddin.IYSS_Host.uCommReceive)
-        If CommReceive.Errcd = YSSAddin.IYSS_Host.RSSEQ_ERR.RSSEQ_NORMAL Then
+        If CommReceive.Errcd = YSSAddin.IYSS_Host.RSSEQ_ERR.ERR_NOTHING Then
             Call SetReturnData(CommReceive, CommTypes.CtlStatusRead)
             PartsData1.SetControlerStatus = _CommType(11).AdrList(0).nData
         End If
@@ -2001,7 +2001,7 @@ Public Class TuningForm
     End Sub
 
     Private Sub RegisterWindowToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RegisterWindowToolStripMenuItem.Click
-        MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.Monitoring) = RegisterWindowToolStripMenuItem.Checked
+        MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.RegisterWindow) = RegisterWindowToolStripMenuItem.Checked
     End Sub
 
     Private _tmrPrint As System.Windows.Forms.Timer
@@ -2029,7 +2029,7 @@ Public Class TuningForm
         PartsData1.ShowValueMode(ShowInsideValueToolStripMenuItem.Checked)
         ' Polls at once so the grid redraws in the new value mode.
         NextTime = Now
-        MyOwner.MonitorvalueType(YSSAddin.IYSS_Host.MonitorType.TuningMonitor) = ShowInsideValueToolStripMenuItem.Checked
+        MyOwner.MonitorvalueType(YSSAddin.IYSS_Host.MonitorType.Tuning) = ShowInsideValueToolStripMenuItem.Checked
     End Sub
 
     ''' <summary>
@@ -2038,12 +2038,12 @@ Public Class TuningForm
     ''' </summary>
     Private Function GetScalingHiValue(ByVal DPType As YSSAddin.IYSS_Host.TE_PARA_DP) As Single
         Select Case DPType
-            Case YSSAddin.IYSS_Host.TE_PARA_DP.DP_0, _
-                YSSAddin.IYSS_Host.TE_PARA_DP.DP_1, _
-                YSSAddin.IYSS_Host.TE_PARA_DP.DP_2, _
-                YSSAddin.IYSS_Host.TE_PARA_DP.DP_3, _
-                YSSAddin.IYSS_Host.TE_PARA_DP.DP_4, _
-                YSSAddin.IYSS_Host.TE_PARA_DP.DP_5
+            Case YSSAddin.IYSS_Host.TE_PARA_DP.dp_0, _
+                YSSAddin.IYSS_Host.TE_PARA_DP.dp_1, _
+                YSSAddin.IYSS_Host.TE_PARA_DP.dp_2, _
+                YSSAddin.IYSS_Host.TE_PARA_DP.dp_3, _
+                YSSAddin.IYSS_Host.TE_PARA_DP.dp_4, _
+                YSSAddin.IYSS_Host.TE_PARA_DP.dp_5
                 Return 100
             Case Else
                 For i As Integer = 0 To UBound(DPParam)
@@ -2061,12 +2061,12 @@ Public Class TuningForm
     ''' </summary>
     Private Function GetScalingLoValue(ByVal DPType As YSSAddin.IYSS_Host.TE_PARA_DP) As Single
         Select Case DPType
-            Case YSSAddin.IYSS_Host.TE_PARA_DP.DP_0, _
-                YSSAddin.IYSS_Host.TE_PARA_DP.DP_1, _
-                YSSAddin.IYSS_Host.TE_PARA_DP.DP_2, _
-                YSSAddin.IYSS_Host.TE_PARA_DP.DP_3, _
-                YSSAddin.IYSS_Host.TE_PARA_DP.DP_4, _
-                YSSAddin.IYSS_Host.TE_PARA_DP.DP_5
+            Case YSSAddin.IYSS_Host.TE_PARA_DP.dp_0, _
+                YSSAddin.IYSS_Host.TE_PARA_DP.dp_1, _
+                YSSAddin.IYSS_Host.TE_PARA_DP.dp_2, _
+                YSSAddin.IYSS_Host.TE_PARA_DP.dp_3, _
+                YSSAddin.IYSS_Host.TE_PARA_DP.dp_4, _
+                YSSAddin.IYSS_Host.TE_PARA_DP.dp_5
                 Return 0
             Case Else
                 For i As Integer = 0 To UBound(DPParam)

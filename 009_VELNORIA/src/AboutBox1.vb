@@ -4,8 +4,6 @@
 ''' </summary>
 Public NotInheritable Class AboutBox1
     Private Sub AboutBox1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim myfunc As New MDIParent
-
         Dim Version3 As String
         Dim Title As String
         Dim mainform As MDIParent

@@ -66,7 +66,7 @@ Public Class CommCycle
         Dim mainform As New MDIParent
         Dim ret As Integer
 
-        ret = mainform.NumKeyPressCheck(Asc(e.KeyChar), YSSAddin.IYSS_Host.InputType.INPUT_TYPE_DEC, TextBoxCycle.Text, _
+        ret = mainform.NumKeyPressCheck(Asc(e.KeyChar), YSSAddin.IYSS_Host.InputType.Num_BS, TextBoxCycle.Text, _
                                         TextBoxCycle.SelectionStart, TextBoxCycle.SelectionLength, -1, 0)
 
         ' Zero means the key is not allowed, and marking it handled keeps the character out of the

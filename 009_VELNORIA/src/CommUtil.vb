@@ -1,12 +1,13 @@
 Imports System
-Imports YSSAddin.IYSS_ProgPara
-Imports YSSAddin.IYSS_Host
+Imports YSSAddin
 
 Partial Public Class CommUtil
     Private _DREG As Integer
     Private _USE_PARA_VER As String = ""
     Private _GET_PARA_VER As String = ""
     Private _DP_List() As DPList
+    Private _Host As MDIParent
+    Private _DRegMapInf() As MDIParent.DregMapInfo
 
     ''' <summary>
     ''' 使用パラメータ名取得用
@@ -236,7 +237,7 @@ Partial Public Class CommUtil
         For DataIndex As Integer = 0 To CommList.Length - 1
             ' String entries take the text assembled from the integer entries with the same
             ' KeyName.
-            If CommList(DataIndex).DataType = TE_PARA_TYPE.PARAMETER_TYPE_STRING Then
+            If CommList(DataIndex).DataType = TE_PARA_TYPE.type_STRING Then
                 'Keyが一致することを確認
                 If KeyName1 <> CommList(DataIndex).KeyName Then
                     'データラインの取得

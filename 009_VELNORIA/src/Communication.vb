@@ -103,7 +103,7 @@ Public Class Communication
     Private Const COMMLOG_HEADER_ERR_FULL As String = "ERR TXFULL"
     Private Const COMMLOG_HEADER_TIMEOUT As String = "TIME   OUT"
 
-    Public Const DIR_TEMP As String = "Temp\"
+    Public Const DIR_TEMP As String = "Temp"
 
     Private gsMessageLogFrame As String
     ''通信制御定数
@@ -153,7 +153,7 @@ Public Class Communication
                 If RSCommand.nCount >= RSREQUEST_MAX Then
                     Return False
                 End If
-                If CommRequest.FuncCode = CommCode.COMM_LISTCLEAR_FUNCCODE Then
+                If CommRequest.FuncCode = CommFuncCode.COMSTOP Then
                     Dim SourceIDExist As Boolean
                     SourceIDExist = True
                     For i As Integer = 0 To RSREQUEST_MAX - 1
@@ -167,7 +167,7 @@ Public Class Communication
                         Exit Function
                     End If
                     If SourceIDExist Then
-                        CommReceive.Errcd = IYSS_Host.RSSEQ_ERR.ERR_STOP
+                        CommReceive.Errcd = IYSS_Host.RSSEQ_ERR.STOP_REQUEST
                         CommReceive.sErrMsg = ""
                         CommReceive.nCommType = CommCond.nCommType
                         CommReceive.SourceId = CommRequest.SourceId
@@ -184,7 +184,7 @@ Public Class Communication
                     RSCommand.Command(RSCommand.nSetIndex).FuncCode = CommRequest.FuncCode
                     RSCommand.Command(RSCommand.nSetIndex).TimeOutVal = CommRequest.TimeOutVal
                     RSCommand.Command(RSCommand.nSetIndex).CommSet = CommRequest.CommSet
-                    If CommRequest.FuncCode = CommCode.COMM_DATAREAD_FUNCCODE Then
+                    If CommRequest.FuncCode = CommFuncCode.SGET_RANDOM Then
                         For DRIndex = 0 To CommRequest.uDRRead.lDRNo.Length - 1
                             CommRequest.uDRRead.lDRNo(DRIndex) -= 1
                         Next
@@ -192,7 +192,7 @@ Public Class Communication
                         RSCommand.Command(RSCommand.nSetIndex).uDRRead.RetryMax = CommRequest.uDRRead.RetryMax
                         ReDim RSCommand.Command(RSCommand.nSetIndex).uDRRead.lDRNo(CommRequest.uDRRead.lDataCnt - 1)
                         Array.Copy(CommRequest.uDRRead.lDRNo, RSCommand.Command(RSCommand.nSetIndex).uDRRead.lDRNo, CommRequest.uDRRead.lDataCnt)
-                    ElseIf CommRequest.FuncCode = CommCode.COMM_DATAWRITE_FUNCCODE Then
+                    ElseIf CommRequest.FuncCode = CommFuncCode.SSET_RANDOM Then
                         For DRIndex = 0 To CommRequest.uDRWrite.lDRNo.Length - 1
                             CommRequest.uDRWrite.lDRNo(DRIndex) -= 1
                         Next
@@ -202,11 +202,11 @@ Public Class Communication
                         ReDim RSCommand.Command(RSCommand.nSetIndex).uDRWrite.byteDRData(CommRequest.uDRWrite.byteDRData.Length - 1)
                         Array.Copy(CommRequest.uDRWrite.lDRNo, RSCommand.Command(RSCommand.nSetIndex).uDRWrite.lDRNo, CommRequest.uDRWrite.lDataCnt)
                         Array.Copy(CommRequest.uDRWrite.byteDRData, RSCommand.Command(RSCommand.nSetIndex).uDRWrite.byteDRData, CommRequest.uDRWrite.byteDRData.Length)
-                    ElseIf CommRequest.FuncCode = CommCode.COMM_MEMORYREAD_FUNCCODE Then
+                    ElseIf CommRequest.FuncCode = CommFuncCode.SGET_MEMORY Then
                         RSCommand.Command(RSCommand.nSetIndex).uMMRead.lStartAddress = CommRequest.uMMRead.lStartAddress
                         RSCommand.Command(RSCommand.nSetIndex).uMMRead.lDataCnt = CommRequest.uMMRead.lDataCnt
                         RSCommand.Command(RSCommand.nSetIndex).uMMRead.RetryMax = CommRequest.uMMRead.RetryMax
-                    ElseIf CommRequest.FuncCode = CommCode.COMM_MEMORYWRITE_FUNCCODE Then
+                    ElseIf CommRequest.FuncCode = CommFuncCode.SSET_MEMORY Then
                         RSCommand.Command(RSCommand.nSetIndex).uMMWrite.lStartAddress = CommRequest.uMMWrite.lStartAddress
                         RSCommand.Command(RSCommand.nSetIndex).uMMWrite.lDataCnt = CommRequest.uMMWrite.lDataCnt
                         RSCommand.Command(RSCommand.nSetIndex).uMMWrite.RetryMax = CommRequest.uMMWrite.RetryMax
@@ -340,7 +340,7 @@ Public Class Communication
     Private Sub SerialPort_DataReceived(ByVal sender As Object, ByVal e As System.IO.Ports.SerialDataReceivedEventArgs) _
         Handles SerialPort.DataReceived
         Try
-            If Me.CommCond.nCommType <> COMMTYPE_ETHER And Me.RSData.bRecvMode Then
+            If Me.CommCond.nCommType <> CommunicationType.Ethernet And Me.RSData.bRecvMode Then
                 Me.TimerOut_Enabled = False
                 Me.SerialTimer.Stop()
                 Me.SerialTimer.Start()
@@ -359,23 +359,23 @@ Public Class Communication
         Try
             Select Case e.EventType
                 Case System.IO.Ports.SerialError.Frame
-                    Me.CommSeq.lErrCode = IYSS_Host.RSSEQ_ERR.ERR_FRAME
+                    Me.CommSeq.lErrCode = IYSS_Host.RSSEQ_ERR.UNDIFINED_ERR
                     If Me._IsWriteLog Then bResult = mfnc_bPutCommunicationLog(COMMLOG_ERR_RS, COMMLOG_HEADER_ERR_FRAME)
                     Me.CommSeq.nSeqNum = RSSEQ_SEND
                 Case System.IO.Ports.SerialError.Overrun
-                    Me.CommSeq.lErrCode = IYSS_Host.RSSEQ_ERR.ERR_OVERRUN
+                    Me.CommSeq.lErrCode = IYSS_Host.RSSEQ_ERR.UNDIFINED_ERR
                     If Me._IsWriteLog Then bResult = mfnc_bPutCommunicationLog(COMMLOG_ERR_RS, COMMLOG_HEADER_ERR_OVERRUN)
                     Me.CommSeq.nSeqNum = RSSEQ_SEND
                 Case System.IO.Ports.SerialError.RXOver
-                    Me.CommSeq.lErrCode = IYSS_Host.RSSEQ_ERR.ERR_RXOVER
+                    Me.CommSeq.lErrCode = IYSS_Host.RSSEQ_ERR.UNDIFINED_ERR
                     If Me._IsWriteLog Then bResult = mfnc_bPutCommunicationLog(COMMLOG_ERR_RS, COMMLOG_HEADER_ERR_RXOVER)
                     Me.CommSeq.nSeqNum = RSSEQ_SEND
                 Case System.IO.Ports.SerialError.RXParity
-                    Me.CommSeq.lErrCode = IYSS_Host.RSSEQ_ERR.ERR_PARITY
+                    Me.CommSeq.lErrCode = IYSS_Host.RSSEQ_ERR.UNDIFINED_ERR
                     If Me._IsWriteLog Then bResult = mfnc_bPutCommunicationLog(COMMLOG_ERR_RS, COMMLOG_HEADER_ERR_PARITY)
                     Me.CommSeq.nSeqNum = RSSEQ_SEND
                 Case System.IO.Ports.SerialError.TXFull
-                    Me.CommSeq.lErrCode = IYSS_Host.RSSEQ_ERR.ERR_FULL
+                    Me.CommSeq.lErrCode = IYSS_Host.RSSEQ_ERR.UNDIFINED_ERR
                     If Me._IsWriteLog Then bResult = mfnc_bPutCommunicationLog(COMMLOG_ERR_RS, COMMLOG_HEADER_ERR_FULL)
                     Me.CommSeq.nSeqNum = RSSEQ_SEND
 
@@ -428,7 +428,7 @@ Public Class Communication
                 Array.Copy(Me.RSData.byteRecvData, 4, recvMBPALength, 0, 2)
                 Array.Reverse(recvMBPALength)
                 iMBPA = BitConverter.ToInt16(recvMBPALength, 0)
-                If Me.RSData.lRecvByte - 6 <= iMBPA Then
+                If Me.RSData.lRecvByte - 6 >= iMBPA Then
                     Exit While
                 End If
             End If
@@ -452,7 +452,7 @@ Public Class Communication
         Dim nError As Integer
         While True
             If Me.CommStatus.bCommunication AndAlso Me.SendEnd_StopCheck() Then
-                Me.CommSeq.lErrCode = IYSS_Host.RSSEQ_ERR.ERR_STOP
+                Me.CommSeq.lErrCode = IYSS_Host.RSSEQ_ERR.STOP_REQUEST
                 Me.CommSeq.nCommandLevel = RSCOMMANDLEVEL_PORTCLOSE - 1
                 Me.CommSeq.nSeqNum = RSSEQ_SENDREQUEST
             End If
@@ -488,7 +488,7 @@ Public Class Communication
                     Me.CommSeq.nSeqNum = RSSEQ_SENDREQUEST
                 End If
             ElseIf Me.CommSeq.nSeqNum = RSSEQ_RECIVING Then
-                If Me.CommCond.nCommType = COMMTYPE_ETHER And Me.RSData.bRecvMode Then
+                If Me.CommCond.nCommType = CommunicationType.Ethernet And Me.RSData.bRecvMode Then
                     If mfnc_bETReciveCheck() Then
                         Me.CommSeq.nSeqNum = RSSEQ_RECIVED
                     End If
@@ -512,7 +512,7 @@ Public Class Communication
         SendEnd_StopCheck = False
         If Me.RSCommand.StopRequest(Me.RSCommand.nSendIndex) Then
             Me.RSData.bRecvMode = False
-            CommReceive.Errcd = IYSS_Host.RSSEQ_ERR.ERR_STOP
+            CommReceive.Errcd = IYSS_Host.RSSEQ_ERR.STOP_REQUEST
             CommReceive.sErrMsg = ""
             CommReceive.nCommType = Me.CommCond.nCommType
             CommReceive.SourceId = Me.CommSeq.SourceId
@@ -557,14 +557,14 @@ Public Class Communication
         Select Case Me.CommSeq.nCommandLevel
             Case RSCOMMANDLEVEL_PORTOPEN '' 1
                 If Me.CommSeq.lErrCode <> 0 Then
-                    Me.CommSeq.lErrCode = IYSS_Host.RSSEQ_ERR.ERR_OPEN
+                    Me.CommSeq.lErrCode = IYSS_Host.RSSEQ_ERR.OPEN
                     Me.CommSeq.nCommandLevel = RSCOMMANDLEVEL_PORTCLOSE - 1
                 End If
                 Me.CommSeq.nSeqNum = RSSEQ_SENDREQUEST
 
             Case RSCOMMANDLEVEL_MAKECOMMAND '' 2
                 SetCommReceive()
-                If Me.CommReceive.Errcd <> IYSS_Host.RSSEQ_ERR.ERR_NA Then
+                If Me.CommReceive.Errcd <> IYSS_Host.RSSEQ_ERR.ERR_NOTHING Then
                     Me.CommSeq.nCommandLevel = RSCOMMANDLEVEL_PORTCLOSE - 1
                     Me.CommSeq.nSeqNum = RSSEQ_SENDREQUEST
                 Else
@@ -602,21 +602,21 @@ Public Class Communication
         Me.CommReceive.Errcd = Me.CommSeq.lErrCode
         Me.CommReceive.sErrMsg = Me.RSData.sErrCode(0)
         Me.CommReceive.lDataCnt = 0
-        If Me.CommReceive.Errcd <> IYSS_Host.RSSEQ_ERR.ERR_NA Then
+        If Me.CommReceive.Errcd <> IYSS_Host.RSSEQ_ERR.ERR_NOTHING Then
             Exit Sub
         End If
         Me.TimerOut_Enabled = False
 
-        Me.CommReceive.Errcd = IYSS_Host.RSSEQ_ERR.ERR_RESPONSE  ''Default
+        Me.CommReceive.Errcd = IYSS_Host.RSSEQ_ERR.RESPONSENG  ''Default
         Me.CommReceive.sErrMsg = My.Resources.COMMERR999
 
-        If Me.CommCond.nCommType = COMMTYPE_ETHER Then
+        If Me.CommCond.nCommType = CommunicationType.Ethernet Then
             nOffset = Ether_MBPA_Byte_Count + 2
         Else
             nOffset = RS_OFFSET
         End If
 
-        If Me.CommSeq.FuncCode = CommCode.COMM_DATAREAD_FUNCCODE Then
+        If Me.CommSeq.FuncCode = CommFuncCode.SGET_RANDOM Then
             If Me.RSData.lRecvByte >= nOffset Then
                 lRecvDataCnt = Me.RSData.byteRecvData(nOffset) \ 2
                 If lRecvDataCnt = Me.RSData.lReqDataCnt Then
@@ -629,12 +629,12 @@ Public Class Communication
                         Me.CommReceive.DRRecvData(Me.CommSeq.lSendTotalDataCnt + (index \ 4)) = ByteToInt32(Me.RSData.byteRecvData, nOffset)
                     Next
                     Me.CommSeq.lSendTotalDataCnt += (Me.RSData.lReqDataCnt \ 2)
-                    Me.CommReceive.Errcd = IYSS_Host.RSSEQ_ERR.ERR_NA
+                    Me.CommReceive.Errcd = IYSS_Host.RSSEQ_ERR.ERR_NOTHING
                     Me.CommReceive.sErrMsg = ""
                 End If
             End If
 
-        ElseIf Me.CommSeq.FuncCode = CommCode.COMM_DATAWRITE_FUNCCODE Then
+        ElseIf Me.CommSeq.FuncCode = CommFuncCode.SSET_RANDOM Then
 
             If Me.RSData.lRecvByte >= nOffset + 1 Then
                 lRecvDataCnt = ByteToInt16(Me.RSData.byteRecvData, nOffset)
@@ -643,13 +643,13 @@ Public Class Communication
                     Me.CommReceive.lDataCnt += lRecvDataCnt
                     Me.CommSeq.lSendTotalDataCnt += (Me.RSData.lReqDataCnt \ 2)
 
-                    Me.CommReceive.Errcd = IYSS_Host.RSSEQ_ERR.ERR_NA
+                    Me.CommReceive.Errcd = IYSS_Host.RSSEQ_ERR.ERR_NOTHING
                     Me.CommReceive.sErrMsg = ""
 
                 End If
             End If
 
-        ElseIf Me.CommSeq.FuncCode = CommCode.COMM_MEMORYREAD_FUNCCODE Then
+        ElseIf Me.CommSeq.FuncCode = CommFuncCode.SGET_MEMORY Then
             If Me.RSData.lRecvByte >= nOffset + 1 Then
                 lRecvDataCnt = ByteToInt16(Me.RSData.byteRecvData, nOffset)
 
@@ -658,14 +658,14 @@ Public Class Communication
                     Me.CommReceive.lDataCnt += Me.CommSeq.lSendTotalDataCnt + lRecvDataCnt
                     Array.Copy(Me.RSData.byteRecvData, nOffset, Me.CommReceive.MMRecvData, Me.CommSeq.lSendTotalDataCnt, lRecvDataCnt)
                     Me.CommSeq.lSendTotalDataCnt += Me.RSData.lReqDataCnt
-                    Me.CommReceive.Errcd = IYSS_Host.RSSEQ_ERR.ERR_NA
+                    Me.CommReceive.Errcd = IYSS_Host.RSSEQ_ERR.ERR_NOTHING
                     Me.CommReceive.sErrMsg = ""
 
                 End If
             End If
 
-        ElseIf Me.CommSeq.FuncCode = CommCode.COMM_MEMORYWRITE_FUNCCODE Then
-            If Me.CommCond.nCommType = COMMTYPE_ETHER Then
+        ElseIf Me.CommSeq.FuncCode = CommFuncCode.SSET_MEMORY Then
+            If Me.CommCond.nCommType = CommunicationType.Ethernet Then
                 nOffset = 2 + 16
             Else
                 nOffset = MMWRITE_RECIVE_LEN
@@ -677,29 +677,29 @@ Public Class Communication
                     Me.CommReceive.lDataCnt += lRecvDataCnt
                     Me.CommSeq.lSendTotalDataCnt += (Me.RSData.lReqDataCnt)
 
-                    Me.CommReceive.Errcd = IYSS_Host.RSSEQ_ERR.ERR_NA
+                    Me.CommReceive.Errcd = IYSS_Host.RSSEQ_ERR.ERR_NOTHING
                     Me.CommReceive.sErrMsg = ""
 
                 End If
             End If
-        ElseIf Me.CommSeq.FuncCode = COMM_MODBUS65_s_READ_FUNCCODE Or Me.CommSeq.FuncCode = COMM_MODBUS65_o_READ_FUNCCODE Or Me.CommSeq.FuncCode = COMM_MODBUS65_v_READ_FUNCCODE Or Me.CommSeq.FuncCode = COMM_MODBUS65_m_READ_FUNCCODE Then
+        ElseIf Me.CommSeq.FuncCode = CommFuncCode.MODELINFO_SYS Or Me.CommSeq.FuncCode = CommFuncCode.MODELINFO_OPT Or Me.CommSeq.FuncCode = CommFuncCode.MODELINFO_REV Or Me.CommSeq.FuncCode = CommFuncCode.MODELINFO_INF Then
             ReDim Preserve Me.CommReceive.DRRecvData(0)
             Me.CommReceive.DRRecvData(0) = ByteToUInt16(Me.RSData.byteRecvData, nOffset)
             Me.CommSeq.lSendTotalDataCnt = 1
-            Me.CommReceive.Errcd = IYSS_Host.RSSEQ_ERR.ERR_NA
+            Me.CommReceive.Errcd = IYSS_Host.RSSEQ_ERR.ERR_NOTHING
             Me.CommReceive.sErrMsg = ""
         End If
 
     End Sub
     Private Function SetCommError(ByVal Errcd As IYSS_Host.MDBS_ERRCD) As String
         Select Case Errcd
-            Case IYSS_Host.MDBS_ERRCD.CRC_ERR
+            Case IYSS_Host.MDBS_ERRCD.ERR01
                 Return My.Resources.COMMERR_01
-            Case IYSS_Host.MDBS_ERRCD.FRAMING_ERR
+            Case IYSS_Host.MDBS_ERRCD.ERR02
                 Return My.Resources.COMMERR_02
-            Case IYSS_Host.MDBS_ERRCD.OVERRUN_ERR
+            Case IYSS_Host.MDBS_ERRCD.ERR03
                 Return My.Resources.COMMERR_03
-            Case IYSS_Host.MDBS_ERRCD.TIMEOUT_ERR
+            Case IYSS_Host.MDBS_ERRCD.ERR09
                 Return My.Resources.COMMERR_09
             Case Else
                 Return My.Resources.COMMERR999
@@ -720,7 +720,7 @@ Public Class Communication
 
         If Me.RSData.sCommand = RS_PORT_OPEN Then
             Dim nProcCount As Integer
-            If Me.CommCond.nCommType = COMMTYPE_ETHER Then
+            If Me.CommCond.nCommType = CommunicationType.Ethernet Then
                 bResult = mfnc_ModbusConnect(nError)
             Else
                 bResult = msub_RSPortOpen(nError)
@@ -735,7 +735,7 @@ Public Class Communication
 
         ElseIf Me.RSData.sCommand = RS_PORT_CLOSE Then
             Dim nCommlogMode As Integer
-            If Me.CommCond.nCommType = COMMTYPE_ETHER Then
+            If Me.CommCond.nCommType = CommunicationType.Ethernet Then
                 nCommlogMode = COMMLOG_CLOSE_ET
                 Try
                     Me.tSocket.Shutdown(SocketShutdown.Both)
@@ -753,7 +753,7 @@ Public Class Communication
 
         ElseIf Me.RSData.sCommand = RS_DATA_SEND Then
             Me.RSData.lRecvByte = 0
-            If Me.CommCond.nCommType = COMMTYPE_ETHER Then
+            If Me.CommCond.nCommType = CommunicationType.Ethernet Then
                 Me.CommSeq.lErrCode = 0
                 Try
                     Me.tSocket.Send(Me.RSData.byteSendData, Me.RSData.byteSendDataCnt, SocketFlags.None)
@@ -766,7 +766,7 @@ Public Class Communication
                     If Me._IsWriteLog Then bResult = mfnc_bPutCommunicationLog(COMMLOG_ERR_ET, ex.Message)
                 End Try
 
-            ElseIf (Me.CommCond.nCommType = COMMTYPE_FRONT) Or (Me.CommCond.nCommType = COMMTYPE_RS) Then
+            ElseIf (Me.CommCond.nCommType = CommunicationType.Front) Or (Me.CommCond.nCommType = CommunicationType.RS485) Then
                 Me.CommSeq.lErrCode = 0
                 Try
                     ''ポート設定後送信前処理
@@ -1022,29 +1022,29 @@ mfnc_bPutCommunicationLogERR:
             End If
             Me.CommSeq.lSendTotalDataCnt = 0
             Select Case Me.CommSeq.FuncCode
-                Case CommCode.COMM_DATAREAD_FUNCCODE  ''
+                Case CommFuncCode.SGET_RANDOM  ''
                     Me.CommSeq.lReqTotalDataCnt = Me.RSCommand.Command(Me.RSCommand.nSendIndex).uDRRead.lDataCnt
                     Me.CommSeq.RetryMax = Me.RSCommand.Command(Me.RSCommand.nSendIndex).uDRRead.RetryMax
-                Case CommCode.COMM_DATAWRITE_FUNCCODE  ''
+                Case CommFuncCode.SSET_RANDOM  ''
                     Me.CommSeq.lReqTotalDataCnt = Me.RSCommand.Command(Me.RSCommand.nSendIndex).uDRWrite.lDataCnt
                     Me.CommSeq.RetryMax = Me.RSCommand.Command(Me.RSCommand.nSendIndex).uDRWrite.RetryMax
-                Case CommCode.COMM_MEMORYREAD_FUNCCODE  ''
+                Case CommFuncCode.SGET_MEMORY  ''
                     Me.CommSeq.lReqTotalDataCnt = Me.RSCommand.Command(Me.RSCommand.nSendIndex).uMMRead.lDataCnt
                     Me.CommSeq.RetryMax = Me.RSCommand.Command(Me.RSCommand.nSendIndex).uMMRead.RetryMax
-                Case CommCode.COMM_MEMORYWRITE_FUNCCODE  ''
+                Case CommFuncCode.SSET_MEMORY  ''
                     Me.CommSeq.lReqTotalDataCnt = Me.RSCommand.Command(Me.RSCommand.nSendIndex).uMMWrite.lDataCnt
                     Me.CommSeq.RetryMax = Me.RSCommand.Command(Me.RSCommand.nSendIndex).uMMWrite.RetryMax
-                Case COMM_MODBUS65_s_READ_FUNCCODE
+                Case CommFuncCode.MODELINFO_SYS
                     Me.CommSeq.lReqTotalDataCnt = 1
                     Me.CommSeq.RetryMax = 0
 
-                Case COMM_MODBUS65_o_READ_FUNCCODE
+                Case CommFuncCode.MODELINFO_OPT
                     Me.CommSeq.lReqTotalDataCnt = 1
                     Me.CommSeq.RetryMax = 0
-                Case COMM_MODBUS65_v_READ_FUNCCODE
+                Case CommFuncCode.MODELINFO_REV
                     Me.CommSeq.lReqTotalDataCnt = 1
                     Me.CommSeq.RetryMax = 0
-                Case COMM_MODBUS65_m_READ_FUNCCODE
+                Case CommFuncCode.MODELINFO_INF
                     Me.CommSeq.lReqTotalDataCnt = 1
                     Me.CommSeq.RetryMax = 0
 
@@ -1052,13 +1052,13 @@ mfnc_bPutCommunicationLogERR:
             If Me.CommSeq.RetryMax = 0 Then Me.CommSeq.RetryMax = RSSEQ_RETRYMAX
             Me.CommSeq.CommRequest = Me.RSCommand.Command(Me.RSCommand.nSendIndex)
             Me.CommCond.nCommType = Me.RSCommand.Command(Me.RSCommand.nSendIndex).CommSet.CommType
-            If Me.CommCond.nCommType = COMMTYPE_ETHER Then
+            If Me.CommCond.nCommType = CommunicationType.Ethernet Then
                 Me.CommCond.sIP = Me.RSCommand.Command(Me.RSCommand.nSendIndex).CommSet.Et_IP
                 Me.CommCond.IPAddress = System.Net.IPAddress.Parse(Me.CommCond.sIP)
                 Me.CommCond.lPort = Int32.Parse(Me.RSCommand.Command(Me.RSCommand.nSendIndex).CommSet.Et_lPort)
                 Me.CommCond.UnitID = Int32.Parse(Me.RSCommand.Command(Me.RSCommand.nSendIndex).CommSet.Et_ADR)
             Else
-                If Me.CommCond.nCommType = COMMTYPE_FRONT Then
+                If Me.CommCond.nCommType = CommunicationType.Front Then
                     If _ToolType = MDIParent.TOOL_TYPE.YS1000_Support Then
                         Me.CommCond.nCommPort = Me.RSCommand.Command(Me.RSCommand.nSendIndex).CommSet.Front_CommPort_Check
                     Else
@@ -1082,7 +1082,7 @@ mfnc_bPutCommunicationLogERR:
             If Me.CommSeq.Address = "" Then Me.CommSeq.Address = CStr(Me.CommCond.nADR)
 
             Me.CommReceive.lDataCnt = 0
-            Me.CommReceive.Errcd = IYSS_Host.RSSEQ_ERR.ERR_NA
+            Me.CommReceive.Errcd = IYSS_Host.RSSEQ_ERR.ERR_NOTHING
             Me.CommReceive.sErrMsg = ""
             Me.CommReceive.nCommType = CommCond.nCommType
             Me.CommReceive.SourceId = CommSeq.SourceId
@@ -1123,25 +1123,25 @@ mfnc_bPutCommunicationLogERR:
 
         byteSendDataCnt = 0
         Select Case Me.CommSeq.nCommandNo
-            Case CommCode.COMM_DATAREAD_FUNCCODE
+            Case CommFuncCode.SGET_RANDOM
                 Make_SGET_RANDOM(SendData, byteSendDataCnt)
 
-            Case CommCode.COMM_DATAWRITE_FUNCCODE
+            Case CommFuncCode.SSET_RANDOM
                 Make_SSET_RANDOM(SendData, byteSendDataCnt)
 
-            Case CommCode.COMM_MEMORYREAD_FUNCCODE
+            Case CommFuncCode.SGET_MEMORY
                 Make_SGET_MEMORY(SendData, byteSendDataCnt)
 
-            Case CommCode.COMM_MEMORYWRITE_FUNCCODE
+            Case CommFuncCode.SSET_MEMORY
                 Make_SSET_MEMORY(SendData, byteSendDataCnt)
 
-            Case COMM_MODBUS65_s_READ_FUNCCODE
+            Case CommFuncCode.MODELINFO_SYS
                 MODBUS_65(SendData, byteSendDataCnt, MODBUS65Key.SystemData)
-            Case COMM_MODBUS65_o_READ_FUNCCODE
+            Case CommFuncCode.MODELINFO_OPT
                 MODBUS_65(SendData, byteSendDataCnt, MODBUS65Key.OptionData)
-            Case COMM_MODBUS65_v_READ_FUNCCODE
+            Case CommFuncCode.MODELINFO_REV
                 MODBUS_65(SendData, byteSendDataCnt, MODBUS65Key.VersionRev)
-            Case COMM_MODBUS65_m_READ_FUNCCODE
+            Case CommFuncCode.MODELINFO_INF
                 MODBUS_65(SendData, byteSendDataCnt, MODBUS65Key.ModelInfo)
             Case Else
                 Exit Sub
@@ -1450,7 +1450,7 @@ mfnc_bPutCommunicationLogERR:
 
     Private Sub Make_Header(ByRef byteData() As Byte, ByRef byteDataCnt As Integer, ByVal MBPA_Byte_Count As Integer)
         Select Case Me.CommCond.nCommType
-            Case COMMTYPE_ETHER
+            Case CommunicationType.Ethernet
                 byteData(0) = 0
                 byteData(1) = 0
                 byteData(2) = 0
@@ -1460,7 +1460,7 @@ mfnc_bPutCommunicationLogERR:
                 byteData(6) = Byte.Parse(Me.CommSeq.CommRequest.CommSet.Et_ADR)
                 byteData(7) = CByte(Me.CommSeq.CommRequest.FuncCode)
                 byteDataCnt = 8
-            Case COMMTYPE_FRONT, COMMTYPE_RS
+            Case CommunicationType.Front, CommunicationType.RS485
                 byteData(0) = Byte.Parse(Me.CommSeq.Address)
                 byteData(1) = CByte(Me.CommSeq.CommRequest.FuncCode)
                 byteDataCnt = 2
@@ -1478,7 +1478,7 @@ mfnc_bPutCommunicationLogERR:
         End If
         Me.RSData.byteRecvData = New Byte(BufferCount - 1) {}
         Select Case Me.CommCond.nCommType
-            Case COMMTYPE_FRONT, COMMTYPE_RS
+            Case CommunicationType.Front, CommunicationType.RS485
                 GetCrcErrCode(Me.RSData.byteSendData, Me.RSData.byteSendDataCnt)
         End Select
     End Sub
@@ -1507,7 +1507,6 @@ mfnc_bPutCommunicationLogERR:
         Dim sLogDir As String = System.IO.Path.Combine(sBasePath, DIR_TEMP)
         If Not My.Computer.FileSystem.DirectoryExists(sLogDir) Then
             My.Computer.FileSystem.CreateDirectory(sLogDir)
-            sLogDir = Mid(sLogDir, 1, Len(sLogDir) - Len(DIR_TEMP))
         End If
         Me.CommLog.sPath = System.IO.Path.Combine(sLogDir, COMM_LOGFILENAME)
         Me.CommLog.sDateTime = ""

@@ -1,7 +1,5 @@
 Imports System.Threading
 Imports YSSAddin
-Imports YSS_Addin_Common
-Imports YSS_Addin_Common.Subroutine
 
 Partial Public Class CommunicationForm
     Inherits System.Windows.Forms.Form
@@ -41,7 +39,7 @@ Partial Public Class CommunicationForm
 
             If _IsEventdata(index) = True Then
 
-                _CommExecType._CommMode(CommCount).CommFuncCode = YSSAddin.IYSS_Host.CommFuncCode.Download
+                _CommExecType._CommMode(CommCount).CommFuncCode = YSSAddin.IYSS_Host.CommFuncCode.SSET_MEMORY
                 _CommExecType._CommMode(CommCount).Text = My.Resources.STB_DOWNLOAD_EVENT
                 _CommExecType._CommMode(CommCount).MMData = GetDivideEventData(_IsEventdata, bytedata, index, _CommExecType._CommMode(CommCount).MMStartAdr, max_Size)
                 ' MMSize always equals the length of the block actually produced.
@@ -90,7 +88,7 @@ Partial Public Class CommunicationForm
         ReDim Preserve _CommExecType._CommMode(CommCount + ProgramCount - 1) '命令数拡張
 
         For index_ProgramCount As Integer = 0 To ProgramCount - 1
-            _CommExecType._CommMode(CommCount).CommFuncCode = YSSAddin.IYSS_Host.CommFuncCode.Download
+            _CommExecType._CommMode(CommCount).CommFuncCode = YSSAddin.IYSS_Host.CommFuncCode.SSET_MEMORY
             _CommExecType._CommMode(CommCount).Text = My.Resources.STB_DOWNLOAD_PROGRAM
             _CommExecType._CommMode(CommCount).MMData = GetDivideProgramData(index_ProgramCount, bytedata, _CommExecType._CommMode(CommCount).MMStartAdr, min_Address, max_Size)
             _CommExecType._CommMode(CommCount).MMSize = _CommExecType._CommMode(CommCount).MMData.Length
@@ -127,7 +125,7 @@ Partial Public Class CommunicationForm
         '-----------------
         ' User-Program
         '-----------------
-        If (_OpenType = YSSAddin.IYSS_Host.CommunicationFormOopenType.DownloadAll Or _OpenType = YSSAddin.IYSS_Host.CommunicationFormOopenType.DownloadMachineLanguage Or _OpenType = YSSAddin.IYSS_Host.CommunicationFormOopenType.DownloadAssembler) AndAlso ((ModelFlg = YSSAddin.IYSS_Host.YS_Model.YS_1_2_3_A Or ModelFlg = YSSAddin.IYSS_Host.YS_Model.YS_1_2_3_B) And Me.Mdi.SystemData.ControllerMode = YSSAddin.IYSS_Host.ControllerModes.Normal) Then
+        If (_OpenType = YSSAddin.IYSS_Host.CommunicationFormOopenType.DownloadAll Or _OpenType = YSSAddin.IYSS_Host.CommunicationFormOopenType.DownloadMachineLanguage Or _OpenType = YSSAddin.IYSS_Host.CommunicationFormOopenType.DownloadAssembler) AndAlso ((ModelFlg = YSSAddin.IYSS_Host.YS_Model.YS_1_2_3_A Or ModelFlg = YSSAddin.IYSS_Host.YS_Model.YS_1_2_3_B) And Me.Mdi.SystemData.ControllerMode = YSSAddin.IYSS_Host.ControllerModes.SingleMode) Then
             AddCommand_Download_UserProgram(_CommExecType(2))
         End If
         ' The installed UI culture's LCID is written on every download, whatever the open type.
@@ -156,7 +154,7 @@ Partial Public Class CommunicationForm
         '-----------------------------
         '基本バージョン依頼
         '-----------------------------
-        _CommExecType(2)._CommMode(index_CommCount).CommFuncCode = YSSAddin.IYSS_Host.CommFuncCode.Read
+        _CommExecType(2)._CommMode(index_CommCount).CommFuncCode = YSSAddin.IYSS_Host.CommFuncCode.SGET_RANDOM
         _CommExecType(2)._CommMode(index_CommCount).AdrList = New YSSAddin.IYSS_Host.CommList(6) {}
         With _CommExecType(2)._CommMode(index_CommCount)
             .AdrList(0).KeyName = "PNO_SERL1"
@@ -171,37 +169,37 @@ Partial Public Class CommunicationForm
 
         'FlashROM 消去要求
         index_CommCount = index_CommCount + 1
-        _CommExecType(2)._CommMode(index_CommCount).CommFuncCode = YSSAddin.IYSS_Host.CommFuncCode.FlashROM_Erase_Requset
+        _CommExecType(2)._CommMode(index_CommCount).CommFuncCode = YSSAddin.IYSS_Host.CommFuncCode.SSET_RANDOM
         _CommExecType(2)._CommMode(index_CommCount).AdrList = New YSSAddin.IYSS_Host.CommList(0) {}
 
         'FlashROM消去状態取得
         index_CommCount = index_CommCount + 1
-        _CommExecType(2)._CommMode(index_CommCount).CommFuncCode = YSSAddin.IYSS_Host.CommFuncCode.FlashROM_WriteState
+        _CommExecType(2)._CommMode(index_CommCount).CommFuncCode = YSSAddin.IYSS_Host.CommFuncCode.SGET_RANDOM
         _CommExecType(2)._CommMode(index_CommCount).AdrList = New YSSAddin.IYSS_Host.CommList(0) {}
         'FlashROM コピー要求
         index_CommCount = index_CommCount + 1
-        _CommExecType(2)._CommMode(index_CommCount).CommFuncCode = YSSAddin.IYSS_Host.CommFuncCode.FlashROM_Copy_Requset
+        _CommExecType(2)._CommMode(index_CommCount).CommFuncCode = YSSAddin.IYSS_Host.CommFuncCode.SSET_RANDOM
         _CommExecType(2)._CommMode(index_CommCount).AdrList = New YSSAddin.IYSS_Host.CommList(0) {}
 
         '-----------------------------
         '基本バージョン再取得
         '-----------------------------
         index_CommCount = index_CommCount + 1
-        _CommExecType(2)._CommMode(index_CommCount).CommFuncCode = YSSAddin.IYSS_Host.CommFuncCode.Read
+        _CommExecType(2)._CommMode(index_CommCount).CommFuncCode = YSSAddin.IYSS_Host.CommFuncCode.SGET_RANDOM
         _CommExecType(2)._CommMode(index_CommCount).AdrList = New YSSAddin.IYSS_Host.CommList(0) {}
 
         _CommExecType(2)._CommMode(index_CommCount).AdrList(0).KeyName = "PNO_CTL_1700"
 
         'PC-YE
         index_CommCount = index_CommCount + 1
-        _CommExecType(2)._CommMode(index_CommCount).CommFuncCode = YSSAddin.IYSS_Host.CommFuncCode.Read
+        _CommExecType(2)._CommMode(index_CommCount).CommFuncCode = YSSAddin.IYSS_Host.CommFuncCode.SGET_RANDOM
         _CommExecType(2)._CommMode(index_CommCount).AdrList = New YSSAddin.IYSS_Host.CommList(0) {}
         _CommExecType(2)._CommMode(index_CommCount).AdrList(0).KeyName = "PNO_Y3TP"
 
         'Flash Check ROMのアップロード
         index_CommCount = index_CommCount + 1
         With _CommExecType(2)._CommMode(index_CommCount)
-            .CommFuncCode = YSSAddin.IYSS_Host.CommFuncCode.Upload
+            .CommFuncCode = YSSAddin.IYSS_Host.CommFuncCode.SGET_MEMORY
             ' The check area is 0x8000 bytes (32 KiB) from 0x208000 in sector 3.
             ' CreateCommand_Check_Download writes and reads back the same range.
             .MMStartAdr = &H208000
@@ -211,7 +209,7 @@ Partial Public Class CommunicationForm
         End With
 
         index_CommCount = index_CommCount + 1
-        _CommExecType(2)._CommMode(index_CommCount).CommFuncCode = YSSAddin.IYSS_Host.CommFuncCode.Read
+        _CommExecType(2)._CommMode(index_CommCount).CommFuncCode = YSSAddin.IYSS_Host.CommFuncCode.SGET_RANDOM
         _CommExecType(2)._CommMode(index_CommCount).AdrList = New YSSAddin.IYSS_Host.CommList(1) {}
         With _CommExecType(2)._CommMode(index_CommCount)
             .AdrList(0).KeyName = "PNO_SERL1"
@@ -239,7 +237,7 @@ Partial Public Class CommunicationForm
         ReDim Preserve _CommExecType(2)._CommMode(Index + 3)
 
         'FlashROM 消去要求
-        _CommExecType(2)._CommMode(Index).CommFuncCode = YSSAddin.IYSS_Host.CommFuncCode.Write
+        _CommExecType(2)._CommMode(Index).CommFuncCode = YSSAddin.IYSS_Host.CommFuncCode.SSET_RANDOM
         _CommExecType(2)._CommMode(Index).AdrList = New YSSAddin.IYSS_Host.CommList(0) {}
         With _CommExecType(2)._CommMode(Index)
             .AdrList(0).KeyName = "PNO_FLERASE"
@@ -250,13 +248,13 @@ Partial Public Class CommunicationForm
 
         'FlashROM消去状態取得
         Index = Index + 1
-        _CommExecType(2)._CommMode(Index).CommFuncCode = YSSAddin.IYSS_Host.CommFuncCode.Read
+        _CommExecType(2)._CommMode(Index).CommFuncCode = YSSAddin.IYSS_Host.CommFuncCode.SGET_RANDOM
         _CommExecType(2)._CommMode(Index).AdrList = New YSSAddin.IYSS_Host.CommList(0) {}
         _CommExecType(2)._CommMode(Index).AdrList(0).KeyName = "PNO_FLERASE"
 
 
         Index = Index + 1
-        _CommExecType(2)._CommMode(Index).CommFuncCode = YSSAddin.IYSS_Host.CommFuncCode.Download
+        _CommExecType(2)._CommMode(Index).CommFuncCode = YSSAddin.IYSS_Host.CommFuncCode.SSET_MEMORY
         _CommExecType(2)._CommMode(Index).MMStartAdr = &H208000
         ' Only CheckAllData.Length bytes are written, but the read-back below always covers the
         ' full 0x8000 bytes.
@@ -267,7 +265,7 @@ Partial Public Class CommunicationForm
 
         Index = Index + 1
         With _CommExecType(2)._CommMode(Index)
-            .CommFuncCode = YSSAddin.IYSS_Host.CommFuncCode.Upload
+            .CommFuncCode = YSSAddin.IYSS_Host.CommFuncCode.SGET_MEMORY
             .MMStartAdr = &H208000
             .MMSize = &H8000
             .Sector = 3
@@ -313,7 +311,7 @@ Partial Public Class CommunicationForm
         keylist.Add("PNO_PORT")
         keylist.Add("PNO_ECTO")
 
-        _CommMode.CommFuncCode = YSSAddin.IYSS_Host.CommFuncCode.Write
+        _CommMode.CommFuncCode = YSSAddin.IYSS_Host.CommFuncCode.SSET_RANDOM
         _CommMode.Text = My.Resources.STB_DOWNLOAD_PARAMETER
 
         For idx = 0 To p.Length - 1 Step 1
@@ -349,7 +347,7 @@ Partial Public Class CommunicationForm
                             .Data = p(idx).ParaDisp(idx1).ParaInfo(idx2).ParaData
                             ' FLOAT-typed parameters keep their communication text as is; all
                             ' others go through decimal-point scaling.
-                            If p(idx).ParaDisp(idx1).ParaInfo(idx2).ParaType = YSSAddin.IYSS_Host.TE_PARA_TYPE.FLOAT Then
+                            If p(idx).ParaDisp(idx1).ParaInfo(idx2).ParaType = YSSAddin.IYSS_Host.TE_PARA_TYPE.type_F32 Then
                                 .Data = p(idx).ParaDisp(idx1).ParaInfo(idx2).ParaData '浮動小数点数は通信値そのまま
                             Else
                                 .Data = ExchangeParameterToNoneDP(p(idx).ParaDisp(idx1).ParaInfo(idx2), DownloadParameter_USE_PARA_VER)

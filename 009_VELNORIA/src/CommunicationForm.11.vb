@@ -1,12 +1,8 @@
 Imports System.Windows.Forms
-Imports YSSAddin.ILANNOMEX
 
 
 Imports VELNORIA.CommUtil.DataType
 Imports YSSAddin
-Imports YSSAddin.IYSS_ProgPara
-Imports YSSAddin.IYSS_Comm
-Imports YSSAddin.IYSS_Host
 Imports System.Runtime.InteropServices
 Imports System.Text
 
@@ -58,6 +54,10 @@ Partial Public Class CommunicationForm
         ''' ステータスボタン
         ''' </summary>
         CtlStatusButton = 4
+        ''' <summary>
+        ''' 応答のないコマンド (a reply source only, never an index into _CommExecType)
+        ''' </summary>
+        Sleep = 5
     End Enum
 
     Private Enum AlarmStatus As Integer
@@ -550,7 +550,7 @@ Partial Public Class CommunicationForm
     ''' <remarks></remarks>
     Private Function CheckStartCheck(ByVal chkLocalID As Integer) As Boolean
         'ロケール判定
-        If Mdi.CheckLCID(chkLocalID, YSSAddin.IYSS_Host.COMP_VERMode.Check) = False Then
+        If Mdi.CheckLCID(chkLocalID, YSSAddin.IYSS_Host.COMP_VERMode.Comm_CheckStart) = False Then
             ' The locale check runs first, and Check_CommWriting is not called when it fails.
             Return False
         End If

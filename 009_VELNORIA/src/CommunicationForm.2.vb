@@ -295,6 +295,7 @@ Partial Public Class CommunicationForm
     ''' May stay Nothing. The CommSets setter checks for this before pushing settings to it, but
     ''' still passes it to CommSetDataCheck.
     ''' </summary>
+    Private _mdi As MDIParent
     Public Property Mdi As MDIParent
         Get
             Return _mdi

@@ -2,7 +2,6 @@ Option Strict On
 Option Explicit On
 
 Imports YSSAddin
-Imports YSSAddin.IYSS_Host
 
 Partial Public Class CommunicationForm
     Inherits System.Windows.Forms.Form
@@ -17,125 +16,125 @@ Partial Public Class CommunicationForm
         UsePasswordCheckBox.Visible = False
 
         Select Case OpenType
-            Case CommunicationFormOopenType.SystemCommRead : '動作状態読込
+            Case CommunicationFormOopenType.Upload_Systemdata : '動作状態読込
                 btnText = My.Resources.COMMBUTTON_UP_SYSTEM
-                PARA_VERMode = PARA_VERMode.STS_Read
-                COMP_VERMode = IYSS_Host.COMP_VERMode.CompRead
+                PARA_VERMode = PARA_VERMode.Comm_SystemdataUpload
+                COMP_VERMode = IYSS_Host.COMP_VERMode.Comm_SystemdataUpload
 
-            Case CommunicationFormOopenType.ParameterDataReadAll : '全パラメータ読込
+            Case CommunicationFormOopenType.Upload_AllParameter : '全パラメータ読込
                 btnText = My.Resources.COMMBUTTON_UP_ALLPARA
-                PARA_VERMode = PARA_VERMode.ParamTable_All_Read
-                COMP_VERMode = IYSS_Host.COMP_VERMode.CompPRMRead
+                PARA_VERMode = PARA_VERMode.Comm_AllUpload
+                COMP_VERMode = IYSS_Host.COMP_VERMode.Comm_AllUpload
 
-            Case CommunicationFormOopenType.ParameterDataRead : '可変パラメータ読込
+            Case CommunicationFormOopenType.Upload_Parameter : '可変パラメータ読込
                 btnText = My.Resources.COMMBUTTON_UP_PARAM
-                PARA_VERMode = PARA_VERMode.ParamTable_Write_Read
-                COMP_VERMode = IYSS_Host.COMP_VERMode.NULL
+                PARA_VERMode = PARA_VERMode.Comm_ParameterUpload
+                COMP_VERMode = IYSS_Host.COMP_VERMode.None
 
             Case CommunicationFormOopenType.AutoParametarDataRead : '補正パラメータテーブル読込
                 btnText = My.Resources.COMMBUTTON_COMP_PARAM
-                PARA_VERMode = PARA_VERMode.ParamTable_Write_Read
-                COMP_VERMode = IYSS_Host.COMP_VERMode.NULL
+                PARA_VERMode = PARA_VERMode.Comm_ParameterUpload
+                COMP_VERMode = IYSS_Host.COMP_VERMode.None
 
-            Case CommunicationFormOopenType.EventParameterDataRead : 'イベントパラメータテーブル読込
+            Case CommunicationFormOopenType.Upload_Event : 'イベントパラメータテーブル読込
                 btnText = My.Resources.COMMBUTTON_UP_EVENT
-                PARA_VERMode = PARA_VERMode.EventParamTable_Write_Read
-                COMP_VERMode = IYSS_Host.COMP_VERMode.NULL
+                PARA_VERMode = PARA_VERMode.Comm_EventUpload
+                COMP_VERMode = IYSS_Host.COMP_VERMode.None
 
             Case CommunicationFormOopenType.AutoEventParameterDataRead : '補正イベントパラメータテーブル読込
                 btnText = My.Resources.COMMBUTTON_COMP_EVENT
-                PARA_VERMode = PARA_VERMode.EventParamTable_Write_Read
-                COMP_VERMode = IYSS_Host.COMP_VERMode.NULL
+                PARA_VERMode = PARA_VERMode.Comm_EventUpload
+                COMP_VERMode = IYSS_Host.COMP_VERMode.None
 
-            Case CommunicationFormOopenType.NativeProgramCodeRead : 'ネイティブプログラムコード読込
+            Case CommunicationFormOopenType.Upload_TextProgram : 'ネイティブプログラムコード読込
                 btnText = My.Resources.COMMBUTTON_UP_TEXTPROG
-                PARA_VERMode = PARA_VERMode.TxtLadBinLoad_Write_Read
-                COMP_VERMode = IYSS_Host.COMP_VERMode.AUTOProg
+                PARA_VERMode = PARA_VERMode.Comm_ProgramUpload
+                COMP_VERMode = IYSS_Host.COMP_VERMode.Comm_ProgramUpload
 
             Case CommunicationFormOopenType.AutoNativeProgramCodeRead : '補正ネイティブプログラムコード読込
                 btnText = My.Resources.COMMBUTTON_COMP_PROGDATA
-                PARA_VERMode = PARA_VERMode.TxtLadBinLoad_Write_Read
-                COMP_VERMode = IYSS_Host.COMP_VERMode.AUTOProg
+                PARA_VERMode = PARA_VERMode.Comm_ProgramUpload
+                COMP_VERMode = IYSS_Host.COMP_VERMode.Comm_ProgramUpload
 
-            Case CommunicationFormOopenType.ModuleProgramCodeRead : 'モジュールプログラムコード読込
+            Case CommunicationFormOopenType.Upload_ModuleProgram : 'モジュールプログラムコード読込
                 btnText = My.Resources.COMMBUTTON_UP_MODULEPROG
-                PARA_VERMode = PARA_VERMode.TxtLadBinLoad_Write_Read
-                COMP_VERMode = IYSS_Host.COMP_VERMode.AUTOProg
+                PARA_VERMode = PARA_VERMode.Comm_ProgramUpload
+                COMP_VERMode = IYSS_Host.COMP_VERMode.Comm_ProgramUpload
 
-            Case CommunicationFormOopenType.ParameterDataWriteAll : '全パラメータ書込
+            Case CommunicationFormOopenType.Download_AllParameter : '全パラメータ書込
                 btnText = My.Resources.COMMBUTTON_DL_ALLPARA
-                PARA_VERMode = PARA_VERMode.ParamTable_All_Wrtie
-                COMP_VERMode = IYSS_Host.COMP_VERMode.CompPRMWrite
+                PARA_VERMode = PARA_VERMode.Comm_AllDownload
+                COMP_VERMode = IYSS_Host.COMP_VERMode.Comm_AllDownload
 
-            Case CommunicationFormOopenType.ParameterDataWrite : '可変パラメータ書込
+            Case CommunicationFormOopenType.Download_Parameter : '可変パラメータ書込
                 btnText = My.Resources.COMMBUTTON_DL_PARAM
-                PARA_VERMode = PARA_VERMode.ParamTable_All_Wrtie
-                COMP_VERMode = IYSS_Host.COMP_VERMode.CompPRMWrite
+                PARA_VERMode = PARA_VERMode.Comm_AllDownload
+                COMP_VERMode = IYSS_Host.COMP_VERMode.Comm_AllDownload
 
-            Case CommunicationFormOopenType.EventParameterDateWrite : 'イベントパラメータテーブル書込
+            Case CommunicationFormOopenType.Download_Event : 'イベントパラメータテーブル書込
                 btnText = My.Resources.COMMBUTTON_DL_EVENT
-                PARA_VERMode = PARA_VERMode.EventParamTable_All_Wrtie
-                COMP_VERMode = IYSS_Host.COMP_VERMode.NULL
+                PARA_VERMode = PARA_VERMode.Comm_EventDownload
+                COMP_VERMode = IYSS_Host.COMP_VERMode.None
 
-            Case CommunicationFormOopenType.NativeProgramCodeWrite : 'ネイティブプログラムコード書込
+            Case CommunicationFormOopenType.Download_TextProgram : 'ネイティブプログラムコード書込
                 btnText = My.Resources.COMMBUTTON_DL_TEXTPROG
-                PARA_VERMode = PARA_VERMode.TxtLadBinLoad_AllWrite
-                COMP_VERMode = IYSS_Host.COMP_VERMode.AUTOProgAllWrite
+                PARA_VERMode = PARA_VERMode.Comm_ProgramDownload
+                COMP_VERMode = IYSS_Host.COMP_VERMode.Comm_ProgramDownload
 
-            Case CommunicationFormOopenType.ModuleProgramCodeWrite : 'モジュールプログラムコード書込
+            Case CommunicationFormOopenType.Download_ModuleProgram : 'モジュールプログラムコード書込
                 btnText = My.Resources.COMMBUTTON_DL_MODULEPROG
-                PARA_VERMode = PARA_VERMode.TxtLadBinLoad_AllWrite
-                COMP_VERMode = IYSS_Host.COMP_VERMode.AUTOProgAllWrite
+                PARA_VERMode = PARA_VERMode.Comm_ProgramDownload
+                COMP_VERMode = IYSS_Host.COMP_VERMode.Comm_ProgramDownload
 
-            Case CommunicationFormOopenType.SystemCommWriteTest, CommunicationFormOopenType.SystemCommWrite1 : 'モックイベント
+            Case CommunicationFormOopenType.MockEvent, CommunicationFormOopenType.MockEventAfter : 'モックイベント
                 btnText = My.Resources.COMMBUTTON_MOCKEVENT
-                PARA_VERMode = PARA_VERMode.MockEvent
-                COMP_VERMode = IYSS_Host.COMP_VERMode.NULL
+                PARA_VERMode = PARA_VERMode.Comm_MockEvent
+                COMP_VERMode = IYSS_Host.COMP_VERMode.None
 
-            Case CommunicationFormOopenType.MonitorBlock : 'モニタ
+            Case CommunicationFormOopenType.Monitor_CTLBlock : 'モニタ
                 btnText = My.Resources.COMMBUTTON_MONITOR_BLOCK
-                PARA_VERMode = PARA_VERMode.BlockMonitor
-                COMP_VERMode = IYSS_Host.COMP_VERMode.NULL
+                PARA_VERMode = PARA_VERMode.Comm_BlockMonitor
+                COMP_VERMode = IYSS_Host.COMP_VERMode.None
 
-            Case CommunicationFormOopenType.MonitorRegister : ' レジスタモニタ
+            Case CommunicationFormOopenType.Monitor_Register : ' レジスタモニタ
                 btnText = My.Resources.COMMBUTTON_MONITOR_REGISTER
-                PARA_VERMode = PARA_VERMode.RegisterMonitor
-                COMP_VERMode = IYSS_Host.COMP_VERMode.NULL
+                PARA_VERMode = PARA_VERMode.Comm_RegisterMonitor
+                COMP_VERMode = IYSS_Host.COMP_VERMode.None
 
-            Case CommunicationFormOopenType.MonitorTuning : ' チューニング
+            Case CommunicationFormOopenType.Monitor_Tuning : ' チューニング
                 btnText = My.Resources.COMMBUTTON_MONITOR_TUNING
-                PARA_VERMode = PARA_VERMode.Tuning
-                COMP_VERMode = IYSS_Host.COMP_VERMode.NULL
+                PARA_VERMode = PARA_VERMode.Comm_Tuning
+                COMP_VERMode = IYSS_Host.COMP_VERMode.None
 
-            Case CommunicationFormOopenType.ModuleBlockMonitor : ' モジュールモニタ
+            Case CommunicationFormOopenType.Monitor_Module : ' モジュールモニタ
                 btnText = My.Resources.COMMBUTTON_MONITOR_MODULE
-                PARA_VERMode = PARA_VERMode.ModuleMonitor
-                COMP_VERMode = IYSS_Host.COMP_VERMode.NULL
+                PARA_VERMode = PARA_VERMode.Comm_ModuleMonitor
+                COMP_VERMode = IYSS_Host.COMP_VERMode.None
 
-            Case CommunicationFormOopenType.CommunicationFormYS1000Init : ' YS-1000初期化
+            Case CommunicationFormOopenType.Write_PINT : ' YS-1000初期化
                 btnText = My.Resources.COMMBUTTON_WR_YSINIT
-                PARA_VERMode = PARA_VERMode.YS1000_Init
-                COMP_VERMode = IYSS_Host.COMP_VERMode.NULL
+                PARA_VERMode = PARA_VERMode.Comm_InitYS1000
+                COMP_VERMode = IYSS_Host.COMP_VERMode.None
 
-            Case CommunicationFormOopenType.CommunicationFormChkStart : ' 点検開始
+            Case CommunicationFormOopenType.Check_Start : ' 点検開始
                 btnText = My.Resources.COMMBUTTON_CHECK_START
-                PARA_VERMode = PARA_VERMode.CheckStart
-                COMP_VERMode = IYSS_Host.COMP_VERMode.NULL
+                PARA_VERMode = PARA_VERMode.Comm_CheckStart
+                COMP_VERMode = IYSS_Host.COMP_VERMode.None
 
-            Case CommunicationFormOopenType.CommunicationFormChkDown : ' 点検データダウンロード
+            Case CommunicationFormOopenType.Check_Download : ' 点検データダウンロード
                 btnText = My.Resources.COMMBUTTON_CHECK_DOWNLOAD
-                PARA_VERMode = PARA_VERMode.CheckDataWrite
-                COMP_VERMode = IYSS_Host.COMP_VERMode.NULL
+                PARA_VERMode = PARA_VERMode.Comm_CheckDownload
+                COMP_VERMode = IYSS_Host.COMP_VERMode.None
 
-            Case CommunicationFormOopenType.CommunicationFormChkUp ' 点検データアップロード
+            Case CommunicationFormOopenType.Check_Upload ' 点検データアップロード
                 btnText = My.Resources.COMMBUTTON_CHECK_UPLOAD
-                PARA_VERMode = PARA_VERMode.CheckDataRead
-                COMP_VERMode = IYSS_Host.COMP_VERMode.NULL
+                PARA_VERMode = PARA_VERMode.Comm_CheckUpload
+                COMP_VERMode = IYSS_Host.COMP_VERMode.None
 
-            Case CommunicationFormOopenType.CommunicationFormChkErase ' 点検データ消去
+            Case CommunicationFormOopenType.Check_Erase ' 点検データ消去
                 btnText = My.Resources.COMMBUTTON_CHECK_ERASE
-                PARA_VERMode = PARA_VERMode.CheckDataWrite
-                COMP_VERMode = IYSS_Host.COMP_VERMode.NULL
+                PARA_VERMode = PARA_VERMode.Comm_CheckDownload
+                COMP_VERMode = IYSS_Host.COMP_VERMode.None
 
             Case Else
                 ' Both modes are set to -1, which matches no named member. The button keeps the
@@ -157,7 +156,7 @@ Partial Public Class CommunicationForm
     Private Sub CommunicationForm_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
         ' The flag is cleared before the check start window opens, so a later close of this form
         ' does not open it again.
-        If OpenType = CommunicationFormOopenType.CommunicationFormChkStart AndAlso IsEndCheckComm Then
+        If OpenType = CommunicationFormOopenType.Check_Start AndAlso IsEndCheckComm Then
             IsEndCheckComm = False
             Mdi.pluginCHK.ShowCheckStartWindow()
         End If
@@ -174,11 +173,11 @@ Partial Public Class CommunicationForm
         End If
 
         '点検データダウンロードの場合
-        If (OpenType = CommunicationFormOopenType.CommunicationFormChkDown Or OpenType = CommunicationFormOopenType.CommunicationFormChkErase) AndAlso DownLoad_CheckFlg Then
+        If (OpenType = CommunicationFormOopenType.Check_Download Or OpenType = CommunicationFormOopenType.Check_Erase) AndAlso DownLoad_CheckFlg Then
 
             Dim msgSTR As String = String.Empty
 
-            If OpenType = CommunicationFormOopenType.CommunicationFormChkDown Then
+            If OpenType = CommunicationFormOopenType.Check_Download Then
                 msgSTR = Replace(My.Resources.MSG_NOT_END_CHECK_DOWNLOAD, "@CRLF@", vbCrLf)
             Else
                 msgSTR = Replace(My.Resources.MSG_NOT_END_CHECK_ERACE, "@CRLF@", vbCrLf)
@@ -231,10 +230,10 @@ Partial Public Class CommunicationForm
         ' When _RSDISP is zero, no question is asked and the function returns True.
         If Not Me._RSDISP = 0 Then
             Select Case Me.OpenType
-                Case IYSS_Host.CommunicationFormOopenType.CommunicationFormChkStart, _
-                     IYSS_Host.CommunicationFormOopenType.CommunicationFormChkDown, _
-                     IYSS_Host.CommunicationFormOopenType.CommunicationFormChkUp, _
-                     IYSS_Host.CommunicationFormOopenType.CommunicationFormChkErase : '点検モード
+                Case IYSS_Host.CommunicationFormOopenType.Check_Start, _
+                     IYSS_Host.CommunicationFormOopenType.Check_Download, _
+                     IYSS_Host.CommunicationFormOopenType.Check_Upload, _
+                     IYSS_Host.CommunicationFormOopenType.Check_Erase : '点検モード
 
                     msg = Replace(My.Resources.MSG_Q_CTLSTATUS_RUN_CHECK, "@CRLF@", vbCrLf)
                 Case Else
@@ -302,7 +301,7 @@ Partial Public Class CommunicationForm
 
         ' The USB search reply comes back through CommnunicationForm_CommReturn with SourceId_Kbn
         ' set to UsbCycle.
-        RequestCommand(_CommExecType(CommTypes.UsbCycle))  'USBサーチコマンドの実行
+        RequestCommand(_CommExecType(CommTypes.WindowOpen))  'USBサーチコマンドの実行
 
         _Downloading = False
 
@@ -320,7 +319,7 @@ Partial Public Class CommunicationForm
         ' from within this method.
         _Communicating = False
 
-        Mdi.SetCommStatusICON(ToolStripStatusLabelStatus, CommStatusICON.Except)
+        Mdi.SetCommStatusICON(ToolStripStatusLabelStatus, CommStatusICON.CommStatus_OFF)
 
         '受信シーケンス処理
         If Not Recived_Data(CommReceive, _CommExecType(commTp)) Then
@@ -332,7 +331,7 @@ Partial Public Class CommunicationForm
 
             _Downloading = False
 
-            If _OpenType = CommunicationFormOopenType.CommunicationFormYS1000Init And CommReceive.SourceId_Kbn = CommTypes.ExecButton Then
+            If _OpenType = CommunicationFormOopenType.Write_PINT And CommReceive.SourceId_Kbn = CommTypes.ExecButton Then
                 'YS-1000初期化（FW更新）INITをさせるため
                 _CommExecType(CommTypes.ExecButton).Index = _CommExecType(CommTypes.ExecButton)._CommMode.Length + 1
                 Exit Sub
@@ -340,7 +339,7 @@ Partial Public Class CommunicationForm
                 ' A LOADMODE_ERR shows no message, but the controls are still disabled below.
                 If CommReceive.Errcd <> RSSEQ_ERR.LOADMODE_ERR Then
                     Me.lblExeMsg.Visible = False
-                    If OpenType = CommunicationFormOopenType.CommunicationFormChkDown Then
+                    If OpenType = CommunicationFormOopenType.Check_Download Then
                         ' DownLoadingFlg separates a failure during the transfer (checksum or
                         ' erase message) from one before it (communication condition message).
                         If DownLoadingFlg Then
@@ -349,7 +348,7 @@ Partial Public Class CommunicationForm
                             MsgBox(My.Resources.MSG_ERR_COMMCONDITION, MsgBoxStyle.Exclamation, Me.Text)
 
                         End If
-                    ElseIf OpenType = CommunicationFormOopenType.CommunicationFormChkErase Then
+                    ElseIf OpenType = CommunicationFormOopenType.Check_Erase Then
                         If DownLoadingFlg Then
                             MsgBox(Replace(My.Resources.MSG_ERR_CHECK_ERASE, "@CRLF@", vbCrLf), MsgBoxStyle.Information, Me.Text)
                         Else
@@ -380,7 +379,7 @@ Partial Public Class CommunicationForm
                 Exit Sub
 
                 'USBの自動設定
-            Case CommTypes.UsbCycle, CommTypes.USB
+            Case CommTypes.WindowOpen, CommTypes.ConnectButton
                 ' A result of 0 means the search failed. A result of 1 opens the search window and
                 ' closes this form. Any other value falls through to the next-command step at the
                 ' end.
@@ -428,7 +427,7 @@ Partial Public Class CommunicationForm
         End Select
 
         'YS-1000（データ書込）の後の処理
-        If _OpenType = CommunicationFormOopenType.CommunicationFormYS1000Init OrElse _WaitEnd_Time.Equals(Date.MinValue) Then
+        If _OpenType = CommunicationFormOopenType.Write_PINT OrElse _WaitEnd_Time.Equals(Date.MinValue) Then
             Call RequestNextCommand(commTp)
         End If
 
@@ -468,7 +467,7 @@ Partial Public Class CommunicationForm
         GroupBoxFront.Enabled = False
         GroupBoxRS485.Enabled = False
         GroupBoxEthernet.Enabled = True
-        _CommSet.CommType = CommunicationType.ETHER
+        _CommSet.CommType = CommunicationType.Ethernet
     End Sub
 
     ''' <summary>
@@ -479,9 +478,9 @@ Partial Public Class CommunicationForm
         flg_AfterDownload = False
         _MaxLDMax = 0
         _SysData.PRGType = 0
-        _CommExecType(CommTypes.USB).Index = 0
+        _CommExecType(CommTypes.ConnectButton).Index = 0
         '汎用通信コマンド実行
-        RequestCommand(_CommExecType(CommTypes.USB))
+        RequestCommand(_CommExecType(CommTypes.ConnectButton))
 
     End Sub
     ''' <summary>選択されたモードでデータの転送に必要な処理をします。</summary>
@@ -500,8 +499,8 @@ Partial Public Class CommunicationForm
         ' normal mode, and the mode is CompPRMRead or CompModuleRead. If the check fails, the
         ' method exits before any control is disabled.
         If IsNothing(_USE_COMP_VER) _
-          And (_SysData.Model = YS_Model.GP And _SysData.ContMode = ControllerModes.NORMAL_MODE) _
-          AndAlso (COMP_VERMode = IYSS_Host.COMP_VERMode.CompPRMRead Or COMP_VERMode = IYSS_Host.COMP_VERMode.CompModuleRead) Then
+          And (_SysData.Model = YS_Model.GP And _SysData.ContMode = ControllerModes.SingleMode) _
+          AndAlso (COMP_VERMode = IYSS_Host.COMP_VERMode.Comm_AllUpload Or COMP_VERMode = IYSS_Host.COMP_VERMode.CompModuleRead) Then
 
             If Not Mdi.COMP_VERCheck(CType(_SysData.Model, YS_Model), CType(_SysData.ContMode, ControllerModes), _SysData.COMP_VER, COMP_VERMode, _ModuleXMLPath, _USE_COMP_VER, "") Then
                 Exit Sub
@@ -522,11 +521,11 @@ Partial Public Class CommunicationForm
 
         Select Case OpenType
 
-            Case CommunicationFormOopenType.SystemCommRead 'システム状態
+            Case CommunicationFormOopenType.Upload_Systemdata 'システム状態
                 ExecButton_Upload_Systemdata()
                 Exit Sub
 
-            Case CommunicationFormOopenType.ParameterDataReadAll '全パラメータ読込
+            Case CommunicationFormOopenType.Upload_AllParameter '全パラメータ読込
 
                 If Not ExecButton_Upload_All() Then
                     Exit Sub
@@ -535,15 +534,15 @@ Partial Public Class CommunicationForm
                     Update_ParameterDLL(False)
                 End If
 
-            Case CommunicationFormOopenType.ParameterDataRead, CommunicationFormOopenType.AutoParametarDataRead, _
-                 CommunicationFormOopenType.EventParameterDataRead, CommunicationFormOopenType.AutoEventParameterDataRead, _
-                 CommunicationFormOopenType.NativeProgramCodeRead, CommunicationFormOopenType.AutoNativeProgramCodeRead, _
-                 CommunicationFormOopenType.ModuleProgramCodeRead  '各種データ読込
+            Case CommunicationFormOopenType.Upload_Parameter, CommunicationFormOopenType.AutoParametarDataRead, _
+                 CommunicationFormOopenType.Upload_Event, CommunicationFormOopenType.AutoEventParameterDataRead, _
+                 CommunicationFormOopenType.Upload_TextProgram, CommunicationFormOopenType.AutoNativeProgramCodeRead, _
+                 CommunicationFormOopenType.Upload_ModuleProgram  '各種データ読込
                 If Not ExecButton_Upload(OpenType) Then
                     Exit Sub
                 End If
 
-            Case CommunicationFormOopenType.ParameterDataWriteAll '全パラメータ書込
+            Case CommunicationFormOopenType.Download_AllParameter '全パラメータ書込
 
                 If Not ExecButton_Download_All() Then
                     Exit Sub
@@ -553,14 +552,14 @@ Partial Public Class CommunicationForm
                 ' CommnunicationForm_CommReturn clears it when a reply fails.
                 _Downloading = True
 
-            Case CommunicationFormOopenType.ParameterDataWrite  '可変パラメータ書込
+            Case CommunicationFormOopenType.Download_Parameter  '可変パラメータ書込
 
                 If Not ExecButton_Download_Parameter() Then
                     Exit Sub
                 End If
 
                 _Downloading = True
-            Case CommunicationFormOopenType.EventParameterDateWrite  'イベントパラメータテーブル書込
+            Case CommunicationFormOopenType.Download_Event  'イベントパラメータテーブル書込
 
                 If Not ExecButton_Download_Event() Then
                     Exit Sub
@@ -568,7 +567,7 @@ Partial Public Class CommunicationForm
 
                 _Downloading = True
 
-            Case CommunicationFormOopenType.NativeProgramCodeWrite, CommunicationFormOopenType.ModuleProgramCodeWrite  'ネイティブプログラムコード書込
+            Case CommunicationFormOopenType.Download_TextProgram, CommunicationFormOopenType.Download_ModuleProgram  'ネイティブプログラムコード書込
 
                 If Not ExecButton_Download_Program() Then
                     Exit Sub
@@ -576,7 +575,7 @@ Partial Public Class CommunicationForm
 
                 _Downloading = True
 
-            Case CommunicationFormOopenType.SystemCommWriteTest  'モックイベント
+            Case CommunicationFormOopenType.MockEvent  'モックイベント
 
                 If Not ExecButton_MockEvent() Then
                     Exit Sub
@@ -585,19 +584,19 @@ Partial Public Class CommunicationForm
                     Update_ParameterDLL(True)
                 End If
 
-            Case CommunicationFormOopenType.MonitorBlock  'モニタ
+            Case CommunicationFormOopenType.Monitor_CTLBlock  'モニタ
                 ExecButton_ControlMonitor()
                 Exit Sub
 
-            Case CommunicationFormOopenType.MonitorRegister  ' レジスタモニタ
+            Case CommunicationFormOopenType.Monitor_Register  ' レジスタモニタ
                 ExecButton_RegisterMonitor()
                 Exit Sub
 
-            Case CommunicationFormOopenType.MonitorTuning  ' チューニング
+            Case CommunicationFormOopenType.Monitor_Tuning  ' チューニング
                 ExecButton_Tuning()
                 Exit Sub
 
-            Case CommunicationFormOopenType.ModuleBlockMonitor  ' モジュールモニタ
+            Case CommunicationFormOopenType.Monitor_Module  ' モジュールモニタ
 
                 If Not ExecButton_ModuleMonitor() Then
                     Exit Sub
@@ -606,7 +605,7 @@ Partial Public Class CommunicationForm
                     Update_ParameterDLL(True)
                 End If
 
-            Case CommunicationFormOopenType.CommunicationFormYS1000Init ' YS-1000初期化
+            Case CommunicationFormOopenType.Write_PINT ' YS-1000初期化
 
                 If Not ExecButton_YS1000Init() Then
                     Exit Sub
@@ -614,7 +613,7 @@ Partial Public Class CommunicationForm
 
                 _Downloading = True
 
-            Case CommunicationFormOopenType.CommunicationFormChkStart '    点検開始
+            Case CommunicationFormOopenType.Check_Start '    点検開始
 
                 'シーケンスを動かすタイマーを止める（点検開始のタイマーと連続して動かないように）
                 StopCommCycle()
@@ -623,12 +622,12 @@ Partial Public Class CommunicationForm
                 End If
 
 
-            Case CommunicationFormOopenType.CommunicationFormChkDown    '    点検データ ダウンロード
+            Case CommunicationFormOopenType.Check_Download    '    点検データ ダウンロード
 
                 ExecButton_Check_Download()
                 Exit Sub
 
-            Case CommunicationFormOopenType.CommunicationFormChkUp '    点検データ アップロード
+            Case CommunicationFormOopenType.Check_Upload '    点検データ アップロード
                 ' This is the only failing case that re-enables the status and exec controls
                 ' before exiting.
                 If Not Mdi.pluginCHK.CheckClosePastDataWindow() Then
@@ -640,7 +639,7 @@ Partial Public Class CommunicationForm
                 ' The cycle is stopped before the upload sequence is requested below.
                 StopCommCycle()
 
-            Case CommunicationFormOopenType.CommunicationFormChkErase '   点検データ 消去
+            Case CommunicationFormOopenType.Check_Erase '   点検データ 消去
                 ExecButton_Check_Download()
                 Exit Sub
 
@@ -660,7 +659,7 @@ Partial Public Class CommunicationForm
 
         ' The progress bar and wait timer start only after the first initialisation command has
         ' been requested.
-        If _OpenType = CommunicationFormOopenType.CommunicationFormYS1000Init Then
+        If _OpenType = CommunicationFormOopenType.Write_PINT Then
             InitProgressBar()
 
             ' Maximum matches the 20000 passed to StartTimerWait, and Step equals

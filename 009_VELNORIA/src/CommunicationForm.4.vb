@@ -1,6 +1,6 @@
 Option Explicit On
 Imports System.Math
-Imports YSSAddin.IYSS_Host
+Imports YSSAddin
 
 Partial Public Class CommunicationForm
 	Inherits System.Windows.Forms.Form
@@ -99,7 +99,7 @@ Partial Public Class CommunicationForm
 
 	Private Sub TextBoxDecimal_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBoxDecimal.KeyPress
 		' A result of 0 rejects the key before it reaches the box.
-		If Mdi.NumKeyPressCheck(Asc(e.KeyChar), InputType.IPAddress, TextBoxDecimal.Text, TextBoxDecimal.SelectionStart, TextBoxDecimal.SelectionLength, 5, 0) = 0 Then
+		If Mdi.NumKeyPressCheck(Asc(e.KeyChar), InputType.Num_BS_Piriod, TextBoxDecimal.Text, TextBoxDecimal.SelectionStart, TextBoxDecimal.SelectionLength, 5, 0) = 0 Then
 			e.Handled = True
 		End If
 
@@ -180,7 +180,7 @@ Partial Public Class CommunicationForm
 				_CommRequestTime = _CommRequestTime.AddMilliseconds(1000)
 				RequestCommand(_CommExecType(CommTypes.CommCycle))
 			Else
-				Mdi.SetCommStatusICON(ToolStripStatusLabelStatus, CommStatusICON.CommErr)
+				Mdi.SetCommStatusICON(ToolStripStatusLabelStatus, CommStatusICON.CommStatus_OFF)
 
 			End If
 		End If
@@ -252,7 +252,7 @@ Partial Public Class CommunicationForm
 		ReDim CommExec._CommMode(I).AdrList(0)
 		'テーブル変換
 		I = 2
-		CommExec._CommMode(I).CommFuncCode = CommFuncCode.DREG_RD
+		CommExec._CommMode(I).CommFuncCode = CommFuncCode.SGET_RANDOM
 		ReDim CommExec._CommMode(I).AdrList(2)
 		CommExec._CommMode(I).AdrList(0).KeyName = "PNO_DREG1"
 		CommExec._CommMode(I).AdrList(1).KeyName = "PNO_DREG2"
@@ -260,7 +260,7 @@ Partial Public Class CommunicationForm
 
 		'パラメータを読込み
 		I = 3
-		CommExec._CommMode(I).CommFuncCode = CommFuncCode.DREG_RD
+		CommExec._CommMode(I).CommFuncCode = CommFuncCode.SGET_RANDOM
 		' 29 entries, indices 0 to 28. Each KeyName below fills one slot, so the bound must change
 		' with the list.
 		ReDim CommExec._CommMode(I).AdrList(28)
@@ -300,7 +300,7 @@ Partial Public Class CommunicationForm
 		'Vixatパラメータ
 		I = 4
 		With CommExec._CommMode(I)
-			.CommFuncCode = CommFuncCode.BM1MEM_RD
+			.CommFuncCode = CommFuncCode.SGET_MEMORY
 			' 46 units from &H220004 in sector 5; the program upload reads 47 from the same start.
 			.MMStartAdr = &H220004
 			.MMSize = 46
@@ -313,7 +313,7 @@ Partial Public Class CommunicationForm
 		ReDim CommExec._CommMode(0)
 		CommExec.Type = CommTypes.CtlStatusButton
 
-		CommExec._CommMode(0).CommFuncCode = CommFuncCode.BM1D_WR
+		CommExec._CommMode(0).CommFuncCode = CommFuncCode.SSET_RANDOM
 		ReDim CommExec._CommMode(0).AdrList(0)
 		CommExec._CommMode(0).AdrList(0).KeyName = "PNO_RSCOMM"
 
@@ -322,7 +322,7 @@ Partial Public Class CommunicationForm
 	Private Sub SetCommCycleAddress(ByRef CommExec As CommExecType)
 		ReDim CommExec._CommMode(0)
 		CommExec.Type = CommTypes.CommCycle
-		CommExec._CommMode(0).CommFuncCode = CommFuncCode.DREG_RD
+		CommExec._CommMode(0).CommFuncCode = CommFuncCode.SGET_RANDOM
 		' Eight keys, indices 0 to 7, are read on every one-second poll.
 		ReDim CommExec._CommMode(0).AdrList(7)
 		CommExec._CommMode(0).AdrList(0).KeyName = "PNO_CTL_1700"
@@ -364,9 +364,9 @@ Partial Public Class CommunicationForm
 				ReDim CommExec._CommMode(0)
 				CommExec._CommMode(0).CommFuncCode = CType(-1, CommFuncCode)
 				ReDim CommExec._CommMode(0).AdrList(0)
-			Case CommunicationFormOopenType.PINIT
+			Case CommunicationFormOopenType.Write_PINT
 				ReDim CommExec._CommMode(0)
-				CommExec._CommMode(0).CommFuncCode = CommFuncCode.BM1D_WR
+				CommExec._CommMode(0).CommFuncCode = CommFuncCode.SSET_RANDOM
 				' One retry only for the initialisation write of "1" to PNO_PINIT.
 				CommExec._CommMode(0).RetryMax = 1
 				CommExec._CommMode(0).Text = My.Resources.STB_WAIT_YSINIT
@@ -391,7 +391,7 @@ Partial Public Class CommunicationForm
 			ReDim CommExec._CommMode(2)
 			ReDim CommExec._CommMode(I).AdrList(0)
 			With CommExec._CommMode(I)
-				.CommFuncCode = CommFuncCode.BM1D_WR
+				.CommFuncCode = CommFuncCode.SSET_RANDOM
 				.Text = My.Resources.STB_UPLOAD_EVENT
 				.AdrList(0).KeyName = "PNO_RSCOMM"
 				.AdrList(0).Data = "1"
@@ -403,7 +403,7 @@ Partial Public Class CommunicationForm
 		CommExec.Index = 0
 		With CommExec._CommMode(I)
 			'イベントログのデータをアップする
-			.CommFuncCode = CommFuncCode.BM1MEM_RD
+			.CommFuncCode = CommFuncCode.SGET_MEMORY
 			.Text = My.Resources.STB_UPLOAD_EVENT
 			.MMStartAdr = &H260004
 			.MMSize = 12
@@ -413,7 +413,7 @@ Partial Public Class CommunicationForm
 
 		With CommExec._CommMode(I)
 			'イベントログのデータをアップする
-			.CommFuncCode = CommFuncCode.BM1MEM_RD
+			.CommFuncCode = CommFuncCode.SGET_MEMORY
 			.Text = My.Resources.STB_UPLOAD_EVENT
 			' Both event-log reads use sector 9: 12 units at &H260004, then 5501 units at
 			' &H26EA72.
@@ -432,7 +432,7 @@ Partial Public Class CommunicationForm
 		CommExec.Index = 0
 		I = 0
 		With CommExec._CommMode(I)
-			.CommFuncCode = CommFuncCode.DREG_RD
+			.CommFuncCode = CommFuncCode.SGET_RANDOM
 			ReDim .AdrList(1)
 			.AdrList(0).KeyName = "PNO_SERL1"
 			.AdrList(1).KeyName = "PNO_SERL2"
@@ -440,7 +440,7 @@ Partial Public Class CommunicationForm
 
 		I = 1
 		With CommExec._CommMode(I)
-			.CommFuncCode = CommFuncCode.BM1MEM_RD
+			.CommFuncCode = CommFuncCode.SGET_MEMORY
 			.Text = My.Resources.STB_UPLOAD_PROGRAM
 			.MMStartAdr = &H220004
 			.MMSize = 47
@@ -449,7 +449,7 @@ Partial Public Class CommunicationForm
 		'プログラムのデータをセット
 		I = 2
 		With CommExec._CommMode(I)
-			.CommFuncCode = CommFuncCode.BM1MEM_RD
+			.CommFuncCode = CommFuncCode.SGET_MEMORY
 			.Text = My.Resources.STB_UPLOAD_PROGRAM
 			.MMStartAdr = &H224D20
 			.MMSize = 2
@@ -457,7 +457,7 @@ Partial Public Class CommunicationForm
 		End With
 		I = 3
 		With CommExec._CommMode(I)
-			.CommFuncCode = CommFuncCode.BM1MEM_RD
+			.CommFuncCode = CommFuncCode.SGET_MEMORY
 			.Text = My.Resources.STB_UPLOAD_PROGRAM
 			' Starts exactly 2 above the previous read, matching that read's size of 2.
 			.MMStartAdr = &H224D22
@@ -477,7 +477,7 @@ Partial Public Class CommunicationForm
 		CommExec.Index = 0
 		I = 0
 		With CommExec._CommMode(I)
-			.CommFuncCode = CommFuncCode.DREG_RD
+			.CommFuncCode = CommFuncCode.SGET_RANDOM
 			.Text = My.Resources.STB_UPLOAD_PARAMETER
 
 			' The parameter table depends on _USE_PARA_VER, so that field must be set before this
@@ -514,7 +514,7 @@ Partial Public Class CommunicationForm
 		I = 1
 
 		With CommExec._CommMode(I)
-			.CommFuncCode = CommFuncCode.BM1MEM_RD
+			.CommFuncCode = CommFuncCode.SGET_MEMORY
 			.Text = My.Resources.STB_UPLOAD_DATASHEET
 			' Sector 7 is read in four parts: finish flag, checksum, data, then memo, with
 			' addresses and sizes from PNO_CAL.
@@ -524,7 +524,7 @@ Partial Public Class CommunicationForm
 		End With
 		I = 2
 		With CommExec._CommMode(I)
-			.CommFuncCode = CommFuncCode.BM1MEM_RD
+			.CommFuncCode = CommFuncCode.SGET_MEMORY
 			.Text = My.Resources.STB_UPLOAD_DATASHEET
 			.MMStartAdr = PNO_CAL.CAL_CHECKSUM_ADR
 			.MMSize = PNO_CAL.CAL_CHECKSUM_SIZE
@@ -532,7 +532,7 @@ Partial Public Class CommunicationForm
 		End With
 		I = 3
 		With CommExec._CommMode(I)
-			.CommFuncCode = CommFuncCode.BM1MEM_RD
+			.CommFuncCode = CommFuncCode.SGET_MEMORY
 			.Text = My.Resources.STB_UPLOAD_DATASHEET
 			.MMStartAdr = PNO_CAL.CAL_DATA_ADR
 			.MMSize = PNO_CAL.CAL_DATA_SIZE
@@ -540,7 +540,7 @@ Partial Public Class CommunicationForm
 		End With
 		I = 4
 		With CommExec._CommMode(I)
-			.CommFuncCode = CommFuncCode.BM1MEM_RD
+			.CommFuncCode = CommFuncCode.SGET_MEMORY
 			.Text = My.Resources.STB_UPLOAD_DATASHEET
 			.MMStartAdr = PNO_CAL.CAL_MEMO_ADR
 			.MMSize = PNO_CAL.CAL_MEMO_SIZE
@@ -555,7 +555,7 @@ Partial Public Class CommunicationForm
 		' Ten modes, indices 0 to 9, filled strictly in order by I.
 		ReDim CommExec._CommMode(9)
 		'FGに設定する
-		CommExec._CommMode(I).CommFuncCode = CommFuncCode.BM1D_WR
+		CommExec._CommMode(I).CommFuncCode = CommFuncCode.SSET_RANDOM
 		ReDim CommExec._CommMode(I).AdrList(0)
 		With CommExec._CommMode(I)
 			.AdrList(0).KeyName = "PNO_RSCOMM"
@@ -564,7 +564,7 @@ Partial Public Class CommunicationForm
 
 		I += 1
 		'FGに設定する
-		CommExec._CommMode(I).CommFuncCode = CommFuncCode.BM1D_WR
+		CommExec._CommMode(I).CommFuncCode = CommFuncCode.SSET_RANDOM
 		ReDim CommExec._CommMode(I).AdrList(0)
 		With CommExec._CommMode(I)
 			.AdrList(0).KeyName = "PNO_TESTMODE"
@@ -573,8 +573,8 @@ Partial Public Class CommunicationForm
 		End With
 
 		I += 1
-		With _CommExecType(CommTypes.CheckAuto)._CommMode(I)
-			.CommFuncCode = CommFuncCode.BM1MEM_RD
+		With CommExec._CommMode(I)
+			.CommFuncCode = CommFuncCode.SGET_MEMORY
 
 			.MMStartAdr = &H208000
 			.MMSize = 32768
@@ -599,7 +599,7 @@ Partial Public Class CommunicationForm
 
 		'システムレジスタのデータをセット　19キャラ
 		I += 1
-		CommExec._CommMode(I).CommFuncCode = CommFuncCode.DREG_RD 'システムレジスタリード
+		CommExec._CommMode(I).CommFuncCode = CommFuncCode.SGET_RANDOM 'システムレジスタリード
 		' Eight keys, indices 0 to 7.
 		ReDim CommExec._CommMode(I).AdrList(7)
 		'機番・OS1・2・ローダー・メインコントローラー・通信コントローラー
@@ -614,18 +614,18 @@ Partial Public Class CommunicationForm
 
 
 		I += 1
-		CommExec._CommMode(I).CommFuncCode = CommFuncCode.DREG_RD 'システムレジスタリード
+		CommExec._CommMode(I).CommFuncCode = CommFuncCode.SGET_RANDOM 'システムレジスタリード
 		ReDim CommExec._CommMode(I).AdrList(0)
 		CommExec._CommMode(I).AdrList(0).KeyName = "PNO_CTL_1700"
 
 		I += 1
-		CommExec._CommMode(I).CommFuncCode = CommFuncCode.DREG_RD
+		CommExec._CommMode(I).CommFuncCode = CommFuncCode.SGET_RANDOM
 		ReDim CommExec._CommMode(I).AdrList(0)
 		CommExec._CommMode(I).AdrList(0).KeyName = "PNO_Y3TP"
 
 		'デジタルレジスタのデータをセット　331キャラ
 		I += 1
-		CommExec._CommMode(I).CommFuncCode = CommFuncCode.DREG_RD 'システムレジスタリード
+		CommExec._CommMode(I).CommFuncCode = CommFuncCode.SGET_RANDOM 'システムレジスタリード
 		' Six keys, indices 0 to 5.
 		ReDim CommExec._CommMode(I).AdrList(5)
 		CommExec._CommMode(I).AdrList(0).KeyName = "PNO_DIO16"

@@ -1,4 +1,4 @@
-Imports YSSAddin.IYSS_Host
+Imports YSSAddin
 
 Partial Public Class CommunicationForm
     Inherits System.Windows.Forms.Form
@@ -8,16 +8,16 @@ Partial Public Class CommunicationForm
         ' Seven steps, indexes 0 to 6, one for each AddCount value below. Adding a step needs a
         ' larger ReDim, or the extra index is out of range.
         ReDim CommExec._CommMode(6)
-        _CommExecType(2)._CommMode(AddCount).CommFuncCode = CommFuncCode.ReadSpecialDreg
+        _CommExecType(2)._CommMode(AddCount).CommFuncCode = CommFuncCode.MODELINFO_SYS
         _CommExecType(2)._CommMode(AddCount).AdrList = New YSSAddin.IYSS_Host.CommList(0) {}
         AddCount += 1
-        _CommExecType(2)._CommMode(AddCount).CommFuncCode = CommFuncCode.ReadResidualStorageHour
+        _CommExecType(2)._CommMode(AddCount).CommFuncCode = CommFuncCode.MODELINFO_OPT
         _CommExecType(2)._CommMode(AddCount).AdrList = New YSSAddin.IYSS_Host.CommList(0) {}
         AddCount += 1
-        _CommExecType(2)._CommMode(AddCount).CommFuncCode = CommFuncCode.DeviceInfomation
+        _CommExecType(2)._CommMode(AddCount).CommFuncCode = CommFuncCode.MODELINFO_INF
         _CommExecType(2)._CommMode(AddCount).AdrList = New YSSAddin.IYSS_Host.CommList(0) {}
         AddCount += 1
-        _CommExecType(2)._CommMode(AddCount).CommFuncCode = CommFuncCode.DRead
+        _CommExecType(2)._CommMode(AddCount).CommFuncCode = CommFuncCode.SGET_RANDOM
         ' These eight keys become one DRead request. Keys unknown to the parameter version are
         ' dropped later in SetCommAdress.
         _CommExecType(2)._CommMode(AddCount).AdrList = New YSSAddin.IYSS_Host.CommList(7) {}
@@ -33,14 +33,14 @@ Partial Public Class CommunicationForm
         End With
         AddCount += 1
         'LINECHK2
-        _CommExecType(2)._CommMode(AddCount).CommFuncCode = CommFuncCode.DRead
+        _CommExecType(2)._CommMode(AddCount).CommFuncCode = CommFuncCode.SGET_RANDOM
         _CommExecType(2)._CommMode(AddCount).AdrList = New YSSAddin.IYSS_Host.CommList(0) {}
         With _CommExecType(2)._CommMode(AddCount)
             .AdrList(0).KeyName = "PNO_CTL_1700"
         End With
         AddCount += 1
         'Y3TP
-        _CommExecType(2)._CommMode(AddCount).CommFuncCode = CommFuncCode.DRead
+        _CommExecType(2)._CommMode(AddCount).CommFuncCode = CommFuncCode.SGET_RANDOM
         _CommExecType(2)._CommMode(AddCount).AdrList = New YSSAddin.IYSS_Host.CommList(0) {}
         With _CommExecType(2)._CommMode(AddCount)
             .AdrList(0).KeyName = "PNO_Y3TP"
@@ -48,7 +48,7 @@ Partial Public Class CommunicationForm
         AddCount += 1
         'UpLoadCkeck
         With _CommExecType(2)._CommMode(AddCount)
-            .CommFuncCode = CommFuncCode.MRead
+            .CommFuncCode = CommFuncCode.SGET_MEMORY
             ' This reads &H8000 = 32768 bytes, which is 32768 \ 128 + 1 = 257 progress steps.
             .MMStartAdr = &H208000
             .MMSize = &H8000
@@ -73,7 +73,7 @@ Partial Public Class CommunicationForm
                 .DRegNum = _dp_List(ListIndex).DRegNo
                 .PNo = _dp_List(ListIndex).PNo
                 ' Every DP entry is read as a long.
-                .DataType = TE_PARA_TYPE.PARA_LONG
+                .DataType = TE_PARA_TYPE.type_S32
             End With
         Next
     End Sub
@@ -142,8 +142,8 @@ Partial Public Class CommunicationForm
                     End If
                 End If
                 For listIndex = 0 To _CommExecType(pnoIndex)._CommMode.Length - 1
-                    If _CommExecType(pnoIndex)._CommMode(listIndex).CommFuncCode = CommFuncCode.DRead Or
-                       _CommExecType(pnoIndex)._CommMode(listIndex).CommFuncCode = CommFuncCode.DWrite Then
+                    If _CommExecType(pnoIndex)._CommMode(listIndex).CommFuncCode = CommFuncCode.SGET_RANDOM Or
+                       _CommExecType(pnoIndex)._CommMode(listIndex).CommFuncCode = CommFuncCode.SSET_RANDOM Then
                         Do
                             'DPポインタ付きのパラメータを追加
                             'key→IOの場合は削除する
@@ -202,8 +202,8 @@ Partial Public Class CommunicationForm
                                 ' moves it to the first entry that was shifted down.
                                 pnobAddCount = pnobAddCount + DataSize
                             End If
-                            If _CommExecType(pnoIndex)._CommMode(listIndex).CommFuncCode = CommFuncCode.DWrite And
-                           _CommExecType(pnoIndex)._CommMode(listIndex).AdrList(listIndexPnoB).DataType = TE_PARA_TYPE.PARA_CHAR Then
+                            If _CommExecType(pnoIndex)._CommMode(listIndex).CommFuncCode = CommFuncCode.SSET_RANDOM And
+                           _CommExecType(pnoIndex)._CommMode(listIndex).AdrList(listIndexPnoB).DataType = TE_PARA_TYPE.type_STRING Then
                                 'キャラの書き込みの場合は連続してデータが入っている
                                 'そのためデータを配列にいれる
                                 wData = _CommExecType(pnoIndex)._CommMode(listIndex).AdrList(listIndexPnoB).Data
@@ -233,18 +233,18 @@ Partial Public Class CommunicationForm
         With wCommSet
             'ラジオボタンの状態に応じて通信条件を設定
             If RadioButtonFront.Checked = True Then
-                .CommType = YSSAddin.IYSS_Host.CommunicationType.FrontPort_Connection
+                .CommType = YSSAddin.IYSS_Host.CommunicationType.Front
             ElseIf (RadioButtonRS485.Checked = True) Then
-                .CommType = YSSAddin.IYSS_Host.CommunicationType.RS485_ConnectionPort
+                .CommType = YSSAddin.IYSS_Host.CommunicationType.RS485
             Else
-                .CommType = YSSAddin.IYSS_Host.CommunicationType.Ethernet_Serial_Connection
+                .CommType = YSSAddin.IYSS_Host.CommunicationType.Ethernet
             End If
             .Et_IP = MaskedTextBoxEthernet_Serial.Text
             .Et_lPort = TextBoxDecimal.Text
             .Et_ADR = ComboBoxSerialaddress.Text
 
             Select Case .CommType
-                Case YSSAddin.IYSS_Host.CommunicationType.FrontPort_Connection
+                Case YSSAddin.IYSS_Host.CommunicationType.Front
                     ' For these check open types, the selected front port is stored as the check
                     ' port and the normal front port keeps its stored value. Other open types do
                     ' the reverse, so the two front port settings never overwrite each other.
@@ -271,7 +271,7 @@ Partial Public Class CommunicationForm
                     End Select
                     .Rs_STP = ComboBoxStop_Bit.Text
 
-                Case YSSAddin.IYSS_Host.CommunicationType.RS485_ConnectionPort
+                Case YSSAddin.IYSS_Host.CommunicationType.RS485
                     .Front_CommPort_Check = _CommSet.Front_CommPort_Check
                     .Front_CommPort = ComboBoxFront_Serial.Text
                     .Rs_ADR = ComboBoxAddress.Text
@@ -322,7 +322,7 @@ Partial Public Class CommunicationForm
         bDataCount = 0
         With CommExecType._CommMode(CommExecType.Index)
             Select Case .CommFuncCode
-                Case CommFuncCode.DWrite
+                Case CommFuncCode.SSET_RANDOM
                     CommRequest.uDRWrite.lDataCnt = .AdrList.Length
                     ReDim CommRequest.uDRWrite.lDRNo(CommRequest.uDRWrite.lDataCnt - 1)
                     ' Each register takes 4 bytes, so the buffer fills exactly to lDataCnt * 4.
@@ -344,21 +344,21 @@ Partial Public Class CommunicationForm
                         Array.ConstrainedCopy(bData, 0, CommRequest.uDRWrite.byteDRData, bDataCount, bData.Length)
                         bDataCount = bDataCount + bData.Length
                     Next
-                Case CommFuncCode.ReadSpecialDreg, CommFuncCode.DeviceInfomation,
-                    CommFuncCode.ReadResidualStorageHour, CommFuncCode.ResetLineCheckDRegister
+                Case CommFuncCode.MODELINFO_SYS, CommFuncCode.MODELINFO_INF,
+                    CommFuncCode.MODELINFO_OPT, CommFuncCode.MODELINFO_REV
                     CommRequest.uDRRead.lDataCnt = 1
                     ' The special reads send one entry with register number 0.
                     ReDim CommRequest.uDRRead.lDRNo(0)
-                Case CommFuncCode.MWrite
+                Case CommFuncCode.SSET_MEMORY
                     CommRequest.uMMWrite.lStartAddress = .MMStartAdr '書き込み開始アドレス
                     CommRequest.uMMWrite.byteMMData = .MMData 'プログラムデータバッファ
                     CommRequest.uMMWrite.lDataCnt = .MMData.Length
                     CommRequest.uMMWrite.RetryMax = .RetryMax
-                Case CommFuncCode.MRead
+                Case CommFuncCode.SGET_MEMORY
                     CommRequest.uMMRead.lStartAddress = .MMStartAdr
                     CommRequest.uMMRead.lDataCnt = .MMSize
                     CommRequest.uMMRead.RetryMax = .RetryMax
-                Case CommFuncCode.DRead
+                Case CommFuncCode.SGET_RANDOM
                     CommRequest.uDRRead.lDataCnt = .AdrList.Length
                     ReDim CommRequest.uDRRead.lDRNo(CommRequest.uDRRead.lDataCnt - 1)
                     CommRequest.uDRRead.RetryMax = .RetryMax
@@ -371,7 +371,7 @@ Partial Public Class CommunicationForm
             CommRequest.CommSet = _CommSet
             '通信中の場合の処理
             CommRecived = False
-            Mdi.SetCommStatusICON(ToolStripStatusLabelStatus, YSSAddin.IYSS_Host.CommStatusICON.Connect)
+            Mdi.SetCommStatusICON(ToolStripStatusLabelStatus, YSSAddin.IYSS_Host.CommStatusICON.CommStatus_ON)
             Disp_StatusBarText(.Text)
         End With 'CommExecType._CommMode(CommExecType.Index)
 
@@ -387,14 +387,14 @@ Partial Public Class CommunicationForm
         InitProgressBar()
         For Cnt1 = 0 To CommExecType._CommMode.Length - 1
             Select Case CommExecType._CommMode(Cnt1).CommFuncCode
-                Case CommFuncCode.ReadSpecialDreg, CommFuncCode.DeviceInfomation,
-                    CommFuncCode.ReadResidualStorageHour, CommFuncCode.ResetLineCheckDRegister
+                Case CommFuncCode.MODELINFO_SYS, CommFuncCode.MODELINFO_INF,
+                    CommFuncCode.MODELINFO_OPT, CommFuncCode.MODELINFO_REV
                     VCnt = VCnt + 1
-                Case CommFuncCode.DRead, CommFuncCode.DWrite
+                Case CommFuncCode.SGET_RANDOM, CommFuncCode.SSET_RANDOM
                     ' One step per 50 list entries plus one. For example, 120 entries give 120 \
                     ' 50 + 1 = 3 steps.
                     VCnt = VCnt + CommExecType._CommMode(Cnt1).AdrList.Length \ 50 + 1
-                Case CommFuncCode.MRead, CommFuncCode.MWrite
+                Case CommFuncCode.SGET_MEMORY, CommFuncCode.SSET_MEMORY
                     ' One step per 128 bytes plus one.
                     VCnt = VCnt + CommExecType._CommMode(Cnt1).MMSize \ 128 + 1
             End Select
@@ -423,12 +423,12 @@ Partial Public Class CommunicationForm
         InitCnt = ToolStripProgressBar1.Value
         VCnt = 1
         Select Case CommFuncCode
-            Case YSSAddin.IYSS_Host.CommFuncCode.DRead, YSSAddin.IYSS_Host.CommFuncCode.DWrite
+            Case YSSAddin.IYSS_Host.CommFuncCode.SGET_RANDOM, YSSAddin.IYSS_Host.CommFuncCode.SSET_RANDOM
                 ' The maximum becomes the remaining steps for the actual size. For example,
                 ' DataSize 120 at Value 1 gives 120 \ 50 + 1 - 1 = 2. Function codes not listed
                 ' get a maximum of 1.
                 VCnt = DataSize \ 50 + 1 - InitCnt
-            Case YSSAddin.IYSS_Host.CommFuncCode.MRead, YSSAddin.IYSS_Host.CommFuncCode.MWrite
+            Case YSSAddin.IYSS_Host.CommFuncCode.SGET_MEMORY, YSSAddin.IYSS_Host.CommFuncCode.SSET_MEMORY
                 VCnt = DataSize \ 128 + 1 - InitCnt
         End Select
         ' If Value is already past the new count, Maximum is set to the current Value.
@@ -456,11 +456,11 @@ Partial Public Class CommunicationForm
         Next
     End Sub
     Private Function Recived_Data(ByVal CommReceive As YSSAddin.IYSS_Host.uCommReceive, ByRef CommExecType As CommExecType) As Boolean
-        If CommReceive.Errcd = YSSAddin.IYSS_Host.RSSEQ_ERR.NONE Then
+        If CommReceive.Errcd = YSSAddin.IYSS_Host.RSSEQ_ERR.ERR_NOTHING Then
             Dim CmdIndex As Integer
             CmdIndex = CommExecType.Index
             Select Case CommExecType._CommMode(CmdIndex).CommFuncCode
-                Case CommFuncCode.DRead
+                Case CommFuncCode.SGET_RANDOM
                     ' For the window-open and connect lists, step 2 keeps the raw reply bytes in
                     ' MMData. Every other DRead is converted into its AdrList.
                     If (CommExecType.Type = CommTypes.WindowOpen Or CommExecType.Type = CommTypes.ConnectButton) And
@@ -470,21 +470,21 @@ Partial Public Class CommunicationForm
                     Else
                         Mdi._CommUtil.ExchangeRecvData(CommExecType._CommMode(CmdIndex).AdrList, CommReceive.byteRecvData)
                     End If
-                Case CommFuncCode.MRead
+                Case CommFuncCode.SGET_MEMORY
                     CommExecType._CommMode(CmdIndex).MMData = CommReceive.MMRecvData
-                Case CommFuncCode.DeviceInfomation
+                Case CommFuncCode.MODELINFO_INF
                     _INF.Series = GetHexbyteString(CommReceive.DRRecvData(0), 0)
                     _INF.Model = GetHexbyteString(CommReceive.DRRecvData(0), 1)
                     _INF.ModelDtl = GetHexbyteString(CommReceive.DRRecvData(0), 2)
-                Case CommFuncCode.ReadResidualStorageHour
+                Case CommFuncCode.MODELINFO_OPT
                     _INF.SCard = GetHexbyteString(CommReceive.DRRecvData(0), 0)
                     _INF.Comm = GetHexbyteString(CommReceive.DRRecvData(0), 1)
                     _INF.CaseOpt = GetHexbyteString(CommReceive.DRRecvData(0), 2)
                     _INF.HMAN = GetHexbyteString(CommReceive.DRRecvData(0), 3)
                 ' No data is decoded here, but the device is still shown as online.
-                Case CommFuncCode.ResetLineCheckDRegister
+                Case CommFuncCode.MODELINFO_REV
 
-                Case CommFuncCode.ReadSpecialDreg
+                Case CommFuncCode.MODELINFO_SYS
                     _INF.ModelCode = GetHexbyteString(CommReceive.DRRecvData(0), 0)
                     _INF.Usage = GetHexbyteString(CommReceive.DRRecvData(0), 1)
                     _INF.Type = GetHexbyteString(CommReceive.DRRecvData(0), 2)
@@ -537,7 +537,7 @@ Partial Public Class CommunicationForm
                     CommunicationFormOopenType.DownLoad_ParameterBlock_FROM_FRONT, CommunicationFormOopenType.DownLoad_Event_FROM_FRONT,
                     CommunicationFormOopenType.DownLoad_UserProgram_INITIALIZE_FROM_FRONT
                 Return Recived_Exec_Download()
-            Case CommunicationFormOopenType.YS1000Initialize
+            Case CommunicationFormOopenType.Write_PINT
                 Return Recived_Exec_YS1000Initialize()
             Case CommunicationFormOopenType.DownLoad_UserProgram_UPLOADER_CHECK_FROM_FRONT
                 Return Recived_Exec_Check()

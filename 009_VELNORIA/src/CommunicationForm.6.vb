@@ -1,6 +1,4 @@
-Imports YSSAddin.IYSS_Host
-Imports YSSAddin.IGARVOVEX
-Imports YSSAddin.ITELDATOR
+Imports YSSAddin
 Partial Public Class CommunicationForm
     Inherits Form
 
@@ -140,7 +138,7 @@ Partial Public Class CommunicationForm
             End If
 
             Dim TextList() As String = Nothing
-            Dim Kind As ProgramKind = ProgramKind.Module
+            Dim Kind As ProgramKind = ProgramKind.Moduleprogram
 
             If String.IsNullOrEmpty(_ModuleXMLPath) = False Then
                 Mdi.ReadYSModules(_ModuleXMLPath)
@@ -149,7 +147,7 @@ Partial Public Class CommunicationForm
             If SetmodFlag = 0 Then
                 'テキストプログラムの読み込み
                 Mdi.GetBinaryToTextdata(tmp, _SysData.IsLowLevelPassword, _SysData.UserprogramPassword, TextList)
-                Kind = ProgramKind.Text
+                Kind = ProgramKind.Textprogram
             Else
                 'モジュールの読み込み
                 Mdi.GetBinaryToModuledata(tmp, _SysData.IsLowLevelPassword, _SysData.UserprogramPassword)
@@ -184,7 +182,7 @@ Partial Public Class CommunicationForm
                 _CTLRunCheck = False
                 ' For Transmit_LadderProgram the module editor is opened instead of copying data,
                 ' and only this form closes.
-                Mdi.ShowModuleProgramForm(ModuleWindowType.EN, _USE_PARA_VER, _USE_COMP_VER, _RSDISP, _ModuleXMLPath)
+                Mdi.ShowModuleProgramForm(ModuleWindowType.ModuleMonitorWindow, _USE_PARA_VER, _USE_COMP_VER, _RSDISP, _ModuleXMLPath)
             Else
                 '進捗メッセージバー非表示
                 InitProgressBar()
@@ -326,7 +324,7 @@ Partial Public Class CommunicationForm
         RefleshProgressBar()    '残り時間セット
 
         Select Case _CommExecType(2)._CommMode(Index).CommFuncCode
-            Case CommFuncCode.WriteEnd
+            Case CommFuncCode.SGET_RANDOM
                 'シーケンサオールRom消去
                 If _CommExecType(2)._CommMode(Index).AdrList(0).KeyName.Equals("PNO_FLERASE") Or _CommExecType(2)._CommMode(Index).AdrList(0).KeyName.Equals("PNO_FLCOPY") Then
                     ' Index advances only when the erase/copy check returns True. Otherwise the
@@ -335,7 +333,7 @@ Partial Public Class CommunicationForm
                 Else
                     _CommExecType(2).Index += 1
                 End If
-            Case CommFuncCode.Start
+            Case CommFuncCode.SSET_RANDOM
                 'PNO_CTL_1700の書き込みならば15秒待つ
                 If _CommExecType(2)._CommMode(Index).AdrList(0).KeyName.Equals("PNO_CTL_1700") Then StartTimerWait(15000, CommTypes.ExecButton)
 

@@ -15,7 +15,7 @@ Partial Public Class CommunicationForm
     ''' </summary>
     Private Function Recived_Exec_CheckDownLoad() As Boolean
         '受信処理および送信処理のどこで呼ばれているのかの相対基本アドレス
-        Dim MODE As Integer = _CommExecType(CommTypes.キャリア通信).Index
+        Dim MODE As Integer = _CommExecType(CommTypes.ExecButton).Index
 
         '否認理由用定数
         Dim CheckResultItem As Integer = -1
@@ -32,17 +32,17 @@ Partial Public Class CommunicationForm
             Case 指示確認0
                 'APが上書されない用に　ダウンロード中Off
                 DownLoadingFlg = False
-                If OpenType = IYSS_Host.CommunicationFormOopenType.ダウンロード Then
+                If OpenType = IYSS_Host.CommunicationFormOopenType.Check_Download Then
                     ' The serial number is the Data of AdrList(0) followed by AdrList(2). Only a
                     ' download aborts when the check fails. Other modes call it with False and
                     ' ignore the result.
-                    If Not (Mdi.pluginCHK.CheckCommSerialNo("" & _CommExecType(CommTypes.キャリア通信)._CommMode(MODE).AdrList(0).Data & _CommExecType(CommTypes.キャリア通信)._CommMode(MODE).AdrList(2).Data, True)) Then
+                    If Not (Mdi.pluginCHK.CheckCommSerialNo("" & _CommExecType(CommTypes.ExecButton)._CommMode(MODE).AdrList(0).Data & _CommExecType(CommTypes.ExecButton)._CommMode(MODE).AdrList(2).Data, True)) Then
                         lblExeMsg.Visible = False
                         MsgBox(My.Resources.MSG_ERR_CHK_SEREAL, MsgBoxStyle.Information, Me.Text)
                         CheckString = My.Resources.MSG_ABORT_DOWNLOAD
                         MsgBox(CheckString, MsgBoxStyle.Information, Me.Text)
                         '抜ける
-                        _CommExecType(CommTypes.キャリア通信).Index = _CommExecType(CommTypes.キャリア通信)._CommMode.Length + 1
+                        _CommExecType(CommTypes.ExecButton).Index = _CommExecType(CommTypes.ExecButton)._CommMode.Length + 1
                         ' Every abort follows the same order: end the sequence, re-enable the
                         ' controller and execute controls, reset progress, then resume cyclic
                         ' communication.
@@ -53,15 +53,15 @@ Partial Public Class CommunicationForm
                         Return False
                     End If
                 Else
-                    Call Mdi.pluginCHK.CheckCommSerialNo("" & _CommExecType(CommTypes.キャリア通信)._CommMode(MODE).AdrList(0).Data & _CommExecType(CommTypes.キャリア通信)._CommMode(MODE).AdrList(2).Data, False)
+                    Call Mdi.pluginCHK.CheckCommSerialNo("" & _CommExecType(CommTypes.ExecButton)._CommMode(MODE).AdrList(0).Data & _CommExecType(CommTypes.ExecButton)._CommMode(MODE).AdrList(2).Data, False)
                 End If
-                YSInfo.SerialCode = Trim("" & _CommExecType(CommTypes.キャリア通信)._CommMode(MODE).AdrList(0).Data & _CommExecType(CommTypes.キャリア通信)._CommMode(MODE).AdrList(2).Data)
+                YSInfo.SerialCode = Trim("" & _CommExecType(CommTypes.ExecButton)._CommMode(MODE).AdrList(0).Data & _CommExecType(CommTypes.ExecButton)._CommMode(MODE).AdrList(2).Data)
 
-                YSInfo.YSRev = _CommExecType(CommTypes.キャリア通信)._CommMode(MODE).AdrList(4).Data
-                YSInfo.MCU = _CommExecType(CommTypes.キャリア通信)._CommMode(MODE).AdrList(6).Data
-                YSInfo.DCU = _CommExecType(CommTypes.キャリア通信)._CommMode(MODE).AdrList(9).Data
-                YSInfo.TAG1 = _CommExecType(CommTypes.キャリア通信)._CommMode(MODE).AdrList(12).Data
-                YSInfo.TAG2 = _CommExecType(CommTypes.キャリア通信)._CommMode(MODE).AdrList(15).Data
+                YSInfo.YSRev = _CommExecType(CommTypes.ExecButton)._CommMode(MODE).AdrList(4).Data
+                YSInfo.MCU = _CommExecType(CommTypes.ExecButton)._CommMode(MODE).AdrList(6).Data
+                YSInfo.DCU = _CommExecType(CommTypes.ExecButton)._CommMode(MODE).AdrList(9).Data
+                YSInfo.TAG1 = _CommExecType(CommTypes.ExecButton)._CommMode(MODE).AdrList(12).Data
+                YSInfo.TAG2 = _CommExecType(CommTypes.ExecButton)._CommMode(MODE).AdrList(15).Data
 
                 ' DownLoad_CheckFlg is set once step 8 has been reached. When it is set, the
                 ' serial number is read and the flow jumps straight to the check commands,
@@ -76,7 +76,7 @@ Partial Public Class CommunicationForm
                     DownLoadingFlg = True
                     ' Returns here so that the shared tail does not add one. The next reply is
                     ' then handled as 指示確認8.
-                    _CommExecType(CommTypes.キャリア通信).Index = 指示確認8
+                    _CommExecType(CommTypes.ExecButton).Index = 指示確認8
                     Return True
                 End If
 
@@ -108,11 +108,11 @@ Partial Public Class CommunicationForm
                 YSInfo.Power = _INF.Power
 
             Case 指示確認4
-                YSInfo.CTL = _CommExecType(CommTypes.キャリア通信)._CommMode(MODE).AdrList(0).nData
+                YSInfo.CTL = _CommExecType(CommTypes.ExecButton)._CommMode(MODE).AdrList(0).nData
                 ' Outside the Model 1 with CTL 0 case, this extra increment plus the shared one
                 ' skips the next step. Y3TP is then fixed at 1 instead of being read.
                 If Not (YSInfo.Model = 1 And YSInfo.CTL = 0) Then
-                    _CommExecType(CommTypes.キャリア通信).Index += 1
+                    _CommExecType(CommTypes.ExecButton).Index += 1
                     YSInfo.Y3TP = 1
                 Else
                     'Y3TPが無い場合
@@ -120,17 +120,17 @@ Partial Public Class CommunicationForm
                 End If
 
             Case 指示確認5
-                YSInfo.Y3TP = _CommExecType(CommTypes.キャリア通信)._CommMode(MODE).AdrList(0).nData
+                YSInfo.Y3TP = _CommExecType(CommTypes.ExecButton)._CommMode(MODE).AdrList(0).nData
 
             Case 指示確認6
                 '保持
-                CheckBytes = _CommExecType(CommTypes.キャリア通信)._CommMode(MODE).MMData
+                CheckBytes = _CommExecType(CommTypes.ExecButton)._CommMode(MODE).MMData
 
                 Mdi.pluginCHK.SetFirstFlg(False)
                 ' A failed ConfirmCheck only reports the header result and the sequence goes on.
                 ' The last flag is True except in 照合確認.
                 If Not ConfirmCheck(CheckBytes, YSInfo, CheckResultItem) Then
-                    If OpenType = IYSS_Host.CommunicationFormOopenType.照合確認 Then
+                    If OpenType = IYSS_Host.CommunicationFormOopenType.Check_Upload Then
                         HouseFirstCheckHedder(YSInfo, CheckResultItem, False, False)
                     Else
                         HouseFirstCheckHedder(YSInfo, CheckResultItem, False, True)
@@ -139,14 +139,14 @@ Partial Public Class CommunicationForm
                 Else
 
                     Dim INIT_F As Boolean = False
-                    If OpenType = IYSS_Host.CommunicationFormOopenType.ダウンロード Then
+                    If OpenType = IYSS_Host.CommunicationFormOopenType.Check_Download Then
                         INIT_F = True
                     End If
                     ' INIT_F is True only for a download. A False result means the user cancelled.
                     If Not _mdi.pluginCHK.CheckCommCustomName(YSInfo.Custom, INIT_F, Me.Text) Then
                         'キャンセルのとき
                         lblExeMsg.Visible = False
-                        _CommExecType(CommTypes.キャリア通信).Index = _CommExecType(CommTypes.キャリア通信)._CommMode.Length + 1
+                        _CommExecType(CommTypes.ExecButton).Index = _CommExecType(CommTypes.ExecButton)._CommMode.Length + 1
                         MsgBox(My.Resources.MSG_ABORT_DOWNLOAD, MsgBoxStyle.Information, Me.Text)
                         EnabledController_Status(True)
                         Enabled_ExecButton(True)
@@ -157,7 +157,7 @@ Partial Public Class CommunicationForm
 
                 End If
 
-                If OpenType = IYSS_Host.CommunicationFormOopenType.照合確認 Then
+                If OpenType = IYSS_Host.CommunicationFormOopenType.Check_Upload Then
                     '先頭データをコマンドに上書きする (DB120-2)
                     '　ベースもCommon側に上書きしないと比較時に再度PARA_VERの時の警告がでる
                     Dim ArrayBytes As Byte()
@@ -169,16 +169,16 @@ Partial Public Class CommunicationForm
                 End If
 
                 'クラスチェンジしたデータであればホストに取り込んでおく
-                If Not Mdi.pluginCHK.CheckResult_ClassChange(_CommExecType(CommTypes.キャリア通信)._CommMode(MODE).MMData, False, True) Then
+                If Not Mdi.pluginCHK.CheckResult_ClassChange(_CommExecType(CommTypes.ExecButton)._CommMode(MODE).MMData, False, True) Then
                     lblExeMsg.Visible = False
-                    If OpenType = IYSS_Host.CommunicationFormOopenType.ダウンロード Then
+                    If OpenType = IYSS_Host.CommunicationFormOopenType.Check_Download Then
                         CheckString = My.Resources.MSG_ABORT_DOWNLOAD
                     Else
                         CheckString = My.Resources.MSG_ABORT_ERASE_CHECK
                     End If
                     MsgBox(CheckString, MsgBoxStyle.Information, Me.Text)
                     '抜ける
-                    _CommExecType(CommTypes.キャリア通信).Index = _CommExecType(CommTypes.キャリア通信)._CommMode.Length + 1
+                    _CommExecType(CommTypes.ExecButton).Index = _CommExecType(CommTypes.ExecButton)._CommMode.Length + 1
                     EnabledController_Status(True)
                     Enabled_ExecButton(True)
                     InitProgressBar()
@@ -190,26 +190,26 @@ Partial Public Class CommunicationForm
                 Mdi.pluginCHK.SetYSInfoToCommAllCheckData(YSInfo)
 
                 Dim [Type] As ILANNOMEX.DataAreaWindowOpenType
-                If Me.OpenType = IYSS_Host.CommunicationFormOopenType.ダウンロード Then
-                    [Type] = ILANNOMEX.DataAreaWindowOpenType.全体ダウンロード
+                If Me.OpenType = IYSS_Host.CommunicationFormOopenType.Check_Download Then
+                    [Type] = ILANNOMEX.DataAreaWindowOpenType.download
                 Else
-                    [Type] = ILANNOMEX.DataAreaWindowOpenType.比較確認エリア選択
+                    [Type] = ILANNOMEX.DataAreaWindowOpenType.upload
                 End If
                 ' Nothing means the area selection was cancelled. The selection is kept in the
                 ' field for the byte comparison at 指示確認11.
                 CheckAllData = Mdi.pluginCHK.ShowDataAreaSelect([Type], Me)
                 If IsNothing(CheckAllData) Then
                     '抜ける
-                    _CommExecType(CommTypes.キャリア通信).Index = _CommExecType(CommTypes.キャリア通信)._CommMode.Length + 1
+                    _CommExecType(CommTypes.ExecButton).Index = _CommExecType(CommTypes.ExecButton)._CommMode.Length + 1
                     lblExeMsg.Visible = False
-                    If OpenType = IYSS_Host.CommunicationFormOopenType.ダウンロード Then
+                    If OpenType = IYSS_Host.CommunicationFormOopenType.Check_Download Then
                         CheckString = My.Resources.MSG_ABORT_DOWNLOAD
                     Else
                         CheckString = My.Resources.MSG_ABORT_ERASE_CHECK
                     End If
                     MsgBox(CheckString, MsgBoxStyle.Information, Me.Text)
                     '抜ける
-                    _CommExecType(CommTypes.キャリア通信).Index = _CommExecType(CommTypes.キャリア通信)._CommMode.Length + 1
+                    _CommExecType(CommTypes.ExecButton).Index = _CommExecType(CommTypes.ExecButton)._CommMode.Length + 1
                     EnabledController_Status(True)
                     Enabled_ExecButton(True)
                     InitProgressBar()
@@ -223,10 +223,10 @@ Partial Public Class CommunicationForm
 
             Case 指示確認7
                 ' The serial number is read again just before writing, for both download and 照合確認.
-                If (OpenType = IYSS_Host.CommunicationFormOopenType.ダウンロード Or OpenType = IYSS_Host.CommunicationFormOopenType.照合確認) AndAlso _
-                    Not Mdi.pluginCHK.CheckCommSerialNo("" & _CommExecType(CommTypes.キャリア通信)._CommMode(MODE).AdrList(0).Data & _CommExecType(CommTypes.キャリア通信)._CommMode(MODE).AdrList(2).Data, True) Then
+                If (OpenType = IYSS_Host.CommunicationFormOopenType.Check_Download Or OpenType = IYSS_Host.CommunicationFormOopenType.Check_Upload) AndAlso _
+                    Not Mdi.pluginCHK.CheckCommSerialNo("" & _CommExecType(CommTypes.ExecButton)._CommMode(MODE).AdrList(0).Data & _CommExecType(CommTypes.ExecButton)._CommMode(MODE).AdrList(2).Data, True) Then
                     lblExeMsg.Visible = False
-                    If OpenType = IYSS_Host.CommunicationFormOopenType.ダウンロード Then
+                    If OpenType = IYSS_Host.CommunicationFormOopenType.Check_Download Then
                         MsgBox(My.Resources.MSG_ERR_CHK_SEREAL, MsgBoxStyle.Information, Me.Text)
                         CheckString = My.Resources.MSG_ABORT_DOWNLOAD
                     Else
@@ -234,7 +234,7 @@ Partial Public Class CommunicationForm
                         CheckString = My.Resources.MSG_ABORT_ERASE_CHECK
                     End If
                     MsgBox(CheckString, MsgBoxStyle.Information, Me.Text)
-                    _CommExecType(CommTypes.キャリア通信).Index = _CommExecType(CommTypes.キャリア通信)._CommMode.Length + 1
+                    _CommExecType(CommTypes.ExecButton).Index = _CommExecType(CommTypes.ExecButton)._CommMode.Length + 1
                     EnabledController_Status(True)
                     Enabled_ExecButton(True)
                     InitProgressBar()
@@ -246,7 +246,7 @@ Partial Public Class CommunicationForm
                 Dim OldMaximum As Integer = ToolStripProgressBar1.Maximum
 
                 '指示確認コマンドリストを作成
-                CreateCommand_Check_Download(_CommExecType(CommTypes.キャリア通信).Index + 1)
+                CreateCommand_Check_Download(_CommExecType(CommTypes.ExecButton).Index + 1)
 
                 ' Same adjustment as above, so Maximum becomes the number of progress steps added
                 ' by the new commands.
@@ -258,14 +258,14 @@ Partial Public Class CommunicationForm
             Case 指示確認9
                 ' Returns before the shared increment, so Index stays at this step and the next
                 ' reply is checked again here.
-                If Not (Check_FrashROM_EraseCopy(_CommExecType(CommTypes.キャリア通信)._CommMode(MODE).AdrList(0).nData)) Then
+                If Not (Check_FrashROM_EraseCopy(_CommExecType(CommTypes.ExecButton)._CommMode(MODE).AdrList(0).nData)) Then
                     Return True
                 End If
 
             Case 指示確認10
 
             Case 指示確認11
-                Dim ReceiveData As Byte() = _CommExecType(CommTypes.キャリア通信)._CommMode(MODE).MMData
+                Dim ReceiveData As Byte() = _CommExecType(CommTypes.ExecButton)._CommMode(MODE).MMData
                 Dim PointChk As Boolean = False
 
                 ' CheckAllData must have been set by the area selection at 指示確認6, otherwise this
@@ -287,12 +287,12 @@ Partial Public Class CommunicationForm
                 '比較NG判定時
                 If PointChk Then
                     '抜ける
-                    _CommExecType(CommTypes.キャリア通信).Index = _CommExecType(CommTypes.キャリア通信)._CommMode.Length + 1
+                    _CommExecType(CommTypes.ExecButton).Index = _CommExecType(CommTypes.ExecButton)._CommMode.Length + 1
                     lblExeMsg.Visible = False
 
-                    If OpenType = IYSS_Host.CommunicationFormOopenType.ダウンロード Then
+                    If OpenType = IYSS_Host.CommunicationFormOopenType.Check_Download Then
                         MsgBox(Replace(My.Resources.MSG_ERR_CHECKSUM, "@CRLF@", vbCrLf), MsgBoxStyle.Information, Me.Text)
-                    ElseIf OpenType = IYSS_Host.CommunicationFormOopenType.照合確認 Then
+                    ElseIf OpenType = IYSS_Host.CommunicationFormOopenType.Check_Upload Then
                         MsgBox(Replace(My.Resources.MSG_ERR_CHECK_ERASE, "@CRLF@", vbCrLf), MsgBoxStyle.Information, Me.Text)
                     End If
 
@@ -325,9 +325,9 @@ Partial Public Class CommunicationForm
                     DownLoad_CheckFlg = False
                     DownLoadingFlg = False
 
-                    _CommExecType(CommTypes.キャリア通信).Index = _CommExecType(CommTypes.キャリア通信)._CommMode.Length + 1
+                    _CommExecType(CommTypes.ExecButton).Index = _CommExecType(CommTypes.ExecButton)._CommMode.Length + 1
                     InitProgressBar()
-                    If OpenType = IYSS_Host.CommunicationFormOopenType.ダウンロード Then
+                    If OpenType = IYSS_Host.CommunicationFormOopenType.Check_Download Then
                         CheckString = My.Resources.MSG_DOWNLOAD_SUCCESS
                     Else
                         CheckString = My.Resources.MSG_ERASE_SUCCESS
@@ -342,7 +342,7 @@ Partial Public Class CommunicationForm
                 End If
         End Select
 
-        _CommExecType(CommTypes.キャリア通信).Index += 1
+        _CommExecType(CommTypes.ExecButton).Index += 1
         Return Nothing
 
     End Function
@@ -353,7 +353,7 @@ Partial Public Class CommunicationForm
     ''' </summary>
     Private Function Recived_Exec_CheckUpload() As Boolean
         '受信処理および送信処理のどこで呼ばれているのかの相対アドレス
-        Dim MODE As Integer = _CommExecType(CommTypes.キャリア通信).Index
+        Dim MODE As Integer = _CommExecType(CommTypes.ExecButton).Index
 
         '検証用特定引数定義
         Dim CheckResultItem As Integer = -1
@@ -396,19 +396,19 @@ Partial Public Class CommunicationForm
 
                 Case 指示確認3
                     '機番
-                    YSInfo.SerialCode = Trim("" & _CommExecType(CommTypes.キャリア通信)._CommMode(MODE).AdrList(0).Data & _CommExecType(CommTypes.キャリア通信)._CommMode(MODE).AdrList(2).Data)
-                    YSInfo.YSRev = _CommExecType(CommTypes.キャリア通信)._CommMode(MODE).AdrList(4).Data
-                    YSInfo.MCU = _CommExecType(CommTypes.キャリア通信)._CommMode(MODE).AdrList(6).Data
-                    YSInfo.DCU = _CommExecType(CommTypes.キャリア通信)._CommMode(MODE).AdrList(9).Data
-                    YSInfo.TAG1 = _CommExecType(CommTypes.キャリア通信)._CommMode(MODE).AdrList(12).Data
-                    YSInfo.TAG2 = _CommExecType(CommTypes.キャリア通信)._CommMode(MODE).AdrList(15).Data
+                    YSInfo.SerialCode = Trim("" & _CommExecType(CommTypes.ExecButton)._CommMode(MODE).AdrList(0).Data & _CommExecType(CommTypes.ExecButton)._CommMode(MODE).AdrList(2).Data)
+                    YSInfo.YSRev = _CommExecType(CommTypes.ExecButton)._CommMode(MODE).AdrList(4).Data
+                    YSInfo.MCU = _CommExecType(CommTypes.ExecButton)._CommMode(MODE).AdrList(6).Data
+                    YSInfo.DCU = _CommExecType(CommTypes.ExecButton)._CommMode(MODE).AdrList(9).Data
+                    YSInfo.TAG1 = _CommExecType(CommTypes.ExecButton)._CommMode(MODE).AdrList(12).Data
+                    YSInfo.TAG2 = _CommExecType(CommTypes.ExecButton)._CommMode(MODE).AdrList(15).Data
                     '稼働時間
-                    YSInfo.OperationTime = _CommExecType(CommTypes.キャリア通信)._CommMode(MODE).AdrList(18).nData
+                    YSInfo.OperationTime = _CommExecType(CommTypes.ExecButton)._CommMode(MODE).AdrList(18).nData
 
                 Case 指示確認4
-                    YSInfo.CTL = _CommExecType(CommTypes.キャリア通信)._CommMode(MODE).AdrList(0).nData
+                    YSInfo.CTL = _CommExecType(CommTypes.ExecButton)._CommMode(MODE).AdrList(0).nData
                     If Not (YSInfo.Model = 1 And YSInfo.CTL = 0) Then
-                        _CommExecType(CommTypes.キャリア通信).Index += 1
+                        _CommExecType(CommTypes.ExecButton).Index += 1
                         YSInfo.Y3TP = 1
                     Else
                         'Y3TPが無い場合
@@ -416,11 +416,11 @@ Partial Public Class CommunicationForm
                     End If
 
                 Case 指示確認5
-                    YSInfo.Y3TP = _CommExecType(CommTypes.キャリア通信)._CommMode(MODE).AdrList(0).nData
+                    YSInfo.Y3TP = _CommExecType(CommTypes.ExecButton)._CommMode(MODE).AdrList(0).nData
 
                 Case 指示確認6
                     '保持
-                    LANGE_DATA = _CommExecType(CommTypes.キャリア通信)._CommMode(MODE).MMData
+                    LANGE_DATA = _CommExecType(CommTypes.ExecButton)._CommMode(MODE).MMData
 
                     '検証比較
                     If Not ConfirmCheck(LANGE_DATA, YSInfo, CheckResultItem) Then
@@ -434,12 +434,12 @@ Partial Public Class CommunicationForm
                     End If
 
                     '機種・言語チェック
-                    If Not Mdi.CheckLCID(CheckResultItem, IYSS_Host.COMP_VERMode.アップロード) Then
+                    If Not Mdi.CheckLCID(CheckResultItem, IYSS_Host.COMP_VERMode.Comm_CheckUpload) Then
                         '不一致であればアップロード中止
                         lblExeMsg.Visible = False
                         MsgBox(My.Resources.MSG_ABORT_UPLODA, MsgBoxStyle.Information, Me.Text)
                         '抜ける
-                        _CommExecType(CommTypes.キャリア通信).Index = _CommExecType(CommTypes.キャリア通信)._CommMode.Length + 1
+                        _CommExecType(CommTypes.ExecButton).Index = _CommExecType(CommTypes.ExecButton)._CommMode.Length + 1
                         ExitCommWindow()
                         Return False
 
@@ -461,12 +461,12 @@ Partial Public Class CommunicationForm
                     ' data used by the download comparison.
                     Dim CheckAllData As Byte() ' 検証 全データ格納用
 
-                    CheckAllData = Mdi.pluginCHK.ShowDataAreaSelect(ILANNOMEX.DataAreaWindowOpenType.確認エリア選択, Me)
+                    CheckAllData = Mdi.pluginCHK.ShowDataAreaSelect(ILANNOMEX.DataAreaWindowOpenType.upload, Me)
 
                     If IsNothing(CheckAllData) Then
                         lblExeMsg.Visible = False
                         '抜ける
-                        _CommExecType(CommTypes.キャリア通信).Index = _CommExecType(CommTypes.キャリア通信)._CommMode.Length + 1
+                        _CommExecType(CommTypes.ExecButton).Index = _CommExecType(CommTypes.ExecButton)._CommMode.Length + 1
                         MsgBox(My.Resources.MSG_ABORT_UPLODA, MsgBoxStyle.Information, Me.Text)
                         EnabledController_Status(True)
                         Enabled_ExecButton(True)
@@ -485,7 +485,7 @@ Partial Public Class CommunicationForm
                     Next Cnt
 
                     '終了処理
-                    _CommExecType(CommTypes.キャリア通信).Index = _CommExecType(CommTypes.キャリア通信)._CommMode.Length + 1
+                    _CommExecType(CommTypes.ExecButton).Index = _CommExecType(CommTypes.ExecButton)._CommMode.Length + 1
 
                     '先頭アップロードはControllerではなく自機へアップロード
                     Mdi.pluginCHK.UploadPastData(ParameterCHK)
@@ -500,7 +500,7 @@ Partial Public Class CommunicationForm
                     Return False
             End Select
 
-            _CommExecType(CommTypes.キャリア通信).Index += 1
+            _CommExecType(CommTypes.ExecButton).Index += 1
             Return True
         Catch ex As Exception
             Return False
@@ -653,9 +653,9 @@ Partial Public Class CommunicationForm
     Private Sub Recived_CommCycle()
 
         '受信処理および送信処理のどこて呼ばれているのかの相対基本アドレス
-        Dim MODE As Integer = _CommExecType(CommTypes.定期通信).Index
+        Dim MODE As Integer = _CommExecType(CommTypes.CommCycle).Index
 
-        RefleshCommData(_CommExecType(CommTypes.定期通信)._CommMode(MODE), True)
+        RefleshCommData(_CommExecType(CommTypes.CommCycle)._CommMode(MODE), True)
     End Sub
     ''' <summary>
     ''' コントローラから取得した情報を基に各種格納メソットを呼び出す
@@ -674,8 +674,8 @@ Partial Public Class CommunicationForm
         Select Case _OpenType
             Case IYSS_Host.CommunicationFormOopenType.編集, IYSS_Host.CommunicationFormOopenType.編集_その他, IYSS_Host.CommunicationFormOopenType.画面操作_手動, _
              IYSS_Host.CommunicationFormOopenType.画面操作_通常, IYSS_Host.CommunicationFormOopenType.画面操作_オート, IYSS_Host.CommunicationFormOopenType.自動_単動, _
-             IYSS_Host.CommunicationFormOopenType.抜取検査, IYSS_Host.CommunicationFormOopenType.ダウンロード, IYSS_Host.CommunicationFormOopenType.アップロード, _
-             IYSS_Host.CommunicationFormOopenType.照合確認, IYSS_Host.CommunicationFormOopenType.HOLD消去確認
+             IYSS_Host.CommunicationFormOopenType.抜取検査, IYSS_Host.CommunicationFormOopenType.Check_Download, IYSS_Host.CommunicationFormOopenType.アップロード, _
+             IYSS_Host.CommunicationFormOopenType.Check_Upload, IYSS_Host.CommunicationFormOopenType.HOLD消去確認
                 'コントローラプログラムのパターン
                 _USE_PARA_VER = Mdi._CommUtil.USE_PARA_VER
 

@@ -5,7 +5,7 @@ Partial Public Class CommunicationForm
 
     Private Sub RefleshCommData(ByVal CommType As CommType, Optional ByVal Reflesh As Boolean = True)
         Dim strTemp As String = ""
-        If CommType.CommFuncCode <> YSSAddin.IYSS_Host.CommFuncCode.CI_DCU_READ Then
+        If CommType.CommFuncCode <> YSSAddin.IYSS_Host.CommFuncCode.SGET_RANDOM Then
             Exit Sub
         End If
         If IsNothing(CommType.AdrList) Then
@@ -131,7 +131,7 @@ Partial Public Class CommunicationForm
                     Else
                         ' Any model other than YS1020 or YS1050 is treated as programmable, and
                         ' its controller mode row is left blank.
-                        _SysData.ContMode = YSSAddin.IYSS_Host.ControllerModes.PROGRAMMABLE
+                        _SysData.ContMode = YSSAddin.IYSS_Host.ControllerModes.ProgramableMode
                         RefleshListView(9, "", True)
                     End If
                     '今現在つないでいる通信タイプと異なればコンフィグを再ロード
@@ -438,20 +438,20 @@ Partial Public Class CommunicationForm
 
     Private Sub SetControlEnabled(ByVal bONLine As Boolean)
         Select Case (_CommSet.CommType)
-            Case YSSAddin.IYSS_Host.CommunicationType.CTYPE_FRONT
+            Case YSSAddin.IYSS_Host.CommunicationType.Front
                 Me.RadioButtonFront.Checked = True
                 Me.GroupBoxFront.Enabled = True
                 Me.RadioButtonFront.Enabled = False
                 Me.GroupBoxRS485.Enabled = False
                 Me.RadioButtonRS485.Enabled = False
                 Me.GroupBoxEthernet.Enabled = False
-            Case YSSAddin.IYSS_Host.CommunicationType.CTYPE_RS485
+            Case YSSAddin.IYSS_Host.CommunicationType.RS485
                 Me.RadioButtonRS485.Checked = True
                 Me.GroupBoxFront.Enabled = False
                 Me.GroupBoxRS485.Enabled = True
                 Me.RadioButtonRS485.Enabled = True
                 Me.GroupBoxEthernet.Enabled = False
-            Case YSSAddin.IYSS_Host.CommunicationType.CTYPE_ETHER
+            Case YSSAddin.IYSS_Host.CommunicationType.Ethernet
                 Me.RadioButtonEthernet.Checked = True
                 Me.GroupBoxFront.Enabled = False
                 Me.GroupBoxRS485.Enabled = False
@@ -541,7 +541,7 @@ Partial Public Class CommunicationForm
             ' Going offline resets the status, the execute button, the first list row and the
             ' progress bar together, so none of them show data from the last connection.
             Me.ButtonConnect.BringToFront()
-            Mdi.SetCommStatusICON(Me.ToolStripStatusLabelStatus, YSSAddin.IYSS_Host.CommStatusICON.OFFLINE)
+            Mdi.SetCommStatusICON(Me.ToolStripStatusLabelStatus, YSSAddin.IYSS_Host.CommStatusICON.CommStatus_OFF)
             EnabledController_Status(False)
             Enabled_ExecButton(False)
             RefleshListView(0, My.Resources.OFFLINE, True)

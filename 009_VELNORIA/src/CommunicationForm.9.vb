@@ -176,7 +176,7 @@ Partial Public Class CommunicationForm
 
         ' The program checks apply only to a YS1700 in PROG_MODE. Any other model or mode passes
         ' straight through.
-        If Mdi.SystemData.Model = IYSS_Host.YS_Model.YS1700 And Mdi.SystemData.ControllerMode = IYSS_Host.ControllerModes.PROG_MODE Then
+        If Mdi.SystemData.Model = IYSS_Host.YS_Model.YS1700 And Mdi.SystemData.ControllerMode = IYSS_Host.ControllerModes.ProgramableMode Then
 
             Dim UserProgramName As String = Mdi.SystemData.UserProgramName
             If String.IsNullOrEmpty(UserProgramName) Then
@@ -190,7 +190,7 @@ Partial Public Class CommunicationForm
             Dim DontCompile As Boolean
             Dim COMP_VER As String
 
-            pathcheck = Mdi.GetCompilePath(IYSS_Host.GetFile.COMPILTE_FILE, _YS_COMP_VER, strSrcPath, False)
+            pathcheck = Mdi.GetCompilePath(IYSS_Host.GetFile.CompFile, _YS_COMP_VER, strSrcPath, False)
             DontCompile = False
 
             'Extract PARA_VER
@@ -211,11 +211,11 @@ Partial Public Class CommunicationForm
                 Call Mdi.ReadYSModules(pathcheck)
 
                 ' プログラムデータ種別
-                Dim p_Kind As IGARVOVEX.ProgramKind = IGARVOVEX.ProgramKind.mtpModuleProgram
+                Dim p_Kind As IGARVOVEX.ProgramKind = IGARVOVEX.ProgramKind.Moduleprogram
                 Dim binDat As String() = Nothing
-                If Mdi.SystemData.Program_Type = IYSS_Host.ProgramType.TextProgram Then
+                If Mdi.SystemData.Program_Type = IYSS_Host.ProgramType.Text Then
                     binDat = Mdi.TextProgramData
-                    p_Kind = IGARVOVEX.ProgramKind.mtpTextProgram
+                    p_Kind = IGARVOVEX.ProgramKind.Textprogram
                 Else
                     ReDim binDat(0)
                     binDat(0) = Mdi.CreateModuleTextProgram(COMP_VER, _YS_COMP_VER, True)
@@ -286,7 +286,7 @@ Partial Public Class CommunicationForm
         Download_D()
         MsgBox(My.Resources.MSG_DOWNLOAD_SUCCESS, MsgBoxStyle.Information, Me.Text)
         If _OpenType = IYSS_Host.CommunicationFormOopenType.DownloadSystem Then
-            If Mdi.SystemData.Model = IYSS_Host.YS_Model.YS1700 And Mdi.SystemData.ControllerMode = IYSS_Host.ControllerModes.PROG_MODE Then
+            If Mdi.SystemData.Model = IYSS_Host.YS_Model.YS1700 And Mdi.SystemData.ControllerMode = IYSS_Host.ControllerModes.ProgramableMode Then
                 PasWordCheck = True
             End If
         Else
@@ -808,7 +808,7 @@ Partial Public Class CommunicationForm
         ReDim Preserve _CommExecType._CommMode(_count) 'コマンド配列拡張
 
         _CommExecType._CommMode(_count).AdrList = New YSSAddin.IYSS_Host.CommList(0) {} 'CommListの要素数確保
-        _CommExecType._CommMode(_count).CommFuncCode = IYSS_Host.CommFuncCode.CMD_WR_DREG
+        _CommExecType._CommMode(_count).CommFuncCode = IYSS_Host.CommFuncCode.SSET_RANDOM
         _CommExecType._CommMode(_count).Text = Text
 
         With _CommExecType._CommMode(_count).AdrList(0) 'デフォルト1列
@@ -829,7 +829,7 @@ Partial Public Class CommunicationForm
         ReDim Preserve _CommExecType._CommMode(_count) 'コマンド配列拡張
 
         _CommExecType._CommMode(_count).AdrList = New YSSAddin.IYSS_Host.CommList(0) {} 'CommListの要素数確保
-        _CommExecType._CommMode(_count).CommFuncCode = IYSS_Host.CommFuncCode.CMD_RD_DREG
+        _CommExecType._CommMode(_count).CommFuncCode = IYSS_Host.CommFuncCode.SGET_RANDOM
         _CommExecType._CommMode(_count).Text = Text
 
         With _CommExecType._CommMode(_count).AdrList(0) 'デフォルト1列
@@ -879,7 +879,7 @@ Partial Public Class CommunicationForm
         '全範囲データを分割イベントのデータ範囲にコピー
         Array.ConstrainedCopy(binDat, 0, SendData, 0, size)
 
-        _CommExecType._CommMode(_count).CommFuncCode = IYSS_Host.CommFuncCode.WRITE_MM
+        _CommExecType._CommMode(_count).CommFuncCode = IYSS_Host.CommFuncCode.SSET_MEMORY
         _CommExecType._CommMode(_count).Text = My.Resources.STB_DOWNLOAD_DATASHEET
         _CommExecType._CommMode(_count).MMStartAdr = &H240000
         _CommExecType._CommMode(_count).MMData = SendData
@@ -891,7 +891,7 @@ Partial Public Class CommunicationForm
         ' These 4 bytes come from the end of the whole binDat buffer, not from the end of the
         ' rounded size. They go to &H24FFFC, the last 4 bytes below &H250000.
         Array.ConstrainedCopy(binDat, binDat.Length - 4, SendData, 0, 4)
-        _CommExecType._CommMode(_count).CommFuncCode = IYSS_Host.CommFuncCode.WRITE_MM
+        _CommExecType._CommMode(_count).CommFuncCode = IYSS_Host.CommFuncCode.SSET_MEMORY
         _CommExecType._CommMode(_count).Text = My.Resources.STB_DOWNLOAD_DATASHEET
         _CommExecType._CommMode(_count).MMStartAdr = &H24FFFC
         _CommExecType._CommMode(_count).MMData = SendData

@@ -2,6 +2,7 @@ Imports VELNORIA.CompareForm.CmpTypes
 Imports VELNORIA.CompareForm.WindowType
 
 Public Class CompareForm
+    Private _mdi As MDIParent
 
 #Region "2.DataTypes"
 
@@ -153,9 +154,9 @@ Public Class CompareForm
             Case RadioButton2.Checked
                 _CmpType = Evt
             Case RadioButton3.Checked
-                If _mdi.GetProgramingType = ProgramType.TEXT_TYPE Then
+                If _mdi.GetProgramingType = ProgramType.Text Then
                     _CmpType = CmpTypes.UsrPg_Txt
-                ElseIf _mdi.GetProgramingType = ProgramType.MD_TYPE Then
+                ElseIf _mdi.GetProgramingType = ProgramType.Modules Then
                     _CmpType = CmpTypes.UsrPg_Mdl
                 End If
         End Select

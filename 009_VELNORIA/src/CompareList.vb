@@ -1,4 +1,4 @@
-Imports TELVOTORAddin.ITELDATOR
+Imports YSSAddin
 Public Class CompareList
 
     '--------------------------------------------------------------------------------

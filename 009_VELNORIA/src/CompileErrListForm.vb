@@ -35,7 +35,7 @@ Public Class CompileErrListForm
         Dim ListAdd As System.Windows.Forms.ListViewItem
         Dim CompileSourceArray() As String = Nothing
 
-        If _ProgramType = IYSS_Host.ProgramType.TextProgramType Then
+        If _ProgramType = IYSS_Host.ProgramType.Text Then
             Dim i As Integer
 
             WorkData = Host.pluginTXT.GetWorkData(False)
@@ -100,7 +100,7 @@ Public Class CompileErrListForm
         Dim strName As String = lv.FocusedItem.Text
         Dim iNo As Integer
 
-        If _ProgramType = IYSS_Host.ProgramType.TextProgramType Then
+        If _ProgramType = IYSS_Host.ProgramType.Text Then
             If IsNumeric(strName) Then
                 iNo = CInt(strName)
                 If IsNumeric(iNo) Then

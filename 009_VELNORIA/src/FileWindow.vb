@@ -2,6 +2,7 @@ Imports System.Windows.Forms
 
 Partial Public Class FileWindow
     Inherits System.Windows.Forms.Form
+    Private _mdi As MDIParent
     ''' <summary>
     ''' These indexes must match the image order in ImageList1: closed folder, open folder,
     ''' document, lock.
@@ -177,13 +178,13 @@ Partial Public Class FileWindow
                         Else
                             Select Case SplitFullPath(3)
                                 Case My.Resources.FOLDER_DATASHEET1
-                                    _mdi.ShowDataSheetForm(YSSAddin.IELLEZA.DataSheetDefaultPage.Sheet1)
+                                    _mdi.ShowDataSheetForm(YSSAddin.IELLEZA.DataSheetDefaultPage.FileInformation)
                                 Case My.Resources.FOLDER_DATASHEET2
-                                    _mdi.ShowDataSheetForm(YSSAddin.IELLEZA.DataSheetDefaultPage.Sheet2)
+                                    _mdi.ShowDataSheetForm(YSSAddin.IELLEZA.DataSheetDefaultPage.IOComment)
                                 Case My.Resources.FOLDER_DATASHEET3
-                                    _mdi.ShowDataSheetForm(YSSAddin.IELLEZA.DataSheetDefaultPage.Sheet3)
+                                    _mdi.ShowDataSheetForm(YSSAddin.IELLEZA.DataSheetDefaultPage.PParameterComment)
                                 Case My.Resources.FOLDER_DATASHEET4
-                                    _mdi.ShowDataSheetForm(YSSAddin.IELLEZA.DataSheetDefaultPage.Sheet4)
+                                    _mdi.ShowDataSheetForm(YSSAddin.IELLEZA.DataSheetDefaultPage.KParameterComment)
                             End Select
                         End If
                     Case My.Resources.FOLDER_PARAMETERSET   ' ----- パラメータセット
@@ -201,7 +202,7 @@ Partial Public Class FileWindow
                     Case My.Resources.FOLDER_TEXTPRG '          テキストプログラム
                         _mdi.ShowTextProgramForm()
                     Case My.Resources.FOLDER_MODULE
-                        _mdi.ShowModuleProgramForm(YSSAddin.ITELDATOR.ModuleWindowType.Program, "", "", 0, "")
+                        _mdi.ShowModuleProgramForm(YSSAddin.ITELDATOR.ModuleWindowType.ProgramSettingWindow, "", "", 0, "")
                     Case Else
                 End Select
         End Select
@@ -291,8 +292,8 @@ Partial Public Class FileWindow
 
                 ' Removes the program folder, added last from the folder list, unless the model is
                 ' SV2 running as an execute controller.
-                If _mdi.SystemData.Model <> YSSAddin.IYSS_Host.YS_Model.Model_SV2 Or _
-                    _mdi.SystemData.ControllerMode <> YSSAddin.IYSS_Host.ControllerModes.Execute_Controller Then
+                If _mdi.SystemData.Model <> YSSAddin.IYSS_Host.YS_Model.YS1700 Or _
+                    _mdi.SystemData.ControllerMode <> YSSAddin.IYSS_Host.ControllerModes.ProgramableMode Then
                     ' The folder loop below then never sees the program folder.
                     nd_Root.Nodes(nd_Root.Nodes.Count - 1).Remove()
                 End If
@@ -310,8 +311,8 @@ Partial Public Class FileWindow
                                             IMG_FILE, IMG_FILE)
                             ' Sheets 3 and 4 appear under the same condition that keeps the
                             ' program folder.
-                            If _mdi.SystemData.Model = YSSAddin.IYSS_Host.YS_Model.Model_SV2 And _
-                                _mdi.SystemData.ControllerMode = YSSAddin.IYSS_Host.ControllerModes.Execute_Controller Then
+                            If _mdi.SystemData.Model = YSSAddin.IYSS_Host.YS_Model.YS1700 And _
+                                _mdi.SystemData.ControllerMode = YSSAddin.IYSS_Host.ControllerModes.ProgramableMode Then
                                 ndds.Nodes.Add(My.Resources.FOLDER_DATASHEET3, _
                                                My.Resources.FOLDER_DATASHEET3, _
                                                IMG_FILE, IMG_FILE)

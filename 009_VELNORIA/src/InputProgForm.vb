@@ -1,5 +1,6 @@
 Imports VELNORIA.MDIParent
 Partial Public Class InputProgForm
+    Private _mdi As MDIParent
     ''' <summary>
     ''' Holds the name shown on load. It changes only when OK passes validation.
     ''' </summary>

@@ -1,5 +1,5 @@
 Imports System.Windows.Forms
-Imports YSSAddin.IYSS_Host
+Imports YSSAddin
 
 Public Class LocaleCheck
     Const LCID_ja As Integer = &H11
@@ -20,7 +20,7 @@ Public Class LocaleCheck
             Case LCID_ja
                 Return Language.Japanese
             Case LCID_en
-                Return Language.AlphaNumeric
+                Return Language.English
             Case LCID_zhCHS
                 Return Language.Chinese
             Case Else

@@ -245,12 +245,12 @@ Partial Public Class MDIParent
     Private Sub UpdataModifiedAllWindow(ByVal SaveType As FileType)
         If SaveType And FileType.DataSheet Then                     'DataSheetの内容が保存された
             If pluginPAR.IsDataSheetRun = True Then
-                pluginPAR.Saved(YSSAddin.IELLEZA.SavedType.DataSheet)
+                pluginPAR.Saved(YSSAddin.IELLEZA.SavedType.DataSheetForm)
             End If
         End If
         If SaveType And FileType.Parameter Then                    'ParameterDataの内容が保存された
             If pluginPAR.IsParameterRun = True Then
-                pluginPAR.Saved(YSSAddin.IELLEZA.SavedType.Parameter)
+                pluginPAR.Saved(YSSAddin.IELLEZA.SavedType.ParameterForm)
             End If
         End If
         If SaveType And FileType.EventData Then                     'EventDataの内容が保存された
@@ -305,7 +305,7 @@ Partial Public Class MDIParent
 
             Case FileType.Program
 
-                If TmpData.SystemData.Program_Type = YSSAddin.IYSS_Host.ProgramType.TextProgram Then    'テキストプログラム
+                If TmpData.SystemData.Program_Type = YSSAddin.IYSS_Host.ProgramType.Text Then    'テキストプログラム
                     AddfilePath = ZipFilePath.Substring(0, InStrRev(ZipFilePath, ".")) & "txt"
                     '保存処理
                     If SaveTextProgram(AddfilePath, clsIO, TmpData) = False Then
@@ -495,7 +495,7 @@ Partial Public Class MDIParent
     'このクラスは、コミュニケーションクラス、ユーティリティハンドラーのデリゲート関数として使用される
     '　デリゲートはデータを受信する為のもの
     Private _Comm As Communication
-    Private _CommUtil As CommUtil
+    Friend _CommUtil As CommUtil
     Private _CommForm As CommunicationForm
 
     '-------------------------------------------------------
@@ -657,15 +657,15 @@ Partial Public Class MDIParent
         returnvalue = Integer.Parse(Time)
 
         Select Case ExchangeMode
-            Case YSSAddin.IYSS_Host.TimeExchange.HourToMillisecond
+            Case YSSAddin.IYSS_Host.TimeExchange.HourToMilliseconds
                 ' The result must fit in Integer: at most 596 hours, 35791 minutes or 2147483
                 ' seconds. For example "2" in hours gives 2 * 3600000 = 7200000.
                 Return (returnvalue * 60 * 60 * 1000)
-            Case YSSAddin.IYSS_Host.TimeExchange.MinitsToMillisecond
+            Case YSSAddin.IYSS_Host.TimeExchange.MinutesToMilliseconds
                 Return (returnvalue * 60 * 1000)
-            Case YSSAddin.IYSS_Host.TimeExchange.SecondToMillisecond
+            Case YSSAddin.IYSS_Host.TimeExchange.SecondToMilliseconds
                 Return (returnvalue * 1000)
-            Case YSSAddin.IYSS_Host.TimeExchange.MillisecondToMillisecond
+            Case YSSAddin.IYSS_Host.TimeExchange.MillisecondsToMilliseconds
                 Return (returnvalue)
         End Select
         Return (0)
@@ -689,7 +689,7 @@ Partial Public Class MDIParent
     '----------------------------------------------
     ' 名称　:　IsFloat
     '----------------------------------------------
-    Public Function IsFloat(ByVal Address As Integer) As Boolean
+    Public Function IsFloat(ByVal Address As Integer) As Boolean Implements YSSAddin.IYSS_Host.IsFloat
 
         ' Before CreateCommUtil has run, every address gives False.
         If IsNothing(_CommUtil) Then

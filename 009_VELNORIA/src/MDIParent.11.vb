@@ -59,43 +59,46 @@ Partial Public Class MDIParent
             ' the C messages; otherwise the B messages are used.
             If L_isNV Then
                 Select Case PARA_VERMode
-                    Case YSSAddin.IYSS_Host.PARA_VERMode.YSPFile_Open         'Parameter Editor - [Read」
+                    Case YSSAddin.IYSS_Host.PARA_VERMode.FileOpen         'Parameter Editor - [Read」
                         msgStr = My.Resources.MSG_PARAVER_C_FILEOPEN
                         ' Templates use @PARA_VER@ for the version and @CRLF@ for a line break.
                         msgStr = Replace(Replace(msgStr, "@PARA_VER@", argPARA_VER), "@CRLF@", vbCrLf)
-                    Case YSSAddin.IYSS_Host.PARA_VERMode.YSPFile_SystemAllUpload  'All Upload
+                    Case YSSAddin.IYSS_Host.PARA_VERMode.Comm_AllUpload  'All Upload
                         msgStr = My.Resources.MSG_PARAVER_C_ALLUPLOAD
                         msgStr = Replace(Replace(msgStr, "@PARA_VER@", argPARA_VER), "@CRLF@", vbCrLf)
-                    Case YSSAddin.IYSS_Host.PARA_VERMode.CTL_YSPUpload, _
-                        YSSAddin.IYSS_Host.PARA_VERMode.YSPFile_Upload            'Compilefile   Upload
+                    Case YSSAddin.IYSS_Host.PARA_VERMode.Comm_EventUpload, _
+                        YSSAddin.IYSS_Host.PARA_VERMode.Comm_ProgramUpload, _
+                        YSSAddin.IYSS_Host.PARA_VERMode.Comm_SystemdataUpload, _
+                        YSSAddin.IYSS_Host.PARA_VERMode.Comm_ParameterUpload            'Compilefile   Upload
                         msgStr = My.Resources.MSG_PARAVER_C_UPLOAD
                         ' Upload and download messages show the fallback version, while all other
                         ' messages show the requested one.
                         msgStr = Replace(Replace(msgStr, "@PARA_VER@", UsedPARA_VER), "@CRLF@", vbCrLf)
-                    Case YSSAddin.IYSS_Host.PARA_VERMode.CTL_AllAxis_CounterInput, _
-                        YSSAddin.IYSS_Host.PARA_VERMode.CTL_AllAxis_CounterOutput, _
-                        YSSAddin.IYSS_Host.PARA_VERMode.CTL_AllAxis_MachinePosition, _
-                        YSSAddin.IYSS_Host.PARA_VERMode.CTL_AllAxis_RotateAmountRead        'MONITOR
+                    Case YSSAddin.IYSS_Host.PARA_VERMode.Comm_Tuning, _
+                        YSSAddin.IYSS_Host.PARA_VERMode.Comm_RegisterMonitor, _
+                        YSSAddin.IYSS_Host.PARA_VERMode.Comm_BlockMonitor, _
+                        YSSAddin.IYSS_Host.PARA_VERMode.Comm_ModuleMonitor        'MONITOR
                         msgStr = My.Resources.MSG_PARAVER_C_MONITOR
                         msgStr = Replace(Replace(msgStr, "@PARA_VER@", argPARA_VER), "@CRLF@", vbCrLf)
-                    Case YSSAddin.IYSS_Host.PARA_VERMode.CTL_CmpWrite, _
-                        YSSAddin.IYSS_Host.PARA_VERMode.CTL_FirmwareWrite, _
-                        YSSAddin.IYSS_Host.PARA_VERMode.CTL_WriteCompileFile    'Compilefile   Download
+                    Case YSSAddin.IYSS_Host.PARA_VERMode.Comm_AllDownload, _
+                        YSSAddin.IYSS_Host.PARA_VERMode.Comm_ParameterDownload, _
+                        YSSAddin.IYSS_Host.PARA_VERMode.Comm_EventDownload, _
+                        YSSAddin.IYSS_Host.PARA_VERMode.Comm_ProgramDownload    'Compilefile   Download
                         msgStr = My.Resources.MSG_PARAVER_C_DOWNLOAD
                         msgStr = Replace(Replace(msgStr, "@PARA_VER@", UsedPARA_VER), "@CRLF@", vbCrLf)
-                    Case YSSAddin.IYSS_Host.PARA_VERMode.YSPFile_SystemWindow '「System→YSP→Open in SystemWindow」から呼び出し
+                    Case YSSAddin.IYSS_Host.PARA_VERMode.SystemDataWindow '「System→YSP→Open in SystemWindow」から呼び出し
                         msgStr = My.Resources.MSG_PARAVER_C_SYSTEMWINDOW
                         msgStr = Replace(Replace(msgStr, "@PARA_VER@", argPARA_VER), "@CRLF@", vbCrLf)
                     ' Delete and Change_PrjMode_Source return True with no prompt, even though the
                     ' version was not found.
-                    Case YSSAddin.IYSS_Host.PARA_VERMode.CTL_CmpFileDelete,
-                        YSSAddin.IYSS_Host.PARA_VERMode.CTL_FirmwareFileDelete, _
-                        YSSAddin.IYSS_Host.PARA_VERMode.Change_PrjMode_Source
+                    Case YSSAddin.IYSS_Host.PARA_VERMode.Comm_MockEvent,
+                        YSSAddin.IYSS_Host.PARA_VERMode.Comm_InitYS1000, _
+                        YSSAddin.IYSS_Host.PARA_VERMode.Comm_MultiMonitor
                         'チェックしない
                         Return True
-                    Case YSSAddin.IYSS_Host.PARA_VERMode.OneForm_SHFLIST, _
-                        YSSAddin.IYSS_Host.PARA_VERMode.OneForm_PRMLIST, _
-                        YSSAddin.IYSS_Host.PARA_VERMode.OneForm_AXSLIST
+                    Case YSSAddin.IYSS_Host.PARA_VERMode.Comm_CheckStart, _
+                        YSSAddin.IYSS_Host.PARA_VERMode.Comm_CheckDownload, _
+                        YSSAddin.IYSS_Host.PARA_VERMode.Comm_CheckUpload
                         'チェック
                         msgStr = My.Resources.MSG_PARAVER_C_CHECK
                         msgStr = Replace(Replace(msgStr, "@PARA_VER@", argPARA_VER), "@CRLF@", vbCrLf)
@@ -106,38 +109,41 @@ Partial Public Class MDIParent
             Else
 
                 Select Case PARA_VERMode
-                    Case YSSAddin.IYSS_Host.PARA_VERMode.YSPFile_Open         'Parameter Editor - [Read」
+                    Case YSSAddin.IYSS_Host.PARA_VERMode.FileOpen         'Parameter Editor - [Read」
                         msgStr = My.Resources.MSG_PARAVER_B_FILEOPEN
                         msgStr = Replace(Replace(msgStr, "@PARA_VER@", argPARA_VER), "@CRLF@", vbCrLf)
-                    Case YSSAddin.IYSS_Host.PARA_VERMode.YSPFile_SystemAllUpload   'All Upload
+                    Case YSSAddin.IYSS_Host.PARA_VERMode.Comm_AllUpload   'All Upload
                         msgStr = My.Resources.MSG_PARAVER_B_ALLUPLOAD
                         msgStr = Replace(Replace(msgStr, "@PARA_VER@", argPARA_VER), "@CRLF@", vbCrLf)
-                    Case YSSAddin.IYSS_Host.PARA_VERMode.CTL_YSPUpload, _
-                        YSSAddin.IYSS_Host.PARA_VERMode.YSPFile_Upload            'Compilefile   Upload
+                    Case YSSAddin.IYSS_Host.PARA_VERMode.Comm_EventUpload, _
+                        YSSAddin.IYSS_Host.PARA_VERMode.Comm_ProgramUpload, _
+                        YSSAddin.IYSS_Host.PARA_VERMode.Comm_SystemdataUpload, _
+                        YSSAddin.IYSS_Host.PARA_VERMode.Comm_ParameterUpload            'Compilefile   Upload
                         msgStr = My.Resources.MSG_PARAVER_B_UPLOAD
                         msgStr = Replace(Replace(msgStr, "@PARA_VER@", UsedPARA_VER), "@CRLF@", vbCrLf)
-                    Case YSSAddin.IYSS_Host.PARA_VERMode.CTL_AllAxis_CounterInput, _
-                        YSSAddin.IYSS_Host.PARA_VERMode.CTL_AllAxis_CounterOutput, _
-                        YSSAddin.IYSS_Host.PARA_VERMode.CTL_AllAxis_MachinePosition, _
-                        YSSAddin.IYSS_Host.PARA_VERMode.CTL_AllAxis_RotateAmountRead         'MONITOR
+                    Case YSSAddin.IYSS_Host.PARA_VERMode.Comm_Tuning, _
+                        YSSAddin.IYSS_Host.PARA_VERMode.Comm_RegisterMonitor, _
+                        YSSAddin.IYSS_Host.PARA_VERMode.Comm_BlockMonitor, _
+                        YSSAddin.IYSS_Host.PARA_VERMode.Comm_ModuleMonitor         'MONITOR
                         msgStr = My.Resources.MSG_PARAVER_B_MONITOR
                         msgStr = Replace(Replace(msgStr, "@PARA_VER@", argPARA_VER), "@CRLF@", vbCrLf)
-                    Case YSSAddin.IYSS_Host.PARA_VERMode.CTL_CmpWrite, _
-                        YSSAddin.IYSS_Host.PARA_VERMode.CTL_FirmwareWrite, _
-                        YSSAddin.IYSS_Host.PARA_VERMode.CTL_WriteCompileFile           'Compilefile   Download
+                    Case YSSAddin.IYSS_Host.PARA_VERMode.Comm_AllDownload, _
+                        YSSAddin.IYSS_Host.PARA_VERMode.Comm_ParameterDownload, _
+                        YSSAddin.IYSS_Host.PARA_VERMode.Comm_EventDownload, _
+                        YSSAddin.IYSS_Host.PARA_VERMode.Comm_ProgramDownload           'Compilefile   Download
                         msgStr = My.Resources.MSG_PARAVER_B_DOWNLOAD
                         msgStr = Replace(Replace(msgStr, "@PARA_VER@", UsedPARA_VER), "@CRLF@", vbCrLf)
-                    Case YSSAddin.IYSS_Host.PARA_VERMode.YSPFile_SystemWindow   '「System→YSP→Open in SystemWindow」から呼び出し
+                    Case YSSAddin.IYSS_Host.PARA_VERMode.SystemDataWindow   '「System→YSP→Open in SystemWindow」から呼び出し
                         msgStr = My.Resources.MSG_PARAVER_B_SYSTEMWINDOW
                         msgStr = Replace(Replace(msgStr, "@PARA_VER@", argPARA_VER), "@CRLF@", vbCrLf)
-                    Case YSSAddin.IYSS_Host.PARA_VERMode.CTL_CmpFileDelete,
-                        YSSAddin.IYSS_Host.PARA_VERMode.CTL_FirmwareFileDelete, _
-                        YSSAddin.IYSS_Host.PARA_VERMode.Change_PrjMode_Source
+                    Case YSSAddin.IYSS_Host.PARA_VERMode.Comm_MockEvent,
+                        YSSAddin.IYSS_Host.PARA_VERMode.Comm_InitYS1000, _
+                        YSSAddin.IYSS_Host.PARA_VERMode.Comm_MultiMonitor
                         'チェックしない
                         Return True
-                    Case YSSAddin.IYSS_Host.PARA_VERMode.OneForm_SHFLIST, _
-                        YSSAddin.IYSS_Host.PARA_VERMode.OneForm_PRMLIST, _
-                        YSSAddin.IYSS_Host.PARA_VERMode.OneForm_AXSLIST
+                    Case YSSAddin.IYSS_Host.PARA_VERMode.Comm_CheckStart, _
+                        YSSAddin.IYSS_Host.PARA_VERMode.Comm_CheckDownload, _
+                        YSSAddin.IYSS_Host.PARA_VERMode.Comm_CheckUpload
                         'チェック
                         msgStr = My.Resources.MSG_PARAVER_B_CHECK
                         msgStr = Replace(Replace(msgStr, "@PARA_VER@", argPARA_VER), "@CRLF@", vbCrLf)
@@ -155,15 +161,16 @@ Partial Public Class MDIParent
             Else                            '中断
                 ' For these three file modes, No replaces both the requested and the used version
                 ' with the latest installed one.
-                If PARA_VERMode = YSSAddin.IYSS_Host.PARA_VERMode.YSPFile_Open Or _
-                PARA_VERMode = YSSAddin.IYSS_Host.PARA_VERMode.YSPFile_SystemAllUpload Or _
-                PARA_VERMode = YSSAddin.IYSS_Host.PARA_VERMode.YSPFile_SystemWindow Then
+                If PARA_VERMode = YSSAddin.IYSS_Host.PARA_VERMode.FileOpen Or _
+                PARA_VERMode = YSSAddin.IYSS_Host.PARA_VERMode.Comm_AllUpload Or _
+                PARA_VERMode = YSSAddin.IYSS_Host.PARA_VERMode.SystemDataWindow Then
                     UsedPARA_VER = argPARA_VER_old
                     argPARA_VER = argPARA_VER_old
                 End If
-                If PARA_VERMode = YSSAddin.IYSS_Host.PARA_VERMode.CTL_CmpWrite Or _
-                PARA_VERMode = YSSAddin.IYSS_Host.PARA_VERMode.CTL_FirmwareWrite Or _
-                PARA_VERMode = YSSAddin.IYSS_Host.PARA_VERMode.CTL_WriteCompileFile Then
+                If PARA_VERMode = YSSAddin.IYSS_Host.PARA_VERMode.Comm_AllDownload Or _
+                PARA_VERMode = YSSAddin.IYSS_Host.PARA_VERMode.Comm_ParameterDownload Or _
+                PARA_VERMode = YSSAddin.IYSS_Host.PARA_VERMode.Comm_EventDownload Or _
+                PARA_VERMode = YSSAddin.IYSS_Host.PARA_VERMode.Comm_ProgramDownload Then
 
                     ' Controller write modes leave the version unchanged and set the comm form's
                     ' Download_D_CheckA flag instead.
@@ -195,33 +202,36 @@ Partial Public Class MDIParent
 
         '存在チェック
         Select Case PARA_VERMode
-            Case YSSAddin.IYSS_Host.PARA_VERMode.YSPFile_Open _
-            , YSSAddin.IYSS_Host.PARA_VERMode.YSPFile_SystemWindow _
-            , YSSAddin.IYSS_Host.PARA_VERMode.YSPFile_SystemAllUpload _
-            , YSSAddin.IYSS_Host.PARA_VERMode.CTL_AllAxis_CounterInput _
-            , YSSAddin.IYSS_Host.PARA_VERMode.CTL_AllAxis_CounterOutput _
-            , YSSAddin.IYSS_Host.PARA_VERMode.CTL_AllAxis_MachinePosition _
-            , YSSAddin.IYSS_Host.PARA_VERMode.CTL_AllAxis_RotateAmountRead _
-            , YSSAddin.IYSS_Host.PARA_VERMode.Change_PrjMode_Source _
+            Case YSSAddin.IYSS_Host.PARA_VERMode.FileOpen _
+            , YSSAddin.IYSS_Host.PARA_VERMode.SystemDataWindow _
+            , YSSAddin.IYSS_Host.PARA_VERMode.Comm_AllUpload _
+            , YSSAddin.IYSS_Host.PARA_VERMode.Comm_Tuning _
+            , YSSAddin.IYSS_Host.PARA_VERMode.Comm_RegisterMonitor _
+            , YSSAddin.IYSS_Host.PARA_VERMode.Comm_BlockMonitor _
+            , YSSAddin.IYSS_Host.PARA_VERMode.Comm_ModuleMonitor _
+            , YSSAddin.IYSS_Host.PARA_VERMode.Comm_MultiMonitor _
             , YSSAddin.IYSS_Host.PARA_VERMode.YSPFile_Close _
             , YSSAddin.IYSS_Host.PARA_VERMode.FirmwareFile_ChangeReadOnly _
-            , YSSAddin.IYSS_Host.PARA_VERMode.OneForm_SHFLIST _
-            , YSSAddin.IYSS_Host.PARA_VERMode.OneForm_PRMLIST _
-            , YSSAddin.IYSS_Host.PARA_VERMode.OneForm_AXSLIST
-                ' Within this group only YSPFile_Open and YSPFile_SystemWindow keep Write.
-                If PARA_VERMode <> YSSAddin.IYSS_Host.PARA_VERMode.YSPFile_Open And _
-                PARA_VERMode <> YSSAddin.IYSS_Host.PARA_VERMode.YSPFile_SystemWindow Then
+            , YSSAddin.IYSS_Host.PARA_VERMode.Comm_CheckStart _
+            , YSSAddin.IYSS_Host.PARA_VERMode.Comm_CheckDownload _
+            , YSSAddin.IYSS_Host.PARA_VERMode.Comm_CheckUpload
+                ' Within this group only FileOpen and SystemDataWindow keep Write.
+                If PARA_VERMode <> YSSAddin.IYSS_Host.PARA_VERMode.FileOpen And _
+                PARA_VERMode <> YSSAddin.IYSS_Host.PARA_VERMode.SystemDataWindow Then
                     '1個以上開いている場合書き込み禁止
                     CommMode = YSSAddin.IYSS_Host.VerMode.Read
                 End If
                 If pluginYSP.ExistPARA_VER(argPARA_VER) = False Then Return False
-            Case YSSAddin.IYSS_Host.PARA_VERMode.CTL_YSPUpload _
-            , YSSAddin.IYSS_Host.PARA_VERMode.YSPFile_Upload _
-            , YSSAddin.IYSS_Host.PARA_VERMode.CTL_WriteCompileFile _
-            , YSSAddin.IYSS_Host.PARA_VERMode.CTL_CmpWrite _
-            , YSSAddin.IYSS_Host.PARA_VERMode.CTL_FirmwareWrite _
-            , YSSAddin.IYSS_Host.PARA_VERMode.CTL_CmpFileDelete _
-            , YSSAddin.IYSS_Host.PARA_VERMode.CTL_FirmwareFileDelete
+            Case YSSAddin.IYSS_Host.PARA_VERMode.Comm_EventUpload _
+            , YSSAddin.IYSS_Host.PARA_VERMode.Comm_ParameterUpload _
+            , YSSAddin.IYSS_Host.PARA_VERMode.Comm_ProgramUpload _
+            , YSSAddin.IYSS_Host.PARA_VERMode.Comm_SystemdataUpload _
+            , YSSAddin.IYSS_Host.PARA_VERMode.Comm_EventDownload _
+            , YSSAddin.IYSS_Host.PARA_VERMode.Comm_ProgramDownload _
+            , YSSAddin.IYSS_Host.PARA_VERMode.Comm_AllDownload _
+            , YSSAddin.IYSS_Host.PARA_VERMode.Comm_ParameterDownload _
+            , YSSAddin.IYSS_Host.PARA_VERMode.Comm_MockEvent _
+            , YSSAddin.IYSS_Host.PARA_VERMode.Comm_InitYS1000
                 '同じVer.の制御に書込み
                 CommMode = YSSAddin.IYSS_Host.VerMode.None
                 ' Controller modes accept only an exact, case-sensitive match with the version the
@@ -270,8 +280,8 @@ Partial Public Class MDIParent
 
         Select Case COMP_VERMode
             Case YSSAddin.IYSS_Host.COMP_VERMode.SysDownload, _
-                YSSAddin.IYSS_Host.COMP_VERMode.SysDownloadAll, _
-                YSSAddin.IYSS_Host.COMP_VERMode.SysDownload_block
+                YSSAddin.IYSS_Host.COMP_VERMode.Comm_AllDownload, _
+                YSSAddin.IYSS_Host.COMP_VERMode.Comm_ProgramDownload
                 ' In the three download modes the caller's model, controller mode and version are
                 ' replaced from SystemData, so the compile and MOD paths are resolved for the
                 ' version the system uses. argModel and argCtrlMode are ByVal, so only argCOMPVER
@@ -285,11 +295,11 @@ Partial Public Class MDIParent
 
         ' Only the YS1000 model in YS1000 controller mode is checked. Any other pair returns True,
         ' and in the download modes argCOMPVER then still holds SystemData.USE_COMP_VER.
-        If argModel = YSSAddin.IYSS_Host.YS_Model.YS1000 And argCtrlMode = YSSAddin.IYSS_Host.ControllerModes.YS1000 Then
+        If argModel = YSSAddin.IYSS_Host.YS_Model.YS1000 And argCtrlMode = YSSAddin.IYSS_Host.ControllerModes.ProgramableMode Then
             '制御 ＆ YS-1000
             '存在するVer.とV_REFが異なるVer.を使用る時
-            Dim Path_COMP_MODE As String = GetCompilePath(YSSAddin.IYSS_Host.GetFile.GetCompileFile, argCOMPVER, argCOMPVER_old, False)
-            Path_MOD = GetCompilePath(YSSAddin.IYSS_Host.GetFile.GetMODFile, argCOMPVER, argCOMPVER_old, False)
+            Dim Path_COMP_MODE As String = GetCompilePath(YSSAddin.IYSS_Host.GetFile.CompFile, argCOMPVER, argCOMPVER_old, False)
+            Path_MOD = GetCompilePath(YSSAddin.IYSS_Host.GetFile.ModPFile, argCOMPVER, argCOMPVER_old, False)
             ' Once the paths are resolved with the system version, the existence check in download
             ' modes runs on the caller's original version again.
             If ForcedProcessing = True Then argCOMPVER = arg_COMPVER_last   'バックアップからの強制書込みの場合
@@ -306,7 +316,7 @@ Partial Public Class MDIParent
                 'COMP_VER_isNV = 採用する上院Ver.あり
                 If Not COMP_VERMode = YSSAddin.IYSS_Host.COMP_VERMode.SysDownload Then
                     'Download時のマイナーVerは参照しない時
-                    Path_Mod = GetCompilePath(YSSAddin.IYSS_Host.GetFile.GetMODFile, "", argCOMPVER_old, True)
+                    Path_Mod = GetCompilePath(YSSAddin.IYSS_Host.GetFile.ModPFile, "", argCOMPVER_old, True)
 
                 End If
 
@@ -347,35 +357,35 @@ Partial Public Class MDIParent
                     'メッセージ表示判断
                     'COMP_VER_isNV = 採用する上位Ver.あり
                     Select Case COMP_VERMode
-                        ' YSPFile_Open adopts argCOMPVER_old without a prompt in both branches,
+                        ' FileOpen adopts argCOMPVER_old without a prompt in both branches,
                         ' returning it through argCOMPVER and both used-version outputs.
-                        Case YSSAddin.IYSS_Host.COMP_VERMode.YSPFile_Open
+                        Case YSSAddin.IYSS_Host.COMP_VERMode.FileOpen
                             argUSED_COMPVER = argCOMPVER_old
                             argUSED_MODVER = argCOMPVER_old
 
                             argCOMPVER = argCOMPVER_old
                             Return True
                         ' In this branch these modes return True without changing argCOMPVER.
-                        ' YSPFile_Upload adopts the found version only in the other branch.
-                        Case YSSAddin.IYSS_Host.COMP_VERMode.YSPFile_Upload, _
+                        ' Comm_AllUpload adopts the found version only in the other branch.
+                        Case YSSAddin.IYSS_Host.COMP_VERMode.Comm_AllUpload, _
                             YSSAddin.IYSS_Host.COMP_VERMode.SysDownload, _
                             YSSAddin.IYSS_Host.COMP_VERMode.FirmwareFile_Upload
                             '全てのコンパイルファイルのフルパスが取得可能の場合 (最上位以外)
                             'チェックのみ（メッセージなし）
                             Return True
-                        Case YSSAddin.IYSS_Host.COMP_VERMode.CTL_WriteCompileFile
+                        Case YSSAddin.IYSS_Host.COMP_VERMode.Comm_ProgramUpload
                             msgStr = My.Resources.MSG_COMPVER_C_SYSUPLOAD
                             msgStr = msgStr.Replace("@COMP_VER@", argCOMPVER)
                             msgStr = msgStr.Replace("@CRLF@", vbCrLf)
-                        Case YSSAddin.IYSS_Host.COMP_VERMode.YSPFile_SystemWindow           'System Windows
+                        Case YSSAddin.IYSS_Host.COMP_VERMode.SystemDataWindow           'System Windows
                             '「COMP_VER：<argCOMPVER>」がみつかりません.<CrLf>「現在選択されているVer.」を使用したい場合<CrLf>「←ボタン」を押してください.
                             msgStr = My.Resources.MSG_COMPVER_C_SYSWINDOW
                             msgStr = Replace(Replace(msgStr, "@COMP_VER@", argCOMPVER), "@CRLF@", vbCrLf)
                         ' A higher version is accepted here without a prompt, but
                         ' Download_D_CheckC is set on the comm form. When the version is not
                         ' higher, these modes return True without the flag.
-                        Case YSSAddin.IYSS_Host.COMP_VERMode.SysDownloadAll, _
-                        YSSAddin.IYSS_Host.COMP_VERMode.SysDownload_block
+                        Case YSSAddin.IYSS_Host.COMP_VERMode.Comm_AllDownload, _
+                        YSSAddin.IYSS_Host.COMP_VERMode.Comm_ProgramDownload
                             '説明：System/Ver.Up or All Upload でのコンパイルファイルのチェック
                             _CommForm.Download_D_CheckC = True
 
@@ -388,26 +398,26 @@ Partial Public Class MDIParent
                 Else
                     '下位VerのCOMPファイルはない場合
                     Select Case COMP_VERMode
-                        Case YSSAddin.IYSS_Host.COMP_VERMode.YSPFile_Open
+                        Case YSSAddin.IYSS_Host.COMP_VERMode.FileOpen
                             argUSED_COMPVER = argCOMPVER_old
                             argUSED_MODVER = argCOMPVER_old
 
                             argCOMPVER = argCOMPVER_old
                             Return True
-                        Case YSSAddin.IYSS_Host.COMP_VERMode.CTL_WriteCompileFile      'Comp file download
+                        Case YSSAddin.IYSS_Host.COMP_VERMode.Comm_ProgramUpload      'Comp file download
                             msgStr = My.Resources.MSG_COMPVER_B_SYSUPLOAD
                             msgStr = Replace(Replace(msgStr, "@COMP_VER@", argCOMPVER), "@CRLF@", vbCrLf)
-                        Case YSSAddin.IYSS_Host.COMP_VERMode.SysDownloadAll, _
-                             YSSAddin.IYSS_Host.COMP_VERMode.SysDownload_block
+                        Case YSSAddin.IYSS_Host.COMP_VERMode.Comm_AllDownload, _
+                             YSSAddin.IYSS_Host.COMP_VERMode.Comm_ProgramDownload
                             '説明：System/Ver.Up or All Upload でのコンパイルファイルのチェック
                             Return True
-                        Case YSSAddin.IYSS_Host.COMP_VERMode.YSPFile_Upload
+                        Case YSSAddin.IYSS_Host.COMP_VERMode.Comm_AllUpload
                             argUSED_COMPVER = argCOMPVER_old
                             argUSED_MODVER = argCOMPVER_old
 
                             argCOMPVER = argCOMPVER_old
                             Return True
-                        Case YSSAddin.IYSS_Host.COMP_VERMode.YSPFile_SystemWindow           'System Windows
+                        Case YSSAddin.IYSS_Host.COMP_VERMode.SystemDataWindow           'System Windows
                             msgStr = My.Resources.MSG_COMPVER_B_SYSWINDOW
                             msgStr = Replace(Replace(msgStr, "@COMP_VER@", argCOMPVER), "@CRLF@", vbCrLf)
                         Case Else
@@ -415,7 +425,7 @@ Partial Public Class MDIParent
                             Return True
                     End Select
                 End If
-                ' Only CTL_WriteCompileFile and YSPFile_SystemWindow reach this prompt, because
+                ' Only Comm_ProgramUpload and SystemDataWindow reach this prompt, because
                 ' every other mode returned above. Yes restores the caller's version and returns
                 ' False.
                 If MsgBox(msgStr, MsgBoxStyle.YesNo Or MsgBoxStyle.Information, Nothing) = MsgBoxResult.Yes Then  'DialogResult.Yes時：保存したVer.Ver.を使用して「System/Upload」
@@ -423,10 +433,10 @@ Partial Public Class MDIParent
                     Return False
                 Else
                     '「最上Ver.」を使用してダウンロードしてくれる場合もあるため、「最上Ver」を使用するようにする
-                    If COMP_VERMode = YSSAddin.IYSS_Host.COMP_VERMode.YSPFile_Open Or _
-                    COMP_VERMode = YSSAddin.IYSS_Host.COMP_VERMode.YSPFile_Upload Or _
-                    COMP_VERMode = YSSAddin.IYSS_Host.COMP_VERMode.YSPFile_SystemWindow Or _
-                    COMP_VERMode = YSSAddin.IYSS_Host.COMP_VERMode.CTL_WriteCompileFile Then
+                    If COMP_VERMode = YSSAddin.IYSS_Host.COMP_VERMode.FileOpen Or _
+                    COMP_VERMode = YSSAddin.IYSS_Host.COMP_VERMode.Comm_AllUpload Or _
+                    COMP_VERMode = YSSAddin.IYSS_Host.COMP_VERMode.SystemDataWindow Or _
+                    COMP_VERMode = YSSAddin.IYSS_Host.COMP_VERMode.Comm_ProgramUpload Then
                         argUSED_COMPVER = argCOMPVER_old
                         argUSED_MODVER = argCOMPVER_old
 
@@ -434,8 +444,8 @@ Partial Public Class MDIParent
                     Else
                         argCOMPVER = arg_COMPVER_start  '変更を上書きしてしまうため，戻す
                     End If
-                    If (COMP_VERMode = YSSAddin.IYSS_Host.COMP_VERMode.SysDownloadAll Or _
-                       COMP_VERMode = YSSAddin.IYSS_Host.COMP_VERMode.SysDownload_block) And COMP_VERMode_isNV Then
+                    If (COMP_VERMode = YSSAddin.IYSS_Host.COMP_VERMode.Comm_AllDownload Or _
+                       COMP_VERMode = YSSAddin.IYSS_Host.COMP_VERMode.Comm_ProgramDownload) And COMP_VERMode_isNV Then
                         _CommForm.Download_D_CheckC = True
 'System/Ver.Up or All Upload でのコンパイルファイルのチェック時にVer.はあるが
 '使用しない場合は、一度アップローダーを起動して，対象となるコンパイルファイルを手動でアップロードする必要があるため
@@ -464,13 +474,13 @@ Partial Public Class MDIParent
 
         '存在チェック 
         Select Case COMP_VERMode
-            Case YSSAddin.IYSS_Host.COMP_VERMode.YSPFile_Open _
-            , YSSAddin.IYSS_Host.COMP_VERMode.YSPFile_SystemWindow _
-            , YSSAddin.IYSS_Host.COMP_VERMode.YSPFile_Upload _
+            Case YSSAddin.IYSS_Host.COMP_VERMode.FileOpen _
+            , YSSAddin.IYSS_Host.COMP_VERMode.SystemDataWindow _
+            , YSSAddin.IYSS_Host.COMP_VERMode.Comm_AllUpload _
             , YSSAddin.IYSS_Host.COMP_VERMode.FirmwareFile_Upload _
-            , YSSAddin.IYSS_Host.COMP_VERMode.CTL_WriteCompileFile
-                If COMP_VERMode <> YSSAddin.IYSS_Host.COMP_VERMode.YSPFile_Open And _
-                COMP_VERMode <> YSSAddin.IYSS_Host.COMP_VERMode.YSPFile_SystemWindow Then
+            , YSSAddin.IYSS_Host.COMP_VERMode.Comm_ProgramUpload
+                If COMP_VERMode <> YSSAddin.IYSS_Host.COMP_VERMode.FileOpen And _
+                COMP_VERMode <> YSSAddin.IYSS_Host.COMP_VERMode.SystemDataWindow Then
                     '1個以上開いている場合書き込み禁止
                     CommMode = YSSAddin.IYSS_Host.VerMode.Read
                 End If
@@ -478,8 +488,8 @@ Partial Public Class MDIParent
                 ' were resolved. The ver argument is never assigned here.
                 If Path_COMP = "" Or Path_MOD = "" Then Return False
             Case YSSAddin.IYSS_Host.COMP_VERMode.SysDownload _
-            , YSSAddin.IYSS_Host.COMP_VERMode.SysDownloadAll _
-            , YSSAddin.IYSS_Host.COMP_VERMode.SysDownload_block
+            , YSSAddin.IYSS_Host.COMP_VERMode.Comm_AllDownload _
+            , YSSAddin.IYSS_Host.COMP_VERMode.Comm_ProgramDownload
                 '同じVer.の制御にDownload
                 CommMode = YSSAddin.IYSS_Host.VerMode.None
                 ' Download modes accept only an exact, case-sensitive match with the system's
@@ -509,21 +519,21 @@ Partial Public Class MDIParent
         OSLCID = My.Computer.Info.InstalledUICulture.LCID
 
         ' Modes not listed here return True without any check.
-        If CmdMode = YSSAddin.IYSS_Host.COMP_VERMode.YSPFile_Open Or _
-           CmdMode = YSSAddin.IYSS_Host.COMP_VERMode.CompileFile_Compare Or _
-           CmdMode = YSSAddin.IYSS_Host.COMP_VERMode.YSPFile_Upload Or _
+        If CmdMode = YSSAddin.IYSS_Host.COMP_VERMode.FileOpen Or _
+           CmdMode = YSSAddin.IYSS_Host.COMP_VERMode.FileCompare Or _
+           CmdMode = YSSAddin.IYSS_Host.COMP_VERMode.Comm_AllUpload Or _
            CmdMode = YSSAddin.IYSS_Host.COMP_VERMode.SysDownload Or _
-           CmdMode = YSSAddin.IYSS_Host.COMP_VERMode.CTL_WriteCompileFile Or _
-           CmdMode = YSSAddin.IYSS_Host.COMP_VERMode.CComp_Compare Or _
+           CmdMode = YSSAddin.IYSS_Host.COMP_VERMode.Comm_ProgramUpload Or _
+           CmdMode = YSSAddin.IYSS_Host.COMP_VERMode.Comm_Compare Or _
            CmdMode = YSSAddin.IYSS_Host.COMP_VERMode.NCD_CompileFile Or _
            CmdMode = YSSAddin.IYSS_Host.COMP_VERMode.FirmwareFile_Upload Or _
-           CmdMode = YSSAddin.IYSS_Host.COMP_VERMode.Firmware_Compare Or _
-           CmdMode = YSSAddin.IYSS_Host.COMP_VERMode.AutoChangeDownloadCheck Then
+           CmdMode = YSSAddin.IYSS_Host.COMP_VERMode.Comm_CheckStart Or _
+           CmdMode = YSSAddin.IYSS_Host.COMP_VERMode.Comm_CheckDownload Then
 
             '使用するファイルのCultureNameに「0」が指定されている場合はチェックしない
-            If (CmdMode = YSSAddin.IYSS_Host.COMP_VERMode.Firmware_Compare Or _
-                CmdMode = YSSAddin.IYSS_Host.COMP_VERMode.CChangeCOMP_VER Or _
-                CmdMode = YSSAddin.IYSS_Host.COMP_VERMode.AutoChangeDownloadCheck) Then
+            If (CmdMode = YSSAddin.IYSS_Host.COMP_VERMode.Comm_CheckStart Or _
+                CmdMode = YSSAddin.IYSS_Host.COMP_VERMode.Comm_CheckUpload Or _
+                CmdMode = YSSAddin.IYSS_Host.COMP_VERMode.Comm_CheckDownload) Then
                 ' For Firmware_Compare and AutoChangeDownloadCheck only -1 skips the check, so an
                 ' LCID of 0 still goes on to the comparison. For the other modes 0 skips it.
                 If argLCID = -1 Then
@@ -539,24 +549,24 @@ Partial Public Class MDIParent
             ' Every mode that passes the outer check has a case here, so msgstr is never left
             ' empty.
             Select Case CmdMode
-                Case YSSAddin.IYSS_Host.COMP_VERMode.YSPFile_Open   'OPEN
+                Case YSSAddin.IYSS_Host.COMP_VERMode.FileOpen   'OPEN
                     msgstr = My.Resources.MSG_LCID_A_FILEOPEN
                     msgstr = Replace(msgstr, "@CRLF@", vbCrLf)
-                Case YSSAddin.IYSS_Host.COMP_VERMode.CompileFile_Compare
+                Case YSSAddin.IYSS_Host.COMP_VERMode.FileCompare
                     msgstr = My.Resources.MSG_LCID_A_FILECOMPARE
                     msgstr = Replace(msgstr, "@CRLF@", vbCrLf)
-                Case YSSAddin.IYSS_Host.COMP_VERMode.YSPFile_Upload, _
+                Case YSSAddin.IYSS_Host.COMP_VERMode.Comm_AllUpload, _
                     YSSAddin.IYSS_Host.COMP_VERMode.SysDownload, _
                     YSSAddin.IYSS_Host.COMP_VERMode.FirmwareFile_Upload, _
-                    YSSAddin.IYSS_Host.COMP_VERMode.CTL_WriteCompileFile, _
+                    YSSAddin.IYSS_Host.COMP_VERMode.Comm_ProgramUpload, _
                      YSSAddin.IYSS_Host.COMP_VERMode.NCD_CompileFile
                     msgstr = My.Resources.MSG_LCID_A_UPLOAD
                     msgstr = Replace(msgstr, "@CRLF@", vbCrLf)
-                Case YSSAddin.IYSS_Host.COMP_VERMode.CComp_Compare
+                Case YSSAddin.IYSS_Host.COMP_VERMode.Comm_Compare
                     msgstr = My.Resources.MSG_LCID_A_COMMCOMPARE
                     msgstr = Replace(msgstr, "@CRLF@", vbCrLf)
-                Case YSSAddin.IYSS_Host.COMP_VERMode.Firmware_Compare, _
-                     YSSAddin.IYSS_Host.COMP_VERMode.AutoChangeDownloadCheck
+                Case YSSAddin.IYSS_Host.COMP_VERMode.Comm_CheckStart, _
+                     YSSAddin.IYSS_Host.COMP_VERMode.Comm_CheckDownload
                     msgstr = My.Resources.MSG_LCID_A_CHECK
                     msgstr = Replace(msgstr, "@CRLF@", vbCrLf)
             End Select

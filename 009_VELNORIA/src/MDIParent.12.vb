@@ -3,7 +3,6 @@ Imports System.Xml
 Imports System.Xml.Serialization
 Imports System.Text
 Imports System.Text.Encoding
-Imports YSSAddin.myBITCONVERTER
 
 Partial Public Class MDIParent
     Inherits System.Windows.Forms.Form
@@ -23,9 +22,9 @@ Partial Public Class MDIParent
         Dim strSearchName As String = ""
 
         ' Any other mode leaves the pattern empty.
-        If GetFileMode = YSSAddin.IYSS_Host.GetFile.YSS_CMD Then
+        If GetFileMode = YSSAddin.IYSS_Host.GetFile.CompFile Then
             strSearchName = "YSS_CMD*.xml"
-        ElseIf GetFileMode = YSSAddin.IYSS_Host.GetFile.TELDATOR Then
+        ElseIf GetFileMode = YSSAddin.IYSS_Host.GetFile.ModPFile Then
             strSearchName = "TELDATOR*.xml"
         End If
 
@@ -126,7 +125,7 @@ Partial Public Class MDIParent
         If Not IsNothing(Me._CommForm) Then
             Me._CommForm.Activate()
         Else
-            StartTimer_ShowCommForm(Communication.frmCommFormOopenType.ShowCommTerminal)
+            StartTimer_ShowCommForm(YSSAddin.IYSS_Host.CommunicationFormOopenType.MockEventAfter)
         End If
     End Sub
 
@@ -167,7 +166,7 @@ Partial Public Class MDIParent
         ' Clearing the cached reference makes the next Show create a new window.
         Select Case WindowType
 
-            Case YSSAddin.IYSS_Host.TypeSubWindow.Filelist
+            Case YSSAddin.IYSS_Host.TypeSubWindow.FileWindow
                 Me._filewindow = Nothing
 
             Case YSSAddin.IYSS_Host.TypeSubWindow.RegisterWindow
@@ -189,7 +188,7 @@ Partial Public Class MDIParent
             'ウィンドウを開く
             Select Case WindowType
 
-                Case YSSAddin.IYSS_Host.TypeSubWindow.Filelist
+                Case YSSAddin.IYSS_Host.TypeSubWindow.FileWindow
 
                     ' The file window is reused if cached. The register window is only passed when
                     ' it has just been created.
@@ -231,10 +230,10 @@ Partial Public Class MDIParent
     End Sub
 
     Public Sub CloseFileWindow() Implements YSSAddin.IYSS_Host.CloseFileWindow
-        Disp_FileWindow(YSSAddin.IYSS_Host.TypeSubWindow.Filelist, False)
+        Disp_FileWindow(YSSAddin.IYSS_Host.TypeSubWindow.FileWindow, False)
     End Sub
     Public Sub ShowFileWindow() Implements YSSAddin.IYSS_Host.ShowFileWindow
-        Disp_FileWindow(YSSAddin.IYSS_Host.TypeSubWindow.Filelist, True)
+        Disp_FileWindow(YSSAddin.IYSS_Host.TypeSubWindow.FileWindow, True)
     End Sub
 
     Public Sub ShowPartsWindow() Implements YSSAddin.IYSS_Host.ShowPartsWindow
@@ -328,7 +327,7 @@ Partial Public Class MDIParent
         ' System data is reloaded only after these two modes. A cable check does not reload.
         Dim NeedReload As Boolean = False
         Select Case OpenType
-            Case Communication.frmCommFormOopenType.ReloadSystemData, Communication.frmCommFormOopenType.NFC32SystemCheck
+            Case YSSAddin.IYSS_Host.CommunicationFormOopenType.ReloadSystemData, YSSAddin.IYSS_Host.CommunicationFormOopenType.NFC32SystemCheck
                 NeedReload = True
         End Select
 
@@ -474,7 +473,7 @@ Partial Public Class MDIParent
         ' the file name above.
         System.Array.ConstrainedCopy(byteArray, intTempDataAddress, abCompBinaryData, 0, abCompBinaryData.Length)
 
-        If DecordBinaryData(abCompBinaryData, _tmp_YSS_Data.DataSheetData) = False Then
+        If DecordDataSheetData(abCompBinaryData, _tmp_YSS_Data.DataSheetData) = False Then
             Return False
         End If
 
@@ -655,7 +654,7 @@ Partial Public Class MDIParent
         ' name clash fail instead of overwriting.
         XipFile_NAME = "\" & System.IO.Path.GetFileNameWithoutExtension(IO.Path.GetRandomFileName()) & ".xip"
         DATSheets_PATH = "\" & System.IO.Path.GetFileNameWithoutExtension(IO.Path.GetRandomFileName()) & ".dat"
-        ZIPFILE_NAME = GetForlderPath_VELNORIA_Temp()
+        ZIPFILE_NAME = GetFolderPath_VELNORIA_Temp()
         DATSheets_PATH = ZIPFILE_NAME & DATSheets_PATH
         XipFile_NAME = ZIPFILE_NAME & XipFile_NAME
 
@@ -700,7 +699,7 @@ Partial Public Class MDIParent
 
         Decord_File_Name = ""
 
-        DATSheets_PATH = GetForlderPath_VELNORIA_Temp()
+        DATSheets_PATH = GetFolderPath_VELNORIA_Temp()
 
         XipFile_NAME = DATSheets_PATH & XipFile_NAME
 

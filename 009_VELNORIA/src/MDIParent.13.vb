@@ -102,7 +102,7 @@ Partial Public Class MDIParent
                 i8bin = &H1
             Case YSSAddin.ISOLRELIX.EventLanguage.English
                 i8bin = &H0
-            Case YSSAddin.ISOLRELIX.EventLanguage.China
+            Case YSSAddin.ISOLRELIX.EventLanguage.Chinese
                 i8bin = &H2
         End Select
         tempEventBin(handleCount) = i8bin
@@ -396,7 +396,7 @@ Partial Public Class MDIParent
     ''' <remarks></remarks>
     Private Sub GetCompressedBinaryData(ByVal EventData As YSSAddin.ISOLRELIX.EventData, ByRef ReturnByte As Byte())
         Dim evtFilename, evtFile As String
-        Dim ForlderPath As String = GetForlderPath_VELNORIA_Temp()
+        Dim ForlderPath As String = GetFolderPath_VELNORIA_Temp()
 
         ' Random names keep temporary files apart. CreateNew below fails rather than overwrite a
         ' file that already has the name.
@@ -439,7 +439,7 @@ Partial Public Class MDIParent
     ''' <remarks></remarks>
     Private Function DecordBinaryData(Blen As Byte(), ByRef ReturnRTF As String()) As Boolean
 
-        Dim GetImageFolder As String = GetForlderPath_VELNORIA_Temp()
+        Dim GetImageFolder As String = GetFolderPath_VELNORIA_Temp()
         Dim zipFilename As String = "\" & Path.GetFileNameWithoutExtension(Path.GetRandomFileName()) & ".xip"
 
         Dim zipFile As String = GetImageFolder & zipFilename

@@ -3,7 +3,6 @@ Imports Microsoft.VisualBasic
 Imports System.IO
 
 
-<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class MDIParent
     Inherits System.Windows.Forms.Form
     Implements YSSAddin.IYSS_Host
@@ -304,7 +303,7 @@ Partial Public Class MDIParent
     ''' returns its bytes. Returns Nothing when writing, compressing or reading fails; an exception
     ''' shows a message box first.
     ''' </summary>
-    Public Function GetCompressedBinaryData(ByVal ControlFunc As YSSAddin.IYSS_Host.ControlFunction, ByVal SheetInfo() As YSSAddin.ITELDATOR.SheetInfo, ByVal PartsInfo() As YSSAddin.ITELDATOR.PartsInfo) As Byte()
+    Public Function GetCompressedBinaryData(ByVal ControlFunc As YSSAddin.IYSS_Host.ControlFunction, ByVal SheetInfo() As YSSAddin.ITELDATOR.SheetInfo, ByVal PartsInfo() As YSSAddin.ITELDATOR.PartsInfo) As Byte() Implements YSSAddin.IYSS_Host.GetCompressedBinaryData
         Dim FI As New clsFileIO
         Dim ModuleFullpath As String
         Dim ModuleFileName As String
@@ -315,7 +314,7 @@ Partial Public Class MDIParent
 
         ModuleFileName = "\" & Path.GetFileNameWithoutExtension(Path.GetRandomFileName) & ".mod"
 
-        ModuleFolderPath = GetForlderPath_VELNORIA_Temp()
+        ModuleFolderPath = GetFolderPath_VELNORIA_Temp()
         ModuleFullpath = ModuleFolderPath & ModuleFileName
         OutFileFullpath = ModuleFolderPath & OutFilename
 
@@ -355,7 +354,7 @@ Partial Public Class MDIParent
     ''' Writes the bytes to a temp .xip, extracts the first .mod entry and reads it with ModuleRead.
     ''' Any failure returns False.
     ''' </summary>
-    Public Function DecordModuleData(ByVal BinaryData() As Byte, ByRef ControlFunc As YSSAddin.IYSS_Host.ControlFunction, ByRef SheetInfo() As YSSAddin.ITELDATOR.SheetInfo, ByRef PartsInfo() As YSSAddin.ITELDATOR.PartsInfo) As Boolean
+    Public Function DecordModuleData(ByVal BinaryData() As Byte, ByRef ControlFunc As YSSAddin.IYSS_Host.ControlFunction, ByRef SheetInfo() As YSSAddin.ITELDATOR.SheetInfo, ByRef PartsInfo() As YSSAddin.ITELDATOR.PartsInfo) As Boolean Implements YSSAddin.IYSS_Host.DecordModuleData
         Dim FI As New clsFileIO
         Dim ExtractFile As String = ""
         Dim strTmp As String = ""
@@ -363,7 +362,7 @@ Partial Public Class MDIParent
 
         TmpFilename = "\" & Path.GetFileNameWithoutExtension(Path.GetRandomFileName) & ".xip"
 
-        Dim tmpFolder As String = GetForlderPath_VELNORIA_Temp()
+        Dim tmpFolder As String = GetFolderPath_VELNORIA_Temp()
         Dim tmpIPFullPath As String = tmpFolder & TmpFilename
         Try
             ' WriteFile uses FileMode.CreateNew and its result is ignored. A failed write leaves
@@ -676,15 +675,15 @@ Partial Public Class MDIParent
         Dim tmpImage As Image = Nothing
         Dim tmpString As String = ""
         Select Case CommStatus
-            Case YSSAddin.IYSS_Host.CommStatusICON.ON_LINE
+            Case YSSAddin.IYSS_Host.CommStatusICON.CommStatus_ON
                 tmpImage = ImageListCommStatus.Images(0)
                 tmpString = _CommStatus_ON
 
-            Case YSSAddin.IYSS_Host.CommStatusICON.OFF_LINE
+            Case YSSAddin.IYSS_Host.CommStatusICON.CommStatus_OFF
                 tmpImage = ImageListCommStatus.Images(1)
                 tmpString = ""
 
-            Case YSSAddin.IYSS_Host.CommStatusICON.OFF_DELAY
+            Case YSSAddin.IYSS_Host.CommStatusICON.CommStatus_Delay
                 tmpImage = ImageListCommStatus.Images(2)
                 tmpString = _CommStatus_DELAY
         End Select
@@ -831,8 +830,8 @@ Partial Public Class MDIParent
             Case 8  'バックスペース
 
                 Select Case nInputType
-                    Case YSSAddin.IYSS_Host.InputType.IntegerPlus, YSSAddin.IYSS_Host.InputType.IntegerValue, _
-                        YSSAddin.IYSS_Host.InputType.RealNumberPlus, YSSAddin.IYSS_Host.InputType.RealNumberValue
+                    Case YSSAddin.IYSS_Host.InputType.Num_Minus, YSSAddin.IYSS_Host.InputType.Num, _
+                        YSSAddin.IYSS_Host.InputType.Num_Minus_Piriod, YSSAddin.IYSS_Host.InputType.Num_Piriod
                         'キーの入力を無効にする
                         KeyAscii = 0
                 End Select
@@ -840,8 +839,8 @@ Partial Public Class MDIParent
             Case Asc("-")   '＋／-記号
                 Select Case nInputType
 
-                    Case YSSAddin.IYSS_Host.InputType.IntegerMinus, YSSAddin.IYSS_Host.InputType.IntegerValue, _
-                         YSSAddin.IYSS_Host.InputType.RealNumberMinus, YSSAddin.IYSS_Host.InputType.RealNumberValue
+                    Case YSSAddin.IYSS_Host.InputType.Num_BS, YSSAddin.IYSS_Host.InputType.Num, _
+                         YSSAddin.IYSS_Host.InputType.Num_BS_Piriod, YSSAddin.IYSS_Host.InputType.Num_Piriod
                         'キーの入力を無効にする
                         KeyAscii = 0
 
@@ -863,7 +862,7 @@ Partial Public Class MDIParent
                 Select Case nInputType
                     ' Depends on the numeric order of InputType: every member at or above
                     ' RealNumber takes this branch.
-                    Case Is >= YSSAddin.IYSS_Host.InputType.RealNumber
+                    Case Is >= YSSAddin.IYSS_Host.InputType.Num_BS_Minus
 
                         'キーの入力を無効にする
                         KeyAscii = 0
@@ -1055,7 +1054,7 @@ Partial Public Class MDIParent
     ''' Parts are gathered by SheetType in the order 0 to 4 before sorting. Parts with any other
     ''' SheetType are left out of the result.
     ''' </summary>
-    Public Function SortModuleParts(OrgPartsinfos() As YSSAddin.ITELDATOR.PartsInfo) As YSSAddin.ITELDATOR.PartsInfo()
+    Public Function SortModuleParts(OrgPartsinfos() As YSSAddin.ITELDATOR.PartsInfo) As YSSAddin.ITELDATOR.PartsInfo() Implements YSSAddin.IYSS_Host.SortModuleParts
         'メモ
         'シーケンスコネクタ(YSS_USERCMD) 
         '   サブシーケンスコネクタ(YSS_SUBUSER)

@@ -1,6 +1,5 @@
 #Region "プラグインのアサンブル"
 Imports System.IO
-Imports VELNORIA.ModuleMonitor
 Imports YSSAddin
 
 Partial Public Class MDIParent
@@ -333,12 +332,12 @@ Partial Public Class MDIParent
                 Case IsPluginTXT_Form(FrmType)
                 Case IsPluginMOD_Form(FrmType)
                     If pluginMOD.IsRun Then Return False
-                    If OpenType = CommunicationFormOopenType.ModuleMonitor Then Return False
+                    If OpenType = CommunicationFormOopenType.Monitor_Module Then Return False
                 Case IsPluginBLK_Form(FrmType)
-                    If OpenType = CommunicationFormOopenType.PartsMonitor Then Return False
+                    If OpenType = CommunicationFormOopenType.Monitor_CTLBlock Then Return False
                 Case IsPluginMNT_Form(FrmType)
                     If pluginMNT.IsTuningRun Then Return False
-                    If OpenType = CommunicationFormOopenType.ParameterMonitor Then Return False
+                    If OpenType = CommunicationFormOopenType.Monitor_Register Then Return False
                 Case Else
                     Return False
             End Select
@@ -403,7 +402,7 @@ Partial Public Class MDIParent
         For i As Integer = 0 To EventData.Events.Length - 1
             ' An event without a trigger gets an empty path and no file. A cancelled dialog leaves
             ' its slot Nothing. Indexes match EventData.Events.
-            If EventData.Events(i).Trigger = ISOLRELIX.Trigger.None Then
+            If EventData.Events(i).Trigger = 0 Then
                 strRet(i) = ""
                 BMP(i) = Nothing
             Else
@@ -413,7 +412,7 @@ Partial Public Class MDIParent
                     ' A random name keeps each call from overwriting files saved earlier in the
                     ' temp folder. Check_DataFolder creates that folder.
                     Dim fln As String = String.Concat(System.IO.Path.GetRandomFileName, ".bmp")
-                    strRet(i) = Path.Combine(GetForlderPath_VELNORIA_Temp, fln)
+                    strRet(i) = Path.Combine(GetFolderPath_VELNORIA_Temp, fln)
 
                     Dim g As Graphics = Graphics.FromImage(BMP(i))
                     ' Width - 1 and Height - 1 keep the one-pixel border inside the bitmap, since
@@ -458,10 +457,10 @@ Partial Public Class MDIParent
 
     Friend Sub Copy_TmpYSS_Data_to_YSS_Data(ByVal OpenType As YSSAddin.IYSS_Host.CommunicationFormOopenType)
         Select Case OpenType
-            Case CommunicationFormOopenType.FileManage
-                ' Outside YSS10 mode the user program name is cleared before the whole uploaded
+            Case CommunicationFormOopenType.Upload_Systemdata
+                ' Outside programmable mode the user program name is cleared before the whole uploaded
                 ' data set replaces the project.
-                If _tmp_YSS_Data.SystemData.ControllerMode <> YSSAddin.IYSS_Host.ControllerModes.YSS10 Then _tmp_YSS_Data.SystemData.UserProgramName = ""
+                If _tmp_YSS_Data.SystemData.ControllerMode <> YSSAddin.IYSS_Host.ControllerModes.ProgramableMode Then _tmp_YSS_Data.SystemData.UserProgramName = ""
                 m_YSS_Data = _tmp_YSS_Data.Clone()
                 m_YSS_Data.Upload = True
                 m_YSS_Data.NewProgram = False
@@ -473,11 +472,11 @@ Partial Public Class MDIParent
                 RemoveWindow(IYSS_Host.TypeSubWindow.FileWindow)
 
                 Dim RomVer As String = ""
-                If CheckSystemData(m_YSS_Data.SystemData, IYSS_Host.PARA_VERMode.Upload, RomVer) <> SystemdataForm.CheckErrType.NoErr Then Exit Sub            'パラメータ制御ROMver取得 Add 2019/12/25
+                If CheckSystemData(m_YSS_Data.SystemData, IYSS_Host.PARA_VERMode.Comm_AllUpload, RomVer) <> SystemdataForm.CheckErrType.NoErr Then Exit Sub            'パラメータ制御ROMver取得 Add 2019/12/25
 
                 ' ReadYSModules needs the RomVer returned by CheckSystemData and runs only for
-                ' VELNORIA or YSS120_1B in YSS10 mode.
-                If (m_YSS_Data.SystemData.Model = IYSS_Host.YS_Model.VELNORIA Or m_YSS_Data.SystemData.Model = IYSS_Host.YS_Model.YSS120_1B) And m_YSS_Data.SystemData.ControllerMode = YSSAddin.IYSS_Host.ControllerModes.YSS10 Then
+                ' a YS1700 in programmable mode.
+                If (m_YSS_Data.SystemData.Model = IYSS_Host.YS_Model.YS1700 Or m_YSS_Data.SystemData.Model = IYSS_Host.YS_Model.YS1700) And m_YSS_Data.SystemData.ControllerMode = YSSAddin.IYSS_Host.ControllerModes.ProgramableMode Then
                     ReadYSModules(RomVer)
                 End If
                 GetRegisterInformation(m_YSS_Data.SystemData.USE_PARA_VER)   'Add 2020/08/19
@@ -487,17 +486,17 @@ Partial Public Class MDIParent
 
 
                 SetMenuEnabled()
-            Case CommunicationFormOopenType.DataSheetManage
+            Case CommunicationFormOopenType.Upload_Parameter
                 ' Each of the other upload types replaces only its own part of the project and
                 ' keeps the rest.
                 m_YSS_Data.DataSheetData = _tmp_YSS_Data.DataSheetData
                 m_YSS_Data.ParameterData = _tmp_YSS_Data.ParameterData
                 m_YSS_Data.Upload = True
                 FileName = m_YSS_Data.FileName
-            Case CommunicationFormOopenType.EventSetting
+            Case CommunicationFormOopenType.Upload_Event
                 m_YSS_Data.EventsData = _tmp_YSS_Data.EventsData
                 m_YSS_Data.Upload = True
-            Case CommunicationFormOopenType.Text
+            Case CommunicationFormOopenType.Upload_TextProgram
                 m_YSS_Data.ControlFunc = _tmp_YSS_Data.ControlFunc
                 m_YSS_Data.TextProgramData = _tmp_YSS_Data.TextProgramData
                 m_YSS_Data.SystemData.UserProgramName = _tmp_YSS_Data.SystemData.UserProgramName
@@ -508,7 +507,7 @@ Partial Public Class MDIParent
                 SetMenuEnabled()
                 ' _filewindow must be open here for both the Text and ModuleProgram uploads.
                 _filewindow.RefleshIcon(m_YSS_Data.SystemData.IsLowLevelPassword)
-            Case CommunicationFormOopenType.ModuleProgram
+            Case CommunicationFormOopenType.Upload_ModuleProgram
                 m_YSS_Data.ControlFunc = _tmp_YSS_Data.ControlFunc
                 m_YSS_Data.Module_SheetInfo = _tmp_YSS_Data.Module_SheetInfo
                 m_YSS_Data.Module_PartsInfo = _tmp_YSS_Data.Module_PartsInfo
@@ -525,7 +524,7 @@ Partial Public Class MDIParent
 
     Private Sub Check_DataFolder()
         Dim path_WorkDir As String = GetFolderPath_VELNORIASettingDataTuning()                    'Add
-        Dim pathTemp As String = GetForlderPath_VELNORIA_Temp()
+        Dim pathTemp As String = GetFolderPath_VELNORIA_Temp()
 
         If Not My.Computer.FileSystem.DirectoryExists(path_WorkDir) Then                         'Add
             My.Computer.FileSystem.CreateDirectory(path_WorkDir)                                 'Add
@@ -560,7 +559,7 @@ Partial Public Class MDIParent
 
             ' Only the program type in use is gathered: text data for text-based programs, module
             ' sheets and parts otherwise.
-            If m_YSS_Data.SystemData.Program_Type = IYSS_Host.ProgramType.TextBasedProgram Then
+            If m_YSS_Data.SystemData.Program_Type = IYSS_Host.ProgramType.Text Then
                 If IsNothing(pluginTXT) OrElse Not pluginTXT.IsRun Then
                     .TextProgramData = m_YSS_Data.TextProgramData
                     .ControlFunc = m_YSS_Data.ControlFunc
@@ -582,11 +581,11 @@ Partial Public Class MDIParent
     End Sub
 
 
-    Private Sub FileMenu_DropDownOpening(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub FileMenu_DropDownOpening(ByVal sender As Object, ByVal e As System.EventArgs) Handles FileMenu.DropDownOpening
         SetMenuEnabled()
     End Sub
 
-    Private Sub InitializeIToolStripMenuItem_DropDownOpening(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub InitializeIToolStripMenuItem_DropDownOpening(ByVal sender As Object, ByVal e As EventArgs) Handles InitializeIToolStripMenuItem.DropDownOpening
         SetMenuEnabled()
     End Sub
     Friend Function IPCheck(ByVal IPAdr As String, ByRef RetIP As String) As Boolean
@@ -607,9 +606,9 @@ Partial Public Class MDIParent
     End Function
     Private Function ISProgramable() As Boolean
         If IsNothing(m_YSS_Data) Then Return False
-        ' Only a VELNORIA in YSS10 mode counts. YSS120_1B does not, although it does on the module
+        ' Only a YS1700 in programmable mode counts, as on the module
         ' read during upload.
-        If m_YSS_Data.SystemData.Model = YSSAddin.IYSS_Host.YS_Model.VELNORIA And m_YSS_Data.SystemData.ControllerMode = YSSAddin.IYSS_Host.ControllerModes.YSS10 Then Return True
+        If m_YSS_Data.SystemData.Model = YSSAddin.IYSS_Host.YS_Model.YS1700 And m_YSS_Data.SystemData.ControllerMode = YSSAddin.IYSS_Host.ControllerModes.ProgramableMode Then Return True
         Return False
     End Function
 
@@ -618,11 +617,11 @@ Partial Public Class MDIParent
         CommunicationLOGToolStripMenuItem.Checked = Not CommunicationLOGToolStripMenuItem.Checked
     End Sub
 
-    Private Sub CommunicationLOGToolStripMenuItem_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CommunicationLOGToolStripMenuItem_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CommunicationLOGToolStripMenuItem.CheckedChanged
         If Not IsNothing(_Comm) Then _Comm.IsWriteLog = CommunicationLOGToolStripMenuItem.Checked
     End Sub
 
-    Public Sub ConvYSData(ByVal FilePath As String, ByVal convertType As YSSAddin.ITELDATEC.Convert_Type, Optional ByVal DLLVer As String = "", Optional ByVal RomType As YSSAddin.ITELDATEC.Rom_Type = ITELDATEC.Rom_Type.ROM1, Optional ByVal DataPosition As Int32 = 0) Implements IYSS_Host.ConvYSData
+    Public Sub ConvYSData(ByVal FilePath As String, ByVal convertType As YSSAddin.ITELDATEC.Convert_Type, Optional ByVal DLLVer As String = "", Optional ByVal RomType As YSSAddin.ITELDATEC.Rom_Type = ITELDATEC.Rom_Type.SLPCA, Optional ByVal DataPosition As Int32 = 0) Implements IYSS_Host.ConvYSData
         ' Each convert type below replaces this 64 KiB buffer.
         Dim ConvYSData() As Byte = New Byte(65535) {}
         Dim SystemData() As String = Nothing
@@ -635,12 +634,12 @@ Partial Public Class MDIParent
         Dim patmodel As ITELDATEC.YS_Model
         Dim patmode As YSSAddin.IYSS_Host.ControllerModes
 
-        ' YSS80 files always map to VELNORIA in YSS10 mode. YSS20 takes model and mode from the
+        ' YSS80 files always map to a YS1700 in programmable mode. YSS20 takes model and mode from the
         ' third system data field, and YSS100 from the conversion call.
         Select Case convertType
-            Case ITELDATEC.Convert_Type.YSS80toDll
-                patmodel = ITELDATEC.YS_Model.VELNORIA
-                patmode = IYSS_Host.ControllerModes.YSS10
+            Case ITELDATEC.Convert_Type.YS80Rom
+                patmodel = ITELDATEC.YS_Model.YS1700
+                patmode = IYSS_Host.ControllerModes.ProgramableMode
                 ConvYSData = pluginCNV.ReadYSSConvDataFile(FilePath)
                 ' On any conversion failure _ConvertFlg is cleared and nothing is applied or
                 ' shown.
@@ -650,7 +649,7 @@ Partial Public Class MDIParent
                 End If
 
 
-            Case ITELDATEC.Convert_Type.YSS20toDll
+            Case ITELDATEC.Convert_Type.YS20File
                 Dim MachineData() As String = Nothing
                 If Not pluginCNV.ReadYSS20ConvFile(FilePath, SystemData, TextData, PartsData, MachineData, ConvYSData) Then
                     _ConvertFlg = False
@@ -662,7 +661,7 @@ Partial Public Class MDIParent
                     Exit Sub
                 End If
                 PageAddress = pluginCNV.GetYSS20ProgramName(ConvYSData, patmodel, patmode)
-            Case ITELDATEC.Convert_Type.YSS100toDll
+            Case ITELDATEC.Convert_Type.YS100Upload
                 ConvYSData = pluginCNV.ReadYSSConvDataFile(FilePath)
                 If Not pluginCNV.ConvYSS100Data(convertType, ConvYSData, patmodel, patmode, convParaList, PatVer, control_function, PageAddress, ErrarLength, DLLVer) Then
                     _ConvertFlg = False

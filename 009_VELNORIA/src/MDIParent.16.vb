@@ -26,7 +26,7 @@ Partial Public Class MDIParent
     ''' <remarks></remarks>
     Public Function ShowSetUpVersion(ByVal ConvFilePath As String, _
                                      ByVal convType As ITELDATEC.Convert_Type, _
-                                     Optional ByVal RomType As ITELDATEC.Rom_Type = ITELDATEC.Rom_Type.usp_normal, _
+                                     Optional ByVal RomType As ITELDATEC.Rom_Type = ITELDATEC.Rom_Type.SLPCA, _
                                      Optional ByVal DataPosition As Integer = 0 _
                                      ) As Boolean Implements IYSS_Host.ShowSetUpVersion
         ' すでに編集ウインドウが開いている場合
@@ -60,7 +60,7 @@ Partial Public Class MDIParent
             Me._setupVersion.ConvFilePath = ConvFilePath
             Me._setupVersion.DataPosition = DataPosition          '配置（Default or Base or Data） 2013/1/15
             ' ROM type is only passed for YS80. Other types keep the dialog's own value.
-            If convType = ITELDATEC.Convert_Type.YS80 Then
+            If convType = ITELDATEC.Convert_Type.YS80Rom Then
                 Me._setupVersion.RomType = RomType
             End If
             ' ShowDialog blocks until the dialog closes, so any conversion has finished by the
@@ -81,7 +81,7 @@ Partial Public Class MDIParent
     ''' <param name="convParaList">pluginCNV.ParameterChangeList</param>
     ''' <returns></returns>
     ''' <remarks>pluginCNV.ParameterChangeListからパラメータ情報を引き継ぐ</remarks>
-    Public Function setParameterConv(ByVal convParaList() As YSSAddin.ITELDATEC.ParameterChangeList) As CompareList.ParameterConv() Implements IYSS_Host.setParameterConv
+    Public Function setParameterConv(ByVal convParaList() As YSSAddin.ITELDATEC.ParameterChangeList) As CompareList.ParameterConv()
         Dim paraList() As CompareList.ParameterConv = Nothing
         Dim idx As Integer = 0
 
@@ -130,7 +130,7 @@ Partial Public Class MDIParent
                            ByVal Comm1 As Integer, _
                            ByVal convertType As ITELDATEC.Convert_Type, _
                            Optional ByVal DLLVer As String = "", _
-                           Optional ByVal romType As ITELDATEC.Rom_Type = ITELDATEC.Rom_Type.usp_normal _
+                           Optional ByVal romType As ITELDATEC.Rom_Type = ITELDATEC.Rom_Type.SLPCA _
             ) Implements IYSS_Host.SetConvData
 
         ' Conversion runs only after the version dialog's convert button has set _ConvertFlg. A
@@ -166,10 +166,10 @@ Partial Public Class MDIParent
 
         With _tmp_YSS_Data.SystemData
             Select Case convertType
-                Case ITELDATEC.Convert_Type.YS80
+                Case ITELDATEC.Convert_Type.YS80Rom
                     'YS80(データ復元ユーティリティ用)
                     .Usage = 0
-                    .Type = IYSS_Host.YS_TYPE.Standard
+                    .Type = IYSS_Host.YS_TYPE.Basic
                     .Power = 0
                     .Scard = 0
                     .Comm1 = 0
@@ -179,10 +179,10 @@ Partial Public Class MDIParent
                     .CASEE = ""
                     .COAT = ""
                     .TOKU = ""
-                Case ITELDATEC.Convert_Type.YSS20
+                Case ITELDATEC.Convert_Type.YS20File
                     'YSS20
                     .Usage = 0
-                    .Type = IYSS_Host.YS_TYPE.Standard
+                    .Type = IYSS_Host.YS_TYPE.Basic
                     .Power = 0
                     .Scard = 0
                     .Comm1 = 0
@@ -192,10 +192,10 @@ Partial Public Class MDIParent
                     .CASEE = ""
                     .COAT = ""
                     .TOKU = ""
-                Case ITELDATEC.Convert_Type.YS100
+                Case ITELDATEC.Convert_Type.YS100Upload
                     'YS100
                     .Usage = 0
-                    .Type = IYSS_Host.YS_TYPE.Standard
+                    .Type = IYSS_Host.YS_TYPE.Basic
                     .Power = 0
                     .Scard = 0
                     .Comm1 = Comm1
@@ -214,17 +214,17 @@ Partial Public Class MDIParent
             End If
 
             ' YS1110 is stored as YS1100. check_SystemdataType handles both models the same way.
-            If YSModel = ITELDATEC.YS_Model.YS1110 Then
-                YSModel = ITELDATEC.YS_Model.YS1100
+            If YSModel = ITELDATEC.YS_Model.YS1310_S2 Then
+                YSModel = ITELDATEC.YS_Model.YS1310_S1
             End If
 
-            .Model = YSModel
+            .Model = CType(YSModel, IYSS_Host.YS_Model)
             .ControllerMode = YSControl
             .PARA_VER = Me._SetupVersion_ParaVer
             .USE_PARA_VER = Me._SetupVersion_ParaVer
             .COMP_VER = Me._SetupVersion_CompVer
             .USE_COMP_VER = Me._SetupVersion_CompVer
-            .Program_Type = IYSS_Host.ProgramType.ProgramTypeA
+            .Program_Type = IYSS_Host.ProgramType.Text
             .UserProgramName = ProgramName
         End With
 
@@ -238,15 +238,15 @@ Partial Public Class MDIParent
         ' テンプレート初期表示時は使用内容「Develop」とする
         ' バージョン管理したので、必要なモジュールを選択する仕組みは不要になった
         Dim comppath As String = ""
-        ' CheckSystemData also fills comppath. The path is used below only for a YS1700 in YS_3
+        ' CheckSystemData also fills comppath. The path is used below only for a YS1700 in programmable
         ' mode.
-        If Not CheckSystemData(_tmp_YSS_Data.SystemData, IYSS_Host.PARA_VERMode.PARA_VER, comppath) = SystemdataForm.CheckErrType.NoErr Then
+        If Not CheckSystemData(_tmp_YSS_Data.SystemData, IYSS_Host.PARA_VERMode.FileOpen, comppath) = SystemdataForm.CheckErrType.NoErr Then
             ' 終了処理（システムデータチェックエラー）
             Exit Sub
         End If
 
         If _tmp_YSS_Data.SystemData.Model = IYSS_Host.YS_Model.YS1700 And _
-           _tmp_YSS_Data.SystemData.ControllerMode = IYSS_Host.ControllerModes.YS_3 Then
+           _tmp_YSS_Data.SystemData.ControllerMode = IYSS_Host.ControllerModes.ProgramableMode Then
             ReadYSModules(comppath)
         End If
 
@@ -256,10 +256,10 @@ Partial Public Class MDIParent
 
         ' YS80 data with ROM type RelVer9_3n or Rel_Vo_Ver2 skips both the RSDISP stop and the
         ' parameter write. The defaults read by GetParaDataDLL are kept as they are.
-        If Not (convertType = ITELDATEC.Convert_Type.YS80 And _
+        If Not (convertType = ITELDATEC.Convert_Type.YS80Rom And _
             (romType = ITELDATEC.Rom_Type.RelVer9_3n Or romType = ITELDATEC.Rom_Type.Rel_Vo_Ver2)) Then
-            If convertType = ITELDATEC.Convert_Type.YS80 And _
-                (romType = ITELDATEC.Rom_Type.usp_normal Or romType = ITELDATEC.Rom_Type.usp_special) Then
+            If convertType = ITELDATEC.Convert_Type.YS80Rom And _
+                (romType = ITELDATEC.Rom_Type.SLPCA Or romType = ITELDATEC.Rom_Type.usp_special) Then
                 ' For the two usp ROM types, three extra entries with data "1" are appended to
                 ' convParaList. setFlg makes them written. showFlg False keeps setParameterConv
                 ' from listing them in the compare list.
@@ -284,7 +284,7 @@ Partial Public Class MDIParent
 
             ' RSDISP is put into idle before WriteParaDataDLL, so the write runs with the register
             ' display stopped.
-            RSDISPRunStop(IYSS_YSP.RSDISP_Status.idle, Me._SetupVersion_ParaVer)
+            RSDISPRunStop(IYSS_YSP.RSDISP_Status._STOP, Me._SetupVersion_ParaVer)
 
             WriteParaDataDLL(_tmp_YSS_Data.ParameterData, Me._SetupVersion_ParaVer, False, convParaList)
         End If
@@ -331,8 +331,8 @@ Partial Public Class MDIParent
     '''<remarks>コンバート処理をOn、Off切替の上２個めのYS1000を起動</remarks>
     Public Sub SetUpVersion_btnConvert_Click(ByVal sender As Object, ByVal e As System.EventArgs)
 
-        Dim ConverType As YSSAddin.ITELDATEC.Convert_Type = YSSAddin.ITELDATEC.Convert_Type.YS80
-        Dim romType As YSSAddin.ITELDATEC.Rom_Type = YSSAddin.ITELDATEC.Rom_Type.usp_normal
+        Dim ConverType As YSSAddin.ITELDATEC.Convert_Type = YSSAddin.ITELDATEC.Convert_Type.YS80Rom
+        Dim romType As YSSAddin.ITELDATEC.Rom_Type = YSSAddin.ITELDATEC.Rom_Type.SLPCA
         Dim ConvFile As String = ""
         Dim DataPosition As Integer = 0
 
@@ -360,8 +360,8 @@ Partial Public Class MDIParent
             ConvFile = ""
             Me._SetupVersion_ParaVer = ""
             Me._SetupVersion_CompVer = ""
-            ConverType = YSSAddin.ITELDATEC.Convert_Type.YS80
-            romType = ITELDATEC.Rom_Type.usp_normal
+            ConverType = YSSAddin.ITELDATEC.Convert_Type.YS80Rom
+            romType = ITELDATEC.Rom_Type.SLPCA
             DataPosition = 0
         End If
 
@@ -463,7 +463,7 @@ Partial Public Class MDIParent
                 Case MsgBoxResult.Yes
                     AbortMsg = Replace(My.Resources.MSG_ABORT_CONVERT, "@CONVERTNAME@", ConvName)
                     '上書き保存後、終了
-                    If Not FileSave_YSS(True, MDIParent.FileType.AllSettingData, False) Then
+                    If Not FileSave_YSS(True, FileType.AllSettingData, False) Then
                         MsgBox(AbortMsg, MsgBoxStyle.Information)
                         Return False
                     End If
@@ -495,11 +495,11 @@ Partial Public Class MDIParent
         Dim Convname As String = ""
 
         Select Case ConvertType
-            Case YSSAddin.ITELDATEC.Convert_Type.YS80
+            Case YSSAddin.ITELDATEC.Convert_Type.YS80Rom
                 Convname = My.Resources.CONVERT_TYPE_YS80
-            Case YSSAddin.ITELDATEC.Convert_Type.YS100
+            Case YSSAddin.ITELDATEC.Convert_Type.YS100Upload
                 Convname = My.Resources.CONVERT_TYPE_YS100
-            Case YSSAddin.ITELDATEC.Convert_Type.YSS20
+            Case YSSAddin.ITELDATEC.Convert_Type.YS20File
                 Convname = My.Resources.CONVERT_TYPE_YSS20
         End Select
 
@@ -520,7 +520,7 @@ Partial Public Class MDIParent
         Dim db_ScalingLo As Double
         Dim db_ScalingValue As Double
 
-        If ScalingType = IYSS_Host.TE_PARA_SCALE.NON Then
+        If ScalingType = IYSS_Host.TE_PARA_SCALE.scl_none Then
             Return ScalingValue
         End If
 
@@ -528,7 +528,7 @@ Partial Public Class MDIParent
         ' pass a number in local format.
         db_ScalingValue = CDbl(ScalingValue)
 
-        If ScalingType = IYSS_Host.TE_PARA_SCALE.PERCENT Then
+        If ScalingType = IYSS_Host.TE_PARA_SCALE.scl_percent Then
             ' PERCENT ignores the passed Hi, Lo and ScalingDP and always uses a fixed 0 to 100
             ' range, so "50" becomes 0.5.
             db_ScalingHi = 100
@@ -541,7 +541,7 @@ Partial Public Class MDIParent
         End If
 
         'ノーマル幅
-        If ScalingType = IYSS_Host.TE_PARA_SCALE.FMFA_PERCENT Or ScalingType = IYSS_Host.TE_PARA_SCALE.MINUSCUT_PERCENT Then
+        If ScalingType = IYSS_Host.TE_PARA_SCALE.scl_EU1S Or ScalingType = IYSS_Host.TE_PARA_SCALE.scl_EU2S Then
             ' These two types scale by span width only, with no offset, so Lo is not subtracted
             ' and the sign of the value is kept.
             If db_ScalingHi - db_ScalingLo <> 0 Then
@@ -569,10 +569,10 @@ Partial Public Class MDIParent
     Private Sub ChangeMonitorvalueType(ByVal MonitorType As IYSS_Host.MonitorType, ByVal MonitorvalueType As Boolean)
         ' Only these four monitor types are stored. Any other type is ignored.
         Select Case MonitorType
-            Case YSSAddin.IYSS_Host.MonitorType.Daily
-            Case YSSAddin.IYSS_Host.MonitorType.Cycle_MO
-            Case YSSAddin.IYSS_Host.MonitorType.ET_manage
-            Case YSSAddin.IYSS_Host.MonitorType.ET_device
+            Case YSSAddin.IYSS_Host.MonitorType.ModuleMonitor
+            Case YSSAddin.IYSS_Host.MonitorType.BlockMonitor
+            Case YSSAddin.IYSS_Host.MonitorType.Tuning
+            Case YSSAddin.IYSS_Host.MonitorType.RegisterMonitor
             Case Else
                 Exit Sub
         End Select
@@ -588,7 +588,7 @@ Partial Public Class MDIParent
     ''' <param name="DataValue">パラメーターの一部を構成する文字列　期間データa－ｂ−ｃ、測定レベルN,DAC,AD</param>
     ''' <returns>変換後期間データと測定レベル</returns>
     ''' <remarks>小数点をグローバル化</remarks>
-    Public Function ExPeriodNumberToGlobalNumber(ByVal DataValue As String) As String
+    Public Function ExPeriodNumberToGlobalNumber(ByVal DataValue As String) As String Implements YSSAddin.IYSS_Host.ExPeriodNumberToGlobalNumber
         ' Non-numeric text, such as a period "a-b-c" or a level name, is returned unchanged.
         If IsNumeric(DataValue) = False Then
             Return DataValue
@@ -605,7 +605,7 @@ Partial Public Class MDIParent
     ''' <param name="DataValue">レジスタデータ(グローバル化されている)</param>
     ''' <returns>変換後期間データ(「・」区切り)</returns>
     ''' <remarks>期間保持するレジスタは全て「・」にする</remarks>
-    Public Function ExGlobalNumberToPeriodNumber(ByVal DataValue As String) As String
+    Public Function ExGlobalNumberToPeriodNumber(ByVal DataValue As String) As String Implements YSSAddin.IYSS_Host.ExGlobalNumberToPeriodNumber
         If IsNumeric(DataValue) = False Then
             Return DataValue
         End If
@@ -667,7 +667,7 @@ Partial Public Class MDIParent
     ''' <remarks>積上り値チェックUI用のファイルクローズを行う</remarks>
     Private Function FileClose_YSSCheck() As Boolean
 
-        Disp_FileWindow(IYSS_Host.TypeSubWindow.CheckSupportMode, False)
+        Disp_FileWindow(IYSS_Host.TypeSubWindow.SelectItemWindow, False)
 
         Return True
     End Function
@@ -820,7 +820,7 @@ Partial Public Class MDIParent
         If PARA_VER_R10202Later(SysData.PARA_VER) Then
             ' ver2.01.02対応
             Select Case SysData.Model
-                Case IYSS_Host.YS_Model.YS1100, IYSS_Host.YS_Model.YS1110
+                Case IYSS_Host.YS_Model.YS1310, IYSS_Host.YS_Model.YS1310
                     'モナカの場合：全て
                     RetValue = ((SysData.Usage = 0) Or (SysData.Usage = 1))
 
@@ -835,8 +835,8 @@ Partial Public Class MDIParent
                 'アタッチメントの場合：開発専用のみ使用可能
                 Case Else
                     ' For older parameter versions, every model is accepted only with
-                    ' Usage_Develop.
-                    RetValue = (SysData.Usage = IYSS_Host.SystemUsage.Usage_Develop)
+                    ' usage 0 (develop).
+                    RetValue = (SysData.Usage = 0)
 
             End Select
         End If
@@ -866,7 +866,7 @@ Partial Public Class MDIParent
     ''' <remarks></remarks>
     Public Function IsPasswordLowLevel(ByVal IsToolData As Boolean, _
                                         ByRef UserprogramPassword As String _
-                                        ) As Boolean Implements IYSS_Host.IsPasswiedLowLevel
+                                        ) As Boolean Implements IYSS_Host.IsPasswordLowLevel
         Dim RetValue As Boolean = False
 
         ' The password is cleared first, so missing data returns False with an empty password.
@@ -967,7 +967,7 @@ Partial Public Class MDIParent
         ' the versions on pluginMOD stay unchanged.
         If Not (IsNothing(m_YSS_Data)) AndAlso (m_YSS_Data.ParameterData.Length > 1) Then
             Dim TextProgramPath As String = String.Empty
-            ModulePath = GetCompilePath(IYSS_Host.GetFile.Module_File, _
+            ModulePath = GetCompilePath(IYSS_Host.GetFile.ModPFile, _
                                                 m_YSS_Data.SystemData.USE_COMP_VER, _
                                                 TextProgramPath, _
                                                 False _

@@ -1,7 +1,7 @@
 Imports System.Windows.Forms
-Imports YSSAddin.IYSS_Host
+Imports YSSAddin
 
-Public Class MDIParent
+Partial Public Class MDIParent
     Implements YSSAddin.IYSS_Host
 #Region "インターフェース宣言"
     ''' <summary>
@@ -60,7 +60,7 @@ Public Class MDIParent
     Public ReadOnly Property IsJapan() As Boolean Implements YSSAddin.IYSS_Host.IsJapan
         Get
             Dim VChk As New LocaleCheck
-            Return (VChk.GetLCIDToLanguage() = YSSAddin.IYSS_Host.Language.Ja)
+            Return (VChk.GetLCIDToLanguage() = YSSAddin.IYSS_Host.Language.Japanese)
         End Get
     End Property
 
@@ -84,8 +84,10 @@ Public Class MDIParent
     ''' <remarks></remarks>
     Public Property ControlFunc() As ControlFunction Implements YSSAddin.IYSS_Host.ControlFunc
         Get
+            Return m_YSS_Data.ControlFunc
         End Get
         Set(ByVal value As ControlFunction)
+            m_YSS_Data.ControlFunc = value
         End Set
     End Property
 
@@ -233,10 +235,10 @@ Public Class MDIParent
     ''' <remarks></remarks>
     Public Property VisibleWindow(ByVal WindowType As YSSAddin.IYSS_Host.TypeSubWindow) As Boolean Implements YSSAddin.IYSS_Host.VisibleWindow
         Get
-            Return SubWindowPanel1.Item(WindowType)
+            Return SubWindowPanel1.VisibleWindow(WindowType)
         End Get
         Set(ByVal value As Boolean)
-            SubWindowPanel1.Item(WindowType) = value
+            SubWindowPanel1.VisibleWindow(WindowType) = value
         End Set
     End Property
 
@@ -248,7 +250,7 @@ Public Class MDIParent
     ''' <remarks></remarks>
     Public ReadOnly Property GetProgramingType() As YSSAddin.IYSS_Host.ProgramType Implements YSSAddin.IYSS_Host.GetProgramingType
         Get
-            If IsNothing(m_YSS_Data) Then Return ProgramType.Module
+            If IsNothing(m_YSS_Data) Then Return ProgramType.Modules
             Return m_YSS_Data.SystemData.Program_Type
 
         End Get
@@ -293,7 +295,7 @@ Public Class MDIParent
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub NewToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NewToolStripMenuItem.Click
+    Private Sub NewToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NewToolStripMenuItem.Click, NewToolStripButton.Click
         If VELNORIAToolType = TOOL_TYPE.YS1000_Setting Then
             If FileClose_YSS() = False Then
                 MsgBox(My.Resources.MSG_ABORT_NEWPROGRAMCANCEL, vbOKOnly + vbInformation)
@@ -305,7 +307,7 @@ Public Class MDIParent
                 m_YSS_Data.DebugPasswordCancel = PasswordToolStripMenuItem.Checked
                 FileName = m_YSS_Data.FileName
                 m_YSS_Data.InputMode = mode
-                RemoveWindow(TypeSubWindow.PropertyWindow)
+                RemoveWindow(TypeSubWindow.FileWindow)
             End If
             ShowSystemdataForm(SystemdataForm.ShowMode.NewMode)
         ElseIf VELNORIAToolType = TOOL_TYPE.YS1000_Support Then
@@ -481,7 +483,7 @@ Public Class MDIParent
 
 #Region "表示メニュー"
 
-    Private Sub Check_PathToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles Check_PathToolStripMenuItem.Click
+    Private Sub Check_PathToolStripMenuItem_Click(sender As Object, e As EventArgs)
         Dim fmPath As New PathForm
         fmPath.CheckSupportFlg = True
 
@@ -543,8 +545,8 @@ Public Class MDIParent
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub FileWindowToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        VisibleWindow(TypeSubWindow.PropertyWindow) = FileWindowToolStripMenuItem.Checked
+    Private Sub FileWindowToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FileWindowToolStripMenuItem.Click
+        VisibleWindow(TypeSubWindow.FileWindow) = FileWindowToolStripMenuItem.Checked
     End Sub
 
     ''' <summary>
@@ -632,7 +634,7 @@ Public Class MDIParent
             Exit Sub
         End If
 
-        ShowCommunicationForm(CommunicationFormOopenType.ParameterDownload, SystemData.USE_PARA_VER)
+        ShowCommunicationForm(CommunicationFormOopenType.Download_Parameter, SystemData.USE_PARA_VER)
     End Sub
     ''' <summary>
     ''' パラメータデータアップロード
@@ -645,7 +647,7 @@ Public Class MDIParent
         If IsNothing(m_YSS_Data) = False Then ParaVer = SystemData.USE_PARA_VER
 
         If UploadCheck() Then
-            ShowCommunicationForm(CommunicationFormOopenType.ParameterUpload, ParaVer)
+            ShowCommunicationForm(CommunicationFormOopenType.Upload_Parameter, ParaVer)
         End If
     End Sub
     ''' <summary>
@@ -662,7 +664,7 @@ Public Class MDIParent
             Exit Sub
         End If
 
-        ShowCommunicationForm(CommunicationFormOopenType.EventDownload, SystemData.USE_PARA_VER)
+        ShowCommunicationForm(CommunicationFormOopenType.Download_Event, SystemData.USE_PARA_VER)
     End Sub
     ''' <summary>
     ''' イベントデータアップロード
@@ -670,12 +672,12 @@ Public Class MDIParent
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub EventUploadToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EventUploadToolStripMenuItem.Click
+    Private Sub EventUploadToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UploadEventdataToolStripMenuItem.Click
         Dim ParaVer As String = ""
         If IsNothing(m_YSS_Data) = False Then ParaVer = SystemData.USE_PARA_VER
 
         If UploadCheck() Then
-            ShowCommunicationForm(CommunicationFormOopenType.EventUpload, ParaVer)
+            ShowCommunicationForm(CommunicationFormOopenType.Upload_Event, ParaVer)
         End If
     End Sub
     ''' <summary>
@@ -693,9 +695,9 @@ Public Class MDIParent
             Exit Sub
         End If
 
-        Dim OpenType As CommunicationFormOopenType = CommunicationFormOopenType.UprogramDownload_MOD
+        Dim OpenType As CommunicationFormOopenType = CommunicationFormOopenType.Download_ModuleProgram
         If m_YSS_Data.SystemData.Program_Type = 0 Then
-            OpenType = CommunicationFormOopenType.UprogramDownload_TXT
+            OpenType = CommunicationFormOopenType.Download_TextProgram
         End If
         ShowCommunicationForm(OpenType, SystemData.USE_PARA_VER)
     End Sub
@@ -709,9 +711,9 @@ Public Class MDIParent
         Dim ParaVer As String = ""
         If IsNothing(m_YSS_Data) = False Then ParaVer = SystemData.USE_PARA_VER
         If UploadCheck() Then
-            Dim OpenType As CommunicationFormOopenType = CommunicationFormOopenType.UprogramUpload_MOD
+            Dim OpenType As CommunicationFormOopenType = CommunicationFormOopenType.Upload_ModuleProgram
             If m_YSS_Data.SystemData.Program_Type = 0 Then
-                OpenType = CommunicationFormOopenType.UprogramUpload_TXT
+                OpenType = CommunicationFormOopenType.Upload_TextProgram
             End If
             ShowCommunicationForm(OpenType, ParaVer)
         End If
@@ -726,16 +728,16 @@ Public Class MDIParent
         Dim setCheck As Boolean = False
         If IsNothing(m_YSS_Data) Then Exit Sub
 
-        setCheck = (m_YSS_Data.SystemData.Model = YS_Model.FH00 Or
-                    m_YSS_Data.SystemData.Model = YS_Model.FH01) And
-                    m_YSS_Data.SystemData.ControllerMode = ControllerModes.Normal
+        setCheck = (m_YSS_Data.SystemData.Model = YS_Model.YS1700 Or
+                    m_YSS_Data.SystemData.Model = YS_Model.YS1700) And
+                    m_YSS_Data.SystemData.ControllerMode = ControllerModes.ProgramableMode
 
         If Download_A(setCheck) = False Then
             MsgBox(My.Resources.MSG_ABORT_DOWNLOAD, vbOKOnly + vbInformation)
             Exit Sub
         End If
 
-        ShowCommunicationForm(CommunicationFormOopenType.Alldatadownload, SystemData.USE_PARA_VER)
+        ShowCommunicationForm(CommunicationFormOopenType.Download_AllParameter, SystemData.USE_PARA_VER)
     End Sub
     ''' <summary>
     ''' 一括アップロード
@@ -774,7 +776,7 @@ Public Class MDIParent
         'アップロード直前にファイルを閉じる
         If FileClose_YSS() = False Then Exit Sub
 
-        ShowCommunicationForm(CommunicationFormOopenType.Alldataupload, m_YSS_Data.SystemData.USE_PARA_VER)
+        ShowCommunicationForm(CommunicationFormOopenType.Upload_Systemdata, m_YSS_Data.SystemData.USE_PARA_VER)
     End Sub
     ''' <summary>
     ''' 比較
@@ -797,7 +799,7 @@ Public Class MDIParent
     ''' <param name="e"></param>
     ''' <remarks></remarks>
     Private Sub MockEventDisplayToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MockEventDisplayToolStripMenuItem.Click
-        If MonitorCheck(CommunicationFormOopenType.MockEventInput) Then ShowCommunicationForm(CommunicationFormOopenType.MockEventInput, SystemData.USE_PARA_VER)
+        If MonitorCheck(CommunicationFormOopenType.MockEvent) Then ShowCommunicationForm(CommunicationFormOopenType.MockEvent, SystemData.USE_PARA_VER)
     End Sub
     ''' <summary>
     ''' レジスタモニタ
@@ -806,7 +808,7 @@ Public Class MDIParent
     ''' <param name="e"></param>
     ''' <remarks></remarks>
     Private Sub RegisterMonitorToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RegisterMonitorToolStripMenuItem.Click
-        If MonitorCheck(CommunicationFormOopenType.VariableMonitor) Then ShowCommunicationForm(CommunicationFormOopenType.VariableMonitor, SystemData.USE_PARA_VER)
+        If MonitorCheck(CommunicationFormOopenType.Monitor_Register) Then ShowCommunicationForm(CommunicationFormOopenType.Monitor_Register, SystemData.USE_PARA_VER)
     End Sub
     ''' <summary>
     ''' 軸チューニング
@@ -815,7 +817,7 @@ Public Class MDIParent
     ''' <param name="e"></param>
     ''' <remarks></remarks>
     Private Sub TuningToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TuningToolStripMenuItem.Click
-        If MonitorCheck(CommunicationFormOopenType.Tuning) Then ShowCommunicationForm(CommunicationFormOopenType.Tuning, SystemData.USE_PARA_VER)
+        If MonitorCheck(CommunicationFormOopenType.Monitor_Tuning) Then ShowCommunicationForm(CommunicationFormOopenType.Monitor_Tuning, SystemData.USE_PARA_VER)
     End Sub
     ''' <summary>
     ''' コントロールブロックモニタ
@@ -824,7 +826,7 @@ Public Class MDIParent
     ''' <param name="e"></param>
     ''' <remarks></remarks>
     Private Sub ControlBlockMonitorToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ControlBlockMonitorToolStripMenuItem.Click
-        If MonitorCheck(CommunicationFormOopenType.ControlBlockMonitor) Then ShowCommunicationForm(CommunicationFormOopenType.ControlBlockMonitor, SystemData.USE_PARA_VER)
+        If MonitorCheck(CommunicationFormOopenType.Monitor_CTLBlock) Then ShowCommunicationForm(CommunicationFormOopenType.Monitor_CTLBlock, SystemData.USE_PARA_VER)
     End Sub
     ''' <summary>
     ''' モジュールモニタ
@@ -833,7 +835,7 @@ Public Class MDIParent
     ''' <param name="e"></param>
     ''' <remarks></remarks>
     Private Sub ModuleMonitorToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ModuleMonitorToolStripMenuItem.Click
-        If MonitorCheck(CommunicationFormOopenType.ModuleMonitor) Then ShowCommunicationForm(CommunicationFormOopenType.ModuleMonitor, SystemData.USE_PARA_VER)
+        If MonitorCheck(CommunicationFormOopenType.Monitor_Module) Then ShowCommunicationForm(CommunicationFormOopenType.Monitor_Module, SystemData.USE_PARA_VER)
     End Sub
 
     ''' <summary>
@@ -844,7 +846,7 @@ Public Class MDIParent
     Private Function MonitorCheck(ByVal OpenType As CommunicationFormOopenType) As Boolean
         Dim msg As String = ""
         Select Case OpenType
-            Case CommunicationFormOopenType.MockEventInput
+            Case CommunicationFormOopenType.MockEvent
                 ''模擬入力は同時に１つ
                 '比較元 or 比較先どちらかのウィンドウが開いていたら・・・（エラートーストを表示)
                 If MdiChildren.Length > 0 Then
@@ -852,7 +854,7 @@ Public Class MDIParent
                 Else
                     Return True
                 End If
-            Case CommunicationFormOopenType.ControlBlockMonitor, CommunicationFormOopenType.VariableMonitor
+            Case CommunicationFormOopenType.Monitor_CTLBlock, CommunicationFormOopenType.Monitor_Register
                 ''コントロール・レジスタは同時に一つ
                 If WindowStartCheck_ResiterMonitor(OpenType) Then
                     Return True
@@ -860,14 +862,14 @@ Public Class MDIParent
                     msg = My.Resources.MSG_CLOSEWIN_MONITOR
                 End If
 
-            Case CommunicationFormOopenType.ModuleMonitor
+            Case CommunicationFormOopenType.Monitor_Module
                 ''モジュールモニタは同時に一つ
                 If WindowStartCheck_ModuleMonitor(OpenType) Then
                     Return True
                 Else
                     msg = My.Resources.MSG_CLOSEWIN_MONITOR
                 End If
-            Case CommunicationFormOopenType.Tuning
+            Case CommunicationFormOopenType.Monitor_Tuning
                 ''チューニングは同時に1つ
                 If MdiChildren.Length > 0 Then
                     msg = My.Resources.MSG_CLOSEWIN_TUNING
@@ -895,7 +897,7 @@ Public Class MDIParent
             End If
         Next
 
-        If OpenType = CommunicationFormOopenType.VariableMonitor Then
+        If OpenType = CommunicationFormOopenType.Monitor_Register Then
 
         End If
 
@@ -963,7 +965,7 @@ Public Class MDIParent
                 pluginTXT.FileMaxSize = _FileMaxSize_txt
                 pluginTXT.COMP_VER = m_YSS_Data.SystemData.USE_COMP_VER
 
-                If pluginTXT.ModifiedCheck(YSSAddin.ICYVILOR.ModiChkType._FileSave, retPurgeFlg, Me.Text, False, m_YSS_Data.TextProgramData, m_YSS_Data.ControlFunc) = False Then
+                If pluginTXT.ModifiedCheck(YSSAddin.ICYVILOR.ModiChkType.FileSave, retPurgeFlg, Me.Text, False, m_YSS_Data.TextProgramData, m_YSS_Data.ControlFunc) = False Then
                     Return False
                 End If
             Else
@@ -982,7 +984,7 @@ Public Class MDIParent
                 pluginMOD.CancelProgramWarningCheck =
                     m_YSS_Data.CancelProgramWarningcheck
 
-                If pluginMOD.ModifiedCheck(YSSAddin.ITELDATOR.ModiChkType._FileSave, True) = False Then
+                If pluginMOD.ModifiedCheck(YSSAddin.ITELDATOR.ModiChkType.FileSave, True) = False Then
                     Return False
                 End If
             End If

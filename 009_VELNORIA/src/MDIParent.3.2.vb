@@ -325,7 +325,7 @@ Partial Public Class MDIParent
         xipFilename = "\" & Path.GetFileNameWithoutExtension(Path.GetRandomFileName()) & ".xip"
         'テキストファイル作成
         filename = "\" & Path.GetFileNameWithoutExtension(Path.GetRandomFileName()) & ".txt"
-        TextDir = GetForlderPath_VELNORIA_Temp()
+        TextDir = GetFolderPath_VELNORIA_Temp()
         Dim TextFile As String = TextDir & filename
         xipFile = TextDir & xipFilename
         'zipをバイナリコードに変換し、戻り値としてバイナリコードを返却する。
@@ -360,7 +360,7 @@ Partial Public Class MDIParent
         '一時フォルダ格納パス
         xipFilename = "\" & Path.GetFileNameWithoutExtension(Path.GetRandomFileName()) & ".xip"
         filename = ""
-        TextDir = GetForlderPath_VELNORIA_Temp()
+        TextDir = GetFolderPath_VELNORIA_Temp()
         xipFile = TextDir & xipFilename
         Try
             'xipファイル作成
@@ -407,7 +407,7 @@ Partial Public Class MDIParent
 
         'チェックファイル作成
         filename = "\" & Path.GetFileNameWithoutExtension(Path.GetRandomFileName()) & ".chk"
-        CheckDir = GetForlderPath_VELNORIA_Temp()
+        CheckDir = GetFolderPath_VELNORIA_Temp()
         CheckFile = CheckDir & filename
 
         xipFile = CheckDir & xipFilename
@@ -483,7 +483,7 @@ Partial Public Class MDIParent
     ''' <returns></returns>
     ''' <remarks></remarks>
     Public Function DecordBinaryData_Check(ByVal Blen As Byte(), ByRef CustomName As String()) As Boolean Implements YSSAddin.IYSS_Host.DecordBinaryData_Check
-        Dim GetImageFolder As String = GetForlderPath_VELNORIA_Temp()
+        Dim GetImageFolder As String = GetFolderPath_VELNORIA_Temp()
         Dim zipfile As String = "\" & Path.GetFileNameWithoutExtension(Path.GetRandomFileName()) & ".xip"
         Dim CheckFile As String = GetImageFolder & zipfile
         Dim Checkfilename As String = ""

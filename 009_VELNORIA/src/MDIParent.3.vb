@@ -2,11 +2,6 @@ Imports System.IO
 Imports System.Text
 Imports System.Xml.Serialization
 Imports YSSAddin
-Imports YSSAddin.IGARVOVEX.CompDataModel
-Imports YSSAddin.IYSS_Host
-Imports YSSAddin.ITELDATOR
-Imports YSSAddin.IGARVOVEX
-Imports YSSAddin.ITELDATEC
 
 Partial Public Class MDIParent
     Implements YSSAddin.IYSS_Host
@@ -40,8 +35,8 @@ Partial Public Class MDIParent
 
     Public addNode As New TreeNode()
 
-    Public _TParaData As Dictionary(Of String, DataSheetRecord) = Nothing
-    Public _CParaData As List(Of ComumnParameterRelationInfo) = Nothing
+    Public _TParaData() As ParaData = Nothing
+    Public _CParaData() As ParaData = Nothing
     Public GetCmpData(,) As String = Nothing
     Public _Newpg As Boolean = False
 
@@ -57,6 +52,77 @@ Partial Public Class MDIParent
     Public _ConvertFlg As Boolean = False
 
     Private _ToolType As TOOL_TYPE = TOOL_TYPE.NoType               '起動ツールを識別するメンバー変数
+
+    ''' <summary>起動ツールの種類</summary>
+    Public Enum TOOL_TYPE
+        NoType = 0                              '未選択
+        YS1000_Setting                          'YS1000設定ツール
+        YS1000_Support                          'チェック支援ツール
+        YS100_DataEx                            'YS100データ交換
+        MultiMonitor                            'マルチモニタ
+    End Enum
+
+    ''' <summary>比較用パラメータデータ</summary>
+    Public Structure ParaData
+        Dim KeyName As String
+        Dim Mark As String
+        Dim data As String
+        Dim Unit As String
+        Dim ParaType As IYSS_Host.TE_PARA_TYPE
+        Dim IsFloat As Boolean
+    End Structure
+
+    ''' <summary>データレジスタマップ情報</summary>
+    Public Structure DregMapInfo
+        Dim Reg_Start As Integer
+        Dim Reg_End As Integer
+        Dim Visible As Boolean
+        Dim ClassName() As String
+        Dim DataType As Integer
+        Dim Group1 As Integer
+        Dim Group2 As Integer
+    End Structure
+
+    ''' <summary>パスワード設定結果のメッセージ</summary>
+    Private Enum MsgMode
+        PwdSetCancel
+        PwdNotSet
+        PwdSetComplete
+    End Enum
+
+    Friend m_YSS_Data As YSS_Data                       '作業データ
+    Friend _tmp_YSS_Data As YSS_Data                    '通信・変換用一時データ
+    Friend _filewindow As FileWindow
+    Friend _registerwindow As RegisterWindowForm
+    Private _systemdataForm As SystemdataForm
+    Friend _FilePath As String = ""
+    Private _PartsPath As String = ""
+    Private _moduleNode As TreeNode
+    Private strModInfo() As ITELDATOR.ModuleInfo
+    Private m_bln_SystemOK As Boolean = False
+    Private convParaList() As ITELDATEC.ParameterChangeList
+    Friend _CompareForm As CompareForm
+    Friend _printForm As PrintSelectForm
+    Friend _startForm As StartForm
+    Friend _elist As CompileErrListForm
+    Friend _MockEvent As ISOLRELIX.EventData
+    Friend _ParaInfo() As SystemdataForm._ParaInfos
+    Private _Parameter() As SystemdataForm.TS_PARAMETER_TABLE
+    Friend _Timeout As Integer
+    Private _VELNORIARev As String = ""
+    Private _Dret As DialogResult
+    Private _FileMaxSize_txt As Integer
+    Private _FileMaxSize_mod As Integer
+    Private _FileMaxSize_dat As Integer
+    Private _MaxByte_Comment As Integer
+    Private _MaxByte_PageTitle As Integer
+    Private _Max_Comment As Integer
+    Private DRegMapInf() As DregMapInfo
+    Friend strDRegInfo() As IYSS_Host.DRegisterInfo
+    Friend TimerShowComm As System.Windows.Forms.Timer
+    Private Systemdata_Is_Run As Boolean = False
+    Friend _versionForm As AboutBox1
+    Friend _CommForm_TimerOpenType As IYSS_Host.CommunicationFormOopenType
     Private File_YSSData As New YSS_Data  'データファイル
     Private sjisEnc As System.Text.Encoding = System.Text.Encoding.GetEncoding("Shift_JIS")
 
@@ -78,7 +144,7 @@ Partial Public Class MDIParent
     End Sub
 
     ' YS1000メニューを選択した時の処理
-    Private Sub InitializeYS1000ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub InitializeYS1000ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles InitializeYS1000ToolStripMenuItem.Click
         '無条件に呼び出された事をウオーニングを行う（あとでパスワード入力簡易チェックを行う）
 
         If (MsgBox(My.Resources.MSG_Q_YS1000_INIT, MsgBoxStyle.OkCancel _
@@ -99,7 +165,7 @@ Partial Public Class MDIParent
             CommSetData = CType(Nothing, IYSS_Host.uCommSet)
 
             ' ここでデフォルトのシリアルポートの設定を行う
-            CommSetData.CommTypeDefault(YSSAddin.IYSS_Host.CommunicationType.None)
+            CommSetData.CommTypeDefault(YSSAddin.IYSS_Host.CommunicationType.Front)
 
             Dim strSystemVer As String = ""
             If (Not IsNothing(m_YSS_Data)) Then
@@ -107,7 +173,7 @@ Partial Public Class MDIParent
             End If
 
             ' With no data loaded the version passed here is the empty string.
-            ShowCommunicationForm(YSSAddin.IYSS_Host.CommunicationFormOopenType.InitializeResetReset, strSystemVer)
+            ShowCommunicationForm(YSSAddin.IYSS_Host.CommunicationFormOopenType.Write_PINT, strSystemVer)
 
         Else                                                 'ひとまずパスワードが一致しない場合は、キャンセルとする
             MsgBox(My.Resources.MSG_ABORT_YS1000_INIT, MsgBoxStyle.Information, PWDialog.Text)
@@ -117,14 +183,14 @@ Partial Public Class MDIParent
     End Sub
 
     'アバウトメニューをクリックしたときの動作
-    Private Sub AboutToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub AboutToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AboutToolStripMenuItem.Click
 
         ShowVersionInfo()
     End Sub
 
     'リリース情報メニュー選択時の処理：リリース情報ファイルはＲＴＦエディタで記載している．
     'リソースからやる予定だったが、凍結対象
-    Private Sub ReleaseInfoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ReleaseInfoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ReleaseInfoToolStripMenuItem.Click
         Dim Releaseform As New ReleaseInfo
 
         '現在作業中のバージョン情報を取得
@@ -135,20 +201,20 @@ Partial Public Class MDIParent
         End If
 
 
-        Releaseform.strReleaseInfo = GetReleaseInfo(strSystemVer)    'リリース情報を取得
+        Releaseform.ReleaseInfo = GetReleaseInfo(strSystemVer)    'リリース情報を取得
 
         Releaseform.ShowDialog()                        '表示
     End Sub
 
     'Addin情報の表示テスト用メニュー
-    Private Sub TableListToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TableListToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TableListToolStripMenuItem.Click
         Dim TableListForm As New TableList
         TableListForm.ShowDialog()
 
     End Sub
 
     ' Step.15 YS80ROM読み込みへの処理追加
-    Private Sub YS80ROMReadToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub YS80ROMReadToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles YS80ROMReadToolStripMenuItem.Click
         Dim FileName As String            'ファイル名
         ' RomType stays 0 unless debug mode picks one. RomType and GetSetting both pass through
         ' ChkRomType, and whatever they hold afterwards is what ShowSetUpVersion gets.
@@ -164,7 +230,7 @@ Partial Public Class MDIParent
         '-------------------------------------------------
         ' データの保存先を調査、データがあれば保存するか確認する
         '-------------------------------------------------
-        If (Not ConvertDataHouseCheck(ITELDATEC.Convert_Type.SLPC)) Then Exit Sub
+        If (Not ConvertDataHouseCheck(ITELDATEC.Convert_Type.YS80Rom)) Then Exit Sub
 
         '-------------------------------------------------
         'ＹＳ８０ＲＯＭのファイル読み込み
@@ -191,13 +257,13 @@ Partial Public Class MDIParent
 
             ' The first checked item wins; with none checked the SLPC defaults stay.
             If (SLMCToolStripMenuItem.Checked) Then
-                RomType = ITELDATEC.Rom_Type.SLMC
+                RomType = ITELDATEC.Rom_Type.SLMCA
                 ConvertFileName = "SLMC ROM"
             ElseIf (SCMSToolStripMenuItem.Checked) Then
                 RomType = ITELDATEC.Rom_Type.SCMS
                 ConvertFileName = "SCMS ROM"
             ElseIf (SPLSToolStripMenuItem.Checked) Then
-                RomType = ITELDATEC.Rom_Type.SPLS
+                RomType = ITELDATEC.Rom_Type.SPLR
                 ConvertFileName = "SPLR ROM"
             End If
 
@@ -217,11 +283,11 @@ Partial Public Class MDIParent
             Exit Sub
         End If
 
-        If (Not ShowSetUpVersion(FileName, ITELDATEC.Convert_Type.SLPC, RomType, GetSetting)) Then Exit Sub
+        If (Not ShowSetUpVersion(FileName, ITELDATEC.Convert_Type.YS80Rom, RomType, GetSetting)) Then Exit Sub
 
     End Sub
 
-    Private Sub YSS20FileReadToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub YSS20FileReadToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles YSS20FileReadToolStripMenuItem.Click
         Dim FileName As String = ""                                         'ファイル名
         Dim ConvertFildName As String = "YSS20"
 
@@ -238,7 +304,7 @@ Partial Public Class MDIParent
         '-------------------------------------------------
         '> [SK-20130329-01]cmbMENUを"YS20"に変更するか確認する  Start
         '-------------------------------------------------
-        If Not ConvertDataHouseCheck(ITELDATEC.Convert_Type.YSS20) Then Exit Sub
+        If Not ConvertDataHouseCheck(ITELDATEC.Convert_Type.YS20File) Then Exit Sub
         '-------------------------------------------------
         '> [SK-20130329-01]                                     End
         '-------------------------------------------------
@@ -270,15 +336,15 @@ Partial Public Class MDIParent
 
         _ConvertFlg = False
         ' The YSS20 and YS100 conversions pass zero for ROM type and setting.
-        If (Not ShowSetUpVersion(FileName, ITELDATEC.Convert_Type.YSS20, 0, 0)) Then Exit Sub
+        If (Not ShowSetUpVersion(FileName, ITELDATEC.Convert_Type.YS20File, 0, 0)) Then Exit Sub
     End Sub
 
-    Private Sub YS100AllApploadToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub YS100AllApploadToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles YS100AllApploadToolStripMenuItem.Click
 
         '-------------------------------------------------
         'データの保存先の状態を調査し、データが有れば、保存するか、否かの問い合わせ
         '-------------------------------------------------
-        If (Not ConvertDataHouseCheck(ITELDATEC.Convert_Type.YS100)) Then Exit Sub
+        If (Not ConvertDataHouseCheck(ITELDATEC.Convert_Type.YS100Upload)) Then Exit Sub
 
         _ConvertFlg = False
         ' The data arrives later through the getYS100Data event, handled by
@@ -296,12 +362,12 @@ Partial Public Class MDIParent
         Dim FileName As String     'ファイル名
         FileName = System.IO.Path.Combine(GetLocalApplicationDataFolder, "YS100Data.BIN")
 
-        If (Not ShowSetUpVersion(FileName, ITELDATEC.Convert_Type.YS100, 0, 0)) Then Exit Sub
+        If (Not ShowSetUpVersion(FileName, ITELDATEC.Convert_Type.YS100Upload, 0, 0)) Then Exit Sub
 
     End Sub
 
 
-    Private Sub MenuStrip_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub MenuStrip_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MenuStrip.MouseUp
         DebugModeSetting(e)
     End Sub
 
@@ -323,6 +389,7 @@ Partial Public Class MDIParent
         Parameter = 2                           'パラメータ設定
         EventData = 4                           'イベントデータ
         Program = 8                             'テキストプログラムデータ
+        SystemData = 16                         'システムデータ
 
         ''' <summary>
         ''' Not (1 Or 2 Or 4 Or 8) is Not 15, which is -16: every bit set except the four flag bits,
@@ -352,13 +419,13 @@ Partial Public Class MDIParent
     End Function
 
 
-    Private Sub PasswordToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PasswordToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PasswordToolStripMenuItem.Click
         PasswordToolStripMenuItem.Checked = Not PasswordToolStripMenuItem.Checked
         ' The check mark leads: it is toggled first and its new state copied into the data.
         m_YSS_Data.DebugPasswordCancel = PasswordToolStripMenuItem.Checked                'デバッグパスワードのキャンセル指示
     End Sub
 
-    Private Sub SecretRegisterToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SecretRegisterToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SecretRegisterToolStripMenuItem.Click
         SecretRegisterToolStripMenuItem.Checked = Not SecretRegisterToolStripMenuItem.Checked
         m_YSS_Data.DebugRegister = SecretRegisterToolStripMenuItem.Checked
         ' The register window may not be open; the flag still lands in m_YSS_Data either way.
@@ -366,7 +433,7 @@ Partial Public Class MDIParent
             _registerwindow.DebugRegister = SecretRegisterToolStripMenuItem.Checked
         End If
     End Sub
-    Private Sub DebugToolStripMenuItem_DropDownOpening(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DebugToolStripMenuItem_DropDownOpening(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DebugToolStripMenuItem.DropDownOpening
         ' Outside YS1000_Setting these items are hidden and their check marks are left untouched.
         PasswordToolStripMenuItem.Visible = (VELNORIAToolType = TOOL_TYPE.YS1000_Setting)
         SecretModuleToolStripMenuItem.Visible = (VELNORIAToolType = TOOL_TYPE.YS1000_Setting)
@@ -380,7 +447,7 @@ Partial Public Class MDIParent
         End If
 
     End Sub
-    Private Sub SecretModuleToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SecretModuleToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SecretModuleToolStripMenuItem.Click
         SecretModuleToolStripMenuItem.Checked = Not SecretModuleToolStripMenuItem.Checked
         m_YSS_Data.DebugModule = SecretModuleToolStripMenuItem.Checked
         If (Not IsNothing(pluginMOD)) Then
@@ -396,10 +463,10 @@ Partial Public Class MDIParent
     End Sub
     Private Sub StartTextProgramToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
-        ' The text program form opens only for a YS1010 whose ControllerMode is NONE; in any other
+        ' The text program form opens only for a YS1700 whose ControllerMode is programmable; in any other
         ' case the click does nothing.
-        If ((m_YSS_Data.SystemData.Model = IYSS_Host.YS_Model.YS1010) _
-            And (m_YSS_Data.SystemData.ControllerMode = IYSS_Host.ControllerModes.NONE)) Then
+        If ((m_YSS_Data.SystemData.Model = IYSS_Host.YS_Model.YS1700) _
+            And (m_YSS_Data.SystemData.ControllerMode = IYSS_Host.ControllerModes.ProgramableMode)) Then
 
             pluginTXT.TextProgramData = m_YSS_Data.TextProgramData
             pluginTXT.ShowControlerModeForm()
@@ -407,7 +474,7 @@ Partial Public Class MDIParent
         End If
     End Sub
 
-    Private Sub OpenToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OpenToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OpenToolStripButton.Click
         ' In the YS1000_Support tool, open, save and print go to the check-mode plug-in; the other
         ' tool types use the host's own file routines.
         If VELNORIAToolType = TOOL_TYPE.YS1000_Support Then
@@ -419,11 +486,11 @@ Partial Public Class MDIParent
         End If
     End Sub
 
-    Private Sub HelpToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub HelpToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpToolStripButton.Click
         ShowVersionInfo()
     End Sub
 
-    Private Sub SaveToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SaveToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveToolStripButton.Click
 
         If (VELNORIAToolType = TOOL_TYPE.YS1000_Support) Then
             pluginCHK.SaveToolButton_Click(sender, e)
@@ -435,7 +502,7 @@ Partial Public Class MDIParent
         End If
 
     End Sub
-    Private Sub PrintToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PrintToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintToolStripButton.Click
         If (VELNORIAToolType = TOOL_TYPE.YS1000_Support) Then
             pluginCHK.PrintToolButton_Click(sender, e)
         Else
@@ -444,23 +511,23 @@ Partial Public Class MDIParent
 
     End Sub
 
-    Private Sub CutToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CutToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CutToolStripButton.Click
         SendCut()
     End Sub
 
-    Private Sub CopyToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CopyToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CopyToolStripButton.Click
         SendCopy()
     End Sub
 
-    Private Sub PasteToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PasteToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PasteToolStripButton.Click
         SendPaste()
     End Sub
 
 
-    Private Sub RedoToolStripDropDownButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RedoToolStripDropDownButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RedoToolStripDropDownButton.Click
         SendRedo()
     End Sub
-    Private Sub UndoToolStripDropDownButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub UndoToolStripDropDownButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UndoToolStripDropDownButton.Click
         SendUndo()
     End Sub
     Public Sub JoinToolBar(ByVal ToolStrip As ToolStrip) Implements IYSS_Host.JoinToolBar

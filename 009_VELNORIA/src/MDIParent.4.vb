@@ -13,12 +13,12 @@ Partial Public Class MDIParent
     ''' </summary>
     Friend Function CheckSystemData(ByRef Sysdata As YSS_SystemData, ByVal Mode As IYSS_Host.PARA_VERMode, Optional ByRef ModXml As String = "") As SystemdataForm.CheckErrType
 
-        If Sysdata.Model = IYSS_Host.YS_Model.YS1500 And Sysdata.ControllerMode = IYSS_Host.ControllerModes.Progcam Then
+        If Sysdata.Model = IYSS_Host.YS_Model.YS1500 And Sysdata.ControllerMode = IYSS_Host.ControllerModes.ProgramableMode Then
             MsgBox(My.Resources.MSG_YS1500_PROG, MsgBoxStyle.Exclamation)
             Return SystemdataForm.CheckErrType.ErrCtrl
         End If
 
-        If Sysdata.Model <> IYSS_Host.YS_Model.YS1700 And Sysdata.Type = IYSS_Host.YS_TYPE.YS1700 Then
+        If Sysdata.Model <> IYSS_Host.YS_Model.YS1700 And Sysdata.Type = IYSS_Host.YS_TYPE.Enhanced Then
             MsgBox(My.Resources.MSG_TYPE1_YS1700OTHER, MsgBoxStyle.Exclamation)
             Return SystemdataForm.CheckErrType.ErrKihonCd
         End If
@@ -33,12 +33,12 @@ Partial Public Class MDIParent
         End If
 
         ' In Download mode the version checks are skipped and only ModXml is resolved.
-        If Not (Mode = IYSS_Host.PARA_VERMode.Download) Then
+        If Not (Mode = IYSS_Host.PARA_VERMode.Comm_AllDownload) Then
             If Not PARA_VERCheck(Sysdata.PARA_VER, Mode, Sysdata.USE_PARA_VER) Then
                 Return SystemdataForm.CheckErrType.ErrParaVer
             End If
 
-            If Not COMP_VERCheck(Sysdata.Model, Sysdata.ControllerMode, Sysdata.COMP_VER, Mode, ModXml, Sysdata.USE_COMP_VER, Sysdata.USE_MOD_VER) Then
+            If Not COMP_VERCheck(Sysdata.Model, Sysdata.ControllerMode, Sysdata.COMP_VER, ToCOMP_VERMode(Mode), ModXml, Sysdata.USE_COMP_VER, Sysdata.USE_MOD_VER) Then
                 Return SystemdataForm.CheckErrType.ErrCompVer
             End If
 
@@ -46,18 +46,30 @@ Partial Public Class MDIParent
             Dim COMP_VER As String = Sysdata.COMP_VER
             Dim SelectMod As String = ""
             Dim NoMod As IYSS_Host.VerMode
-            Dim CompPath As String = GetCompilePath(IYSS_Host.GetFile.CompileFile, COMP_VER, SelectMod, False)
-            ModXml = GetCompilePath(IYSS_Host.GetFile.ModuleFile, COMP_VER, SelectMod, False)
+            Dim CompPath As String = GetCompilePath(IYSS_Host.GetFile.CompFile, COMP_VER, SelectMod, False)
+            ModXml = GetCompilePath(IYSS_Host.GetFile.ModPFile, COMP_VER, SelectMod, False)
 
             ' When CheckExist fails, ModXml falls back to the path returned for an empty version
             ' with the last argument True.
-            If Not CheckExist(COMP_VER, Mode, NoMod, SelectMod, CompPath, ModXml) Then
-                ModXml = GetCompilePath(IYSS_Host.GetFile.ModuleFile, "", SelectMod, True)
+            If Not CheckExist(COMP_VER, ToCOMP_VERMode(Mode), NoMod, SelectMod, CompPath, ModXml) Then
+                ModXml = GetCompilePath(IYSS_Host.GetFile.ModPFile, "", SelectMod, True)
             End If
         End If
 
         Return SystemdataForm.CheckErrType.NoErr
 
+    End Function
+
+    ''' <summary>
+    ''' PARA_VERMode の値を同じ名前の COMP_VERMode に置き換える（同名がなければ None）。
+    ''' The two enums number their members differently, so they are matched by name, not by value.
+    ''' </summary>
+    Private Function ToCOMP_VERMode(ByVal Mode As IYSS_Host.PARA_VERMode) As IYSS_Host.COMP_VERMode
+        Dim Name As String = Mode.ToString()
+        If [Enum].IsDefined(GetType(IYSS_Host.COMP_VERMode), Name) Then
+            Return CType([Enum].Parse(GetType(IYSS_Host.COMP_VERMode), Name), IYSS_Host.COMP_VERMode)
+        End If
+        Return IYSS_Host.COMP_VERMode.None
     End Function
 
     Friend Sub FixedParameterDLL(ByVal _Parameter() As SystemdataForm.TS_PARAMETER_TABLE, ByVal USE_PARA_VER As String, Optional ByVal mWriteCancel As Boolean = False)
@@ -69,7 +81,7 @@ Partial Public Class MDIParent
 
 
         ' A STOP request is sent once before any parameter is written.
-        If (RSDISPRunStop(YSSAddin.IYSS_YSP.RSDISP_Status.STOP, USE_PARA_VER) = 0) Then
+        If (RSDISPRunStop(YSSAddin.IYSS_YSP.RSDISP_Status._STOP, USE_PARA_VER) = 0) Then
         End If
 
         For i = 0 To _Parameter.Length - 1
@@ -82,7 +94,7 @@ Partial Public Class MDIParent
 
                 ' This index is written only when a second STOP request returns 0 just before it.
                 Case 17
-                    If (RSDISPRunStop(YSSAddin.IYSS_YSP.RSDISP_Status.STOP, USE_PARA_VER) = 0) Then
+                    If (RSDISPRunStop(YSSAddin.IYSS_YSP.RSDISP_Status._STOP, USE_PARA_VER) = 0) Then
                         Flg = True
                         ret = SetWritePara(_Parameter(i).ParamNo, _Parameter(i).ParamData, False, USE_PARA_VER)
                         If (Not ret = 0) Then
@@ -174,9 +186,9 @@ Partial Public Class MDIParent
     '''''' テキスト入力＆編集 ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
     Public Sub ShowTextProgramForm()
 
-        ' The text editor opens only for a YS1700 in Progcam mode; other models and modes do
+        ' The text editor opens only for a YS1700 in programmable mode; other models and modes do
         ' nothing.
-        If m_YSS_Data.SystemData.Model = IYSS_Host.YS_Model.YS1700 And m_YSS_Data.SystemData.ControllerMode = IYSS_Host.ControllerModes.Progcam Then
+        If m_YSS_Data.SystemData.Model = IYSS_Host.YS_Model.YS1700 And m_YSS_Data.SystemData.ControllerMode = IYSS_Host.ControllerModes.ProgramableMode Then
             If IsNothing(pluginTXT) Then
                 Exit Sub
             End If
@@ -189,7 +201,7 @@ Partial Public Class MDIParent
                 Dim Path As String = ""
                 Dim SelectMod As String = ""
                 ' ご提供資料No.7-10 started for テキストプログラムの上書き等確認不足 20150507
-                Path = GetCompilePath(IYSS_Host.GetFile.CompileFile, "", SelectMod, True)
+                Path = GetCompilePath(IYSS_Host.GetFile.CompFile, "", SelectMod, True)
                 ' ご提供資料No.7-10 finished for テキストプログラムの上書き等確認不足 20150507
                 If String.IsNullOrEmpty(Path) Then
                     MsgBox(My.Resources.MSG_NOTHING_COMPTABLE, MsgBoxStyle.Critical, Me.Text)
@@ -261,7 +273,7 @@ Partial Public Class MDIParent
         pluginCMP.COMP_VER = COMP_VER
 
         ' ExistError is only ever set to True here, so the caller must pass it in as False.
-        IsError = Not pluginCMP.CompileFunc(SpaceCheck, ProgrammingType, m_YSS_Data.SystemData.ControllerMode, _CompileErrList, _CompArray)
+        IsError = Not pluginCMP.CompileFunc(SpaceCheck, ProgrammingType, CType(m_YSS_Data.SystemData.ControllerMode, IGARVOVEX.ControlMode), _CompileErrList, _CompArray)
 
         If (IsError) Then
             ExistError = True
@@ -282,7 +294,7 @@ Partial Public Class MDIParent
 
     Private Sub CreateDataFile(ByVal ExistError As Boolean, ByVal CSCPR1_Step As Integer, ByVal CSCPR2_Step As Integer, ByVal CPO_FLG As Integer)
 
-        Dim TEMP_DIR As String = GetForlderPath_VELNORIA_Temp()
+        Dim TEMP_DIR As String = GetFolderPath_VELNORIA_Temp()
         Dim DataFilePath As String = Path.Combine(TEMP_DIR, "CompileData.txt")
         Dim ErrFilePath As String = Path.Combine(TEMP_DIR, "CompileError.txt")
         Dim IsUpdate As Boolean = False
@@ -366,7 +378,7 @@ Partial Public Class MDIParent
 
     Public Sub ShowModuleProgramForm(ByVal WindowType As ITELDATOR.ModuleWindowType, Optional ByVal USE_PARA_VER As String = "", Optional ByVal USE_COMP_VER As String = "", Optional ByVal CtrlStatus As Integer = 0, Optional ByVal ModuleXMLPath As String = "") Implements IYSS_Host.ShowModuleProgramForm
 
-        Dim Type As ITELDATOR.ForceOpenType = ITELDATOR.ForceOpenType.None
+        Dim Type As ITELDATOR.ForceOpenType = ITELDATOR.ForceOpenType.Normal
 
         If IsNothing(pluginMOD) Then
             Exit Sub
@@ -374,7 +386,7 @@ Partial Public Class MDIParent
 
         pluginMOD.Host = Me
 
-        If (WindowType = YSSAddin.ITELDATOR.ModuleWindowType.Module) Then
+        If (WindowType = YSSAddin.ITELDATOR.ModuleWindowType.ProgramSettingWindow) Then
             If (m_YSS_Data.SystemData.IsLowLevelPassword) Then
                 Exit Sub
             End If
@@ -390,7 +402,7 @@ Partial Public Class MDIParent
                 Dim Folder As String = ""
                 ' Module definitions are read for the controller's compile version before the
                 ' plugin is loaded.
-                CompPath = GetCompilePath(IYSS_Host.GetFile.ModuleFile, m_YSS_Data.SystemData.USE_COMP_VER, Folder, False)
+                CompPath = GetCompilePath(IYSS_Host.GetFile.ModPFile, m_YSS_Data.SystemData.USE_COMP_VER, Folder, False)
                 ReadYSModules(CompPath)
                 'Change end for 管理No.1-015
                 pluginMOD.ControlFunc = m_YSS_Data.ControlFunc
@@ -400,9 +412,9 @@ Partial Public Class MDIParent
                 pluginMOD.PARA_VER = m_YSS_Data.SystemData.USE_PARA_VER
                 pluginMOD.COMP_VER = m_YSS_Data.SystemData.USE_COMP_VER
                 If (m_YSS_Data.NewProgram) Then
-                    Type = ITELDATOR.ForceOpenType.New_Program
+                    Type = ITELDATOR.ForceOpenType.Force_ControlFunc
                 Else
-                    Type = ITELDATOR.ForceOpenType.Open_Program
+                    Type = ITELDATOR.ForceOpenType.Force_ProgramWin
                 End If
                 pluginMOD.CancelProgramWarningCheck = m_YSS_Data.CancelProgramWarningcheck
             End If
@@ -420,7 +432,7 @@ Partial Public Class MDIParent
             ' Module monitoring uses slot 0 of _MonitorvalueType; the control block monitor uses
             ' slot 1.
             pluginMOD.MonitorvalueType = _MonitorvalueType(0)
-            Type = ITELDATOR.ForceOpenType.Open_Program
+            Type = ITELDATOR.ForceOpenType.Force_ProgramWin
 
         End If
 
@@ -496,7 +508,7 @@ Partial Public Class MDIParent
     ''' </summary>
     Friend Function SearchInParts(ByVal InPartsId As Integer, ByVal SearchedPartsData() As ITELDATOR.PartsInfo) As String Implements YSSAddin.IYSS_Host.SearchInParts
         For i As Integer = 0 To UBound(SearchedPartsData)
-            If SearchedPartsData(i).PartsType = ITELDATOR.TypePartsInfo.Parts Then
+            If SearchedPartsData(i).PartsType = ITELDATOR.TypePartsInfo.TypeModule Then
                 If (InPartsId.Equals(SearchedPartsData(i).PartsID)) Then
                     Return SearchedPartsData(i).KeyName
                 End If
@@ -524,21 +536,21 @@ Partial Public Class MDIParent
             FPath = FPath & System.IO.Path.DirectorySeparatorChar & "Program"
             typeName = "ppr"
             DialogPath.Filter = My.Resources.Parts_Filter_ProgramAll
-        ElseIf Kind = IYSS_Host.PartsKind.CSCPR1 Then
+        ElseIf Kind = IYSS_Host.PartsKind.SheetCSCPR1 Then
             ' For example CSCPR1 opens PartsPath\Sheet\CSCPR1; any kind not listed falls to
             ' Sheet\SUB.
             FPath = FPath & System.IO.Path.DirectorySeparatorChar & "Sheet" & System.IO.Path.DirectorySeparatorChar & "CSCPR1"
             typeName = "1sc"
             DialogPath.Filter = My.Resources.Parts_Filter_CSCPR1
-        ElseIf Kind = IYSS_Host.PartsKind.CSCPR2 Then
+        ElseIf Kind = IYSS_Host.PartsKind.SheetCSCPR2 Then
             FPath = FPath & System.IO.Path.DirectorySeparatorChar & "Sheet" & System.IO.Path.DirectorySeparatorChar & "CSCPR2"
             typeName = "2sc"
             DialogPath.Filter = My.Resources.Parts_Filter_CSCPR2
-        ElseIf Kind = IYSS_Host.PartsKind.SIMPR Then
+        ElseIf Kind = IYSS_Host.PartsKind.SheetSIMPR Then
             FPath = FPath & System.IO.Path.DirectorySeparatorChar & "Sheet" & System.IO.Path.DirectorySeparatorChar & "SIMPR"
             typeName = "ssi"
             DialogPath.Filter = My.Resources.Parts_Filter_SIMPR
-        ElseIf Kind = IYSS_Host.PartsKind.SSUB Then
+        ElseIf Kind = IYSS_Host.PartsKind.SheetSSub Then
             FPath = FPath & System.IO.Path.DirectorySeparatorChar & "Sheet" & System.IO.Path.DirectorySeparatorChar & "SSUB"
             typeName = "sss"
             DialogPath.Filter = My.Resources.Parts_Filter_SSUB
@@ -568,7 +580,7 @@ Partial Public Class MDIParent
         Dim SheetInf() As ITELDATOR.SheetInfo = File_YSSData.Module_SheetInfo
         Dim PartsInf() As ITELDATOR.PartsInfo = File_YSSData.Module_PartsInfo
 
-        Dim Type As ITELDATOR.ForceOpenType = ITELDATOR.ForceOpenType.None
+        Dim Type As ITELDATOR.ForceOpenType = ITELDATOR.ForceOpenType.Normal
 
         If IsNothing(pluginMOD) Then
             Exit Sub
@@ -582,9 +594,9 @@ Partial Public Class MDIParent
         pluginMOD.PARA_VER = m_YSS_Data.SystemData.USE_PARA_VER
         pluginMOD.COMP_VER = m_YSS_Data.SystemData.USE_COMP_VER
         If (m_YSS_Data.NewProgram) Then
-            Type = ITELDATOR.ForceOpenType.New_Program
+            Type = ITELDATOR.ForceOpenType.Force_ControlFunc
         Else
-            Type = ITELDATOR.ForceOpenType.Open_Program
+            Type = ITELDATOR.ForceOpenType.Force_ProgramWin
         End If
 
         pluginMOD.CancelProgramWarningCheck = m_YSS_Data.CancelProgramWarningcheck
@@ -593,7 +605,7 @@ Partial Public Class MDIParent
         pluginMOD.CommSet = CommSet
         pluginMOD.MaxByte_PageTitle = _MaxByte_PageTitle
         pluginMOD.MaxComment = _Max_Comment
-        pluginMOD.Run(ITELDATOR.ModuleWindowType.Module, Type)
+        pluginMOD.Run(ITELDATOR.ModuleWindowType.ProgramSettingWindow, Type)
 
     End Sub
 

@@ -28,13 +28,18 @@ Partial Public Class MDIParent
         Call SetHost(pluginMNT)
 
         '***** 表示データの種類の設定（登録モニタに表示させるデータの種類）*****
-        pluginMNT.set_MonitorvalueType(YSSAddin.IYSS_Host.MonitorType.MONIT_TYPE_DREGISTER, _MonitorvalueType(3))
+        pluginMNT.MonitorvalueType(YSSAddin.IYSS_Host.MonitorType.RegisterMonitor) = _MonitorvalueType(3)
 
         '***** 登録モニタ起動 ***************************************************
         pluginMNT.ShowRegisterMonitor()
     End Sub
 
 #End Region
+
+    ''' <summary>モニタアドインにホスト（本フォーム）を設定する</summary>
+    Private Sub SetHost(ByVal plugin As YSSAddin.ISYVEVIA)
+        plugin.Host = Me
+    End Sub
 
 #Region "Tunning Form Event"
     ''' <summary>チューニング（登録モニタ）フォーム呼び出し処理</summary>
@@ -57,7 +62,7 @@ Partial Public Class MDIParent
         Call SetHost(pluginMNT)
 
         '***** 表示データの種類の設定（チューニング）***************************
-        pluginMNT.set_MonitorvalueType(YSSAddin.IYSS_Host.MonitorType.MONIT_TYPE_TUNNING, _MonitorvalueType(2))
+        pluginMNT.MonitorvalueType(YSSAddin.IYSS_Host.MonitorType.Tuning) = _MonitorvalueType(2)
 
         '***** チューニング（登録モニタ）起動 ***********************************
         pluginMNT.ShowTunning()
@@ -80,8 +85,8 @@ Partial Public Class MDIParent
                 .UsrPGEnabled = False
 
                 ' User program comparison is offered only for an ACYS1 in YSM01 mode.
-                If (m_YSS_Data.SystemData.Model = YSSAddin.IYSS_Host.YS_Model.ACYS1) And _
-                    (m_YSS_Data.SystemData.ControllerMode = YSSAddin.IYSS_Host.ControllerModes.YSM01) Then
+                If (m_YSS_Data.SystemData.Model = YSSAddin.IYSS_Host.YS_Model.YS1700) And _
+                    (m_YSS_Data.SystemData.ControllerMode = YSSAddin.IYSS_Host.ControllerModes.ProgramableMode) Then
 
                     .UsrPGEnabled = True
                 End If
@@ -188,15 +193,15 @@ Partial Public Class MDIParent
 
                     Case CompareForm.CmpTypes.Para
 
-                        OpenType = YSSAddin.IYSS_Host.CommunicationFormOopenType.COMM_FORM_OPEN_PARA_CMP
+                        OpenType = YSSAddin.IYSS_Host.CommunicationFormOopenType.Compare_Parameter
 
                     Case CompareForm.CmpTypes.Evt
 
-                        OpenType = YSSAddin.IYSS_Host.CommunicationFormOopenType.COMM_FORM_OPEN_EVT_CMP
+                        OpenType = YSSAddin.IYSS_Host.CommunicationFormOopenType.Compare_Event
 
                     Case CompareForm.CmpTypes.UsrPg_Mdl, CompareForm.CmpTypes.UsrPg_Txt
 
-                        OpenType = YSSAddin.IYSS_Host.CommunicationFormOopenType.COMM_FORM_OPEN_UPG_CMP
+                        OpenType = YSSAddin.IYSS_Host.CommunicationFormOopenType.Compare_Program
 
                     Case Else
                         ' Other compare types do not open the communication form.
@@ -217,7 +222,7 @@ Partial Public Class MDIParent
                         ' After a read from the device, the program type reported by the device
                         ' decides between text and module comparison, whichever of the two the
                         ' user picked.
-                        If m_YSS_Data.SystemData.Program_Type = YSSAddin.IYSS_Host.ProgramType.TEXT_PROGRAM Then
+                        If m_YSS_Data.SystemData.Program_Type = YSSAddin.IYSS_Host.ProgramType.Text Then
                             CmpType = CompareForm.CmpTypes.UsrPg_Txt
                         Else
                             CmpType = CompareForm.CmpTypes.UsrPg_Mdl
@@ -461,7 +466,7 @@ Partial Public Class MDIParent
                         ByVal CmpType As CompareForm.CmpTypes, _
                         ByVal TFilePara() As ParaData, ByVal CFilePara() As ParaData, Optional ByVal ZipFilePath As String = "")
         ' 自動スペク番の場合は参照元の機械のバージョンチェックを行なう
-        If CheckLCID(CYssData.SystemData.LCID, YSSAddin.IYSS_Host.COMP_VERMode.LCID_COMP_VER_MODE_EXCHANGECMP) = False Then
+        If CheckLCID(CYssData.SystemData.LCID, YSSAddin.IYSS_Host.COMP_VERMode.FileCompare) = False Then
             Exit Sub
         End If
 
@@ -660,7 +665,7 @@ Partial Public Class MDIParent
         End If
 
         'YSM-01の時
-        If (ToolSys.Model = YSSAddin.IYSS_Host.YS_Model.ACYS1) And (ToolSys.ControllerMode = YSSAddin.IYSS_Host.ControllerModes.YSM01) Then
+        If (ToolSys.Model = YSSAddin.IYSS_Host.YS_Model.YS1700) And (ToolSys.ControllerMode = YSSAddin.IYSS_Host.ControllerModes.ProgramableMode) Then
 
             ' COMPバージョン
             If (ToolSys.COMP_VER <> CmpSys.COMP_VER) Then

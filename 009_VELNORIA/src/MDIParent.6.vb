@@ -59,7 +59,7 @@ Partial Public Class MDIParent
             ' NoCmpData fills only the tool side and leaves the compared side empty; NoToolData
             ' does the reverse. Any other mode leaves only Mark set.
             If (Emode = CompareForm.ErrParaMode.NoCmpData) Then
-                If (MInfo.ParaType = IYSS_Host.TE_PARA_TYPE.TYPE_SELECTION) Then
+                If (MInfo.ParaType = IYSS_Host.TE_PARA_TYPE.type_SELECT) Then
                     ' Selection values must be integer text; CInt throws on anything else.
                     .TVal = GetData(MInfo.KeyName, CInt(MInfo.data.Trim), TPver)
                 Else
@@ -70,7 +70,7 @@ Partial Public Class MDIParent
                 .CUni = ""
 
             ElseIf (Emode = CompareForm.ErrParaMode.NoToolData) Then
-                If (MInfo.ParaType = IYSS_Host.TE_PARA_TYPE.TYPE_SELECTION) Then
+                If (MInfo.ParaType = IYSS_Host.TE_PARA_TYPE.type_SELECT) Then
                     .CVal = GetData(MInfo.KeyName, CInt(MInfo.data.Trim), TPver)
                 Else
                     .CVal = MInfo.data.Trim
@@ -90,13 +90,13 @@ Partial Public Class MDIParent
 
         With ErrPara(ErrPara.Length - 1)
             .Mark = TInfo.Mark.Trim
-            If (TInfo.ParaType = IYSS_Host.TE_PARA_TYPE.TYPE_SELECTION) Then
+            If (TInfo.ParaType = IYSS_Host.TE_PARA_TYPE.type_SELECT) Then
                 .TVal = GetData(TInfo.KeyName, CInt(TInfo.data.Trim), TPver)
             Else
                 .TVal = TInfo.data.Trim
             End If
             .TUni = TInfo.Unit.Trim
-            If (CInfo.ParaType = IYSS_Host.TE_PARA_TYPE.TYPE_SELECTION) Then
+            If (CInfo.ParaType = IYSS_Host.TE_PARA_TYPE.type_SELECT) Then
                 .CVal = getSelectionString(CInfo, TPver)
             Else
                 .CVal = CInfo.data.Trim

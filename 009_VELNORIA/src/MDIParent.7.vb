@@ -356,7 +356,7 @@ Partial Public Class MDIParent
         Dim KeyName As String
         Select Case PartsData.PartsType
                 'モジュール・SUB OUT
-            Case YSSAddin.ITELDATOR.TypePartsInfo.Modules
+            Case YSSAddin.ITELDATOR.TypePartsInfo.TypeModule
 
                 'ST用のキーネームに変換する場所(2013-02-18)
                 KeyName = PartsData.KeyName
@@ -410,20 +410,20 @@ Partial Public Class MDIParent
         End If
 
         Select Case PartsData.SheetType
-            Case YSSAddin.ITELDATOR.TypeSheet.MAIN_PRG
+            Case YSSAddin.ITELDATOR.TypeSheet.TypeMAIN
                 wstr1 = "MAIN"
-            Case YSSAddin.ITELDATOR.TypeSheet.SUB_PRG
+            Case YSSAddin.ITELDATOR.TypeSheet.TypeSUB
                 wstr1 = "SUB@" & PartsData.SheetNO.ToString
-            Case YSSAddin.ITELDATOR.TypeSheet.SSUB_PRG
+            Case YSSAddin.ITELDATOR.TypeSheet.TypeSSUB
                 wstr1 = "SSUB@" & PartsData.SheetNO.ToString
-            Case YSSAddin.ITELDATOR.TypeSheet.SUB_CIRCUIT_PRG
+            Case YSSAddin.ITELDATOR.TypeSheet.TypeCSCPR
                 wstr1 = "SUB@CSCPR" & PartsData.SheetNO.ToString
-            Case YSSAddin.ITELDATOR.TypeSheet.SUB_SIMULATE_PRG
+            Case YSSAddin.ITELDATOR.TypeSheet.TypeSIMPR
                 wstr1 = "SUB@SIMPR"
         End Select
 
         wstr2 = "Page" & CStr(PartsData.PageIndex + 1)
-        If PartsData.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.OutSubProgram Then
+        If PartsData.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.TypeSUBOUT Then
             wstr3 = "SUB OUT"
         Else
             wstr3 = "Order" & PartsData.Order

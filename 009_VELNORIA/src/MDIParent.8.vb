@@ -34,153 +34,153 @@ Partial Public Class MDIParent
             ' SLOT6_DP, NON and any other type keep empty key names and do not take the PARA1_DP
             ' names.
             Select Case DPList(iCnt).DPType
-                Case IYSS_Host.TE_PARA_DP.SLOT1_DP
-                Case IYSS_Host.TE_PARA_DP.SLOT2_DP
-                Case IYSS_Host.TE_PARA_DP.SLOT3_DP
-                Case IYSS_Host.TE_PARA_DP.SLOT4_DP
-                Case IYSS_Host.TE_PARA_DP.SLOT5_DP
-                Case IYSS_Host.TE_PARA_DP.SLOT6_DP
-                Case IYSS_Host.TE_PARA_DP.PARA1_DP
+                Case IYSS_Host.TE_PARA_DP.dp_0
+                Case IYSS_Host.TE_PARA_DP.dp_1
+                Case IYSS_Host.TE_PARA_DP.dp_2
+                Case IYSS_Host.TE_PARA_DP.dp_3
+                Case IYSS_Host.TE_PARA_DP.dp_4
+                Case IYSS_Host.TE_PARA_DP.dp_5
+                Case IYSS_Host.TE_PARA_DP.dp_SCDP1
                     Hi_Name = "PNO_SCH1"
                     Lo_Name = "PNO_SCL1"
-                Case IYSS_Host.TE_PARA_DP.PARA2_DP
+                Case IYSS_Host.TE_PARA_DP.dp_SCDP2
                     Hi_Name = "PNO_SCH2"
                     Lo_Name = "PNO_SCL2"
-                Case IYSS_Host.TE_PARA_DP.yPSS1_DP
+                Case IYSS_Host.TE_PARA_DP.dp_P01
                     Hi_Name = "PNO_PSH1"
                     Lo_Name = "PNO_PSL1"
-                Case IYSS_Host.TE_PARA_DP.yPSS2_DP
+                Case IYSS_Host.TE_PARA_DP.dp_P02
                     Hi_Name = "PNO_PSH2"
                     Lo_Name = "PNO_PSL2"
-                Case IYSS_Host.TE_PARA_DP.yPSS3_DP
+                Case IYSS_Host.TE_PARA_DP.dp_P03
                     Hi_Name = "PNO_PSH3"
                     Lo_Name = "PNO_PSL3"
-                Case IYSS_Host.TE_PARA_DP.yPSS4_DP
+                Case IYSS_Host.TE_PARA_DP.dp_P04
                     Hi_Name = "PNO_PSH4"
                     Lo_Name = "PNO_PSL4"
-                Case IYSS_Host.TE_PARA_DP.yPSS5_DP
+                Case IYSS_Host.TE_PARA_DP.dp_P05
                     Hi_Name = "PNO_PSH5"
                     Lo_Name = "PNO_PSL5"
-                Case IYSS_Host.TE_PARA_DP.yPSS6_DP
+                Case IYSS_Host.TE_PARA_DP.dp_P06
                     Hi_Name = "PNO_PSH6"
                     Lo_Name = "PNO_PSL6"
-                Case IYSS_Host.TE_PARA_DP.yPSS7_DP
+                Case IYSS_Host.TE_PARA_DP.dp_P07
                     Hi_Name = "PNO_PSH7"
                     Lo_Name = "PNO_PSL7"
-                Case IYSS_Host.TE_PARA_DP.yPSS8_DP
+                Case IYSS_Host.TE_PARA_DP.dp_P08
                     Hi_Name = "PNO_PSH8"
                     Lo_Name = "PNO_PSL8"
-                Case IYSS_Host.TE_PARA_DP.yPSS9_DP
+                Case IYSS_Host.TE_PARA_DP.dp_P09
                     Hi_Name = "PNO_PSH9"
                     Lo_Name = "PNO_PSL9"
-                Case IYSS_Host.TE_PARA_DP.yPSS10_DP
+                Case IYSS_Host.TE_PARA_DP.dp_P10
                     Hi_Name = "PNO_PSH10"
                     Lo_Name = "PNO_PSL10"
-                Case IYSS_Host.TE_PARA_DP.yPSS11_DP
+                Case IYSS_Host.TE_PARA_DP.dp_P11
                     Hi_Name = "PNO_PSH11"
                     Lo_Name = "PNO_PSL11"
-                Case IYSS_Host.TE_PARA_DP.yPSS12_DP
+                Case IYSS_Host.TE_PARA_DP.dp_P12
                     Hi_Name = "PNO_PSH12"
                     Lo_Name = "PNO_PSL12"
-                Case IYSS_Host.TE_PARA_DP.yPSS13_DP
+                Case IYSS_Host.TE_PARA_DP.dp_P13
                     Hi_Name = "PNO_PSH13"
                     Lo_Name = "PNO_PSL13"
-                Case IYSS_Host.TE_PARA_DP.yPSS14_DP
+                Case IYSS_Host.TE_PARA_DP.dp_P14
                     Hi_Name = "PNO_PSH14"
                     Lo_Name = "PNO_PSL14"
-                Case IYSS_Host.TE_PARA_DP.yPSS15_DP
+                Case IYSS_Host.TE_PARA_DP.dp_P15
                     Hi_Name = "PNO_PSH15"
                     Lo_Name = "PNO_PSL15"
-                Case IYSS_Host.TE_PARA_DP.yPSS16_DP
+                Case IYSS_Host.TE_PARA_DP.dp_P16
                     Hi_Name = "PNO_PSH16"
                     Lo_Name = "PNO_PSL16"
-                Case IYSS_Host.TE_PARA_DP.yPSS17_DP
+                Case IYSS_Host.TE_PARA_DP.dp_P17
                     Hi_Name = "PNO_PSH17"
                     Lo_Name = "PNO_PSL17"
-                Case IYSS_Host.TE_PARA_DP.yPSS18_DP
+                Case IYSS_Host.TE_PARA_DP.dp_P18
                     Hi_Name = "PNO_PSH18"
                     Lo_Name = "PNO_PSL18"
-                Case IYSS_Host.TE_PARA_DP.yPSS19_DP
+                Case IYSS_Host.TE_PARA_DP.dp_P19
                     Hi_Name = "PNO_PSH19"
                     Lo_Name = "PNO_PSL19"
-                Case IYSS_Host.TE_PARA_DP.yPSS20_DP
+                Case IYSS_Host.TE_PARA_DP.dp_P20
                     Hi_Name = "PNO_PSH20"
                     Lo_Name = "PNO_PSL20"
-                Case IYSS_Host.TE_PARA_DP.yPSS21_DP
+                Case IYSS_Host.TE_PARA_DP.dp_P21
                     Hi_Name = "PNO_PSH21"
                     Lo_Name = "PNO_PSL21"
-                Case IYSS_Host.TE_PARA_DP.yPSS22_DP
+                Case IYSS_Host.TE_PARA_DP.dp_P22
                     Hi_Name = "PNO_PSH22"
                     Lo_Name = "PNO_PSL22"
-                Case IYSS_Host.TE_PARA_DP.yPSS23_DP
+                Case IYSS_Host.TE_PARA_DP.dp_P23
                     Hi_Name = "PNO_PSH23"
                     Lo_Name = "PNO_PSL23"
-                Case IYSS_Host.TE_PARA_DP.yPSS24_DP
+                Case IYSS_Host.TE_PARA_DP.dp_P24
                     Hi_Name = "PNO_PSH24"
                     Lo_Name = "PNO_PSL24"
-                Case IYSS_Host.TE_PARA_DP.yPSS25_DP
+                Case IYSS_Host.TE_PARA_DP.dp_P25
                     Hi_Name = "PNO_PSH25"
                     Lo_Name = "PNO_PSL25"
-                Case IYSS_Host.TE_PARA_DP.yPSS26_DP
+                Case IYSS_Host.TE_PARA_DP.dp_P26
                     Hi_Name = "PNO_PSH26"
                     Lo_Name = "PNO_PSL26"
-                Case IYSS_Host.TE_PARA_DP.yPSS27_DP
+                Case IYSS_Host.TE_PARA_DP.dp_P27
                     Hi_Name = "PNO_PSH27"
                     Lo_Name = "PNO_PSL27"
-                Case IYSS_Host.TE_PARA_DP.yPSS28_DP
+                Case IYSS_Host.TE_PARA_DP.dp_P28
                     Hi_Name = "PNO_PSH28"
                     Lo_Name = "PNO_PSL28"
-                Case IYSS_Host.TE_PARA_DP.yPSS29_DP
+                Case IYSS_Host.TE_PARA_DP.dp_P29
                     Hi_Name = "PNO_PSH29"
                     Lo_Name = "PNO_PSL29"
-                Case IYSS_Host.TE_PARA_DP.yPSS30_DP
+                Case IYSS_Host.TE_PARA_DP.dp_P30
                     Hi_Name = "PNO_PSH30"
                     Lo_Name = "PNO_PSL30"
                 ' The xSPS and ySPS keys use two-digit suffixes ("PNO_XSH01"), while the yPSS keys
                 ' do not ("PNO_PSH1"). Names must match the parameter keys exactly.
-                Case IYSS_Host.TE_PARA_DP.xSPS1_DP
+                Case IYSS_Host.TE_PARA_DP.dp_X01
                     Hi_Name = "PNO_XSH01"
                     Lo_Name = "PNO_XSL01"
-                Case IYSS_Host.TE_PARA_DP.xSPS2_DP
+                Case IYSS_Host.TE_PARA_DP.dp_X02
                     Hi_Name = "PNO_XSH02"
                     Lo_Name = "PNO_XSL02"
-                Case IYSS_Host.TE_PARA_DP.xSPS3_DP
+                Case IYSS_Host.TE_PARA_DP.dp_X03
                     Hi_Name = "PNO_XSH03"
                     Lo_Name = "PNO_XSL03"
-                Case IYSS_Host.TE_PARA_DP.xSPS4_DP
+                Case IYSS_Host.TE_PARA_DP.dp_X04
                     Hi_Name = "PNO_XSH04"
                     Lo_Name = "PNO_XSL04"
-                Case IYSS_Host.TE_PARA_DP.xSPS5_DP
+                Case IYSS_Host.TE_PARA_DP.dp_X05
                     Hi_Name = "PNO_XSH05"
                     Lo_Name = "PNO_XSL05"
-                Case IYSS_Host.TE_PARA_DP.xSPS6_DP
+                Case IYSS_Host.TE_PARA_DP.dp_X06
                     Hi_Name = "PNO_XSH06"
                     Lo_Name = "PNO_XSL06"
-                Case IYSS_Host.TE_PARA_DP.xSPS7_DP
+                Case IYSS_Host.TE_PARA_DP.dp_X07
                     Hi_Name = "PNO_XSH07"
                     Lo_Name = "PNO_XSL07"
-                Case IYSS_Host.TE_PARA_DP.xSPS8_DP
+                Case IYSS_Host.TE_PARA_DP.dp_X08
                     Hi_Name = "PNO_XSH08"
                     Lo_Name = "PNO_XSL08"
-                Case IYSS_Host.TE_PARA_DP.ySPS1_DP
+                Case IYSS_Host.TE_PARA_DP.dp_Y01
                     Hi_Name = "PNO_YSH01"
                     Lo_Name = "PNO_YSL01"
-                Case IYSS_Host.TE_PARA_DP.ySPS2_DP
+                Case IYSS_Host.TE_PARA_DP.dp_Y02
                     Hi_Name = "PNO_YSH02"
                     Lo_Name = "PNO_YSL02"
-                Case IYSS_Host.TE_PARA_DP.ySPS3_DP
+                Case IYSS_Host.TE_PARA_DP.dp_Y03
                     Hi_Name = "PNO_YSH03"
                     Lo_Name = "PNO_YSL03"
-                Case IYSS_Host.TE_PARA_DP.ySPS4_DP
+                Case IYSS_Host.TE_PARA_DP.dp_Y04
                     Hi_Name = "PNO_YSH04"
                     Lo_Name = "PNO_YSL04"
-                Case IYSS_Host.TE_PARA_DP.ySPS5_DP
+                Case IYSS_Host.TE_PARA_DP.dp_Y05
                     Hi_Name = "PNO_YSH05"
                     Lo_Name = "PNO_YSL05"
-                Case IYSS_Host.TE_PARA_DP.ySPS6_DP
+                Case IYSS_Host.TE_PARA_DP.dp_Y06
                     Hi_Name = "PNO_YSH06"
                     Lo_Name = "PNO_YSL06"
-                Case IYSS_Host.TE_PARA_DP.NON
+                Case IYSS_Host.TE_PARA_DP.dp_0
                 Case Else
             End Select
             ' This is called for every entry, including those left with empty names. DPList(iCnt)
@@ -286,7 +286,7 @@ Partial Public Class MDIParent
     End Function
 
 
-    Public Function GetDRegInfo(ByVal ParameterNo As Integer) As IYSS_Host.DRegisterInfo
+    Public Function GetDRegInfo(ByVal ParameterNo As Integer) As IYSS_Host.DRegisterInfo Implements YSSAddin.IYSS_Host.GetDRegInfo
 
         ' With no matching number, the default value of DRegisterInfo is returned.
         For iCnt As Integer = 0 To strDRegInfo.Length - 1
@@ -295,7 +295,7 @@ Partial Public Class MDIParent
             End If
         Next
     End Function
-    Public Function GetDRegInfo(ByVal Mark As String) As IYSS_Host.DRegisterInfo
+    Public Function GetDRegInfo(ByVal Mark As String) As IYSS_Host.DRegisterInfo Implements YSSAddin.IYSS_Host.GetDRegInfo
 
         ' The search runs from the end, so when several entries share a mark the last one is
         ' returned; the number lookup above returns the first match. Every sDRegMark must be
@@ -333,7 +333,7 @@ Partial Public Class MDIParent
     ''' <remarks>
     ''' </remarks>
     ''' -----------------------------------------------------------------------------
-    Public Function GetAttrib(ByVal PNo As Integer, Optional ByVal DLLVersion As String = "") As Integer
+    Public Function GetAttrib(ByVal PNo As Integer, Optional ByVal DLLVersion As String = "") As Integer Implements YSSAddin.IYSS_Host.GetAttrib
 
         Return pluginYSP.GetAttrib(PNo, DLLVersion)
 
@@ -347,7 +347,7 @@ Partial Public Class MDIParent
     ''' <returns>スケーリング情報</returns>
     ''' <remarks></remarks>
     ''' -----------------------------------------------------------------------------
-    Public Function GetScaling(ByVal PNo As Integer, Optional ByVal DLLVersion As String = "") As YSSAddin.IYSS_Host.TE_PARA_SCALE
+    Public Function GetScaling(ByVal PNo As Integer, Optional ByVal DLLVersion As String = "") As YSSAddin.IYSS_Host.TE_PARA_SCALE Implements YSSAddin.IYSS_Host.GetScaling
 
         Return pluginYSP.GetScaling(PNo, DLLVersion)
 
@@ -489,7 +489,7 @@ Partial Public Class MDIParent
                 Dim CompVer As String = m_YSS_Data.SystemData.COMP_VER
                 FileBug_Ver = _tmp_YSS_Data.SystemData.USE_COMP_VER
                 '   8．システムデータの妥当性チェック
-                If CheckSystemData(_tmp_YSS_Data.SystemData, IYSS_Host.PARA_VERMode.USE_VER, "") <> SystemdataForm.CheckErrType.NoErr Then
+                If CheckSystemData(_tmp_YSS_Data.SystemData, IYSS_Host.PARA_VERMode.FileOpen, "") <> SystemdataForm.CheckErrType.NoErr Then
                     Exit Sub
                 End If
                 '   9．プログレスバーの更新
@@ -501,10 +501,11 @@ Partial Public Class MDIParent
                 End If
 
                 'YS用はコンパイルをしてみて、ＮＧであればエラー処理を行う
-                If _tmp_YSS_Data.SystemData.Model = IYSS_Host.YS_Model.YS1 And _
-                   _tmp_YSS_Data.SystemData.ControllerMode = IYSS_Host.ControllerModes.YS1 Then
+                If _tmp_YSS_Data.SystemData.Model = IYSS_Host.YS_Model.YS1700 And _
+                   _tmp_YSS_Data.SystemData.ControllerMode = IYSS_Host.ControllerModes.ProgramableMode Then
                     '   コンパイルチェックを行う
-                    Call ReadYSModules(FileBug_Ver)
+                    Dim ModVer As String = ""
+                    Call ReadYSModules(GetCompilePath(IYSS_Host.GetFile.ModPFile, FileBug_Ver, ModVer, False))
                     Dim bErr As Boolean = False
                     Dim SrcKind As YSSAddin.IGARVOVEX.ProgramKind
 
@@ -519,7 +520,7 @@ Partial Public Class MDIParent
                     End If
 
                     Call TextProgramDataCompileCheck(compileData, False, bErr, SrcKind, _tmp_YSS_Data.SystemData.USE_COMP_VER)
-                    If bErr And _tmp_YSS_Data.SystemData.Program_Type = IYSS_Host.ProgramType.Module1 Then
+                    If bErr And _tmp_YSS_Data.SystemData.Program_Type = IYSS_Host.ProgramType.Modules Then
                         Dim strmsg As String = My.Resources.MSG_E_DONTCOMPILE_FILEOPEN.Replace("@COMP_VER@", CompVer).Replace("@CRLF@", vbCrLf)
                         MsgBox(strmsg, MsgBoxStyle.Information)
                         Exit Sub
@@ -707,7 +708,7 @@ Partial Public Class MDIParent
     ''' 　　２．拡張子が異なった場合にメッセージを表示する
     ''' </remarks>
     ''' -----------------------------------------------------------------------------
-    Friend Function ShowSaveFileDialog(ByVal FileExt As String, ByVal Filter As String, ByVal FileDifMsg As String, ByRef ReturnFilePath As String, Optional ByVal InitFileName As String = "") As Boolean
+    Friend Function ShowSaveFileDialog(ByVal FileExt As String, ByVal Filter As String, ByVal FileDifMsg As String, ByRef ReturnFilePath As String, Optional ByVal InitFileName As String = "") As Boolean Implements YSSAddin.IYSS_Host.ShowSaveFileDialog
 
         'XMLの設定変更
         Dim xmlIOFile As New XMLIO

@@ -163,6 +163,30 @@ Partial Public Class MDIParent
     End Function
 
     ''' <summary>
+    ''' パラメータ情報一覧（DLLの内容）を取得し、ファイルから読み込んだデータ（(0,i)=キー名, (1,i)=データ）を反映する
+    ''' </summary>
+    ''' <param name="PARA_VER">PAR版数</param>
+    ''' <param name="StrParaData">ファイルのパラメータデータ（clsFileIO.ParameterRead の形式）</param>
+    ''' <returns>パラメータ情報一覧</returns>
+    Private Function GetParameter(ByVal PARA_VER As String, ByVal StrParaData(,) As String) As IELLEZA.Parameter()
+        Dim Parameter() As IELLEZA.Parameter = Nothing
+        GetParaDataDLL(Parameter, PARA_VER)
+        If IsNothing(Parameter) OrElse IsNothing(StrParaData) Then Return Parameter
+
+        Dim intGCnt As Integer
+        Dim intDispCnt As Integer
+        Dim intParaCnt As Integer
+        For i As Integer = 0 To UBound(StrParaData, 2)
+            ' The last slot stays empty when reading stopped at an empty key.
+            If String.IsNullOrEmpty(StrParaData(0, i)) Then Continue For
+            If GetTmpParameter(Parameter, StrParaData(0, i), intGCnt, intDispCnt, intParaCnt) Then
+                Parameter(intGCnt).ParaDisp(intDispCnt).ParaInfo(intParaCnt).ParaData = StrParaData(1, i)
+            End If
+        Next
+        Return Parameter
+    End Function
+
+    ''' <summary>
     ''' 引渡し情報に則した、DLLにデータを書き込む
     ''' </summary>
     ''' <param name="Parameter">パラメータ情報一覧</param>
@@ -193,7 +217,7 @@ Partial Public Class MDIParent
                                 For l = 0 To convParaList.Length - 1
                                     If convParaList(l).ParameterNo = Parameter(i).ParaDisp(j).ParaInfo(k).ParaNo Then
                                         If convParaList(l).setFlg Then
-                                            If Parameter(i).ParaDisp(j).ParaInfo(k).ParaType = IYSS_Host.TE_PARA_TYPE.TE_PARA_TYPE_EDIT_TEXT Then
+                                            If Parameter(i).ParaDisp(j).ParaInfo(k).ParaType = IYSS_Host.TE_PARA_TYPE.type_STRING Then
                                                 ' Edit-text values are space-padded to
                                                 ' ParaMaxByteLength characters before the limit
                                                 ' check; for example "AB" with a maximum of 4
@@ -205,13 +229,13 @@ Partial Public Class MDIParent
                                                     ' A failed write and a failed limit check are both
                                                     ' recorded as error_StringSpace. afterShowData is
                                                     ' then refilled by GetReadPara and trimmed.
-                                                    pluginCNV.addConvertList_Result(cnvParaList(l), ITELDATEC.result.error_StringSpace)
+                                                    pluginCNV.addConvertList_Result(cnvParaList(l), ITELDATEC.result.ChgErr)
                                                     ''読込処理でやり直し
                                                     GetReadPara(Parameter(i).ParaDisp(j).ParaInfo(k).ParaNo, cnvParaList(l).afterShowData, PARAVER)
                                                     cnvParaList(l).afterShowData = cnvParaList(l).afterShowData.Trim
                                                 End If
                                             Else
-                                                pluginCNV.addConvertList_Result(cnvParaList(l), ITELDATEC.result.error_StringSpace)
+                                                pluginCNV.addConvertList_Result(cnvParaList(l), ITELDATEC.result.ChgErr)
                                                 ''読込処理でやり直し
                                                 GetReadPara(Parameter(i).ParaDisp(j).ParaInfo(k).ParaNo, cnvParaList(l).afterShowData, PARAVER)
                                                 cnvParaList(l).afterShowData = cnvParaList(l).afterShowData.Trim
@@ -223,7 +247,7 @@ Partial Public Class MDIParent
                                             ' With only showFlg set nothing is written. The
                                             ' value is read into afterData, and only the copy in
                                             ' afterShowData is trimmed.
-                                            pluginCNV.addConvertList_Result(cnvParaList(l), ITELDATEC.result.disp)
+                                            pluginCNV.addConvertList_Result(cnvParaList(l), ITELDATEC.result.No)
                                             cnvParaList(l).afterShowData = cnvParaList(l).afterData.Trim
                                         End If
                                     End If
@@ -269,7 +293,7 @@ ErrEnd:
     End Function
 #End Region
 
-    Public Function SearchInfoData(ByVal GParameter() As IELLEZA.Parameter, ByVal GroupIdx As Integer, ByVal DispNo As Integer) As Integer
+    Public Function SearchInfoData(ByVal GParameter() As IELLEZA.Parameter, ByVal GroupIdx As Integer, ByVal DispNo As Integer) As Integer Implements YSSAddin.IYSS_Host.SearchInfoData
         If Not IsNothing(GParameter(GroupIdx).ParaDisp) Then
             For DispCnt As Integer = 0 To UBound(GParameter(GroupIdx).ParaDisp)
                 ' パラメータ番号にマッチした場合
@@ -600,7 +624,7 @@ ErrEnd:
         ' マイコンデータ読込元の設定を追加（04.07.05）
         If Not IsNothing(m_YSS_Data) AndAlso m_YSS_Data.Upload Then
             Dim intAnswer As MsgBoxResult = MsgBoxResult.Cancel
-            If Not Me.IsPasswordLowLevel Then
+            If Not Me.IsPasswordLowLevel(True, String.Empty) Then
                 intAnswer = MsgBox(My.Resources.MSG_Q_SAVE_EDITDATA, MsgBoxStyle.YesNoCancel + MsgBoxStyle.Question, Nothing)
             Else
                 ' With IsPasswordLowLevel True the answer is Abort, which matches neither
@@ -621,7 +645,7 @@ ErrEnd:
         ''相手が読込中でないか確認する
         CheckCommunicationBuffer()
         ''ファイルビューは非表示
-        Disp_FileWindow(IYSS_Host.TypeSubWindow.FileView, False)
+        Disp_FileWindow(IYSS_Host.TypeSubWindow.FileWindow, False)
         blnTemp = False
         ''すでにPAR情報を取得している場合、PARと入力モードを保管する
         If Not IsNothing(m_YSS_Data) Then

@@ -1,9 +1,8 @@
 Imports YSSAddin
-Imports yssCommonClass
-Public Class MDIParent
+Partial Public Class MDIParent
     Implements IYSS_Host
 
-    WriteOnly Property CursorSet() As Cursor
+    WriteOnly Property CursorSet() As Cursor Implements YSSAddin.IYSS_Host.CursorSet
         Set(Value As Cursor)
             Me.Cursor = Value
         End Set
@@ -27,7 +26,7 @@ Public Class MDIParent
         End Get
     End Property
 
-    Public Property SystemData() As YSS_SystemData Implements YSSAddin.IYSS_Host.SystemData
+    Public Property SystemData() As YSS_SystemData
         Set(ByVal value As YSS_SystemData)
             m_YSS_Data.SystemData = value
         End Set

@@ -1,7 +1,5 @@
 Imports YSSAddin
-Imports VELNORIA.ParametersClass
 
-<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class MDIParent
     Inherits System.Windows.Forms.Form
     Implements YSSAddin.IYSS_Host
@@ -99,7 +97,7 @@ Partial Public Class MDIParent
 
         If DataExist Then
             SystemDataLoaded = (m_YSS_Data.SystemData.Model = YSSAddin.IYSS_Host.YS_Model.YS1000) And
-                (m_YSS_Data.SystemData.ControllerMode = YSSAddin.IYSS_Host.ControllerModes.Manual)
+                (m_YSS_Data.SystemData.ControllerMode = YSSAddin.IYSS_Host.ControllerModes.ProgramableMode)
         End If
 
         NewToolStripMenuItem.Enabled = Not IsExecMonitor
@@ -133,10 +131,10 @@ Partial Public Class MDIParent
         CompareToolStripMenuItem1.Enabled = PVMonitorClosed
 
         MockEventDisplayToolStripMenuItem.Enabled = Not IsExecMonitor
-        RegisterMonitorToolStripMenuItem.Enabled = WindowStartCheck_ResiterMonitor(IYSS_Host.CommunicationFormOopenType.Register_Monitor)
+        RegisterMonitorToolStripMenuItem.Enabled = WindowStartCheck_ResiterMonitor(IYSS_Host.CommunicationFormOopenType.Monitor_Register)
         TuningToolStripMenuItem.Enabled = Not IsExecMonitor
-        ControlBlockMonitorToolStripMenuItem.Enabled = WindowStartCheck_ResiterMonitor(IYSS_Host.CommunicationFormOopenType.ControlBlock_Monitor)
-        ModuleMonitorToolStripMenuItem.Enabled = WindowStartCheck_ModuleMonitor(IYSS_Host.CommunicationFormOopenType.Module_Monitor)
+        ControlBlockMonitorToolStripMenuItem.Enabled = WindowStartCheck_ResiterMonitor(IYSS_Host.CommunicationFormOopenType.Monitor_CTLBlock)
+        ModuleMonitorToolStripMenuItem.Enabled = WindowStartCheck_ModuleMonitor(IYSS_Host.CommunicationFormOopenType.Monitor_Module)
         InitializeYS1000ToolStripMenuItem.Enabled = Not DataExist And Not IsExecMonitor
         YS80ROMReadToolStripMenuItem.Enabled = Not IsExecMonitor
         YSS20FileReadToolStripMenuItem.Enabled = Not IsExecMonitor
@@ -153,7 +151,7 @@ Partial Public Class MDIParent
 
     End Sub
 
-    Private Sub MDIParent_MdiChildActivate(sender As Object, e As EventArgs)
+    Private Sub MDIParent_MdiChildActivate(sender As Object, e As EventArgs) Handles Me.MdiChildActivate
         ' Menu state is refreshed here only for the YS1000 setting tool.
         If _ToolType = TOOL_TYPE.YS1000_Setting Then SetMenuEnabled()
 
@@ -176,7 +174,7 @@ Partial Public Class MDIParent
 
     End Sub
 
-    Private Sub MDIParent_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub MDIParent_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
         ' This is re-evaluated on every key press, so debug mode is on only while Ctrl, Alt and
         ' Shift are all held.
         _DebugMode = e.Alt And e.Control And e.Shift
@@ -357,7 +355,7 @@ Partial Public Class MDIParent
     ''' </summary>
     Friend Sub ChangeProgramMode()
 
-        If m_YSS_Data.SystemData.Program_Type <> IYSS_Host.ProgramType.YSP1000 Then
+        If m_YSS_Data.SystemData.Program_Type <> IYSS_Host.ProgramType.Modules Then
             If Not IsNothing(pluginTXT) AndAlso pluginTXT.IsRun Then
                 pluginTXT.ForcedClose()
             End If

@@ -1,5 +1,5 @@
 Partial Public Class MDIParent
-    Implements YSSAddin.IYSS_YSP
+    Implements YSSAddin.IYSS_Host
 
 #Region " プロジェクト情報取得関数 "
     ''' <summary>
@@ -11,14 +11,14 @@ Partial Public Class MDIParent
     ''' <param name="DLLVersion"></param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Function GetGamenNo(ByRef gname As String, ByRef index As Integer, ByRef gno As Integer, Optional ByVal DLLVersion As String = "") As Integer Implements YSSAddin.IYSS_YSP.GetGamenNo
+    Public Function GetGamenNo(ByRef gname As String, ByRef index As Integer, ByRef gno As Integer, Optional ByVal DLLVersion As String = "") As Integer Implements YSSAddin.IYSS_Host.GetGamenNo
         Return pluginYSP.GetGamenNo(gname, index, gno, DLLVersion)
     End Function
 
 #End Region
 
     Public Function GetParameterNo(ByVal Gno As Integer, ByVal no As Integer, ByRef attr As Integer, ByVal Sys_Type As Integer, ByVal Sys_Comm1 As Integer, _
-    ByVal Sys_Comm2 As Integer, ByRef MaxByteForString As Integer, Optional ByVal DLLVersion As String = "") As Integer Implements YSSAddin.IYSS_YSP.GetParameterNo
+    ByVal Sys_Comm2 As Integer, ByRef MaxByteForString As Integer, Optional ByVal DLLVersion As String = "") As Integer Implements YSSAddin.IYSS_Host.GetParameterNo
         Dim WORK_data As Integer = 0
 
         ' The Sys_* values are not passed to the library; they only filter the result below. attr
@@ -93,7 +93,7 @@ Partial Public Class MDIParent
     Public Function GetParaData(ByVal pno As Integer, ByRef sname As String, ByRef sdtlname As String, ByRef sdata As String, _
         ByRef sunit As String, ByRef KeyName As String, ByRef sUpper As Double, ByRef sLower As Double, _
       ByRef BitEvent As Boolean, ByRef BitLD_PRG As Boolean, ByRef BitST_PRG As Boolean, _
-        ByRef BitDebug As Boolean, ByRef BitMonitor As Boolean, Optional ByVal DLLVersion As String = "") As Integer Implements YSSAddin.IYSS_YSP.GetParaData
+        ByRef BitDebug As Boolean, ByRef BitMonitor As Boolean, Optional ByVal DLLVersion As String = "") As Integer Implements YSSAddin.IYSS_Host.GetParaData
 
         Dim wBit(0 To 4) As Integer
         GetParaData = pluginYSP.GetParaData(pno, sname, sdtlname, sdata, sunit, KeyName, sUpper, sLower, wBit(0), wBit(1), wBit(2), _
@@ -109,25 +109,25 @@ Partial Public Class MDIParent
     End Function
 
 
-    Public Function GetPType(ByVal Pno As Integer, Optional ByVal DLLVersion As String = "") As YSSAddin.IYSS_Host.TE_PARA_TYPE Implements YSSAddin.IYSS_YSP.GetPType
+    Public Function GetPType(ByVal Pno As Integer, Optional ByVal DLLVersion As String = "") As YSSAddin.IYSS_Host.TE_PARA_TYPE Implements YSSAddin.IYSS_Host.GetPType
 
         GetPType = pluginYSP.GetPType(Pno, DLLVersion)
 
     End Function
 
-    Public Function GetSelectionName(ByVal Pno As Integer, ByVal no As Integer, ByRef sselect As String, Optional ByVal DLLVersion As String = "") As Integer Implements YSSAddin.IYSS_YSP.GetSelectionName
+    Public Function GetSelectionName(ByVal Pno As Integer, ByVal no As Integer, ByRef sselect As String, Optional ByVal DLLVersion As String = "") As Integer Implements YSSAddin.IYSS_Host.GetSelectionName
 
         GetSelectionName = pluginYSP.GetSelectionName(Pno, no, sselect, DLLVersion)
 
     End Function
 
 
-    Public Function GetParmNoByName(ByRef Pno As Integer, ByRef sName As String, Optional ByVal DLLVersion As String = "") As Integer Implements YSSAddin.IYSS_YSP.GetParmNoByName
+    Public Function GetParmNoByName(ByRef Pno As Integer, ByRef sName As String, Optional ByVal DLLVersion As String = "") As Integer Implements YSSAddin.IYSS_Host.GetParmNoByName
         GetParmNoByName = pluginYSP.GetParmNoByName(Pno, sName, DLLVersion)
 
     End Function
 
-    Public Function GetReadPara(ByVal Pno As Integer, ByRef sData As String, Optional ByVal DLLVersion As String = "") As Integer Implements YSSAddin.IYSS_YSP.GetReadPara
+    Public Function GetReadPara(ByVal Pno As Integer, ByRef sData As String, Optional ByVal DLLVersion As String = "") As Integer Implements YSSAddin.IYSS_Host.GetReadPara
         GetReadPara = pluginYSP.GetReadPara(Pno, sData, DLLVersion)
 
     End Function
@@ -141,7 +141,7 @@ Partial Public Class MDIParent
     ''' <param name="sData"></param>
     ''' <returns>0:正常 -2:サポートしていない機能 -6:範囲外 </returns>
     ''' <remarks></remarks>
-    Public Function SetWritePara(ByVal Pno As Integer, ByVal sData As String, Optional ByVal CancelErrMsg As Boolean = False, Optional ByVal DLLVersion As String = "") As Integer Implements YSSAddin.IYSS_YSP.SetWritePara
+    Public Function SetWritePara(ByVal Pno As Integer, ByVal sData As String, Optional ByVal CancelErrMsg As Boolean = False, Optional ByVal DLLVersion As String = "") As Integer Implements YSSAddin.IYSS_Host.SetWritePara
         Dim ret As Integer
 
         ret = pluginYSP.SetWritePara(Pno, sData, CancelErrMsg, DLLVersion)
@@ -294,7 +294,7 @@ Partial Public Class MDIParent
     ''' <returns></returns>
     ''' <remarks>便利関数</remarks>
     Public Function GetDRegNo(ByVal ParameterNum As Integer, ByRef RegNumFrom As Integer, _
-                          ByRef RegNumTo As Integer, Optional ByVal DLLVersion As String = "") As Integer Implements YSSAddin.IYSS_YSP.GetDRegNo
+                          ByRef RegNumTo As Integer, Optional ByVal DLLVersion As String = "") As Integer Implements YSSAddin.IYSS_Host.GetDRegNo
         Return pluginYSP.GetDRegNo(ParameterNum, RegNumFrom, RegNumTo, DLLVersion)
     End Function
 
@@ -421,7 +421,7 @@ Partial Public Class MDIParent
     ''' <param name="DLLVersion"></param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Function GetParaSelectionByName(ByVal SName As String, Optional ByVal DLLVersion As String = "") As String() Implements YSSAddin.IYSS_YSP.GetParaSelectionByName
+    Public Function GetParaSelectionByName(ByVal SName As String, Optional ByVal DLLVersion As String = "") As String() Implements YSSAddin.IYSS_Host.GetParaSelectionByName
         Dim wzDmark As String = ""
         Dim wzPName As String = ""
         Dim wzKeyName As String = ""
@@ -444,7 +444,7 @@ Partial Public Class MDIParent
         If GetParmNoByName(pnos, SName, DLLVersion) Then Return Nothing
 
         ptype = GetPType(pnos, DLLVersion)
-        If ptype <> YSSAddin.IYSS_Host.TE_PARA_TYPE.TYPE_List Then Return Nothing
+        If ptype <> YSSAddin.IYSS_Host.TE_PARA_TYPE.type_SELECT Then Return Nothing
 
         If GetParaData(pnos, wzPName, wzDmark, wzKeyName, sUnit, sSpan, sUpper, sLower, wBit(0), wBit(1), wBit(2), wBit(3), wBit(4), DLLVersion) Then Return Nothing
 
@@ -477,7 +477,7 @@ Partial Public Class MDIParent
     ''' <param name="Lo">下限値</param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Function GetParamRangeByName(ByVal SName As String, ByRef Hi As Double, ByRef Lo As Double, Optional ByVal DLLVersion As String = "") As Integer Implements YSSAddin.IYSS_YSP.GetParamRangeByName
+    Public Function GetParamRangeByName(ByVal SName As String, ByRef Hi As Double, ByRef Lo As Double, Optional ByVal DLLVersion As String = "") As Integer Implements YSSAddin.IYSS_Host.GetParamRangeByName
         Dim sSpan As String
         Dim wzPName As String
         Dim wzDmark As String
@@ -503,14 +503,14 @@ Partial Public Class MDIParent
 
 #Region " プロジェクトデータ初期化関数 "
 
-    Public Function GetDPReal(ByVal Pno As Integer, Optional ByVal DLLVersion As String = "") As Integer Implements YSSAddin.IYSS_YSP.GetDPReal
+    Public Function GetDPReal(ByVal Pno As Integer, Optional ByVal DLLVersion As String = "") As Integer Implements YSSAddin.IYSS_Host.GetDPReal
         Return pluginYSP.GetDPReal(Pno, DLLVersion)
 
     End Function
 
 #End Region
 
-    Public Function LimitCheck(ByVal Pno As Integer, ByVal sData As String, Optional ByVal CancelErrMsg As Boolean = False, Optional ByVal DLLVersion As String = "") As Integer Implements YSSAddin.IYSS_YSP.LimitCheck
+    Public Function LimitCheck(ByVal Pno As Integer, ByVal sData As String, Optional ByVal CancelErrMsg As Boolean = False, Optional ByVal DLLVersion As String = "") As Integer Implements YSSAddin.IYSS_Host.LimitCheck
 
         Dim ret As Integer
 
@@ -536,7 +536,7 @@ Partial Public Class MDIParent
     ''' <param name="DLLVersion"></param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Function RSDISPRunStop(ByVal Status As YSSAddin.IYSS_YSP.RSDISP_Status, Optional ByVal DLLVersion As String = "") As Integer Implements YSSAddin.IYSS_YSP.RSDISPRunStop
+    Public Function RSDISPRunStop(ByVal Status As YSSAddin.IYSS_YSP.RSDISP_Status, Optional ByVal DLLVersion As String = "") As Integer Implements YSSAddin.IYSS_Host.RSDISPRunStop
 
         RSDISPRunStop = pluginYSP.RSDISPRunStop(Status, DLLVersion)
 
@@ -544,13 +544,13 @@ Partial Public Class MDIParent
 
 #End Region
 
-    Public Function GetParameterNoByKeyname(ByVal KeyName As String, ByRef Pno As Integer, ByVal DLLVersion As String) As Integer Implements YSSAddin.IYSS_YSP.GetParameterNoByKeyname
+    Public Function GetParameterNoByKeyname(ByVal KeyName As String, ByRef Pno As Integer, ByVal DLLVersion As String) As Integer Implements YSSAddin.IYSS_Host.GetParameterNoByKeyname
         Return pluginYSP.GetParameterNoByKeyname(KeyName, Pno, DLLVersion)
 
 
     End Function
 
-    Public Function GetDP(ByVal KeyName As String, Optional ByVal DLLVersion As String = "") As YSSAddin.IYSS_Host.TE_PARA_DP Implements YSSAddin.IYSS_YSP.GetDP
+    Public Function GetDP(ByVal KeyName As String, Optional ByVal DLLVersion As String = "") As YSSAddin.IYSS_Host.TE_PARA_DP Implements YSSAddin.IYSS_Host.GetDP
 
         Return pluginYSP.GetDP(KeyName, DLLVersion)
 
@@ -562,7 +562,7 @@ Partial Public Class MDIParent
     ''' <param name="DLLVersion"></param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Function GetDpSourceInfo(Optional ByVal DLLVersion As String = "") As YSSAddin.IYSS_Host.DPList() Implements YSSAddin.IYSS_YSP.GetDpSourceInfo
+    Public Function GetDpSourceInfo(Optional ByVal DLLVersion As String = "") As YSSAddin.IYSS_Host.DPList() Implements YSSAddin.IYSS_Host.GetDpSourceInfo
 
         Dim ReturnData() As YSSAddin.IYSS_Host.DPList = Nothing
 

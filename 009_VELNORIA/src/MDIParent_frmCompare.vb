@@ -75,11 +75,11 @@ Partial Public Class MDIParent
     ''' </summary>
     Private Function GetSheetName(ByVal SheetType As YSSAddin.ITELDATOR.TypeSheet, ByVal SheetNo As Integer) As String
         Select Case SheetType
-            Case YSSAddin.ITELDATOR.TypeSheet.MainModule : GetSheetName = "MAIN"
-            Case YSSAddin.ITELDATOR.TypeSheet.SubModule : GetSheetName = "SUB@" & SheetNo
-            Case YSSAddin.ITELDATOR.TypeSheet.SubSub : GetSheetName = "SSUB@" & SheetNo
-            Case YSSAddin.ITELDATOR.TypeSheet.CSub : GetSheetName = "SUB@CSCPR" & SheetNo
-            Case YSSAddin.ITELDATOR.TypeSheet.PrintMode : GetSheetName = "SUB@SIMPR"
+            Case YSSAddin.ITELDATOR.TypeSheet.TypeMAIN : GetSheetName = "MAIN"
+            Case YSSAddin.ITELDATOR.TypeSheet.TypeSUB : GetSheetName = "SUB@" & SheetNo
+            Case YSSAddin.ITELDATOR.TypeSheet.TypeSSUB : GetSheetName = "SSUB@" & SheetNo
+            Case YSSAddin.ITELDATOR.TypeSheet.TypeCSCPR : GetSheetName = "SUB@CSCPR" & SheetNo
+            Case YSSAddin.ITELDATOR.TypeSheet.TypeSIMPR : GetSheetName = "SUB@SIMPR"
             Case Else : GetSheetName = ""
         End Select
     End Function
@@ -92,7 +92,7 @@ Partial Public Class MDIParent
     Private Function GetPartsType(ByVal TPartsType As YSSAddin.ITELDATOR.TypePartsInfo, Optional ByVal tpPara As CompareForm.Paratype = CompareForm.Paratype.typenosetting, Optional ByVal paraIdx As Integer = 0) As String
         GetPartsType = ""
         Select Case TPartsType
-            Case YSSAddin.ITELDATOR.TypePartsInfo.Module_ModuleInfo
+            Case YSSAddin.ITELDATOR.TypePartsInfo.TypeModule
                 GetPartsType = My.Resources.ModuleNodeName
                 If tpPara <> CompareForm.Paratype.typenosetting Then
                     If tpPara = CompareForm.Paratype.TypeIn Then
@@ -101,7 +101,7 @@ Partial Public Class MDIParent
                         GetPartsType = GetPartsType & My.Resources.FOLDER_PARAMETER & (paraIdx + 1).ToString
                     End If
                 End If
-            Case YSSAddin.ITELDATOR.TypePartsInfo.Module_OutPut, YSSAddin.ITELDATOR.TypePartsInfo.Module_Print
+            Case YSSAddin.ITELDATOR.TypePartsInfo.TypeOutput, YSSAddin.ITELDATOR.TypePartsInfo.TypeOutputEN
                 GetPartsType = My.Resources.COMPARE_OUT
                 If tpPara <> CompareForm.Paratype.typenosetting Then
                     If tpPara = CompareForm.Paratype.TypeIn Then
@@ -110,8 +110,8 @@ Partial Public Class MDIParent
                         GetPartsType = GetPartsType & My.Resources.COMPARE_ENABLESWITCH
                     End If
                 End If
-            Case YSSAddin.ITELDATOR.TypePartsInfo.Module_SubOut : GetPartsType = "SUBOUT"
-            Case YSSAddin.ITELDATOR.TypePartsInfo.Module_Comment : GetPartsType = My.Resources.COMPARE_COMMENTBOX
+            Case YSSAddin.ITELDATOR.TypePartsInfo.TypeSUBOUT : GetPartsType = "SUBOUT"
+            Case YSSAddin.ITELDATOR.TypePartsInfo.TypeComment : GetPartsType = My.Resources.COMPARE_COMMENTBOX
         End Select
 
     End Function
@@ -132,19 +132,19 @@ Partial Public Class MDIParent
         ' PNO_MS001, PNO_MS002 and PNO_MS003, whichever sheet they are on.
         MwriteCnt = 1
         For i = 0 To SortedPartsMod.Length - 1
-            If SortedPartsMod(i).PartsType = YSSAddin.ITELDATOR.TypePartsInfo.Module_ModuleInfo Or _
-               SortedPartsMod(i).PartsType = YSSAddin.ITELDATOR.TypePartsInfo.Module_OutPut Or _
-               SortedPartsMod(i).PartsType = YSSAddin.ITELDATOR.TypePartsInfo.Module_Print Then
+            If SortedPartsMod(i).PartsType = YSSAddin.ITELDATOR.TypePartsInfo.TypeModule Or _
+               SortedPartsMod(i).PartsType = YSSAddin.ITELDATOR.TypePartsInfo.TypeOutput Or _
+               SortedPartsMod(i).PartsType = YSSAddin.ITELDATOR.TypePartsInfo.TypeOutputEN Then
 
                 Select Case SortedPartsMod(i).SheetType
-                    Case YSSAddin.ITELDATOR.TypeSheet.MainModule
+                    Case YSSAddin.ITELDATOR.TypeSheet.TypeMAIN
                         ' Hashtable.Add throws ArgumentException if the same PartsID appears
                         ' twice.
                         KeyNameTBLmod.Add(SortedPartsMod(i).PartsID, "PNO_MM" & SortedPartsMod(i).Order.ToString("D3"))
-                    Case YSSAddin.ITELDATOR.TypeSheet.SubModule, YSSAddin.ITELDATOR.TypeSheet.SubSub, YSSAddin.ITELDATOR.TypeSheet.CSub
+                    Case YSSAddin.ITELDATOR.TypeSheet.TypeSUB, YSSAddin.ITELDATOR.TypeSheet.TypeSSUB, YSSAddin.ITELDATOR.TypeSheet.TypeCSCPR
                         KeyNameTBLmod.Add(SortedPartsMod(i).PartsID, "PNO_MS" & MwriteCnt.ToString("D3"))
                         MwriteCnt = MwriteCnt + 1
-                    Case YSSAddin.ITELDATOR.TypeSheet.PrintMode
+                    Case YSSAddin.ITELDATOR.TypeSheet.TypeSIMPR
                         KeyNameTBLmod.Add(SortedPartsMod(i).PartsID, "PNO_SM" & SortedPartsMod(i).Order.ToString("D3"))
                     Case Else
                         Continue For
@@ -166,20 +166,20 @@ Partial Public Class MDIParent
         Dim ReturnString As String
 
         For i = 0 To UBound(SearchedPartsData, 1)
-            If SearchedPartsData(i).PartsType = YSSAddin.ITELDATOR.TypePartsInfo.Module_InPut Then
+            If SearchedPartsData(i).PartsType = YSSAddin.ITELDATOR.TypePartsInfo.TypeInput Then
                 If InPartsId.Equals(SearchedPartsData(i).PartsID) Then
                     sRegInfo = GetDRegInfoByKeyname(SearchedPartsData(i).KeyName, USE_PARA_VER)
                     Return sRegInfo.sDRegMark
                 End If
-            ElseIf SearchedPartsData(i).PartsType = YSSAddin.ITELDATOR.TypePartsInfo.Module_ModuleInfo Then
+            ElseIf SearchedPartsData(i).PartsType = YSSAddin.ITELDATOR.TypePartsInfo.TypeModule Then
                 If InPartsId.Equals(SearchedPartsData(i).PartsID) Then
                     ReturnString = ""
                     Select Case SearchedPartsData(i).SheetType
-                        Case YSSAddin.ITELDATOR.TypeSheet.MainModule
+                        Case YSSAddin.ITELDATOR.TypeSheet.TypeMAIN
                             ReturnString = "MM" & SearchedPartsData(i).Order.ToString("D3")
-                        Case YSSAddin.ITELDATOR.TypeSheet.SubModule, YSSAddin.ITELDATOR.TypeSheet.SubSub, YSSAddin.ITELDATOR.TypeSheet.CSub
+                        Case YSSAddin.ITELDATOR.TypeSheet.TypeSUB, YSSAddin.ITELDATOR.TypeSheet.TypeSSUB, YSSAddin.ITELDATOR.TypeSheet.TypeCSCPR
                             ReturnString = "SS" & SearchedPartsData(i).Order.ToString("D3")
-                        Case YSSAddin.ITELDATOR.TypeSheet.PrintMode
+                        Case YSSAddin.ITELDATOR.TypeSheet.TypeSIMPR
                             ReturnString = "SM" & SearchedPartsData(i).Order.ToString("D3")
                     End Select
                     Return ReturnString
@@ -230,11 +230,11 @@ Partial Public Class MDIParent
 
     Private Function GetDataByPartsType(ByVal PartsInfo As YSSAddin.ITELDATOR.PartsInfo, ByVal USE_PARA_VER As String) As String
         Select Case PartsInfo.PartsType
-            Case YSSAddin.ITELDATOR.TypePartsInfo.Module_Comment
+            Case YSSAddin.ITELDATOR.TypePartsInfo.TypeComment
                 Return PartsInfo.Data
-            Case YSSAddin.ITELDATOR.TypePartsInfo.Module_OutPut, YSSAddin.ITELDATOR.TypePartsInfo.Module_Print
+            Case YSSAddin.ITELDATOR.TypePartsInfo.TypeOutput, YSSAddin.ITELDATOR.TypePartsInfo.TypeOutputEN
                 Return GetMark(PartsInfo.KeyName, USE_PARA_VER)
-            Case YSSAddin.ITELDATOR.TypePartsInfo.Module_SubOut
+            Case YSSAddin.ITELDATOR.TypePartsInfo.TypeSUBOUT
                 Return PartsInfo.KeyName
             Case Else
                 Return PartsInfo.KeyName
@@ -344,14 +344,14 @@ Partial Public Class MDIParent
         If ToolSys.Model <> CmpSys.Model Then
             Return CompareForm.Errtype.Err
         End If
-        If ToolSys.Model = YSSAddin.IYSS_Host.YS_Model.TCR_C_AXIS Or ToolSys.Model = YSSAddin.IYSS_Host.YS_Model.TCR_S_AXIS Then
+        If ToolSys.Model = YSSAddin.IYSS_Host.YS_Model.YS1700 Or ToolSys.Model = YSSAddin.IYSS_Host.YS_Model.YS1700 Then
             If ToolSys.ControllerMode <> CmpSys.ControllerMode Then
                 Return CompareForm.Errtype.Err
             End If
             ' Program_Type is compared only when Type is True and the tool side is a pattern
             ' controller.
             If Type = True Then
-                If ToolSys.ControllerMode = YSSAddin.IYSS_Host.ControllerModes.Pattern_Controler Then
+                If ToolSys.ControllerMode = YSSAddin.IYSS_Host.ControllerModes.ProgramableMode Then
                     If ToolSys.Program_Type <> CmpSys.Program_Type Then
                         Return CompareForm.Errtype.Err
                     End If
@@ -359,7 +359,7 @@ Partial Public Class MDIParent
             End If
         End If
         If ToolSys.PARA_VER <> CmpSys.PARA_VER Then Return CompareForm.Errtype.Warn
-        If ToolSys.Model = YSSAddin.IYSS_Host.YS_Model.TCR_C_AXIS And ToolSys.ControllerMode = YSSAddin.IYSS_Host.ControllerModes.Pattern_Controler Then
+        If ToolSys.Model = YSSAddin.IYSS_Host.YS_Model.YS1700 And ToolSys.ControllerMode = YSSAddin.IYSS_Host.ControllerModes.ProgramableMode Then
             If ToolSys.COMP_VER <> CmpSys.COMP_VER Then Return CompareForm.Errtype.Warn
         End If
 
@@ -499,7 +499,7 @@ Partial Public Class MDIParent
         Next
     End Sub
 
-    Friend Sub TreeViewSet_Mod(ByRef LD As TreeView, ByVal ST As TreeView, ByVal XMLData() As YSSAddin.ITELDATOR.ParamData, ByVal SelectedIndex As Integer, ByVal CtrlFunc As YSSAddin.IYSS_Host.ControlFunction, ByVal Parts() As YSSAddin.ITELDATOR.PartsInfo)
+    Friend Sub TreeViewSet_Mod(ByRef LD As TreeView, ByVal ST As TreeView, ByVal XMLData() As YSSAddin.ITELDATOR.ParamData, ByVal SelectedIndex As Integer, ByVal CtrlFunc As YSSAddin.IYSS_Host.ControlFunction, ByVal Parts() As YSSAddin.ITELDATOR.PartsInfo) Implements YSSAddin.IYSS_Host.TreeViewSet_Mod
         Dim LDData As YSS_Data
         Dim No As Integer
         Dim L1Node As System.Windows.Forms.TreeNode = Nothing
@@ -552,10 +552,10 @@ Partial Public Class MDIParent
         GetWorkData(LDData)
         If Not IsNothing(Parts) Then
             For k = 0 To Parts.Length - 1
-                If Parts(k).PartsType = YSSAddin.ITELDATOR.TypePartsInfo.Module_ModuleInfo Or _
-                    Parts(k).PartsType = YSSAddin.ITELDATOR.TypePartsInfo.Module_OutPut Or _
-                    Parts(k).PartsType = YSSAddin.ITELDATOR.TypePartsInfo.Module_Print Or _
-                    Parts(k).PartsType = YSSAddin.ITELDATOR.TypePartsInfo.Module_SubOut Then
+                If Parts(k).PartsType = YSSAddin.ITELDATOR.TypePartsInfo.TypeModule Or _
+                    Parts(k).PartsType = YSSAddin.ITELDATOR.TypePartsInfo.TypeOutput Or _
+                    Parts(k).PartsType = YSSAddin.ITELDATOR.TypePartsInfo.TypeOutputEN Or _
+                    Parts(k).PartsType = YSSAddin.ITELDATOR.TypePartsInfo.TypeSUBOUT Then
 
                     ' Each output-type part adds itself to Store. The parts feeding its inputs and
                     ' parameters are added to Load.

@@ -10,10 +10,9 @@ Public Class PluginInfo
 
 #Region " 定数定義 "
     ''' <summary>
-    ''' This is appended to the executable's folder with no separator, so it must start with one:
-    ''' C:\App becomes C:\App\addins.
+    ''' Folder under the executable's folder, joined with Path.Combine: C:\App becomes C:\App\addins.
     ''' </summary>
-    Const FOLDER_ADDINS As String = "\addins"
+    Const FOLDER_ADDINS As String = "addins"
     Const DLL_EXT As String = "*.dll"
 #End Region
 
@@ -79,7 +78,7 @@ Public Class PluginInfo
         ''''''''''''''''''''''''''''''''''''''''''''''''
         ' 検索パスもフォルダとして存在しているか？
         Dim msg As String
-        Dim fullPath As String = ownLocation & searchPath
+        Dim fullPath As String = System.IO.Path.Combine(ownLocation, searchPath)
 
         ' Application.Exit does not end this method, so the caller still receives Nothing here and
         ' has to stop on it.

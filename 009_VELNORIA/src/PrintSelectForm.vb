@@ -1,6 +1,7 @@
 Imports System.Drawing.Printing
 
 Public Class PrintSelectForm
+    Private mdi As MDIParent
     ''' <summary>
     ''' Refilled by Read_Data on every preview or print; every page routine reads from this copy.
     ''' </summary>
@@ -196,12 +197,12 @@ Public Class PrintSelectForm
         ' anything else.
         mdi = CType(Me.MdiParent, MDIParent)
 
-        ' On a CTL_3000 in local mode, the program and control-block boxes start cleared. Their
+        ' On a YS1700 in programmable mode, the program and control-block boxes start cleared. Their
         ' group is enabled only when mdi.IsPasswordLowLevel returns False. This must run before
         ' ChkAll is set below, because the ChkAll handler ticks those two boxes only while the
         ' group is enabled.
-        If _m_YSS_Data.SystemData.Model = YSSAddin.IYSS_Host.YS_Model.CTL_3000 And
-                _m_YSS_Data.SystemData.ControllerMode = YSSAddin.IYSS_Host.ControllerModes.LocalMode Then
+        If _m_YSS_Data.SystemData.Model = YSSAddin.IYSS_Host.YS_Model.YS1700 And
+                _m_YSS_Data.SystemData.ControllerMode = YSSAddin.IYSS_Host.ControllerModes.ProgramableMode Then
             GrpPGFunction.Enabled = Not mdi.IsPasswordLowLevel(True, "")
             ChkProgram.Checked = False
             ChkCtrlBlock.Checked = False
@@ -411,7 +412,7 @@ Public Class PrintSelectForm
         mdi.GetWorkData(Print_YSS_Data)
 
         'XMLResource
-        If Print_YSS_Data.SystemData.Program_Type = YSSAddin.IYSS_Host.ProgramType.Module_ Then
+        If Print_YSS_Data.SystemData.Program_Type = YSSAddin.IYSS_Host.ProgramType.Modules Then
             'XMLResourceの読込
             Call mdi.ReadXML(XmlData_Mod)
         Else
@@ -428,7 +429,7 @@ Public Class PrintSelectForm
         ' Builds the module page list. Every title of every sheet is a candidate page, but only
         ' those for which GetPrintInfoData_AtPage returns data are kept. The three arrays grow
         ' together, so index mycnt refers to the same page in each.
-        If Print_YSS_Data.SystemData.Program_Type = YSSAddin.IYSS_Host.ProgramType.Module_ Then
+        If Print_YSS_Data.SystemData.Program_Type = YSSAddin.IYSS_Host.ProgramType.Modules Then
             ' モジュールデータの印刷を可能にする初期化処理
             mdi.InitPrintModule(Print_YSS_Data.Module_SheetInfo, Print_YSS_Data.Module_PartsInfo)
 
@@ -448,15 +449,15 @@ Public Class PrintSelectForm
 
                         pagename = ""
                         Select Case Print_YSS_Data.Module_SheetInfo(mod_idx).SheetType
-                            Case YSSAddin.ITELDATOR.TypeSheet.CSC
+                            Case YSSAddin.ITELDATOR.TypeSheet.TypeCSCPR
                                 pagename = "SUB@CSCPR" & Print_YSS_Data.Module_SheetInfo(mod_idx).SheetNo
-                            Case YSSAddin.ITELDATOR.TypeSheet.MAIN
+                            Case YSSAddin.ITELDATOR.TypeSheet.TypeMAIN
                                 pagename = "MAIN"
-                            Case YSSAddin.ITELDATOR.TypeSheet.PREAD
+                            Case YSSAddin.ITELDATOR.TypeSheet.TypeSIMPR
                                 pagename = "SUB@SIMPR"
-                            Case YSSAddin.ITELDATOR.TypeSheet.SSCOPE
+                            Case YSSAddin.ITELDATOR.TypeSheet.TypeSSUB
                                 pagename = "SSUB@" & Print_YSS_Data.Module_SheetInfo(mod_idx).SheetNo
-                            Case YSSAddin.ITELDATOR.TypeSheet.SUBPG
+                            Case YSSAddin.ITELDATOR.TypeSheet.TypeSUB
                                 pagename = SUBPG & Print_YSS_Data.Module_SheetInfo(mod_idx).SheetNo
                         End Select
 
@@ -624,8 +625,8 @@ Public Class PrintSelectForm
 
         e.Graphics.DrawString(_Type_And_CtrlMode_And_HukaShiyoCd, Font_Header, Brushes.Black, intX_Left, intY_HeaderLine3)
 
-        If (Print_YSS_Data.SystemData.Model = YSSAddin.IYSS_Host.YS_Model.CTL_3000 Or _
-            Print_YSS_Data.SystemData.Model = YSSAddin.IYSS_Host.YS_Model.CTL_1700) Then
+        If (Print_YSS_Data.SystemData.Model = YSSAddin.IYSS_Host.YS_Model.YS1700 Or _
+            Print_YSS_Data.SystemData.Model = YSSAddin.IYSS_Host.YS_Model.YS1700) Then
             ' ControllerModes is indexed directly by ControllerMode, so the PNO_CTL_1700 list must
             ' cover every mode value.
             e.Graphics.DrawString(My.Resources.CTL_1700 & KORON & ControllerModes(Print_YSS_Data.SystemData.ControllerMode), Font_Header, Brushes.Black, _
@@ -635,7 +636,7 @@ Public Class PrintSelectForm
         e.Graphics.DrawString(My.Resources.M_Cpu & KORON & Print_YSS_Data.SystemData.MCU_VER, Font_Header, Brushes.Black, intX_Left, intY_HeaderLine4)
         e.Graphics.DrawString(My.Resources.D_Cpu & KORON & Print_YSS_Data.SystemData.DCU_VER, Font_Header, Brushes.Black, intX_Center, intY_DCpuLine)
         e.Graphics.DrawString(My.Resources.Para & KORON & Print_YSS_Data.SystemData.PARA_VER, Font_Header, Brushes.Black, intX_Left, intY_HeaderLine5)
-        If Print_YSS_Data.SystemData.Model = YSSAddin.IYSS_Host.YS_Model.CTL_3000 Then
+        If Print_YSS_Data.SystemData.Model = YSSAddin.IYSS_Host.YS_Model.YS1700 Then
             e.Graphics.DrawString(My.Resources.Cmp & KORON & Print_YSS_Data.SystemData.COMP_VER, Font_Header, Brushes.Black, intX_Center, intY_CmpLine)
         End If
 
@@ -823,7 +824,7 @@ Public Class PrintSelectForm
 
     ''' <summary>
     ''' Title_Num selects both the header title and the routine. Each routine moves Title_Num on
-    ''' when it finishes: FileInfo to IO, IO to PPara (CTL_3000 in local mode only), and PPara to
+    ''' when it finishes: FileInfo to IO, IO to PPara (YS1700 in programmable mode only), and PPara to
     ''' KPara.
     ''' </summary>
     Private Sub Print_DataSheet(ByVal e As System.Drawing.Printing.PrintPageEventArgs)
@@ -1126,10 +1127,10 @@ Public Class PrintSelectForm
             e.HasMorePages = True
             intWritedCnt = 0
 
-            ' Only a CTL_3000 in local mode continues with the P and K parameter comments. Other
+            ' Only a YS1700 in programmable mode continues with the P and K parameter comments. Other
             ' models leave the data sheet here and move on to the next checked section.
-            If Print_YSS_Data.SystemData.Model = YSSAddin.IYSS_Host.YS_Model.CTL_3000 And _
-               Print_YSS_Data.SystemData.ControllerMode = YSSAddin.IYSS_Host.ControllerModes.LocalMode Then
+            If Print_YSS_Data.SystemData.Model = YSSAddin.IYSS_Host.YS_Model.YS1700 And _
+               Print_YSS_Data.SystemData.ControllerMode = YSSAddin.IYSS_Host.ControllerModes.ProgramableMode Then
                 Title_Num = Title_No.PPara
             Else
                 Title_Num = Title_No.FileInfo
@@ -1582,13 +1583,13 @@ Public Class PrintSelectForm
                 Fit_Width(.ParaDispName, Sp_Base_x2 - Sp_Base_x1, strIDAsArray, e)
 
                 Select Case .ParaType
-                    Case YSSAddin.IYSS_Host.TE_PARA_TYPE.PPara_Param
+                    Case YSSAddin.IYSS_Host.TE_PARA_TYPE.type_STRING
                         Fit_Width(.ParaData, Sp_Base_x3 - Sp_Base_x2, strSetupValAsArray, e)
 
                     ' Selection types print the combo item whose index is stored in ParaData,
                     ' always on a single row. The remaining non-Param types print the converted
                     ' number, also on a single row.
-                    Case YSSAddin.IYSS_Host.TE_PARA_TYPE.PPara_SelABC, YSSAddin.IYSS_Host.TE_PARA_TYPE.PPara_SeT
+                    Case YSSAddin.IYSS_Host.TE_PARA_TYPE.type_SELECT, YSSAddin.IYSS_Host.TE_PARA_TYPE.type_SELECT
                         ReDim strSetupValAsArray(0)
                         strSetupValAsArray(0) = .ParaComboItems(CInt(.ParaData))
 
@@ -1662,11 +1663,11 @@ Public Class PrintSelectForm
                     If intAsAryIdx <= UBound(strSetupValAsArray, 1) Then
 
                         Select Case .ParaType
-                            Case YSSAddin.IYSS_Host.TE_PARA_TYPE.PPara_Param
+                            Case YSSAddin.IYSS_Host.TE_PARA_TYPE.type_STRING
                                 e.Graphics.DrawString(strSetupValAsArray(intAsAryIdx), Font_DataArea, Brushes.Black, _
                                                         Sp_Base_x2 + 2, intY_RowCurrentY_PrntStart + (strLongStrdgtHeight / 2) - (Font_DataArea.Height / 2))
 
-                            Case YSSAddin.IYSS_Host.TE_PARA_TYPE.PPara_SelABC, YSSAddin.IYSS_Host.TE_PARA_TYPE.PPara_SeT
+                            Case YSSAddin.IYSS_Host.TE_PARA_TYPE.type_SELECT, YSSAddin.IYSS_Host.TE_PARA_TYPE.type_SELECT
                                 e.Graphics.DrawString(strSetupValAsArray(intAsAryIdx), Font_DataArea, Brushes.Black, _
                                                         Sp_Base_x2 + 2, intY_RowCurrentY_PrntStart + (strLongStrdgtHeight / 2) - (Font_DataArea.Height / 2))
 
@@ -2112,9 +2113,9 @@ Public Class PrintSelectForm
 
         WriteHeaderFooter(e, My.Resources.ProgramList)
 
-        If Print_YSS_Data.SystemData.Program_Type = YSSAddin.IYSS_Host.ProgramType.Text_ Then
+        If Print_YSS_Data.SystemData.Program_Type = YSSAddin.IYSS_Host.ProgramType.Text Then
             Call Print_Program_Text(e)
-        ElseIf Print_YSS_Data.SystemData.Program_Type = YSSAddin.IYSS_Host.ProgramType.Module_ Then    'モジュールデータから出力する
+        ElseIf Print_YSS_Data.SystemData.Program_Type = YSSAddin.IYSS_Host.ProgramType.Modules Then    'モジュールデータから出力する
             Call Print_Program_Module(e)
         End If
 
@@ -2344,25 +2345,25 @@ Public Class PrintSelectForm
                 For pcnt = 0 To UBound(.PartsInfos)
 
                     Select Case .PartsInfos(pcnt).PartsType
-                        Case YSSAddin.ITELDATOR.TypePartsInfo.module_Input             '入力
+                        Case YSSAddin.ITELDATOR.TypePartsInfo.TypeInput             '入力
                             Call DrawInputTerminal(e.Graphics, .PartsInfos(pcnt))
 
-                        Case YSSAddin.ITELDATOR.TypePartsInfo.module_Module            'ブロック図形（入出力端子、パラメータ端子を連結）
+                        Case YSSAddin.ITELDATOR.TypePartsInfo.TypeModule            'ブロック図形（入出力端子、パラメータ端子を連結）
                             Call DrawModule(e.Graphics, .PartsInfos(pcnt))            '図形描画
 
-                        Case YSSAddin.ITELDATOR.TypePartsInfo.lstComment               'コメント
+                        Case YSSAddin.ITELDATOR.TypePartsInfo.TypeComment               'コメント
                             Call DrawComment(e.Graphics, .PartsInfos(pcnt))
 
-                        Case YSSAddin.ITELDATOR.TypePartsInfo.coil,
-                            YSSAddin.ITELDATOR.TypePartsInfo.contact,
-                            YSSAddin.ITELDATOR.TypePartsInfo.lstSubOut           '出力端子
+                        Case YSSAddin.ITELDATOR.TypePartsInfo.TypeOutputEN,
+                            YSSAddin.ITELDATOR.TypePartsInfo.TypeOutput,
+                            YSSAddin.ITELDATOR.TypePartsInfo.TypeSUBOUT           '出力端子
 
                             Call DrawOutputTerminal(e.Graphics, .PartsInfos(pcnt))
 
-                        Case YSSAddin.ITELDATOR.TypePartsInfo.lstStartPage      'ページ送りボタン
+                        Case YSSAddin.ITELDATOR.TypePartsInfo.TypePagePrev      'ページ送りボタン
                             Call DrawBtnPagePrev(e.Graphics, .PartsInfos(pcnt))
 
-                        Case YSSAddin.ITELDATOR.TypePartsInfo.lstEndPage        '上に同じ
+                        Case YSSAddin.ITELDATOR.TypePartsInfo.TypePageNext        '上に同じ
                             Call DrawBtnPageNext(e.Graphics, .PartsInfos(pcnt))
 
                     End Select
@@ -2482,7 +2483,7 @@ Public Class PrintSelectForm
                 Size.Height = RoundByScale(.Size.Height, PrintInfo_Ex.ScaleFlg.ScaleY)
 
                 Select Case .PartsType
-                    Case YSSAddin.ITELDATOR.TypePartsInfo.module_Input
+                    Case YSSAddin.ITELDATOR.TypePartsInfo.TypeInput
                         ' An input part keeps only its lower 55% and 90% of its width, and its
                         ' output triangle points down from the bottom centre. For example, a
                         ' height of 40 starts 9 lower and is 11 high after halving.
@@ -2498,7 +2499,7 @@ Public Class PrintSelectForm
                         ZoomPartsinfo.AddTrp(StdScaleSize.X + (StdScaleSize.Width / 2), StdScaleSize.Y + StdScaleSize.Height + 3, PrintInfo_Ex.Partsinfo_Ex.TrMode.Down, PrintInfo_Ex.Partsinfo_Ex.TrpAddMode.Out)
 
 
-                    Case YSSAddin.ITELDATOR.TypePartsInfo.module_Module
+                    Case YSSAddin.ITELDATOR.TypePartsInfo.TypeModule
                         '平行四辺形
 
                         '移動
@@ -2606,8 +2607,8 @@ Public Class PrintSelectForm
                                                OutPut.Y + sHeight + 3, PrintInfo_Ex.Partsinfo_Ex.TrMode.Down, PrintInfo_Ex.Partsinfo_Ex.TrpAddMode.Out)
 
 
-                    Case YSSAddin.ITELDATOR.TypePartsInfo.coil, _
-                            YSSAddin.ITELDATOR.TypePartsInfo.lstSubOut
+                    Case YSSAddin.ITELDATOR.TypePartsInfo.TypeOutputEN, _
+                            YSSAddin.ITELDATOR.TypePartsInfo.TypeSUBOUT
 
                         Dim nHeight As Single
                         Dim nWidth As Single
@@ -2632,7 +2633,7 @@ Public Class PrintSelectForm
                         ZoomPartsinfo.AddTrp(Loc.X + (StdScaleSize.Width / 2), Loc.Y + 3, PrintInfo_Ex.Partsinfo_Ex.TrMode.Down, PrintInfo_Ex.Partsinfo_Ex.TrpAddMode.Input)
 
 
-                    Case YSSAddin.ITELDATOR.TypePartsInfo.contact       '（a接点）
+                    Case YSSAddin.ITELDATOR.TypePartsInfo.TypeOutput       '（a接点）
 
                         Dim nHeight As Single
                         Dim nWidth As Single
@@ -2672,7 +2673,7 @@ Public Class PrintSelectForm
 
                         Next
 
-                    Case YSSAddin.ITELDATOR.TypePartsInfo.lstEndPage        ' ページ名からSUB@を除く
+                    Case YSSAddin.ITELDATOR.TypePartsInfo.TypePageNext        ' ページ名からSUB@を除く
 
                         ' Names containing CSCPR or SIMPR drop every "SUB@", so "SUB@CSCPR2"
                         ' prints as "CSCPR2".
@@ -2686,7 +2687,7 @@ Public Class PrintSelectForm
                         StdScaleSize.Width = Size.Width
                         StdScaleSize.Height = Size.Height
 
-                    Case YSSAddin.ITELDATOR.TypePartsInfo.lstStartPage      ' ページ名からSUB@を除く
+                    Case YSSAddin.ITELDATOR.TypePartsInfo.TypePagePrev      ' ページ名からSUB@を除く
                         If InStr(.Text, CSCPR) <> 0 Or InStr(.Text, SIMPR) <> 0 Then
                             .Text = .Text.Replace(SUBPG, "")
                         End If
@@ -2696,7 +2697,7 @@ Public Class PrintSelectForm
                         StdScaleSize.Width = Size.Width
                         StdScaleSize.Height = Size.Height
 
-                    Case YSSAddin.ITELDATOR.TypePartsInfo.lstComment
+                    Case YSSAddin.ITELDATOR.TypePartsInfo.TypeComment
                         StdScaleSize.X = Loc.X
                         StdScaleSize.Y = Loc.Y
                         StdScaleSize.Width = Size.Width
@@ -2968,10 +2969,10 @@ Public Class PrintSelectForm
 
             str = .Text
             Select Case .PartsType
-                Case YSSAddin.ITELDATOR.TypePartsInfo.lstSubOut
+                Case YSSAddin.ITELDATOR.TypePartsInfo.TypeSUBOUT
                     ' A sub-output prints "SUB OUT" in place of its text.
                     str = "SUB OUT"
-                Case YSSAddin.ITELDATOR.TypePartsInfo.contact
+                Case YSSAddin.ITELDATOR.TypePartsInfo.TypeOutput
                     'Parameter描画
                     For i = 0 To UBound(.Parameter)
                         With .ParaRect
@@ -3241,23 +3242,23 @@ Public Class PrintSelectForm
                 ' BSC2 also end after their store page.
                 Case CtlBlkFlg.IOregST
                     Select Case Print_YSS_Data.ControlFunc
-                        Case YSSAddin.IYSS_Host.ControlFunction.BSC1
+                        Case YSSAddin.IYSS_Host.ControlFunction.SingleLoopControl
                             BlkFlg = CtlBlkFlg.BSC1png
                             e.HasMorePages = True
-                        Case YSSAddin.IYSS_Host.ControlFunction.BSC2
+                        Case YSSAddin.IYSS_Host.ControlFunction.TwoLoopControl
                             BlkFlg = CtlBlkFlg.BSC1png
                             e.HasMorePages = True
-                        Case YSSAddin.IYSS_Host.ControlFunction.CSC
+                        Case YSSAddin.IYSS_Host.ControlFunction.CascadeControl
                             BlkFlg = CtlBlkFlg.CSCpng
                             e.HasMorePages = True
-                        Case YSSAddin.IYSS_Host.ControlFunction.SSC
+                        Case YSSAddin.IYSS_Host.ControlFunction.SelectorControl
                             BlkFlg = CtlBlkFlg.SSCpng
                             e.HasMorePages = True
                     End Select
 
                 Case CtlBlkFlg.BSC1regST
                     Select Case Print_YSS_Data.ControlFunc
-                        Case YSSAddin.IYSS_Host.ControlFunction.BSC2
+                        Case YSSAddin.IYSS_Host.ControlFunction.TwoLoopControl
                             BlkFlg = CtlBlkFlg.BSC2png
                             e.HasMorePages = True
                     End Select
@@ -3318,9 +3319,9 @@ Public Class PrintSelectForm
         Dim tvStore As New TreeView
 
 
-        If Print_YSS_Data.SystemData.Program_Type = YSSAddin.IYSS_Host.ProgramType.Text_ Then
+        If Print_YSS_Data.SystemData.Program_Type = YSSAddin.IYSS_Host.ProgramType.Text Then
             mdi.TreeViewSet_Txt(tvLoad, tvStore, XmlData_Txt, RegPageIdx, Print_YSS_Data.ControlFunc, Print_YSS_Data.TextProgramData, Nothing)
-        ElseIf Print_YSS_Data.SystemData.Program_Type = YSSAddin.IYSS_Host.ProgramType.Module_ Then
+        ElseIf Print_YSS_Data.SystemData.Program_Type = YSSAddin.IYSS_Host.ProgramType.Modules Then
             mdi.TreeViewSet_Mod(tvLoad, tvStore, XmlData_Mod, RegPageIdx, Print_YSS_Data.ControlFunc, Print_YSS_Data.Module_PartsInfo)
         End If
 

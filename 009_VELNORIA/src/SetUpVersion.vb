@@ -208,7 +208,7 @@ Public Class SetUpVersion
 
         latestParaVer = _mdi.pluginYSP.GetLatestPARA_VER()
         latestcompVer = ""
-        _mdi.GetCompilePath(YSSAddin.IYSS_Host.GetFile.CMP, "", latestcompVer, True)
+        _mdi.GetCompilePath(YSSAddin.IYSS_Host.GetFile.CompFile, "", latestcompVer, True)
 
         _versionCombinationList = _mdi.GetVersionCombinationList()
 
@@ -264,7 +264,7 @@ Public Class SetUpVersion
         Dim infComFileName As String = ""
 
         iniComFileName = _mdi.GetCompilePath(YSSAddin.IYSS_Host.GetFile.COH, CompileVer, path, False)
-        infComFileName = _mdi.GetCompilePath(YSSAddin.IYSS_Host.GetFile.CMP, CompileVer, path, False)
+        infComFileName = _mdi.GetCompilePath(YSSAddin.IYSS_Host.GetFile.CompFile, CompileVer, path, False)
 
         ' A version exists only when both the COH and CMP files resolve to a non-empty name.
         If iniComFileName = "" Or infComFileName = "" Then
@@ -286,11 +286,11 @@ Public Class SetUpVersion
         Dim convName As String = ""
 
         Select Case ConvertType
-            Case YSSAddin.ITELDATEC.Convert_Type.YS80
+            Case YSSAddin.ITELDATEC.Convert_Type.YS80Rom
                 convName = My.Resources.CONVERT_TYPE_YS80
-            Case YSSAddin.ITELDATEC.Convert_Type.YS100
+            Case YSSAddin.ITELDATEC.Convert_Type.YS100Upload
                 convName = My.Resources.CONVERT_TYPE_YS100
-            Case YSSAddin.ITELDATEC.Convert_Type.YSS20
+            Case YSSAddin.ITELDATEC.Convert_Type.YS20File
                 convName = My.Resources.CONVERT_TYPE_YSS20
         End Select
 

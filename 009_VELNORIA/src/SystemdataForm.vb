@@ -4,6 +4,7 @@ Imports Microsoft.VisualBasic.Devices
 Imports System.Windows.Forms
 
 Partial Public Class SystemdataForm
+    Private _mdi As MDIParent
 #Region "データ定義"
 #Region "公開列挙体"
     Public Enum PButton
@@ -196,7 +197,7 @@ Partial Public Class SystemdataForm
 
         strERR_Message = ""
         '入力値チェック
-        Select Case _mdi.CheckSystemData(_tmpSysData, IYSS_Host.PARA_VERMode.PV_Default, strERR_Message)
+        Select Case _mdi.CheckSystemData(_tmpSysData, IYSS_Host.PARA_VERMode.SystemDataWindow, strERR_Message)
             Case CheckErrType.ErrCtrl
                 Me.ComboBoxControllermode.Focus()
                 Exit Sub
@@ -299,7 +300,7 @@ Partial Public Class SystemdataForm
 
         _mdi.SystemData = _systemdata
         'システムデータをYSモジュールに反映
-        If (_systemdata.Model = IYSS_Host.YS_Model.YS1700 And _systemdata.ControllerMode = IYSS_Host.ControllerModes.Original) Then
+        If (_systemdata.Model = IYSS_Host.YS_Model.YS1700 And _systemdata.ControllerMode = IYSS_Host.ControllerModes.ProgramableMode) Then
             _mdi.ReadYSModules(strERR_Message)  'YS1700であれば
         End If
 
@@ -622,15 +623,15 @@ Partial Public Class SystemdataForm
             If Me.ComboBoxControllermode.Enabled Then
                 .ControllerMode = Me.ComboBoxControllermode.SelectedIndex   '運転モード
             Else
-                .ControllerMode = IYSS_Host.ControllerModes.Basic
+                .ControllerMode = IYSS_Host.ControllerModes.SingleMode
             End If
             ' COMP_VER is kept only for a YS1700 in Original mode.
-            If Not .Model = IYSS_Host.YS_Model.YS1700 Or Not .ControllerMode = IYSS_Host.ControllerModes.Original Then
+            If Not .Model = IYSS_Host.YS_Model.YS1700 Or Not .ControllerMode = IYSS_Host.ControllerModes.ProgramableMode Then
                 .COMP_VER = ""
             End If
 
             .Program_Type = CType(Me.ComboBoxProgType.SelectedIndex, IYSS_Host.ProgramType)   'ユーザープログラムか標準プログラム
-            If .ControllerMode = IYSS_Host.ControllerModes.Original Then
+            If .ControllerMode = IYSS_Host.ControllerModes.ProgramableMode Then
                 .UserProgramName = Me.TextBoxUserProgName.Text
             Else
                 .UserProgramName = ""
@@ -832,7 +833,7 @@ Partial Public Class SystemdataForm
                     Me.ComboBoxCOMP.Text = _Parameter(16).ParamData
                 Else
                     ' COMP_VER is shown only in Original mode, matching what SetSystemData keeps.
-                    If _systemdata.ControllerMode = IYSS_Host.ControllerModes.Original Then
+                    If _systemdata.ControllerMode = IYSS_Host.ControllerModes.ProgramableMode Then
                         Me.ComboBoxCOMP.Text = _systemdata.COMP_VER
                     Else
                         Me.ComboBoxCOMP.SelectedIndex = -1
@@ -869,7 +870,7 @@ Partial Public Class SystemdataForm
     Private Sub InitYS1700(ByVal USE_PARA_VER As String)
         Dim strRETCOMP As String = ""
         If Me.FileMode = ShowMode.NewMode Then
-            _mdi.pluginYSP.RSDISPRunStop(IYSS_YSP.RSDISP_Status.Run, USE_PARA_VER)
+            _mdi.pluginYSP.RSDISPRunStop(IYSS_YSP.RSDISP_Status._RUN, USE_PARA_VER)
             '新規作成時にSystemDataFormで初期化されるデータ
             InputParameterFunction(0, "1")   'PNO_MODEL
             InputParameterFunction(1, "1")   'PNO_USAGE
@@ -977,7 +978,7 @@ Partial Public Class SystemdataForm
         _systemdata.Program_Type = CType(SystemData.PRGType, IYSS_Host.ProgramType)
         _systemdata.UserProgramName = SystemData.UserprgName
         ' As in SetSystemData, a user program name is kept only in Original mode.
-        If Not SystemData.ContMode = IYSS_Host.ControllerModes.Original Then
+        If Not SystemData.ContMode = IYSS_Host.ControllerModes.ProgramableMode Then
             _systemdata.UserProgramName = ""
         End If
 

@@ -1,4 +1,4 @@
-Imports YSSAddin.IYSS_Host
+Imports YSSAddin
 
 Public Class StartForm
 
@@ -141,16 +141,16 @@ Public Class SubWindowPanel : Inherits Panel
         If _FormCoount(WindowType) = 0 Then
             _FormCollection(WindowType) = AddForm
             Select Case WindowType
-                Case TypeSubWindow.Type11
+                Case TypeSubWindow.FileWindow
                     _SplitPanel(0).Panel1.Controls.Add(AddForm)
-                Case TypeSubWindow.Type12
+                Case TypeSubWindow.ModuleWindow
                     _SplitPanel(1).Panel1.Controls.Add(AddForm)
-                Case TypeSubWindow.Type21
+                Case TypeSubWindow.PartsWindow
                     _SplitPanel(0).Panel2.Controls.Add(AddForm)
-                Case TypeSubWindow.Type22
+                Case TypeSubWindow.RegisterWindow
                     _SplitPanel(1).Panel2.Controls.Add(AddForm)
-                Case TypeSubWindow.TypeTool
-                    ' TypeTool shares the top-left panel with Type11 and also widens this panel to
+                Case TypeSubWindow.SelectItemWindow
+                    ' SelectItemWindow shares the top-left panel with FileWindow and also widens this panel to
                     ' 290.
                     _SplitPanel(0).Panel1.Controls.Add(AddForm)
                     Me.Size = New Size(290, 266)
@@ -159,8 +159,8 @@ Public Class SubWindowPanel : Inherits Panel
             AddForm.Dock = System.Windows.Forms.DockStyle.Fill
             AddForm.Visible = True
             RefleshDisp()
-        ElseIf WindowType = TypeSubWindow.Type11 Then
-            ' A second Type11 add is dropped without counting, so a single RemoveWindow closes it.
+        ElseIf WindowType = TypeSubWindow.FileWindow Then
+            ' A second FileWindow add is dropped without counting, so a single RemoveWindow closes it.
             Exit Sub
         End If
         _FormCoount(WindowType) += 1
@@ -178,13 +178,13 @@ Public Class SubWindowPanel : Inherits Panel
         If _FormCoount(WindowType) = 0 Then
             _FormCollection(WindowType).Close()
             Select Case WindowType
-                Case TypeSubWindow.Type11
+                Case TypeSubWindow.FileWindow
                     _SplitPanel(0).Panel1Collapsed = False
-                Case TypeSubWindow.Type12
+                Case TypeSubWindow.ModuleWindow
                     _SplitPanel(0).Panel2Collapsed = False
-                Case TypeSubWindow.Type21
+                Case TypeSubWindow.PartsWindow
                     _SplitPanel(1).Panel1Collapsed = False
-                Case TypeSubWindow.Type22
+                Case TypeSubWindow.RegisterWindow
                     _SplitPanel(1).Panel2Collapsed = False
             End Select
             RefleshDisp()
@@ -196,28 +196,28 @@ Public Class SubWindowPanel : Inherits Panel
     Public Property VisibleWindow(ByVal WindowType As IYSS_Host.TypeSubWindow) As Boolean
         Get
             Select Case WindowType
-                Case TypeSubWindow.Type11, TypeSubWindow.TypeTool
+                Case TypeSubWindow.FileWindow, TypeSubWindow.SelectItemWindow
                     Return Not GetCollapsed(_SplitPanel(0).Panel1)
-                Case TypeSubWindow.Type12
+                Case TypeSubWindow.ModuleWindow
                     Return Not GetCollapsed(_SplitPanel(1).Panel1)
-                Case TypeSubWindow.Type21
+                Case TypeSubWindow.PartsWindow
                     Return Not GetCollapsed(_SplitPanel(0).Panel2)
-                Case TypeSubWindow.Type22
+                Case TypeSubWindow.RegisterWindow
                     Return Not GetCollapsed(_SplitPanel(1).Panel2)
             End Select
         End Get
         Set(ByVal value As Boolean)
             Select Case WindowType
-                Case TypeSubWindow.Type11, TypeSubWindow.TypeTool
+                Case TypeSubWindow.FileWindow, TypeSubWindow.SelectItemWindow
                     _SplitPanel(0).Panel1Collapsed = value
                     SetChildVisible(_SplitPanel(0).Panel1, value)
-                Case TypeSubWindow.Type12
+                Case TypeSubWindow.ModuleWindow
                     _SplitPanel(0).Panel2Collapsed = value
                     SetChildVisible(_SplitPanel(1).Panel1, value)
-                Case TypeSubWindow.Type21
+                Case TypeSubWindow.PartsWindow
                     _SplitPanel(1).Panel1Collapsed = value
                     SetChildVisible(_SplitPanel(0).Panel2, value)
-                Case TypeSubWindow.Type22
+                Case TypeSubWindow.RegisterWindow
                     _SplitPanel(1).Panel2Collapsed = value
                     SetChildVisible(_SplitPanel(1).Panel2, value)
             End Select

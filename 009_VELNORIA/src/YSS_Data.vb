@@ -1,5 +1,4 @@
 Imports YSSAddin
-Imports YSSAddin.IYSS_Host
 
 ''' <summary>
 ''' Holds one controller project in memory. Most data setters raise Modified, but the FileName
@@ -218,7 +217,7 @@ Public Class YSS_Data
 
         FileName = ""
         _SystemInfo = New YSS_SystemData
-        _ControlFunc = IYSS_Host.ControlFunction.Non
+        _ControlFunc = IYSS_Host.ControlFunction.NoUseControl
         InitializeTextData()
 
         '入力モード初期化
@@ -238,12 +237,12 @@ Public Class YSS_Data
 
         '言語初期化
         Select Case locale.GetLCIDToLanguage()
-            Case Language.Jap
-                _eventdata.Language = YSSAddin.ISOLRELIX.EventLanguage.JAP
-            Case Language.Eng
-                _eventdata.Language = YSSAddin.ISOLRELIX.EventLanguage.ENG
+            Case Language.Japanese
+                _eventdata.Language = YSSAddin.ISOLRELIX.EventLanguage.Japanese
+            Case Language.English
+                _eventdata.Language = YSSAddin.ISOLRELIX.EventLanguage.English
             Case Else
-                _eventdata.Language = YSSAddin.ISOLRELIX.EventLanguage.Non
+                _eventdata.Language = YSSAddin.ISOLRELIX.EventLanguage.English
         End Select
 
         'データシート初期化
@@ -309,13 +308,13 @@ Public Class YSS_Data
     ''' </summary>
     Public Sub InitializeModuleData()
         _NewProgram = True
-        _ControlFunc = IYSS_Host.ControlFunction.Non
+        _ControlFunc = IYSS_Host.ControlFunction.NoUseControl
 
         ' The module data always starts with exactly one Start sheet, numbered 0, with the title
         ' "Title:".
         ReDim _SheetInf(0)
         With _SheetInf(0)
-            .SheetType = YSSAddin.ITELDATOR.TypeSheet.Start
+            .SheetType = YSSAddin.ITELDATOR.TypeSheet.TypeMAIN
             .SheetNo = 0
             ReDim .Title(0)
             .Title(0) = "Title:"

@@ -328,9 +328,9 @@ Public Class YSS_SystemData
     ''' Resets every field except InputMode and Modified, which keep their current values.
     ''' </summary>
     Public Sub Initialize()
-        Model = IYSS_Host.YS_Model.NORMAL
+        Model = IYSS_Host.YS_Model.None
         Usage = 0
-        [Type] = IYSS_Host.YS_TYPE.HOST
+        [Type] = IYSS_Host.YS_TYPE.Basic
         Power = 0
         Scard = 0
         Comm1 = 0

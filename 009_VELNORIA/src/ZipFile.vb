@@ -1,5 +1,4 @@
 Imports System.IO
-Imports YSSAddin.IYSS_Log
 Imports System.Threading
 
 ''' <summary>
@@ -21,10 +20,10 @@ Public Class ZipFile
             ' The super header is written with a count of 0 before the entries are read.
             Call thisWriter.WriteSuperHeader(0, 6) 'writes the super header with 0 headers written
             Dim dot As Integer = zipName.LastIndexOf(".")
-            Dim slash As Integer = zipName.LastIndexOf("\")
-            ' Passes the file name from the last backslash up to the dot, with the backslash
+            Dim slash As Integer = zipName.LastIndexOf(Path.DirectorySeparatorChar)
+            ' Passes the file name from the last path separator up to the dot, with the separator
             ' included. For example, "C:\a\proj.yss" gives Substring(4, 5) = "\proj". A name with
-            ' no backslash or no dot throws ArgumentOutOfRangeException, which this constructor
+            ' no separator or no dot throws ArgumentOutOfRangeException, which this constructor
             ' does not catch.
             thisReader = New ZipReader(baseStream, zipName.Substring(slash, dot - slash))
             zipEntries = thisReader.GetAllEntries
@@ -42,7 +41,7 @@ Public Class ZipFile
             baseStream = New FileStream(zipName, FileMode.Open)
             thisWriter = New ZipWriter(baseStream)
             Dim dot As Integer = zipName.LastIndexOf(".")
-            Dim slash As Integer = zipName.LastIndexOf("\")
+            Dim slash As Integer = zipName.LastIndexOf(Path.DirectorySeparatorChar)
             thisReader = New ZipReader(baseStream, zipName.Substring(slash, dot - slash))
             zipEntries = thisReader.GetAllEntries
         Catch ex As IOException

@@ -460,11 +460,11 @@ Public Class clsFileIO
             ' A language code other than 0, 1 or 2 leaves Language as it was.
             Select Case br.ReadInt32
                 Case 0
-                    EventData.Language = ISOLRELIX.EventLanguage.J
+                    EventData.Language = ISOLRELIX.EventLanguage.English
                 Case 1
-                    EventData.Language = ISOLRELIX.EventLanguage.A
+                    EventData.Language = ISOLRELIX.EventLanguage.Japanese
                 Case 2
-                    EventData.Language = ISOLRELIX.EventLanguage.C
+                    EventData.Language = ISOLRELIX.EventLanguage.Chinese
             End Select
 
             ' Exactly five events are always read, whatever the file holds, so EventWrite must
@@ -678,10 +678,10 @@ Public Class clsFileIO
                     bw.Write(SheetInf(i).Title(j))
                 Next
 
-                ' SubName is stored only for Standard and Timer sheets. ModuleRead tests the
+                ' SubName is stored only for SUB and SSUB sheets. ModuleRead tests the
                 ' same two types, so both lists must change together.
                 Select Case SheetInf(i).SheetType
-                    Case YSSAddin.ITELDATOR.TypeSheet.Standard, YSSAddin.ITELDATOR.TypeSheet.Timer
+                    Case YSSAddin.ITELDATOR.TypeSheet.TypeSUB, YSSAddin.ITELDATOR.TypeSheet.TypeSSUB
                         If IsNothing(SheetInf(i).SubName) Then
                             bw.Write("")
                         Else
@@ -711,7 +711,7 @@ Public Class clsFileIO
                 bw.Write(CType(PartsInf(i).PartsType, Integer))
                 ' #### 2017.03.21 ####
                 ' - Catch the error of reading empty/incorrect module file.
-                If PartsInf(i).PartsType = YSSAddin.ITELDATOR.TypePartsInfo.Read_Only_Frame Then
+                If PartsInf(i).PartsType = YSSAddin.ITELDATOR.TypePartsInfo.TypeComment Then
                     bw.Write(Nothitng_TO_Empty(PartsInf(i).Data))
                 Else
                     bw.Write(Nothitng_TO_Empty(PartsInf(i).KeyName))
@@ -822,7 +822,7 @@ Public Class clsFileIO
                 Next
 
                 Select Case SheetInf(i).SheetType
-                    Case YSSAddin.ITELDATOR.TypeSheet.Standard, YSSAddin.ITELDATOR.TypeSheet.Timer
+                    Case YSSAddin.ITELDATOR.TypeSheet.TypeSUB, YSSAddin.ITELDATOR.TypeSheet.TypeSSUB
                         SheetInf(i).SubName = br.ReadString
                     Case Else
                         SheetInf(i).SubName = ""
@@ -857,7 +857,7 @@ Public Class clsFileIO
 
                 ' #### 2017.03.21 ####
                 ' - Catch the error of reading empty/incorrect module file.
-                If PartsInf(i).PartsType = YSSAddin.ITELDATOR.TypePartsInfo.Read_Only_Frame Then
+                If PartsInf(i).PartsType = YSSAddin.ITELDATOR.TypePartsInfo.TypeComment Then
                     PartsInf(i).Data = br.ReadString
                     PartsInf(i).KeyName = ""
                 Else

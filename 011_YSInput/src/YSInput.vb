@@ -1,5 +1,5 @@
 Imports System.Math
-Imports YSSAddin.IYSS_Host
+Imports YSSAddin
 
 Partial Public Class YSInput
 
@@ -15,7 +15,7 @@ Partial Public Class YSInput
 
 #Region "変数の宣言"
 
-    Dim _MyScale As SizeF
+    Dim _MyScale As SizeF = New SizeF(1, 1)
     Dim _Location As Point
     Dim _DRegisterInfo As DRegisterInfo
 
@@ -63,6 +63,10 @@ Partial Public Class YSInput
     End Sub
 
 #End Region
+
+    Public Sub New()
+        InitializeComponent()
+    End Sub
 
     Public Sub New(ByVal parent As Control, ByVal name As String, ByVal location As Point)
 

@@ -14,11 +14,14 @@ Public Class DigitalLoop
     Enum LoopNo
         Loop1
         Loop2
+        NONE
     End Enum
 
     Enum TrendModes
         Tuning
         MultiMonitor
+        COLOR
+        CircleTrend = Tuning
     End Enum
 
     Enum TrendScales
@@ -38,6 +41,9 @@ Public Class DigitalLoop
         N
         O
         P
+        COLOR
+        ScaleOne = A
+        ScaleTwo = B
     End Enum
 
     Enum TrendTypes
@@ -55,6 +61,7 @@ Public Class DigitalLoop
         Y1
         Y2
         Y3
+        Colors
     End Enum
 
     '値を更新するようにコントロールにメッセージを送る

@@ -76,7 +76,7 @@ Public Class Compile
     ''' <summary>
     ''' Step index of the CSCPR1 SUB in CompArray, or -1 when the source has no CSCPR1 module.
     ''' </summary>
-    Public Property CSCPR1_Step() As Integer
+    Public Property CSCPR1_Step() As Integer Implements YSSAddin.IGARVOVEX.CSCPR1_Step
         Get
             Return _cscpr1_step
         End Get
@@ -85,7 +85,7 @@ Public Class Compile
         End Set
     End Property
 
-    Public Property CSCPR2_Step() As Integer
+    Public Property CSCPR2_Step() As Integer Implements YSSAddin.IGARVOVEX.CSCPR2_Step
         Get
             Return _cscpr2_step
         End Get
@@ -97,7 +97,7 @@ Public Class Compile
     ''' <summary>
     ''' 0 means neither, 1 CPO1, 2 CPO2 and 3 both. It is set by CompileSub.
     ''' </summary>
-    Public Property CPO_FLG() As Integer
+    Public Property CPO_FLG() As Integer Implements YSSAddin.IGARVOVEX.CPO_FLG
         Get
             Return _cpo_flg
         End Get
@@ -110,7 +110,7 @@ Public Class Compile
     ''' Selects which command table GetCompileTable loads, with an empty value meaning the default
     ''' table.
     ''' </summary>
-    Public Property COMP_VER() As String
+    Public Property COMP_VER() As String Implements YSSAddin.IGARVOVEX.COMP_VER
         Get
             Return Me._COMP_VER
         End Get
@@ -702,7 +702,7 @@ Public Class Compile
 
                 If StepOverFlag = 0 Then
                     nStepCnt += 1
-                    If nStepCnt > 1000 And PrgKind = YSSAddin.IGARVOVEX.ProgramKind.NCProgram Then
+                    If nStepCnt > 1000 And PrgKind = YSSAddin.IGARVOVEX.ProgramKind.Textprogram Then
                         NotExistErr = False
                         If ErrListFunc("ERMSG11", Kiridasi(x2).RowNo, ErrList) Then Return False
                         ' Setting StepOverFlag to 1 stops further main counting, so ERMSG11 is
@@ -712,7 +712,7 @@ Public Class Compile
                     End If
                 ElseIf StepOverFlag = 2 Then
                     nSimStepCnt += 1
-                    If nSimStepCnt > 50 And PrgKind = YSSAddin.IGARVOVEX.ProgramKind.NCProgram Then
+                    If nSimStepCnt > 50 And PrgKind = YSSAddin.IGARVOVEX.ProgramKind.Textprogram Then
                         NotExistErr = False
                         If ErrListFunc("ERMSG12", Kiridasi(x2).RowNo, ErrList) Then Return False
                         StepOverFlag = 3
@@ -1053,7 +1053,7 @@ Public Class Compile
                             If ErrListFunc("ERMSG41", Kiridasi(i).RowNo, ErrList) Then Return False
                         Else
                             'NC前処理でサブプログラムに飛ぶコマンドを使用してた場合エラーにする
-                            If (PrgKind = YSSAddin.IGARVOVEX.ProgramKind.NCProgram) Then
+                            If (PrgKind = YSSAddin.IGARVOVEX.ProgramKind.Textprogram) Then
                                 NotExistErr = False
                                 If ErrListFunc("ERMSG51", Kiridasi(i).RowNo, ErrList) Then Return False
                             End If
@@ -1172,7 +1172,7 @@ Public Class Compile
         Dim i, j, mz As Integer
         Dim Ss As String
 
-        If (PrgKind = YSSAddin.IGARVOVEX.ProgramKind.NCProgram) Then
+        If (PrgKind = YSSAddin.IGARVOVEX.ProgramKind.Textprogram) Then
             mz = 0
             For i = 0 To UBound(Kiridasi, 1)
                 Ss = ""
@@ -1402,7 +1402,7 @@ Public Class Compile
                         ValueInt = Integer.Parse(cTs9)
                         If ValueInt >= CmdArea(j).MinOperand And ValueInt <= CmdArea(j).MaxOperand And Len(fncName) <= 3 Then
                             If Not (bscF = 0) And Not (bscF = 1) Then
-                                If PrgKind = YSSAddin.IGARVOVEX.ProgramKind.NCProgram Then
+                                If PrgKind = YSSAddin.IGARVOVEX.ProgramKind.Textprogram Then
                                     NotExistErr = False
                                     If ErrListFunc("ERMSG112", Kiridasi(i).RowNo, ErrList) Then Return False
                                 End If
@@ -1417,7 +1417,7 @@ Public Class Compile
                     cTs5 = Trim(Mid(Kiridasi(i).CmdData, 4))
                     If (cTs5.Length = 0) Then
                         If Not (bscF = 0) And Not (bscF = 2) Then
-                            If PrgKind = YSSAddin.IGARVOVEX.ProgramKind.NCProgram Then
+                            If PrgKind = YSSAddin.IGARVOVEX.ProgramKind.Textprogram Then
                                 NotExistErr = False
                                 If ErrListFunc("ERMSG112", Kiridasi(i).RowNo, ErrList) Then Return False
                             End If
@@ -1429,7 +1429,7 @@ Public Class Compile
                     cTs5 = Trim(Mid(Kiridasi(i).CmdData, 4))
                     If (cTs5.Length = 0) Then
                         If Not (bscF = 0) And Not (bscF = 3) Then
-                            If PrgKind = YSSAddin.IGARVOVEX.ProgramKind.NCProgram Then
+                            If PrgKind = YSSAddin.IGARVOVEX.ProgramKind.Textprogram Then
                                 NotExistErr = False
                                 If ErrListFunc("ERMSG112", Kiridasi(i).RowNo, ErrList) Then Return False
                             End If
@@ -1505,9 +1505,9 @@ Public Class Compile
         ' An empty COMP_VER loads the default command table, and any other value loads the table
         ' for that version.
         If String.IsNullOrEmpty(COMP_VER) Then
-            ReadFileName = _host.GetCompilePath(YSSAddin.IYSS_Host.GetFile.CompilCmdTable, "", mfn, True)
+            ReadFileName = _host.GetCompilePath(YSSAddin.IYSS_Host.GetFile.CompFile, "", mfn, True)
         Else
-            ReadFileName = _host.GetCompilePath(YSSAddin.IYSS_Host.GetFile.CompilCmdTable, Me.COMP_VER, mfn, False)
+            ReadFileName = _host.GetCompilePath(YSSAddin.IYSS_Host.GetFile.CompFile, Me.COMP_VER, mfn, False)
         End If
 
         reader = New XmlTextReader(ReadFileName)
@@ -1604,7 +1604,7 @@ Public Class Compile
 #Region "IYSS_Addin実装"
 
     ''' <summary>プラグインのホストを設定します。</summary>
-    Public Property Host() As YSSAddin.IYSS_Host Implements YSSAddin.IYSS_Addin.Host
+    Public Property Host() As YSSAddin.IYSS_Host Implements YSSAddin.IGARVOVEX.Host
         Get
             Return _host
         End Get
@@ -1614,7 +1614,7 @@ Public Class Compile
 
     End Property
     ''' <summary>アドイン名称(DLL名称)を取得します。</summary>
-    Public ReadOnly Property Name() As String Implements YSSAddin.IYSS_Addin.Name
+    Public ReadOnly Property Name() As String Implements YSSAddin.IGARVOVEX.Name
         Get
             Dim asm As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
             Return asm.ManifestModule.Name
@@ -1622,7 +1622,7 @@ Public Class Compile
         End Get
     End Property
     ''' <summary>アドイン概要を取得します。</summary>
-    Public ReadOnly Property Description() As String Implements YSSAddin.IYSS_Addin.Description
+    Public ReadOnly Property Description() As String Implements YSSAddin.IGARVOVEX.Description
         Get
             'アセンブリに関する情報を取得する
             Dim asm As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
@@ -1637,7 +1637,7 @@ Public Class Compile
     End Property
 
     ''' <summary>アドインのバージョンを取得します。</summary>
-    Public ReadOnly Property Version() As String Implements YSSAddin.IYSS_Addin.Version
+    Public ReadOnly Property Version() As String Implements YSSAddin.IGARVOVEX.Version
         Get
             'アセンブリに関する情報を取得する
             Dim asm As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
@@ -1677,8 +1677,8 @@ Public Class Compile
         'コマンドテーブルの取得
         GetCompileTable()
         'コンパイラ対象プログラムエラー
-        If (PrgKind <> YSSAddin.IGARVOVEX.ProgramKind.NCProgram _
-            And PrgKind <> YSSAddin.IGARVOVEX.ProgramKind.PLCPre) Then
+        If (PrgKind <> YSSAddin.IGARVOVEX.ProgramKind.Textprogram _
+            And PrgKind <> YSSAddin.IGARVOVEX.ProgramKind.Moduleprogram) Then
             ErrListFunc("ERMSG911", 1, ErrList)
             Return False
         End If

@@ -111,7 +111,7 @@ Implements YSSAddin.ISOLRELIX
     End Property
 
     'ｱｸﾃｨﾌﾞ状態を取得/設定する
-    Public Property isActive() As Boolean
+    Public Property isActive() As Boolean Implements YSSAddin.ISOLRELIX.isActive
         Get
             Return _IsActive
         End Get
@@ -167,7 +167,7 @@ Implements YSSAddin.ISOLRELIX
             _eventform.Modified = False
         End If
     End Sub
-    Public Sub ChangeInputMode(ByVal InputMode As Boolean)
+    Public Sub ChangeInputMode(ByVal InputMode As Boolean) Implements YSSAddin.ISOLRELIX.ChangeInputMode
         If Not IsNothing(_eventform) Then
             _eventform.InputMode = InputMode
         End If
@@ -324,7 +324,7 @@ Implements YSSAddin.ISOLRELIX
         If Not DataFixed Then Return False
 
         ' The register window is closed only after the host has accepted the data.
-        RaiseEvent RegisterWindowClose(YSSAddin.IYSS_Host.TypeSubWindow.EvtForm, False)
+        RaiseEvent RegisterWindowClose(YSSAddin.IYSS_Host.TypeSubWindow.RegisterWindow, False)
         Return True
     End Function
 
@@ -623,11 +623,11 @@ Implements YSSAddin.ISOLRELIX
     End Function
 
     'BMP作成
-    Public Function CreateBMP(ByVal EventDisp As YSSAddin.ISOLRELIX.EventDisp, ByVal RichTextBox As System.Windows.Forms.RichTextBox) As String
+    Public Function CreateBMP(ByVal EventDisp As YSSAddin.ISOLRELIX.EventDisp, ByVal RichTextBox As System.Windows.Forms.RichTextBox) As String Implements YSSAddin.ISOLRELIX.CreateBMP
         Return BMPCapture(EventDisp, RichTextBox)
     End Function
     'BMP削除
-    Public Sub DeleteBMP(ByVal FilePath As String)
+    Public Sub DeleteBMP(ByVal FilePath As String) Implements YSSAddin.ISOLRELIX.DeleteBMP
         BMPDelete(FilePath)
     End Sub
 

@@ -470,7 +470,7 @@ Public Class MockEvent
         Button6.Enabled = True
 
         ' The message box blocks, so the buttons are re-enabled before it is shown.
-        If CommReceive.Errcd <> YSSAddin.IYSS_Host.RSSEQ_ERR.OK Then
+        If CommReceive.Errcd <> YSSAddin.IYSS_Host.RSSEQ_ERR.ERR_NOTHING Then
             MsgBox(My.Resources.MSG_ERR_COMMCONDITION, MsgBoxStyle.Exclamation, Me.Text)
         End If
 

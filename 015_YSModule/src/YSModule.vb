@@ -1,5 +1,4 @@
-Imports YSSAddin.IYSS_Host
-Imports YSSAddin.ITELDATOR
+Imports YSSAddin
 
 Partial Public Class YSModule
     Inherits System.Windows.Forms.UserControl
@@ -34,13 +33,17 @@ Partial Public Class YSModule
     Private Const _ModuleIO_Max = ModuleIO.Output
     '-------------------------------------------------------
 
-    Private _MyScale As SizeF
+    Private _MyScale As SizeF = New SizeF(1, 1)
     Private _Location As Point
     Private _ModuleInfo As ModuleInfo
     Private _DRegisterInfo As DRegisterInfo
     Private _ModuleSubName As String
     Private _OrderViewMode As Boolean
-    Private _PointColor() As Boolean
+    Private _PointColor(_ModuleIO_Max) As Boolean
+
+    Public Sub New()
+        InitializeComponent()
+    End Sub
 
     ''' <summary>
     ''' Setting Parent adds the control to the parent's Controls collection.
@@ -650,8 +653,7 @@ Partial Public Class YSModule
             _Location.X = value.X
             _Location.Y = value.Y
             ' _Location keeps the unscaled position and only the base Location is scaled. Example:
-            ' (100, 50) at scale (1.5, 2) is placed at (150, 100). _MyScale is (0, 0) until
-            ' MyScale is first called, so any position set before then is placed at the origin.
+            ' (100, 50) at scale (1.5, 2) is placed at (150, 100).
             Dim scalingLocation As New Point(CInt(value.X * _MyScale.Width), CInt(value.Y * _MyScale.Height))
             MyBase.Location = scalingLocation
         End Set

@@ -1,6 +1,6 @@
 Option Explicit On
 
-Imports YSSAddin.IYSS_Host
+Imports YSSAddin
 Imports System.Text
 Imports System.Runtime.InteropServices
 
@@ -80,7 +80,7 @@ Public Class BlockMonitorForm
     Private _controlfunc As ControlFunction
     Private TextEditCtrl As DataGridViewTextBoxEditingControl
     Private _pngpath() As String
-    Private _parameterdata() As ParamData
+    Private _parameterdata() As YSS_BLK.ParamData
     Private mblnCancelTextChanged As Boolean
     Private mblnKeyCtrlFlg As Boolean
     Private mblnSelectingCtrlStatus As Boolean
@@ -126,7 +126,7 @@ Public Class BlockMonitorForm
         Public CommType As Integer
         Public TabName As String
         Public ImgPath As String
-        Public TabParameterData() As ParamData
+        Public TabParameterData() As YSS_BLK.ParamData
     End Structure
     Public Property CommSet() As uCommSet
         Get
@@ -196,7 +196,7 @@ Public Class BlockMonitorForm
             Else
                 ' The previous cycle reply has not returned, so no new request is sent and the
                 ' icon turns grey until it does.
-                MyOwner.Host.SetCommStatusICON(CommStatusToolStripStatusLabel, CommStatusICON.GREY_LEAF)
+                MyOwner.Host.SetCommStatusICON(CommStatusToolStripStatusLabel, CommStatusICON.CommStatus_Delay)
             End If
         End If
     End Sub
@@ -234,7 +234,7 @@ Public Class BlockMonitorForm
     Public Sub BlockMonitorForm_CommReturn(ByVal CommReceive As YSSAddin.IYSS_Host.uCommReceive)
         '終了
         If mblnFormClosing Then Exit Sub
-        If CommReceive.Errcd <> RSSEQ_ERR.OK Then
+        If CommReceive.Errcd <> RSSEQ_ERR.ERR_NOTHING Then
             ' If either initial read, DP or display parameters, has not completed, the form cannot
             ' show anything and closes.
             If CommGetDPRecived = False Or CommDispParameter = False Then
@@ -257,7 +257,7 @@ Public Class BlockMonitorForm
             End Select
             Exit Sub
         End If
-        MyOwner.Host.SetCommStatusICON(CommStatusToolStripStatusLabel, CommStatusICON.BLUE_LEAF)
+        MyOwner.Host.SetCommStatusICON(CommStatusToolStripStatusLabel, CommStatusICON.CommStatus_ON)
 
         Select Case CommReceive.SourceId_Kbn
             Case Convert.ToInt32(ComMode.GetDPData)
@@ -563,7 +563,7 @@ Public Class BlockMonitorForm
     ''編集をかけられるか
     Private Sub DataGridView_CellEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellEnter
         ''ユーザーが変更できるセルはセットされている値が"NL"ではない。
-        If (Me.DataGridView1.Rows(e.RowIndex).Cells(e.ColumnIndex).Value.ToString = "") Then
+        If (Convert.ToString(Me.DataGridView1.Rows(e.RowIndex).Cells(e.ColumnIndex).Value) = "") Then
             Exit Sub '空行だったら終了
         End If
         If e.ColumnIndex = 1 Then
@@ -818,7 +818,7 @@ Public Class BlockMonitorForm
     ''' </summary>
     Private Function GetDP(ByVal DPType As TE_PARA_DP) As Integer
         Select Case DPType
-            Case TE_PARA_DP.DP0, TE_PARA_DP.DP1, TE_PARA_DP.DP2, TE_PARA_DP.DP3, TE_PARA_DP.DP4, TE_PARA_DP.DP5
+            Case TE_PARA_DP.dp_0, TE_PARA_DP.dp_1, TE_PARA_DP.dp_2, TE_PARA_DP.dp_3, TE_PARA_DP.dp_4, TE_PARA_DP.dp_5
                 Return CType(DPType, Integer)
             Case Else
                 For DpIdx As Integer = 0 To DP_List.Length - 1
@@ -829,7 +829,7 @@ Public Class BlockMonitorForm
     End Function
     Private Function GetScalingHiValue(ByVal DPType As TE_PARA_DP) As Single
         Select Case DPType
-            Case TE_PARA_DP.DP0, TE_PARA_DP.DP1, TE_PARA_DP.DP2, TE_PARA_DP.DP3, TE_PARA_DP.DP4, TE_PARA_DP.DP5
+            Case TE_PARA_DP.dp_0, TE_PARA_DP.dp_1, TE_PARA_DP.dp_2, TE_PARA_DP.dp_3, TE_PARA_DP.dp_4, TE_PARA_DP.dp_5
                 ' Fixed DP types use a scaling range of 0 to 100.
                 Return 100.0
             Case Else
@@ -841,7 +841,7 @@ Public Class BlockMonitorForm
     End Function
     Private Function GetScalingLoValue(ByVal DPType As TE_PARA_DP) As Single
         Select Case DPType
-            Case TE_PARA_DP.DP0, TE_PARA_DP.DP1, TE_PARA_DP.DP2, TE_PARA_DP.DP3, TE_PARA_DP.DP4, TE_PARA_DP.DP5
+            Case TE_PARA_DP.dp_0, TE_PARA_DP.dp_1, TE_PARA_DP.dp_2, TE_PARA_DP.dp_3, TE_PARA_DP.dp_4, TE_PARA_DP.dp_5
                 Return 0.0
             Case Else
                 For DpIdx As Integer = 0 To DP_List.Length - 1
@@ -1123,7 +1123,7 @@ Public Class BlockMonitorForm
             ' Only nodes whose first attribute is XML_ATTR count. _pngpath is sized by that count,
             ' so slots 0 to 3 all exist only when at least four nodes qualify.
             If XMLNODES(Index).Attributes.Item(0).LocalName.Equals(XML_ATTR) = True Then
-                PNGName(idx) = XMLNODES(Index).Attributes.Item(XML_ATTR).InnerText
+                PNGName(idx) = XMLNODES(Index).Attributes(XML_ATTR).InnerText
                 PNGPath(idx) = System.IO.Path.Combine(folderpath, XMLNODES(Index).InnerText)
                 idx += 1
             End If
@@ -1163,7 +1163,7 @@ Public Class BlockMonitorForm
         ReDim TabInfoData(0)
         ReDim TabInfoData(0).TabParameterData(0)
         Select Case ControlFunc
-            Case ControlFunction.BSC
+            Case ControlFunction.SingleLoopControl
                 ReDim Preserve TabInfoData(1)
                 TabInfoData(0).TabName = My.Resources.CONTROLBLOCK_TAB_OUTPUT
                 ' Ctl marks which XML parameters belong to the tab. Tab 0 is always the output/IO
@@ -1176,7 +1176,7 @@ Public Class BlockMonitorForm
                 TabInfoData(1).TabParameterData(0).Ctl = "1"
                 TabInfoData(1).ImgPath = _pngpath(pngindex.BSC)
                 TabInfoData(1).CommType = BlockMonitorForm.ComMode.WriteBSC1Data
-            Case ControlFunction.ENG_R
+            Case ControlFunction.TwoLoopControl
                 ReDim Preserve TabInfoData(2)
                 TabInfoData(0).TabName = My.Resources.CONTROLBLOCK_TAB_OUTPUT
                 TabInfoData(0).TabParameterData(0).Ctl = "5"
@@ -1192,7 +1192,7 @@ Public Class BlockMonitorForm
                 TabInfoData(2).TabParameterData(0).Ctl = "2"
                 TabInfoData(2).ImgPath = _pngpath(pngindex.BSC)
                 TabInfoData(2).CommType = BlockMonitorForm.ComMode.WriteBSC2Data
-            Case ControlFunction.SC
+            Case ControlFunction.CascadeControl
                 ReDim Preserve TabInfoData(1)
                 TabInfoData(0).TabName = My.Resources.CONTROLBLOCK_TAB_OUTPUT
                 TabInfoData(0).TabParameterData(0).Ctl = "5"
@@ -1203,7 +1203,7 @@ Public Class BlockMonitorForm
                 TabInfoData(1).TabParameterData(0).Ctl = "3"
                 TabInfoData(1).ImgPath = _pngpath(pngindex.CSC)
                 TabInfoData(1).CommType = BlockMonitorForm.ComMode.WriteCSCData
-            Case ControlFunction.ENG_S
+            Case ControlFunction.SelectorControl
                 ReDim Preserve TabInfoData(1)
                 TabInfoData(0).TabName = My.Resources.CONTROLBLOCK_TAB_OUTPUT
                 TabInfoData(0).TabParameterData(0).Ctl = "5"
@@ -1214,7 +1214,7 @@ Public Class BlockMonitorForm
                 TabInfoData(1).TabParameterData(0).Ctl = "4"
                 TabInfoData(1).ImgPath = _pngpath(pngindex.SSC)
                 TabInfoData(1).CommType = BlockMonitorForm.ComMode.WriteSSCData
-            Case ControlFunction.NONE
+            Case ControlFunction.NoUseControl
                 TabInfoData(0).TabName = My.Resources.CONTROLBLOCK_TAB_OUTPUT
                 TabInfoData(0).TabParameterData(0).Ctl = "5"
                 TabInfoData(0).ImgPath = _pngpath(pngindex.IO)

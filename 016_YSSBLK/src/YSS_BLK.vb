@@ -302,6 +302,7 @@ Public Class YSS_BLK
         ' The handler is attached before Show so that closing the window always sets IsRun
         ' back to False.
         AddHandler _blockMonitorForm.FormClosed, AddressOf blickmonitor_FormClosed
+        AddHandler _blockMonitorForm.Activated, AddressOf BlockMonitor_Activated
 
         ' IsRun turns True before the window is shown, so the host sees the block as running
         ' while it opens.
@@ -362,7 +363,7 @@ Public Class YSS_BLK
         RaiseEvent CommRequest(CommRequest)
         'ステータスバータイマーリセット、通信中グァ引く
         Me.Host.SetCommStatusICON(_blockMonitorForm.CommStatusToolStripStatusLabel, _
-                                  YSSAddin.IYSS_Host.CommStatusICON.Disable)
+                                  YSSAddin.IYSS_Host.CommStatusICON.CommStatus_ON)
     End Sub
 
     ''=============================================================== 
@@ -401,10 +402,10 @@ Public Class YSS_BLK
         End Get
         Set(ByVal value As Boolean)
             ' The event is raised on every set, even when the value is unchanged, and it
-            ' always reports MonitorType.Para as the default type.
+            ' always reports MonitorType.BlockMonitor as the default type.
             _MonitorvalueType = value
             '   イベントの呼び出し
-            RaiseEvent ChangeMonitorvalueType(YSSAddin.IYSS_Host.MonitorType.Para, _MonitorvalueType)
+            RaiseEvent ChangeMonitorvalueType(YSSAddin.IYSS_Host.MonitorType.BlockMonitor, _MonitorvalueType)
 
         End Set
     End Property

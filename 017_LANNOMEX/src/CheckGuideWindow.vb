@@ -1070,8 +1070,8 @@ Public Class CheckGuideWindow
         Else
             Value = CommReceive.nData.ToString
         End If
-        ' P_ITEM parameters return their text form instead of the number.
-        If CommReceive.DataType = IYSS_Host.TE_PARA_TYPE.P_ITEM Then
+        ' Selection (type_SELECT) parameters return their text form instead of the number.
+        If CommReceive.DataType = IYSS_Host.TE_PARA_TYPE.type_SELECT Then
             Value = CommReceive.Data
         End If
         Return Value

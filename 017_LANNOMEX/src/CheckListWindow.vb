@@ -1,10 +1,7 @@
 Imports System.ComponentModel
 Imports System.Drawing.Printing
-Imports LANNOMEX.CommonConst
-Imports LANNOMEX.Common
-Imports TELVOTORAddin
-Imports TELVOTORAddin.ILANNOMEX
-Imports TELVOTORAddin.IYSS_Host
+Imports LANNOMEX.LANNOMEX
+Imports YSSAddin
 Imports System.Text.RegularExpressions
 
 ''' <summary>
@@ -439,9 +436,9 @@ Public Class CheckListWindow
             DataGridView2.Item(1, CustomRowIndex + columnCnt).Value = YSInfos.Custom(columnCnt)
         Next
 
-        ' Only for CODA with no controller mode. Row Y3Tp gets the Y3TP caption and the row after
+        ' Only for a YS1700 in programmable mode. Row Y3Tp gets the Y3TP caption and the row after
         ' it gets the unit: electric value for a capacitor, otherwise voltage.
-        If YSInfos.Model = YS_Model._CODA And YSInfos.CTL = ControllerModes.None Then
+        If YSInfos.Model = IYSS_Host.YS_Model.YS1700 And YSInfos.CTL = IYSS_Host.ControllerModes.ProgramableMode Then
             ' CODA全て共通の設定(接続されているCODAにより違う?)
             Me.DataGridView2.Item(0, Y3Tp).Value = My.Resources.Y3TP
             TempString = String.Empty        '単位

@@ -1,4 +1,4 @@
-Imports TELVOTORAddin
+Imports YSSAddin
 
 ''' <summary>
 ''' Dialog over 40 check-data slots shown as 4 columns of 10 rows, where slot = column * 10 + row.
@@ -66,12 +66,12 @@ Public Class DataAreaSelect
 
         DataGridView1.SelectionMode = DataGridViewSelectionMode.CellSelect
 
-        If OpenType = ILANNOMEX.DataAreaWindowOpenType.Down Then
+        If OpenType = ILANNOMEX.DataAreaWindowOpenType.download Then
             BtnDownLoad.Enabled = True
             BtnDelete.Enabled = False
             GroupBox2.Enabled = False
 
-        ElseIf OpenType = ILANNOMEX.DataAreaWindowOpenType.Up Then
+        ElseIf OpenType = ILANNOMEX.DataAreaWindowOpenType.upload Then
             BtnDownLoad.Enabled = False
             BtnDelete.Enabled = False
             GroupBox2.Enabled = True
@@ -274,7 +274,7 @@ Public Class DataAreaSelect
         '//2011 Change End//
 
         'DownCntで行う。消費年月日、異常点の数、自動上書きの制約にて
-        If Opentype = ILANNOMEX.DataAreaWindowOpenType.Down Then 'ダウンロード
+        If Opentype = ILANNOMEX.DataAreaWindowOpenType.download Then 'ダウンロード
             ' Wraps past the end, e.g. newest 5 gives 6, and newest 39 or none gives 0. So
             ' download never returns -1.
             If DownCnt = -1 Or DownCnt = 39 Then

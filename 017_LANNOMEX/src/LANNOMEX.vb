@@ -209,7 +209,7 @@ Partial Public Class LANNOMEX
             _CommSet = value
         End Set
     End Property
-    Public Property YSInfos() As ILANNOMEX.YSInfo Implements ILANNOMEX.Info
+    Public Property YSInfos() As ILANNOMEX.YSInfo Implements ILANNOMEX.YSInfos
         Get
             Return _YSInfos
         End Get
@@ -268,7 +268,7 @@ Partial Public Class LANNOMEX
                     RaiseEvent CheckEnd(False)
 
                 Case 1
-                    Host.ShowCommunicationForm(IYSS_Host.CommunicationFormOopenType.ChekStart, "")
+                    Host.ShowCommunicationForm(IYSS_Host.CommunicationFormOopenType.Check_Start, "")
                     ' The check list window exists only if the communication form started a check.
                     ' Otherwise the selection window stays open.
                     If IsNothing(_checklistwindow) Then
@@ -284,7 +284,7 @@ Partial Public Class LANNOMEX
                         _selectcheckwindow.RadioSelect = 0
                         Return
                     End If
-                    Host.ShowCommunicationForm(IYSS_Host.CommunicationFormOopenType.UploadCheckHistoryData, "")
+                    Host.ShowCommunicationForm(IYSS_Host.CommunicationFormOopenType.Check_Upload, "")
                     If IsNothing(_ShowPastDataWindow) Then
                         e.Cancel = True
                     End If
@@ -396,7 +396,7 @@ Partial Public Class LANNOMEX
                 MsgBox(My.Resources.MSG_ESCAPE_CHECK, _
                      MsgBoxStyle.Information, _checklistwindow.Text)
             End If
-            _host.RemoveWindow(IYSS_Host.TypeSubWindow.LANNOMEX_SelectCheckItemWindow)
+            _host.RemoveWindow(IYSS_Host.TypeSubWindow.SelectItemWindow)
 
             If IsNothing(_checkguidewindow) = False Then
                 _checkguidewindow.ToolStripCheck.Dispose()
@@ -570,7 +570,7 @@ Partial Public Class LANNOMEX
     ''' Order matters. CheckData must exist before device information is copied into it, and the
     ''' support data must be loaded before the list window takes CheckItem and HeadDataSetting.
     ''' </summary>
-    Public Sub ShowCheckStartWindow()
+    Public Sub ShowCheckStartWindow() Implements ILANNOMEX.ShowCheckStartWindow
         InitCheckData(CheckData)
         SetYSInfoToCheckData()
         GetCheckSupportData(False)
@@ -584,7 +584,7 @@ Partial Public Class LANNOMEX
     ''' Creates and wires the selection window only once; later calls just bring it to the front.
     ''' _isRun stays True until the window closes with option 0.
     ''' </summary>
-    Public Sub ShowCheckSupportWindow()
+    Public Sub ShowCheckSupportWindow() Implements ILANNOMEX.ShowCheckSupportWindow
         _isRun = True
         If IsNothing(_selectcheckwindow) Then
             _selectcheckwindow = New SelectCheckWindow()
@@ -1165,7 +1165,7 @@ Partial Public Class LANNOMEX
             _selectitemwindow.MyOwner = Me
             AddHandler _selectitemwindow.SetGuideWindowData, AddressOf SetGuideWindowData
             AddHandler _selectitemwindow.FormClosed, AddressOf SelectCheckItemWindow_FormClosed
-            _host.AddSubWindow(IYSS_Host.TypeSubWindow.LANNOMEX_SelectCheckItemWindow, _selectitemwindow)
+            _host.AddSubWindow(IYSS_Host.TypeSubWindow.SelectItemWindow, _selectitemwindow)
         End If
     End Sub
 #End Region
@@ -1219,7 +1219,7 @@ Partial Public Class LANNOMEX
             If Integer.TryParse(tmpStrings(1), LCID) = False Then
                 Return False
             End If
-            If _host.CheckLCID(LCID, IYSS_Host.COMP_VERMode.Common) = False Then
+            If _host.CheckLCID(LCID, IYSS_Host.COMP_VERMode.FileOpen) = False Then
                 Return False
             End If
             If SetCheckResultData(ResultDataClass, strStrings, HeadDataSetting) = False Then
@@ -1252,7 +1252,7 @@ Partial Public Class LANNOMEX
     ''' <summary>
     ''' Without a file name, e.g. after an upload, the host shows the default folder name instead.
     ''' </summary>
-    Public Sub ShowShowPastDataWindow()
+    Public Sub ShowShowPastDataWindow() Implements ILANNOMEX.ShowShowPastDataWindow
         _ShowPastDataWindow = New ShowPastDataWindow
         _ShowPastDataWindow.MdiParent = _host
         _ShowPastDataWindow.MyOwner = Me
@@ -1508,7 +1508,7 @@ Partial Public Class LANNOMEX
         _DataAreaWindow.Owner = sender
         AddHandler _DataAreaWindow.FormClosed, AddressOf DataAreaSelect_FormClosed
         _DataAreaWindow.ShowDialog()
-        If OpenType = ILANNOMEX.DataAreaWindowOpenType.CheckUpRoad Then
+        If OpenType = ILANNOMEX.DataAreaWindowOpenType.download Then
             If GetDataAreaNo <> -1 Then
                 CommAllCheckData(GetDataAreaNo) = CheckData
                 ' The backup of all areas is written before the image is built, so a failed write
@@ -1520,7 +1520,7 @@ Partial Public Class LANNOMEX
                 Return DownLoadData
             End If
             Return Nothing
-        ElseIf OpenType = ILANNOMEX.DataAreaWindowOpenType.CheckDeleteMMRegion Then
+        ElseIf OpenType = ILANNOMEX.DataAreaWindowOpenType.upload Then
             Return GetUpLoadAreaNo
         Else
             If GetDataAreaNo <> -1 Then
@@ -1830,7 +1830,7 @@ Partial Public Class LANNOMEX
     ''' CheckCommCustomName must run first. FileWriteFlg also writes the .3ck backup.
     ''' </summary>
     Public Function CheckResult_ClassChange(ByVal byteData() As Byte, _
-                        ByVal FileWriteFlg As Boolean, ByVal isUseCustomName As Boolean) As Boolean
+                        ByVal FileWriteFlg As Boolean, ByVal isUseCustomName As Boolean) As Boolean Implements ILANNOMEX.CheckResult_ClassChange
         Dim StartIndex As Integer = 0
         If IsNothing(byteData) Then Return False
         If byteData.Length <> 32768 Then Return False
@@ -2238,7 +2238,7 @@ Partial Public Class LANNOMEX
     ''' Model 1 gives 0 for Type 1 and 1 otherwise. Models 2 to 5 keep their number. Any other model
     ''' gives 0.
     ''' </summary>
-    Public Function SetModelType(Info As ILANNOMEX.YSInfo) As ILANNOMEX.EnumYSType Implements ILANNOMEX.SetModelType
+    Public Function SetModelType(Info As ILANNOMEX.YSInfo) As ILANNOMEX.EnumYSType
         Dim mt As Integer
         Select Case Info.Model
             Case 1  ' IYSS_Host.YS_Model.YS1700
@@ -2509,7 +2509,7 @@ Partial Public Class LANNOMEX
         CheckData.SelectionItems = ChengeStringToSelectionItems(Info.LastSelectItems)
         ' For these two models the DI and DO flags are also cleared according to the DIO states,
         ' and the result is stored back into YSInfos.
-        If YSInfos.Model = IYSS_Host.YS_Model.YS1700 Or YSInfos.Model = IYSS_Host.YS_Model.YS1128 Then
+        If YSInfos.Model = IYSS_Host.YS_Model.YS1700 Then
             Info.LastSelectItems = SetDIOToSelectionItems(CheckData.SelectionItems, YSInfos.DIO)
             YSInfos = Info
         End If
@@ -2789,7 +2789,7 @@ Partial Public Class LANNOMEX
     ''' <summary>
     ''' Creates CheckData first if needed, so the names are kept even before a check starts.
     ''' </summary>
-    Public Sub SetCustomName(CustomName() As String) Implements ILANNOMEX.SetCustomName
+    Public Sub SetCustomName(CustomName() As String)
         If IsNothing(CheckData) Then
             InitCheckData(CheckData)
             SetYSInfoToCheckData()
@@ -2810,7 +2810,7 @@ Partial Public Class LANNOMEX
         End If
     End Sub
 
-    Public Sub CommRequested(CommRequest As IYSS_Host.uCommRequest) Implements ILANNOMEX.CommRequested
+    Public Sub CommRequested(CommRequest As IYSS_Host.uCommRequest)
         RaiseEvent CommRequest(CommRequest)
     End Sub
 
@@ -2947,7 +2947,7 @@ Partial Public Class LANNOMEX
     ''' IsWrite with a known file overwrites it without asking; otherwise the save dialog picks the
     ''' path. CheckFileName changes only after a successful write.
     ''' </summary>
-    Public Function SaveCheakData(Optional IsWrite As Boolean = False) As Boolean Implements ILANNOMEX.SaveCheakData
+    Public Function SaveCheakData(Optional IsWrite As Boolean = False) As Boolean
         Dim FilePath As String = String.Empty
         Dim CheckDatas(0) As CheckResult
         CheckDatas(0) = CheckData
@@ -2969,7 +2969,7 @@ Partial Public Class LANNOMEX
     ''' Same as SaveCheakData, for history data. After the dialog, the chosen path becomes
     ''' PastFileName before writing. The past data window learns the name only on success.
     ''' </summary>
-    Public Function SavePastData(Optional IsWrite As Boolean = False) As Boolean Implements ILANNOMEX.SavePastData
+    Public Function SavePastData(Optional IsWrite As Boolean = False) As Boolean
         Dim FilePath As String = String.Empty
         FilePath = _host.GetFolderPath_VELNORIACheck()
         If IsWrite = True And (String.IsNullOrEmpty(PastFileName) = False) Then
@@ -3556,7 +3556,7 @@ Partial Public Class LANNOMEX
     ''' <summary>
     '''Indexで判定結果を返す
     ''' </summary>
-    Default Public ReadOnly Property GetResultValue(ByVal ResultNo As Integer) As Integer Implements YSSAddin.ILANNOMEX.GetResultValue
+    Default Public ReadOnly Property GetResultValue(ByVal ResultNo As Integer) As Integer
         Get
             ' Index 0 to 65, one per FileItem. CheckData must exist.
             Return CheckData.Results(ResultNo)
@@ -3673,16 +3673,16 @@ Partial Public Class LANNOMEX
 
     Private Sub ViewMenu_DropDownOpening_GuideWindow(sender As Object, e As EventArgs)
         _checkguidewindow.CheckSelectWindowToolStripMenuItem.Checked = _
-                                        _host.VisibleWindow(IYSS_Host.TypeSubWindow.LANNOMEX_SelectCheckItemWindow)
+                                        _host.VisibleWindow(IYSS_Host.TypeSubWindow.SelectItemWindow)
     End Sub
 
     Private Sub ViewMenu_DropDownOpening_ListWindow(sender As Object, e As EventArgs)
         _checklistwindow.CheckSelectWindowToolStripMenuItem.Checked = _
-                                        _host.VisibleWindow(IYSS_Host.TypeSubWindow.LANNOMEX_SelectCheckItemWindow)
+                                        _host.VisibleWindow(IYSS_Host.TypeSubWindow.SelectItemWindow)
     End Sub
 
     Private Sub CheckSelectWindowToolStripMenuItem_Click(sender As Object, e As EventArgs)
-        _host.VisibleWindow(IYSS_Host.TypeSubWindow.LANNOMEX_SelectCheckItemWindow) = sender.Checked
+        _host.VisibleWindow(IYSS_Host.TypeSubWindow.SelectItemWindow) = sender.Checked
     End Sub
 
     Private Sub SaveToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -3761,7 +3761,7 @@ Partial Public Class LANNOMEX
                 Return
             End If
         End If
-        Host.ShowCommunicationForm(IYSS_Host.CommunicationFormOopenType.DownloadCheckData, "")
+        Host.ShowCommunicationForm(IYSS_Host.CommunicationFormOopenType.Check_Download, "")
     End Sub
 
     ''' <summary>
@@ -3780,7 +3780,7 @@ Partial Public Class LANNOMEX
         EraseCheckSupport.RBtnCheckStart.Checked = True
         EraseCheckSupport.RadioSelect = EraseCheckSupport.RBtnCheckStart.Tag
         EraseCheckSupport = Nothing
-        Host.ShowCommunicationForm(IYSS_Host.CommunicationFormOopenType.DeleteMMRegionCheckData, "")
+        Host.ShowCommunicationForm(IYSS_Host.CommunicationFormOopenType.Check_Erase, "")
     End Sub
 
     ''' <summary>
@@ -3941,7 +3941,7 @@ Partial Public Class LANNOMEX
     ''' default would give 2 and -2.
     ''' </summary>
     Public Function ToHalfAdjust(ByVal dValue As Double, ByVal iDigits As Integer) _
-                                                       As Double Implements ILANNOMEX.ToHalfAdjust
+                                                       As Double
         Return Math.Round(dValue, iDigits, MidpointRounding.AwayFromZero)
     End Function
 

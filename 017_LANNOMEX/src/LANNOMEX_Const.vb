@@ -194,4 +194,9 @@ Friend Module LANNOMEX_Const
     Public CRLF As String = "@CRLF@"
     Public REP_CRLF As String = Chr(&H0)
 
+    'Y3TPの種類（0 = 4-20、1 = 1-5V）
+    Public Enum Y3_TP_Model
+        _Capacitor = 0
+    End Enum
+
 End Module

@@ -244,6 +244,180 @@ Public Class ConnectorLine
     Private Const MAX_WIRECOUNT As Integer = 10
 
     ''' <summary>
+    ''' The wires of the selected page are worked out by Calc.
+    ''' </summary>
+    Public Sub New(ByVal programData As ProgramData)
+        _ProgramData = programData
+    End Sub
+
+    ''' <summary>
+    ''' Works out the wires and page connectors of the selected sheet and page. A connection whose
+    ''' source is on this page gets a wire from the source's output point to the input point;
+    ''' one whose source is on another page gets a connector button in the previous-page column
+    ''' and a wire from it; a source here with a consumer on another page gets a connector in the
+    ''' next-page column. Returns False when a wire could not be routed.
+    ''' </summary>
+    Public Function Calc(ByVal programData As ProgramData) As Boolean
+        _ProgramData = programData
+        _htObjectInfos.Clear()
+        _htPointInfos.Clear()
+        _htPageInput.Clear()
+        _htPageOutput.Clear()
+        _WireInfos.Clear()
+        _CrossObjectInfo = Nothing
+
+        Dim pageParts As New List(Of PartsInfo)(programData.PartsInfoList(True))
+        pageParts.Sort(New SorterCalcPartsInfo)
+        For Each objPartsInfo As PartsInfo In pageParts
+            Dim objectInfo As New ObjectInformation
+            objectInfo.PartsID = objPartsInfo.PartsID
+            objectInfo.Rectangle = New Rectangle(ProgramPanel.AreaPointToPanelPoint(objPartsInfo.PartsType, objPartsInfo.Location), objPartsInfo.Size)
+            _htObjectInfos(objPartsInfo.PartsID) = objectInfo
+        Next
+
+        Dim bSuccess As Boolean = True
+        For Each objPartsInfo As PartsInfo In pageParts
+            Dim rcDst As Rectangle = DirectCast(_htObjectInfos(objPartsInfo.PartsID), ObjectInformation).Rectangle
+            For i As Integer = 0 To objPartsInfo.PartsInfoIn.Length - 1
+                Dim objSrc As PartsInfo = objPartsInfo.PartsInfoIn(i)
+                If objSrc Is Nothing Then Continue For
+
+                Dim pointE As New PointInformation
+                pointE.PartsID = objPartsInfo.PartsID
+                pointE.PartsIO = i
+                pointE.Pos = objPartsInfo.PartsPointIn(i)
+                ' Points on the right side (parameters, EN switch) are entered leftwards, the
+                ' others downwards from above.
+                If rcDst.Right <= pointE.Pos.X Then
+                    pointE.DirectionType = TypeDirection.ToLeft
+                Else
+                    pointE.DirectionType = TypeDirection.ToBottom
+                End If
+
+                Dim pointS As New PointInformation
+                pointS.PartsIO = OUTPUT_PARTSIO
+                Dim directS As TypeDirection = TypeDirection.ToBottom
+                If _htObjectInfos.ContainsKey(objSrc.PartsID) Then
+                    pointS.PartsID = objSrc.PartsID
+                    pointS.Pos = objSrc.PartsPointOut
+                ElseIf objSrc.PageIndex < 0 Then
+                    Continue For
+                Else
+                    ' 別ページからの入力
+                    Dim oConnector As PageConnector = _AddPageConnector(_htPageInput, ProgramPanel.RECTANGLE_PageInput, CreatePageConnectButtonName(objSrc, False), objSrc.PartsID)
+                    If oConnector Is Nothing Then
+                        bSuccess = False
+                        Continue For
+                    End If
+                    pointS.PartsID = objSrc.PartsID
+                    pointS.Pos = New Point(oConnector.Rectangle.Right + 1, oConnector.Rectangle.Top + oConnector.Rectangle.Height \ 2)
+                    directS = TypeDirection.ToRight
+                End If
+                If Not _AddWire(pointS, pointE, directS) Then bSuccess = False
+            Next
+
+            ' 別ページへの出力
+            For Each objDst As PartsInfo In objPartsInfo.PartsInfoOut
+                If _htObjectInfos.ContainsKey(objDst.PartsID) Then Continue For
+                If objDst.PageIndex < 0 Then Continue For
+                Dim sName As String = CreatePageConnectButtonName(objDst, True)
+                If _htPageOutput.ContainsKey(sName) Then Continue For
+                Dim oConnector As PageConnector = _AddPageConnector(_htPageOutput, ProgramPanel.RECTANGLE_PageOutput, sName, objDst.PartsID)
+                If oConnector Is Nothing Then
+                    bSuccess = False
+                    Continue For
+                End If
+                Dim pointS As New PointInformation
+                pointS.PartsID = objPartsInfo.PartsID
+                pointS.PartsIO = OUTPUT_PARTSIO
+                pointS.Pos = objPartsInfo.PartsPointOut
+                Dim pointE As New PointInformation
+                pointE.PartsID = objDst.PartsID
+                pointE.PartsIO = 0
+                pointE.Pos = New Point(oConnector.Rectangle.Left - 1, oConnector.Rectangle.Top + oConnector.Rectangle.Height \ 2)
+                pointE.DirectionType = TypeDirection.ToRight
+                If Not _AddWire(pointS, pointE, TypeDirection.ToBottom) Then bSuccess = False
+            Next
+        Next
+
+        ' Wires leaving the same source point share their first leg; a dot marks the branch.
+        Dim htSource As New Hashtable
+        For Each wireInfo As WireInfomation In _WireInfos
+            Dim key As String = wireInfo.PointInfoS.Pos.ToString()
+            If htSource.ContainsKey(key) And 1 < wireInfo.pos.Length Then
+                wireInfo.dot = wireInfo.pos(1)
+            Else
+                htSource(key) = wireInfo
+            End If
+        Next
+        Return bSuccess
+    End Function
+
+    ''' <summary>次の空き位置に接続ボタンを置く。上限を超えるとNothing</summary>
+    Private Function _AddPageConnector(ByVal htTable As Hashtable, ByVal rcColumn As Rectangle, ByVal sName As String, ByVal iPartsID As Integer) As PageConnector
+        If htTable.ContainsKey(sName) Then Return DirectCast(htTable(sName), PageConnector)
+        If CONST_PAGECONNECTOR_MAX <= htTable.Count Then Return Nothing
+        Dim oConnector As New PageConnector
+        oConnector.ButtonName = sName
+        oConnector.PartsID = iPartsID
+        oConnector.Rectangle = New Rectangle(rcColumn.X + _PageConnector_Margin, _
+                                             rcColumn.Y + _PageConnector_Margin + htTable.Count * (_PageConnector_Height + _PageConnector_Span), _
+                                             rcColumn.Width - _PageConnector_Margin * 2, _PageConnector_Height)
+        htTable.Add(sName, oConnector)
+        Return oConnector
+    End Function
+
+    ''' <summary>
+    ''' Routes one wire with _CalcRoute until it reaches its end point. A wire that cannot be
+    ''' routed is drawn as a plain three-leg line and reported as False.
+    ''' </summary>
+    Private Function _AddWire(ByVal pointS As PointInformation, ByVal pointE As PointInformation, ByVal directS As TypeDirection) As Boolean
+        Dim wireInfo As New WireInfomation
+        wireInfo.PointInfoS = pointS
+        wireInfo.PointInfoE = pointE
+        wireInfo.pos = New Point() {}
+        wireInfo.dot = New Point(-1, -1)
+        _WireInfos.Add(wireInfo)
+
+        Dim bFine As Boolean = False
+        For n As Integer = 0 To MAX_WIRECOUNT - 1
+            directS = _CalcRoute(wireInfo, directS)
+            If directS = TypeDirection.Errors Then Exit For
+            If wireInfo.pos.Length = 2 Then
+                ' A straight first leg is shortened before the first part in its way.
+                directS = _CheckLine(wireInfo, directS)
+            Else
+                ' A new corner is pulled back before, or pushed past, the parts it runs into.
+                Dim directB As TypeDirection = _CalcRouteBack(wireInfo, directS)
+                If directB = TypeDirection.Errors Then directB = _CalcRouteForward(wireInfo, directS)
+                directS = directB
+            End If
+            If directS = TypeDirection.Errors Then Exit For
+            If wireInfo.pos(wireInfo.pos.Length - 1) = pointE.Pos Then
+                bFine = True
+                Exit For
+            End If
+        Next
+        If Not bFine Then
+            Dim yMid As Integer = (pointS.Pos.Y + pointE.Pos.Y) \ 2
+            wireInfo.pos = New Point() {pointS.Pos, New Point(pointS.Pos.X, yMid), New Point(pointE.Pos.X, yMid), pointE.Pos}
+        End If
+
+        ' Each leg becomes an obstacle line of this wire.
+        For i As Integer = 0 To wireInfo.pos.Length - 2
+            Dim objectInfo As New ObjectInformation
+            objectInfo.LinePartsID = pointE.PartsID
+            objectInfo.wireInfo = wireInfo
+            objectInfo.posIndex = i
+            Dim p0 As Point = wireInfo.pos(i)
+            Dim p1 As Point = wireInfo.pos(i + 1)
+            objectInfo.Rectangle = New Rectangle(Math.Min(p0.X, p1.X), Math.Min(p0.Y, p1.Y), Math.Abs(p1.X - p0.X) + 1, Math.Abs(p1.Y - p0.Y) + 1)
+            _htPointInfos(_htPointInfos.Count) = objectInfo
+        Next
+        Return bFine
+    End Function
+
+    ''' <summary>
     ''' Builds the connector label. PageIndex is zero-based and shown one-based. Example: sheet
     ''' name S, page index 2 and mark M give "S.P3.M-&gt;" towards an output and "-&gt;S.P3.M"
     ''' otherwise. A SubOutput shows SUB OUT in place of its mark. The label is also the key the
@@ -253,7 +427,7 @@ Public Class ConnectorLine
     Private Function CreatePageConnectButtonName(ByVal objPartsInfoDst As PartsInfo, ByVal bToOutput As Boolean) As String
         Dim sDRegMark As String
         sDRegMark = objPartsInfoDst.DRegisterInfo.sDRegMark
-        If objPartsInfoDst.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.SubOutput Then
+        If objPartsInfoDst.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.TypeSUBOUT Then
             sDRegMark = "SUB OUT"
         End If
         If bToOutput Then
@@ -1964,14 +2138,14 @@ Public Class ConnectorLine
                 objOutputPartsInfo.Location = ProgramPanel.AreaPointToPanelPoint(objCalcPartsInfo.PartsType, objCalcPartsInfo.Location)
                 objOutputPartsInfo.Size = objCalcPartsInfo.Size
                 objOutputPartsInfo.PartsType = objCalcPartsInfo.PartsType
-                If (objCalcPartsInfo.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.PCoil) Then
+                If (objCalcPartsInfo.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.TypeInput) Then
                     objOutputPartsInfo.Text = objCalcPartsInfo.DRegisterInfo.sDRegMark
-                ElseIf (objCalcPartsInfo.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.SubInput) Or (objCalcPartsInfo.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.SubHCoil) Then
+                ElseIf (objCalcPartsInfo.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.TypeOutput) Or (objCalcPartsInfo.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.TypeOutputEN) Then
                     objOutputPartsInfo.Order = objCalcPartsInfo.Order.ToString
                     objOutputPartsInfo.Text = objCalcPartsInfo.DRegisterInfo.sDRegMark
-                ElseIf (objCalcPartsInfo.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.SubOutput) Then
+                ElseIf (objCalcPartsInfo.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.TypeSUBOUT) Then
                     objOutputPartsInfo.Text = "SUB OUT"
-                ElseIf (objCalcPartsInfo.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.Module) Then
+                ElseIf (objCalcPartsInfo.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.TypeModule) Then
                     objYSModule.BackColor = objCalcPartsInfo.BackColor
                     objOutputPartsInfo.ForeColor = objYSModule.ForeColor
                     objOutputPartsInfo.BackColor = objCalcPartsInfo.BackColor
@@ -1981,13 +2155,13 @@ Public Class ConnectorLine
                     ' For a module that names a sub program or macro, SubName comes from that
                     ' sheet, or is Nothing when the sheet does not exist. Any SheetType other
                     ' than SUB is taken as a macro.
-                    Dim m As Match = TELDATOR.ProgramData.CheckSubProgram(objCalcPartsInfo.ModuleInfo.sModuleMark)
+                    Dim m As Match = ProgramData.CheckSubProgram(objCalcPartsInfo.ModuleInfo.sModuleMark)
                     If m.Success Then
                         Dim eSheetType As YSSAddin.ITELDATOR.TypeSheet
                         If m.Groups("SheetType").Value.Equals("SUB") Then
-                            eSheetType = YSSAddin.ITELDATOR.TypeSheet.Sub
+                            eSheetType = YSSAddin.ITELDATOR.TypeSheet.TypeSUB
                         Else
-                            eSheetType = YSSAddin.ITELDATOR.TypeSheet.Macro
+                            eSheetType = YSSAddin.ITELDATOR.TypeSheet.TypeSSUB
                         End If
                         Dim iSheetNo As Integer = CInt(m.Groups("SheetNO").Value)
                         If _ProgramData.SheetExists(eSheetType, iSheetNo) Then
@@ -1996,7 +2170,7 @@ Public Class ConnectorLine
                             objOutputPartsInfo.SubName = Nothing
                         End If
                     End If
-                ElseIf (objCalcPartsInfo.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.Comment) Then
+                ElseIf (objCalcPartsInfo.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.TypeComment) Then
                     objBrisaFen.BackColor = objCalcPartsInfo.BackColor
                     objOutputPartsInfo.ForeColor = objBrisaFen.ForeColor
                     objOutputPartsInfo.BackColor = objCalcPartsInfo.BackColor
@@ -2005,7 +2179,7 @@ Public Class ConnectorLine
                     objOutputPartsInfo.Output = Nothing
                 End If
 
-                If (objCalcPartsInfo.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.Module) Then
+                If (objCalcPartsInfo.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.TypeModule) Then
                     ' A module without inputs gets Input Nothing rather than an empty array.
                     ' Parameters below follow the same rule.
                     If (objCalcPartsInfo.ModuleInfo.iInput <= 0) Then
@@ -2037,7 +2211,7 @@ Public Class ConnectorLine
                             End If
                         Next
                     End If
-                ElseIf (objCalcPartsInfo.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.SubInput) Or (objCalcPartsInfo.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.SubOutput) Then
+                ElseIf (objCalcPartsInfo.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.TypeOutput) Or (objCalcPartsInfo.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.TypeSUBOUT) Then
                     ReDim Preserve objOutputPartsInfo.Input(0)
                     Dim objPartsInfoParts3 As PartsInfo = objCalcPartsInfo.PartsInfoIn(0)
                     If (objPartsInfoParts3 Is Nothing) Then
@@ -2046,7 +2220,7 @@ Public Class ConnectorLine
                         objOutputPartsInfo.Input(0) = objPartsInfoParts3.DRegisterInfo.sDRegMark
                     End If
                     objOutputPartsInfo.Parameter = Nothing
-                ElseIf (objCalcPartsInfo.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.SubHCoil) Then
+                ElseIf (objCalcPartsInfo.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.TypeOutputEN) Then
                     ReDim Preserve objOutputPartsInfo.Input(0)
                     Dim objPartsInfoParts4 As PartsInfo = objCalcPartsInfo.PartsInfoIn(0)
                     If (objPartsInfoParts4 Is Nothing) Then
@@ -2077,7 +2251,7 @@ Public Class ConnectorLine
                 objOutputPartsInfo.Location = objPageConnector.Rectangle.Location
                 objOutputPartsInfo.Size = objPageConnector.Rectangle.Size
                 objOutputPartsInfo.Text = objPageConnector.ButtonName
-                objOutputPartsInfo.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.PageInput
+                objOutputPartsInfo.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.TypePagePrev
                 ReDim Preserve arrPartsInfos(index)
                 arrPartsInfos(index) = objOutputPartsInfo
                 index += 1
@@ -2089,7 +2263,7 @@ Public Class ConnectorLine
                 objOutputPartsInfo.Location = objPageConnector.Rectangle.Location
                 objOutputPartsInfo.Size = objPageConnector.Rectangle.Size
                 objOutputPartsInfo.Text = objPageConnector.ButtonName
-                objOutputPartsInfo.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.PageOutput
+                objOutputPartsInfo.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.TypePageNext
                 ReDim Preserve arrPartsInfos(index)
                 arrPartsInfos(index) = objOutputPartsInfo
                 index += 1

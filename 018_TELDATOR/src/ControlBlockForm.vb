@@ -79,7 +79,7 @@ Public Class ControlBlockForm
 
     Private Sub ControlBlockForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         ' Starts as Discharge. Deactivate later stores the current ControlFunc here.
-        _tmpControlFunc = IYSS_Host.ControlFunction.Discharge
+        _tmpControlFunc = IYSS_Host.ControlFunction.NoUseControl
     End Sub
 
     Private Sub ControlBlockForm_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
@@ -94,10 +94,10 @@ Public Class ControlBlockForm
         ' Menu checks are re-read from the host on every activation, since those windows and bars
         ' can be changed outside this form.
         MenuBAR_View_ControlFunc.Checked = MyOwner.IsRunCtlModeWindow
-        MenuBAR_View_FileWindow.Checked = MyOwner.Host.VisibleWindow(IYSS_Host.TypeSubWindow.Form)
-        MenuBAR_View_PartsWindow.Checked = MyOwner.Host.VisibleWindow(IYSS_Host.TypeSubWindow.Data)
-        MenuBAR_View_ModuleWindow.Checked = MyOwner.Host.VisibleWindow(IYSS_Host.TypeSubWindow.Module_)
-        MenuBAR_View_RegisterWindow.Checked = MyOwner.Host.VisibleWindow(IYSS_Host.TypeSubWindow.Register)
+        MenuBAR_View_FileWindow.Checked = MyOwner.Host.VisibleWindow(IYSS_Host.TypeSubWindow.FileWindow)
+        MenuBAR_View_PartsWindow.Checked = MyOwner.Host.VisibleWindow(IYSS_Host.TypeSubWindow.PartsWindow)
+        MenuBAR_View_ModuleWindow.Checked = MyOwner.Host.VisibleWindow(IYSS_Host.TypeSubWindow.ModuleWindow)
+        MenuBAR_View_RegisterWindow.Checked = MyOwner.Host.VisibleWindow(IYSS_Host.TypeSubWindow.RegisterWindow)
         MenuBAR_View_ToolBar.Checked = MyOwner.Host.ToolBar_Visible
         MenuBAR_View_StatusBar.Checked = MyOwner.Host.StatusBar_Visible
 
@@ -208,14 +208,14 @@ Public Class ControlBlockForm
 
         Select Case ControlFunc
 
-            Case IYSS_Host.ControlFunction.BulkShort
+            Case IYSS_Host.ControlFunction.SingleLoopControl
                 tcnt = 2
                 tabmei(1) = My.Resources.CONTROLBLOCK_TAB_BSC1
                 tabmei(0) = My.Resources.CONTROLBLOCK_TAB_OUTPUT
                 tabid(1) = pngIdx.BSC
                 tabid(0) = pngIdx.IO
 
-            Case IYSS_Host.ControlFunction.BulkShortDistributed
+            Case IYSS_Host.ControlFunction.TwoLoopControl
                 tcnt = 3
                 tabmei(1) = My.Resources.CONTROLBLOCK_TAB_BSC1
                 tabmei(2) = My.Resources.CONTROLBLOCK_TAB_BSC2
@@ -225,14 +225,14 @@ Public Class ControlBlockForm
                 tabid(2) = pngIdx.BSC
                 tabid(0) = pngIdx.IO
 
-            Case IYSS_Host.ControlFunction.CurrentShuntControl
+            Case IYSS_Host.ControlFunction.CascadeControl
                 tcnt = 2
                 tabmei(1) = My.Resources.CONTROLBLOCK_TAB_CSC
                 tabmei(0) = My.Resources.CONTROLBLOCK_TAB_OUTPUT
                 tabid(1) = pngIdx.CSC
                 tabid(0) = pngIdx.IO
 
-            Case IYSS_Host.ControlFunction.SupperShuntControl
+            Case IYSS_Host.ControlFunction.SelectorControl
                 tcnt = 2
                 tabmei(1) = My.Resources.CONTROLBLOCK_TAB_SSC
                 tabmei(0) = My.Resources.CONTROLBLOCK_TAB_OUTPUT
@@ -240,7 +240,7 @@ Public Class ControlBlockForm
                 tabid(1) = 2 ' SSC
                 tabid(0) = 3 'IOX
 
-            Case IYSS_Host.ControlFunction.Discharge
+            Case IYSS_Host.ControlFunction.NoUseControl
                 tcnt = 1
                 tabmei(0) = My.Resources.CONTROLBLOCK_TAB_OUTPUT
                 tabid(0) = pngIdx.IO
@@ -367,19 +367,19 @@ Public Class ControlBlockForm
     Private Sub MenuBAR_View_FileWindow_Click(sender As Object, e As EventArgs) Handles MenuBAR_View_FileWindow.Click
         ' CheckOnClick has already toggled Checked before Click runs, so it holds the requested
         ' state.
-        MyOwner.Host.VisibleWindow(IYSS_Host.TypeSubWindow.Form) = MenuBAR_View_FileWindow.Checked
+        MyOwner.Host.VisibleWindow(IYSS_Host.TypeSubWindow.FileWindow) = MenuBAR_View_FileWindow.Checked
     End Sub
 
     Private Sub MenuBAR_View_PartsWindow_Click(sender As Object, e As EventArgs) Handles MenuBAR_View_PartsWindow.Click
-        MyOwner.Host.VisibleWindow(IYSS_Host.TypeSubWindow.Data) = MenuBAR_View_PartsWindow.Checked
+        MyOwner.Host.VisibleWindow(IYSS_Host.TypeSubWindow.PartsWindow) = MenuBAR_View_PartsWindow.Checked
     End Sub
 
     Private Sub MenuBAR_View_ModuleWindow_Click(sender As Object, e As EventArgs) Handles MenuBAR_View_ModuleWindow.Click
-        MyOwner.Host.VisibleWindow(IYSS_Host.TypeSubWindow.Module_) = MenuBAR_View_ModuleWindow.Checked
+        MyOwner.Host.VisibleWindow(IYSS_Host.TypeSubWindow.ModuleWindow) = MenuBAR_View_ModuleWindow.Checked
     End Sub
 
     Private Sub MenuBAR_View_RegisterWindow_Click(sender As Object, e As EventArgs) Handles MenuBAR_View_RegisterWindow.Click
-        MyOwner.Host.VisibleWindow(IYSS_Host.TypeSubWindow.Register) = MenuBAR_View_RegisterWindow.Checked
+        MyOwner.Host.VisibleWindow(IYSS_Host.TypeSubWindow.RegisterWindow) = MenuBAR_View_RegisterWindow.Checked
     End Sub
 
     Private Sub MenuBAR_View_ToolBar_Click(sender As Object, e As EventArgs) Handles MenuBAR_View_ToolBar.Click

@@ -89,11 +89,11 @@ Public Class ControlerModeForm
 
         ' These replace the string tags the designer set ("1" to "4", "0"), so they must come
         ' after InitializeComponent. Every later read of Tag treats it as a ControlFunction.
-        _radioButton(0).Tag = YSSAddin.IYSS_Host.ControlFunction.ControlFunc1
-        _radioButton(1).Tag = YSSAddin.IYSS_Host.ControlFunction.ControlFunc2
-        _radioButton(2).Tag = YSSAddin.IYSS_Host.ControlFunction.ControlFunc3
-        _radioButton(3).Tag = YSSAddin.IYSS_Host.ControlFunction.ControlFunc4
-        _radioButton(4).Tag = YSSAddin.IYSS_Host.ControlFunction.ControlFuncNothing
+        _radioButton(0).Tag = YSSAddin.IYSS_Host.ControlFunction.SingleLoopControl
+        _radioButton(1).Tag = YSSAddin.IYSS_Host.ControlFunction.TwoLoopControl
+        _radioButton(2).Tag = YSSAddin.IYSS_Host.ControlFunction.CascadeControl
+        _radioButton(3).Tag = YSSAddin.IYSS_Host.ControlFunction.SelectorControl
+        _radioButton(4).Tag = YSSAddin.IYSS_Host.ControlFunction.NoUseControl
 
 
         Dim i As Integer
@@ -119,15 +119,15 @@ Public Class ControlerModeForm
         Dim desc As String
         ' コントロールタイプの識別
         Select Case CInt(r.Tag)
-            Case YSSAddin.IYSS_Host.ControlFunction.ControlFunc1
+            Case YSSAddin.IYSS_Host.ControlFunction.SingleLoopControl
                 desc = My.Resources.Resources.DESC_CTR_SINGLE
-            Case YSSAddin.IYSS_Host.ControlFunction.ControlFunc2
+            Case YSSAddin.IYSS_Host.ControlFunction.TwoLoopControl
                 desc = My.Resources.Resources.DESC_CTR_2LOOP
-            Case YSSAddin.IYSS_Host.ControlFunction.ControlFunc3
+            Case YSSAddin.IYSS_Host.ControlFunction.CascadeControl
                 desc = My.Resources.Resources.DESC_CTR_CAS
-            Case YSSAddin.IYSS_Host.ControlFunction.ControlFunc4
+            Case YSSAddin.IYSS_Host.ControlFunction.SelectorControl
                 desc = My.Resources.Resources.DESC_CTR_SELECTOR
-            Case YSSAddin.IYSS_Host.ControlFunction.ControlFuncNothing
+            Case YSSAddin.IYSS_Host.ControlFunction.NoUseControl
                 desc = My.Resources.Resources.DESC_CTR_NOTHING
             Case Else
                 desc = ""
@@ -154,10 +154,10 @@ Public Class ControlerModeForm
 
         MyOwner.IsActive = True
 
-        MenuBAR_View_FileWindow.Checked = MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.FileList)
-        MenuBAR_View_PartsWindow.Checked = MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.PartsList)
-        MenuBAR_View_ModuleWindow.Checked = MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.ModuleList)
-        MenuBAR_View_RegisterWindow.Checked = MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.RegisterList)
+        MenuBAR_View_FileWindow.Checked = MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.FileWindow)
+        MenuBAR_View_PartsWindow.Checked = MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.PartsWindow)
+        MenuBAR_View_ModuleWindow.Checked = MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.ModuleWindow)
+        MenuBAR_View_RegisterWindow.Checked = MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.RegisterWindow)
         MenuBAR_View_ToolBar.Checked = MyOwner.Host.ToolBar_Visible
         MenuBAR_View_StatusBar.Checked = MyOwner.Host.StatusBar_Visible
     End Sub
@@ -172,15 +172,15 @@ Public Class ControlerModeForm
         ' Maps ControlFunc to its index in _radioButton. An unknown value exits early: no button
         ' is checked and the control block menu keeps its designer Enabled state.
         Select Case ControlFunc
-            Case YSSAddin.IYSS_Host.ControlFunction.ControlFunc1
+            Case YSSAddin.IYSS_Host.ControlFunction.SingleLoopControl
                 i = 0
-            Case YSSAddin.IYSS_Host.ControlFunction.ControlFunc2
+            Case YSSAddin.IYSS_Host.ControlFunction.TwoLoopControl
                 i = 1
-            Case YSSAddin.IYSS_Host.ControlFunction.ControlFunc3
+            Case YSSAddin.IYSS_Host.ControlFunction.CascadeControl
                 i = 2
-            Case YSSAddin.IYSS_Host.ControlFunction.ControlFunc4
+            Case YSSAddin.IYSS_Host.ControlFunction.SelectorControl
                 i = 3
-            Case YSSAddin.IYSS_Host.ControlFunction.ControlFuncNothing
+            Case YSSAddin.IYSS_Host.ControlFunction.NoUseControl
                 i = 4
             Case Else
                 Exit Sub
@@ -230,15 +230,15 @@ Public Class ControlerModeForm
 
         ' There is no Case Else, so an unknown mode shows an empty description.
         Select Case ControlerMode
-            Case YSSAddin.IYSS_Host.ControlFunction.ControlFunc1
+            Case YSSAddin.IYSS_Host.ControlFunction.SingleLoopControl
                 desc = My.Resources.Resources.DESC_CTR_SINGLE
-            Case YSSAddin.IYSS_Host.ControlFunction.ControlFunc2
+            Case YSSAddin.IYSS_Host.ControlFunction.TwoLoopControl
                 desc = My.Resources.Resources.DESC_CTR_2LOOP
-            Case YSSAddin.IYSS_Host.ControlFunction.ControlFunc3
+            Case YSSAddin.IYSS_Host.ControlFunction.CascadeControl
                 desc = My.Resources.Resources.DESC_CTR_CAS
-            Case YSSAddin.IYSS_Host.ControlFunction.ControlFunc4
+            Case YSSAddin.IYSS_Host.ControlFunction.SelectorControl
                 desc = My.Resources.Resources.DESC_CTR_SELECTOR
-            Case YSSAddin.IYSS_Host.ControlFunction.ControlFuncNothing
+            Case YSSAddin.IYSS_Host.ControlFunction.NoUseControl
                 desc = My.Resources.Resources.DESC_CTR_NOTHING
         End Select
 
@@ -274,23 +274,23 @@ Public Class ControlerModeForm
     ''' Runs whenever Checked changes in either direction, without testing Checked.
     ''' </summary>
     Private Sub RadioButton1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton1.CheckedChanged
-        _SelectedCtrlFunc = YSSAddin.IYSS_Host.ControlFunction.ControlFunc1
+        _SelectedCtrlFunc = YSSAddin.IYSS_Host.ControlFunction.SingleLoopControl
     End Sub
 
     Private Sub RadioButton2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton2.CheckedChanged
-        _SelectedCtrlFunc = YSSAddin.IYSS_Host.ControlFunction.ControlFunc2
+        _SelectedCtrlFunc = YSSAddin.IYSS_Host.ControlFunction.TwoLoopControl
     End Sub
 
     Private Sub RadioButton3_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton3.CheckedChanged
-        _SelectedCtrlFunc = YSSAddin.IYSS_Host.ControlFunction.ControlFunc3
+        _SelectedCtrlFunc = YSSAddin.IYSS_Host.ControlFunction.CascadeControl
     End Sub
 
     Private Sub RadioButton4_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton4.CheckedChanged
-        _SelectedCtrlFunc = YSSAddin.IYSS_Host.ControlFunction.ControlFunc4
+        _SelectedCtrlFunc = YSSAddin.IYSS_Host.ControlFunction.SelectorControl
     End Sub
 
     Private Sub RadioButton5_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton5.CheckedChanged
-        _SelectedCtrlFunc = YSSAddin.IYSS_Host.ControlFunction.ControlFuncNothing
+        _SelectedCtrlFunc = YSSAddin.IYSS_Host.ControlFunction.NoUseControl
     End Sub
 
     Private Sub MenuBAR_View_ControlFunc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuBAR_View_ControlFunc.Click
@@ -314,19 +314,19 @@ Public Class ControlerModeForm
     '
     Private Sub MenuBAR_View_FileWindow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuBAR_View_FileWindow.Click
         ' CheckOnClick has already toggled Checked, so the new state is what the host receives.
-        MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.FileList) = MenuBAR_View_FileWindow.Checked
+        MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.FileWindow) = MenuBAR_View_FileWindow.Checked
     End Sub
 
     Private Sub MenuBAR_View_PartsWindow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuBAR_View_PartsWindow.Click
-        MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.PartsList) = MenuBAR_View_PartsWindow.Checked
+        MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.PartsWindow) = MenuBAR_View_PartsWindow.Checked
     End Sub
 
     Private Sub MenuBAR_View_ModuleWindow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuBAR_View_ModuleWindow.Click
-        MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.ModuleList) = MenuBAR_View_ModuleWindow.Checked
+        MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.ModuleWindow) = MenuBAR_View_ModuleWindow.Checked
     End Sub
 
     Private Sub MenuBAR_View_RegisterWindow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuBAR_View_RegisterWindow.Click
-        MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.RegisterList) = MenuBAR_View_RegisterWindow.Checked
+        MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.RegisterWindow) = MenuBAR_View_RegisterWindow.Checked
     End Sub
 
     Private Sub MenuBAR_View_ToolBar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuBAR_View_ToolBar.Click

@@ -134,7 +134,7 @@ Public Class DataSetWindow
 
 
         ' A return of 0 means the typed character is rejected.
-        rt = Host.NumKeyPressCheck(Asc(e.KeyChar), IYSS_Host.InputType.DEFAULT, TextBoxData.Text, TextBoxData.SelectionStart, TextBoxData.SelectionLength, sts, DefaultType)
+        rt = Host.NumKeyPressCheck(Asc(e.KeyChar), IYSS_Host.InputType.Num_BS_Minus_Piriod, TextBoxData.Text, TextBoxData.SelectionStart, TextBoxData.SelectionLength, sts, DefaultType)
         If rt = 0 Then
             e.Handled = True
             Exit Sub

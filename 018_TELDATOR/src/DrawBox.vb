@@ -55,6 +55,25 @@ Friend Class MouseMoveBox : Implements IDisposable
     Private _MyScale As SizeF
     Private _PanelType As ProgramPanel.TypePanelArea
 
+    ''' <summary>Creates the four 1-pixel outline labels at the given scale, hidden.</summary>
+    Public Sub New(ByVal scale As SizeF)
+        _tLine = NewLine()
+        _lLine = NewLine()
+        _rLine = NewLine()
+        _bLine = NewLine()
+        _MyScale = scale
+        Reset()
+    End Sub
+
+    Private Shared Function NewLine() As Label
+        Dim l As New Label
+        l.AutoSize = False
+        l.BackColor = Color.Black
+        l.Size = New Size(1, 1)
+        l.Visible = False
+        Return l
+    End Function
+
     Public Sub Initialize(ByVal mousePoint As Point, ByVal location As Point, ByVal size As Size)
         _isMoveAction = False
         _isPaste = False
@@ -281,6 +300,25 @@ Friend Class MouseSelectBox : Implements IDisposable
     Private _mousePoint As Point               '初期ポイント
     Private _MyScale As SizeF
 
+
+    ''' <summary>Creates the four 1-pixel outline labels at the given scale, hidden.</summary>
+    Public Sub New(ByVal scale As SizeF)
+        _tLine = NewLine()
+        _lLine = NewLine()
+        _rLine = NewLine()
+        _bLine = NewLine()
+        _MyScale = scale
+        Reset()
+    End Sub
+
+    Private Shared Function NewLine() As Label
+        Dim l As New Label
+        l.AutoSize = False
+        l.BackColor = Color.Black
+        l.Size = New Size(1, 1)
+        l.Visible = False
+        Return l
+    End Function
 
     ''' <summary>
     ''' MyScale must be set first, because CurrentPoint passes it to PanelAreaRectangle.

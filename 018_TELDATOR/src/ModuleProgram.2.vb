@@ -1,7 +1,3 @@
-Imports BrisaFen.Constants
-Imports BrisaFen.BrisaFenData
-Imports TELDATOR.OfflineProgram
-Imports TELDATOR.TELVOTOR_APIs
 
 Partial Public Class ModuleProgram
     Inherits System.Windows.Forms.Form

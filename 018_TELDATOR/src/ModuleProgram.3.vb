@@ -39,7 +39,7 @@ Partial Public Class ModuleProgram
         MsgToolStripStatusLabel.Image = My.Resources.ICON_WarningHS
 
         ' Monitor mode is read-only, so every menu item that edits the program is disabled.
-        If Me.WindowType = YSSAddin.ITELDATOR.ModuleWindowType.MonitorM Then
+        If Me.WindowType = YSSAddin.ITELDATOR.ModuleWindowType.ModuleMonitorWindow Then
             NewProgramToolStripMenuItem.Enabled = False
             MenuBAR_Edit_AddPage.Enabled = False
             MenuBAR_Edit_AddSheet.Enabled = False
@@ -75,7 +75,7 @@ Partial Public Class ModuleProgram
         Me.Cursor = Cursors.WaitCursor
         DispModule()
 
-        If _WindowType = YSSAddin.ITELDATOR.ModuleWindowType.MonitorM Then
+        If _WindowType = YSSAddin.ITELDATOR.ModuleWindowType.ModuleMonitorWindow Then
 
             StatusBAR_CommentLabel.Visible = False
             StatusBAR_ProgressBarPerformance.Visible = False
@@ -132,7 +132,7 @@ Partial Public Class ModuleProgram
 
         Me.Cursor = Cursors.Default
 
-        If WindowType = YSSAddin.ITELDATOR.ModuleWindowType.MonitorM Then
+        If WindowType = YSSAddin.ITELDATOR.ModuleWindowType.ModuleMonitorWindow Then
             '名称変更の可能性があるため、設定するごとにThisPrjNameを作成する（TitleはThisPrjName＋適当な文字列を連結）
             ThisFormTitle = Me.Text
 
@@ -187,7 +187,7 @@ Partial Public Class ModuleProgram
         Me.SuspendLayout()
         ViewArea.SuspendLayout()
 
-        StatusBAR_ProgressBarPerformance.Visible = (WindowType = YSSAddin.ITELDATOR.ModuleWindowType.MonitorM)
+        StatusBAR_ProgressBarPerformance.Visible = (WindowType = YSSAddin.ITELDATOR.ModuleWindowType.ModuleMonitorWindow)
 
         'シートタブを作成
         Me.Program_Sheets = New ProgramSheets()
@@ -195,14 +195,17 @@ Partial Public Class ModuleProgram
         Program_Sheets.Parent = Me.ViewArea
 
         'シートコードを使って、選択されているシートを選択する
-        _ProgramData.SheetSelect(YSSAddin.ITELDATOR.TypeSheet.Main, 1)
+        _ProgramData.SheetSelect(YSSAddin.ITELDATOR.TypeSheet.TypeMAIN, 1)
         'ページの選択位置を取得
         _ProgramData.PageSelectedIndex = 0
 
         'シートタブを設定
+        ' Tab events wait until the page control exists (Mono raises them while tabs are added).
+        _selectedIndexChangedSheet = False
         Me.Program_Sheets.SheetTabSet(_ProgramData)
 
         Me.Program_Sheets.SelectedIndex = 0
+        _selectedIndexChangedSheet = True
 
         'ページタブを作成
         Me.Program_Pages = New ProgramPages
@@ -210,8 +213,10 @@ Partial Public Class ModuleProgram
 
         Program_Pages.ContextMenuStrip = ShortCutMenu_Page
         'ページタブを作成
+        _selectedIndexChangedPage = False
         Me.Program_Pages.PageTabSet(_ProgramData.PageCount)
         Me.Program_Pages.SelectedIndex = 0
+        _selectedIndexChangedPage = True
 
         'シート名称をキーティングパネルに設定
         Me.TitleBAR.Text = Me._ProgramData.PageTitle
@@ -320,7 +325,7 @@ Partial Public Class ModuleProgram
         Dim sPath As String
         Dim sFileName As String
 
-        If Me.WindowType = YSSAddin.ITELDATOR.ModuleWindowType.MonitorM Then
+        If Me.WindowType = YSSAddin.ITELDATOR.ModuleWindowType.ModuleMonitorWindow Then
             'MことDアドレスモニタ・プログラム確認（完全読み取り専用）
             TimerSequence.Stop()
         Else
@@ -400,7 +405,7 @@ Partial Public Class ModuleProgram
     Private Sub TitleBAR_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) _
                                                            Handles TitleBAR.DoubleClick
         ' Page titles cannot be renamed in monitor mode.
-        If WindowType = YSSAddin.ITELDATOR.ModuleWindowType.MonitorM Then Return
+        If WindowType = YSSAddin.ITELDATOR.ModuleWindowType.ModuleMonitorWindow Then Return
         ' The first double click unlocks the title, and the next one commits it.
         If TitleBAR.ReadOnly Then
             TitleBAR.ReadOnly = False
@@ -418,7 +423,7 @@ Partial Public Class ModuleProgram
     Private Sub TitleBAR_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) _
                                                            Handles TitleBAR.KeyDown
 
-        If WindowType = YSSAddin.ITELDATOR.ModuleWindowType.MonitorM Then Return
+        If WindowType = YSSAddin.ITELDATOR.ModuleWindowType.ModuleMonitorWindow Then Return
         If TitleBAR.ReadOnly Then
             TitleBAR.ReadOnly = False
             If _Host.InputMode Then
@@ -508,7 +513,7 @@ Partial Public Class ModuleProgram
                                                            Handles ProgramCheckToolStripMenuItem.Click
         Dim result As Boolean = True
 
-        If MyOwner.ModifiedCheck(YSSAddin.ITELDATOR.ModiChkType.PRG, result) Then
+        If MyOwner.ModifiedCheck(YSSAddin.ITELDATOR.ModiChkType.PgErrChk, result) Then
             ' The OK message appears only when the check ran and found no problem.
             If result Then
                 MsgBox(My.Resources.MSG_PROGRAMCHECK_OK, MsgBoxStyle.Information, Me.Text)
@@ -592,6 +597,35 @@ Partial Public Class ModuleProgram
         _AddingSheet(bTabChange, sheetType, sheetNO, "")
     End Sub
 
+    ''' <summary>
+    ''' シートを追加する。bTabChange が False のときは元のシートを選択したままにする。
+    ''' </summary>
+    Private Sub _AddingSheet(ByVal bTabChange As Boolean, ByVal sheetType As YSSAddin.ITELDATOR.TypeSheet, ByVal sheetNO As Integer, ByVal subName As String)
+        Dim prevType As YSSAddin.ITELDATOR.TypeSheet = _ProgramData.SheetType
+        Dim prevNO As Integer = _ProgramData.SheetNO
+
+        _ProgramData.SheetAdd(sheetType, sheetNO)
+        If Not String.IsNullOrEmpty(subName) Then _ProgramData.SheetSubName(sheetType, sheetNO) = subName
+        If Not bTabChange Then _ProgramData.SheetSelect(prevType, prevNO)
+
+        _selectedIndexChangedSheet = False
+        Me.Program_Sheets.SheetTabSet(_ProgramData)
+        Me.Program_Sheets.SelectSheet(_ProgramData.SheetType, _ProgramData.SheetNO)
+        _selectedIndexChangedSheet = True
+
+        If bTabChange Then
+            _selectedIndexChangedPage = False
+            Me.Program_Pages.PageTabSet(_ProgramData.PageCount)
+            Me.Program_Pages.SelectedIndex = _ProgramData.PageSelectedIndex
+            _selectedIndexChangedPage = True
+            Me.Program_Page.ClearParts()
+            Me.Program_Page.ProtAllParts()
+            Me.TitleBAR.Text = _ProgramData.PageTitle
+        Else
+            Me.Program_Pages.Parent = Me.Program_Sheets.SelectedTab
+        End If
+    End Sub
+
 #End Region
 
 #Region "シートの追加サブ"
@@ -616,25 +650,25 @@ Partial Public Class ModuleProgram
         If (System.Object.ReferenceEquals(sender, MenuBAR_Edit_AddSheet_Sub) _
                                                            Or System.Object.ReferenceEquals(sender, ShortCutMenu_Sheet_AddSheet_Sub)) Then
 
-            sheetType = YSSAddin.ITELDATOR.TypeSheet.Sub
+            sheetType = YSSAddin.ITELDATOR.TypeSheet.TypeSUB
             minNumber = 1
             maxNumber = 200
         ElseIf (System.Object.ReferenceEquals(sender, MenuBAR_Edit_AddSheet_SSub) _
                                                            Or System.Object.ReferenceEquals(sender, ShortCutMenu_Sheet_AddSheet_SSub)) Then
 
-            sheetType = YSSAddin.ITELDATOR.TypeSheet.SSub
+            sheetType = YSSAddin.ITELDATOR.TypeSheet.TypeSSUB
             minNumber = 201
             maxNumber = 256
         ElseIf (System.Object.ReferenceEquals(sender, MenuBAR_Edit_AddSheet_CSCPR) _
                                                            Or System.Object.ReferenceEquals(sender, ShortCutMenu_Sheet_AddSheet_CSCPR)) Then
 
-            sheetType = YSSAddin.ITELDATOR.TypeSheet.CSCPR
+            sheetType = YSSAddin.ITELDATOR.TypeSheet.TypeCSCPR
             minNumber = 1
             maxNumber = 2
         ElseIf (System.Object.ReferenceEquals(sender, MenuBAR_Edit_AddSheet_SIMPR) _
                                                            Or System.Object.ReferenceEquals(sender, ShortCutMenu_Sheet_AddSheet_SIMPR)) Then
 
-            sheetType = YSSAddin.ITELDATOR.TypeSheet.SIMPR
+            sheetType = YSSAddin.ITELDATOR.TypeSheet.TypeSIMPR
             minNumber = 1
             maxNumber = 1
         Else
@@ -649,7 +683,7 @@ Partial Public Class ModuleProgram
         sSubName = ""
 
         ' Only Sub and SSub sheets ask for a number and subname.
-        If (sheetType = YSSAddin.ITELDATOR.TypeSheet.Sub Or sheetType = YSSAddin.ITELDATOR.TypeSheet.SSub) Then
+        If (sheetType = YSSAddin.ITELDATOR.TypeSheet.TypeSUB Or sheetType = YSSAddin.ITELDATOR.TypeSheet.TypeSSUB) Then
             'シート番号入力ダイアログを表示
             Dim SDBox As New SheetNumberDialog(sheetType, minNumber, maxNumber)
             SDBox.Host = MyOwner.Host
@@ -772,7 +806,7 @@ Partial Public Class ModuleProgram
         'シート選択
         Me.Program_Sheets.SelectedTab.Select()
 
-        If (_ProgramData.SheetType = YSSAddin.ITELDATOR.TypeSheet.Main) Then
+        If (_ProgramData.SheetType = YSSAddin.ITELDATOR.TypeSheet.TypeMAIN) Then
             MsgBox(My.Resources.MSG_CANT_DELETE_MAIN, MsgBoxStyle.Information, Me.Text)
             Exit Sub
         End If

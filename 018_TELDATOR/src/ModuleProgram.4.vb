@@ -10,10 +10,10 @@ Partial Public Class ModuleProgram
         If _ProgramData.PageCount = 1 Then Exit Sub
         ' On SUB and SSUB sheets, deletion is refused if any part from PartsInfoList(True) is a
         ' SUBOUT.
-        If _ProgramData.SheetType = YSSAddin.ITELDATOR.TypeSheet.SUB_SHEET Or _ProgramData.SheetType = YSSAddin.ITELDATOR.TypeSheet.SSUB_SHEET Then
+        If _ProgramData.SheetType = YSSAddin.ITELDATOR.TypeSheet.TypeSUB Or _ProgramData.SheetType = YSSAddin.ITELDATOR.TypeSheet.TypeSSUB Then
             Dim pInfo As PartsInfo
             For Each pInfo In _ProgramData.PartsInfoList(True)
-                If pInfo.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.SUBOUT Then
+                If pInfo.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.TypeSUBOUT Then
                     MsgBox(My.Resources.MSG_CANT_DELETE_SUBOUT_SHEET, MsgBoxStyle.Exclamation, Me.Text)
                     Exit Sub
                 End If
@@ -126,7 +126,7 @@ Partial Public Class ModuleProgram
     ''' Control-function windows do not allow order changes. Only a Yes result counts as an edit.
     ''' </summary>
     Private Sub ToolBAR_OrderChange_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuBAR_Edit_OrderChange.Click, ToolBAR_OrderChange.Click
-        If Me.WindowType() = YSSAddin.ITELDATOR.ModuleWindowType.CTRL_FUNC Then
+        If Me.WindowType() = YSSAddin.ITELDATOR.ModuleWindowType.ModuleMonitorWindow Then
             Exit Sub
         End If
         Dim fm As New OrderChange(_ProgramData)
@@ -158,7 +158,7 @@ Partial Public Class ModuleProgram
     ''' AddCommentFine switches back to Edit.
     ''' </summary>
     Private Sub ToolBAR_Comment_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolBAR_Comment.Click
-        If Me.WindowType() = YSSAddin.ITELDATOR.ModuleWindowType.CTRL_FUNC Then
+        If Me.WindowType() = YSSAddin.ITELDATOR.ModuleWindowType.ModuleMonitorWindow Then
             Exit Sub
         End If
         Me.ToolBAR_Edit.Checked = False
@@ -312,7 +312,7 @@ Partial Public Class ModuleProgram
         Dim iStart As Integer, iEnd As Integer
 
         If sender Is MenuBAR_Edit_SUB_SetSubName Then
-            sheetType = YSSAddin.ITELDATOR.TypeSheet.SUB_SHEET
+            sheetType = YSSAddin.ITELDATOR.TypeSheet.TypeSUB
             iStart = 1
             iEnd = 200
             If sender Is MenuBAR_Edit_SUB_SetSubName Then
@@ -321,7 +321,7 @@ Partial Public Class ModuleProgram
                 strMode = SelectSubprogram.TypeMode.SUBModSheetNO
             End If
         ElseIf sender Is MenuBAR_Edit_SSUB_SetSubName Then
-            sheetType = YSSAddin.ITELDATOR.TypeSheet.SSUB_SHEET
+            sheetType = YSSAddin.ITELDATOR.TypeSheet.TypeSSUB
             iStart = 201
             iEnd = 256
             If sender Is MenuBAR_Edit_SSUB_SetSubName Then
@@ -393,16 +393,16 @@ Partial Public Class ModuleProgram
     Private Sub MenuBAR_View_FileWindow_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuBAR_View_FileWindow.Click
         ' The item's Checked state at click time is pushed to the host window visibility. The
         ' other View items do the same.
-        MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.TYPE_FILE_WIN) = MenuBAR_View_FileWindow.Checked
+        MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.FileWindow) = MenuBAR_View_FileWindow.Checked
     End Sub
     Private Sub MenuBAR_View_PartsWindow_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuBAR_View_PartsWindow.Click
-        MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.TYPE_PARTS_WIN) = MenuBAR_View_PartsWindow.Checked
+        MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.PartsWindow) = MenuBAR_View_PartsWindow.Checked
     End Sub
     Private Sub MenuBAR_View_ModuleWindow_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuBAR_View_ModuleWindow.Click
-        MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.TYPE_MODULE_WIN) = MenuBAR_View_ModuleWindow.Checked
+        MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.ModuleWindow) = MenuBAR_View_ModuleWindow.Checked
     End Sub
     Private Sub MenuBAR_View_RegisterWindow_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuBAR_View_RegisterWindow.Click
-        MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.TYPE_REGSTER_WIN) = MenuBAR_View_RegisterWindow.Checked
+        MyOwner.Host.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.RegisterWindow) = MenuBAR_View_RegisterWindow.Checked
     End Sub
     Private Sub MenuBAR_View_ToolBar_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuBAR_View_ToolBar.Click
         MyOwner.Host.ToolBar_Visible = MenuBAR_View_ToolBar.Checked
@@ -411,7 +411,7 @@ Partial Public Class ModuleProgram
         MyOwner.Host.StatusBar_Visible = MenuBAR_View_StatusBar.Checked
     End Sub
     Private Sub MenuBAR_Edit_DropDownOpening(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuBAR_Edit.DropDownOpening
-        If Me.WindowType() = YSSAddin.ITELDATOR.ModuleWindowType.CTRL_FUNC Then
+        If Me.WindowType() = YSSAddin.ITELDATOR.ModuleWindowType.ModuleMonitorWindow Then
             Exit Sub
         End If
         If Not TitleBAR.ReadOnly Then
@@ -432,13 +432,13 @@ Partial Public Class ModuleProgram
         End If
         ' CSCPR sheets exist only as numbers 1 and 2, and SIMPR only as number 1. Adding is
         ' disabled once these exist.
-        If _ProgramData.SheetExists(YSSAddin.ITELDATOR.TypeSheet.MAIN_CSCPR, 1) And _
-            _ProgramData.SheetExists(YSSAddin.ITELDATOR.TypeSheet.MAIN_CSCPR, 2) Then
+        If _ProgramData.SheetExists(YSSAddin.ITELDATOR.TypeSheet.TypeCSCPR, 1) And _
+            _ProgramData.SheetExists(YSSAddin.ITELDATOR.TypeSheet.TypeCSCPR, 2) Then
             MenuBAR_Edit_AddSheet_CSCPR.Enabled = False
         Else
             MenuBAR_Edit_AddSheet_CSCPR.Enabled = True
         End If
-        If _ProgramData.SheetExists(YSSAddin.ITELDATOR.TypeSheet.MAIN_SIMPR, 1) Then
+        If _ProgramData.SheetExists(YSSAddin.ITELDATOR.TypeSheet.TypeSIMPR, 1) Then
             MenuBAR_Edit_AddSheet_SIMPR.Enabled = False
         Else
             MenuBAR_Edit_AddSheet_SIMPR.Enabled = True
@@ -448,7 +448,7 @@ Partial Public Class ModuleProgram
         Else
             MenuBAR_Edit_DeletePage.Enabled = True
         End If
-        If _ProgramData.SheetType = YSSAddin.ITELDATOR.TypeSheet.NO_SELECT Then
+        If _ProgramData.SheetType = YSSAddin.ITELDATOR.TypeSheet.None Then
             MenuBAR_Edit_DeleteSheet.Enabled = False
         Else
             MenuBAR_Edit_DeleteSheet.Enabled = True
@@ -503,24 +503,24 @@ Partial Public Class ModuleProgram
     ''' Control-function windows get no sheet or page context menu.
     ''' </summary>
     Private Sub ShortCutMenu_Sheet_Opening(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles ShortCutMenu_Sheet.Opening
-        If Me.WindowType() = YSSAddin.ITELDATOR.ModuleWindowType.CTRL_FUNC Then
+        If Me.WindowType() = YSSAddin.ITELDATOR.ModuleWindowType.ModuleMonitorWindow Then
             e.Cancel = True
         Else
             Program_Sheets.SelectedTab.Select()
 
-            If _ProgramData.SheetExists(YSSAddin.ITELDATOR.TypeSheet.MAIN_CSCPR, 1) And _
-                _ProgramData.SheetExists(YSSAddin.ITELDATOR.TypeSheet.MAIN_CSCPR, 2) Then
+            If _ProgramData.SheetExists(YSSAddin.ITELDATOR.TypeSheet.TypeCSCPR, 1) And _
+                _ProgramData.SheetExists(YSSAddin.ITELDATOR.TypeSheet.TypeCSCPR, 2) Then
                 ShortCutMenu_Sheet_AddSheet_CSCPR.Enabled = False
             Else
                 ShortCutMenu_Sheet_AddSheet_CSCPR.Enabled = True
             End If
-            If _ProgramData.SheetExists(YSSAddin.ITELDATOR.TypeSheet.MAIN_SIMPR, 1) Then
+            If _ProgramData.SheetExists(YSSAddin.ITELDATOR.TypeSheet.TypeSIMPR, 1) Then
                 ShortCutMenu_Sheet_AddSheet_SIMPR.Enabled = False
             Else
                 ShortCutMenu_Sheet_AddSheet_SIMPR.Enabled = True
             End If
 
-            If _ProgramData.SheetType = YSSAddin.ITELDATOR.TypeSheet.NO_SELECT Then
+            If _ProgramData.SheetType = YSSAddin.ITELDATOR.TypeSheet.None Then
                 ShortCutMenu_Sheet_DeleteSheet.Enabled = False
             Else
                 ShortCutMenu_Sheet_DeleteSheet.Enabled = True
@@ -530,7 +530,7 @@ Partial Public Class ModuleProgram
     End Sub
 
     Private Sub ShortCutMenu_Page_Opening(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles ShortCutMenu_Page.Opening
-        If Me.WindowType() = YSSAddin.ITELDATOR.ModuleWindowType.CTRL_FUNC Then
+        If Me.WindowType() = YSSAddin.ITELDATOR.ModuleWindowType.ModuleMonitorWindow Then
             e.Cancel = True
         ElseIf _ProgramData.PageCount = 1 Then
             ShortCutMenu_Page_DeletePage.Enabled = False
@@ -584,9 +584,9 @@ Partial Public Class ModuleProgram
             If mchSubProgNO.Groups.Item("SheetType").Value.Equals("SUB") Then
                 ' A mark naming a subprogram selects that sheet and shows its first page. If
                 ' SelectSheet returns False, the page is left unchanged.
-                bSelSheet = Program_Sheets.SelectSheet(YSSAddin.ITELDATOR.TypeSheet.SUB_SHEET, CInt(mchSubProgNO.Groups.Item("SheetNO").Value))
+                bSelSheet = Program_Sheets.SelectSheet(YSSAddin.ITELDATOR.TypeSheet.TypeSUB, CInt(mchSubProgNO.Groups.Item("SheetNO").Value))
             Else
-                bSelSheet = Program_Sheets.SelectSheet(YSSAddin.ITELDATOR.TypeSheet.SSUB_SHEET, CInt(mchSubProgNO.Groups.Item("SheetNO").Value))
+                bSelSheet = Program_Sheets.SelectSheet(YSSAddin.ITELDATOR.TypeSheet.TypeSSUB, CInt(mchSubProgNO.Groups.Item("SheetNO").Value))
             End If
             If bSelSheet Then
                 Program_Pages.SelectedIndex = 0
@@ -595,7 +595,7 @@ Partial Public Class ModuleProgram
             ' A mark that is not a subprogram opens the control block window only when it names a
             ' control function.
             Dim eKinou As YSSAddin.IYSS_Host.ControlFunction = ProgramData.CheckControlBlock(sender.ModuleInfo.sModuleMark)
-            If eKinou <> YSSAddin.IYSS_Host.ControlFunction.NO_FUNC Then
+            If eKinou <> YSSAddin.IYSS_Host.ControlFunction.NoUseControl Then
                 _MyOwner.ShowControlBlockWindow()
             End If
         End If
@@ -680,7 +680,7 @@ Partial Public Class ModuleProgram
                 ' number carries mode and page so that ReadHexNum can route the reply.
                 RequestCommand(CommTypesCycle + iPage, iHexNum)
             Else
-                MyOwner.Host.SetCommStatusICON(StatusBAR_Comm, YSSAddin.IYSS_Host.CommStatusICON.STATUS_COMM_ERROR)
+                MyOwner.Host.SetCommStatusICON(StatusBAR_Comm, YSSAddin.IYSS_Host.CommStatusICON.CommStatus_Delay)
             End If
         End If
     End Sub
@@ -730,7 +730,7 @@ Partial Public Class ModuleProgram
 
         'YSSHost.TypeErrCd.ERR_NONE:通信成功の場合
         '通信エラーの場合
-        If CommReceive.Errcd <> YSSAddin.IYSS_Host.RSSEQ_ERR.ERR_NONE Then
+        If CommReceive.Errcd <> YSSAddin.IYSS_Host.RSSEQ_ERR.ERR_NOTHING Then
             If Not TimerSequence.Enabled Then
                 MsgBox(My.Resources.MSG_ERR_COMMCONDITION, MsgBoxStyle.Exclamation, Me.Text)
                 Me.Close()
@@ -752,7 +752,7 @@ Partial Public Class ModuleProgram
         CommCycleRecived = True
 
         '通信確立のアイコンを表示
-        MyOwner.Host.SetCommStatusICON(StatusBAR_Comm, YSSAddin.IYSS_Host.CommStatusICON.STATUS_COMMUNICATION)
+        MyOwner.Host.SetCommStatusICON(StatusBAR_Comm, YSSAddin.IYSS_Host.CommStatusICON.CommStatus_ON)
 
         Dim iCommMode As Integer
         Dim iPage As Integer

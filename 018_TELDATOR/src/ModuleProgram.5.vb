@@ -1,8 +1,6 @@
 Imports YSSAddin
-Imports YSSAddin.IYSS_Host
 Imports System.Windows.Forms
 Imports System.Collections.Specialized
-Imports YSSAddin.ITELDATOR
 
 Partial Public Class ModuleProgram
     Inherits System.Windows.Forms.Form
@@ -66,7 +64,7 @@ Partial Public Class ModuleProgram
     '----------------------------------------------------------------------------
     Public Sub Edit_Undo()
         ' Monitor windows keep no edit history to undo.
-        If WindowType = YSSAddin.ITELDATOR.ModuleWindowType.MonitorMODULE Then Exit Sub
+        If WindowType = YSSAddin.ITELDATOR.ModuleWindowType.ModuleMonitorWindow Then Exit Sub
         If _EditBuffer.CanUndo Then
             _ProgramData = _EditBuffer.undo()
             Dim PageIdx As Integer
@@ -124,9 +122,9 @@ Partial Public Class ModuleProgram
         Dim CommValue() As Byte = Nothing
         ' Builds the bytes only from the first entry of the write slot, which the double-click
         ' handler pointed at the chosen register.
-        If _CommType(CommTypesWrite).AdrList(0).DataType = IYSS_Host.TE_PARA_TYPE.PARA_TYPE_DP_STR Then
+        If _CommType(CommTypesWrite).AdrList(0).DataType = IYSS_Host.TE_PARA_TYPE.type_STRING Then
         Else
-            If _CommType(CommTypesWrite).AdrList(0).DataType = IYSS_Host.TE_PARA_TYPE.PARA_TYPE_DP_LONG Then
+            If _CommType(CommTypesWrite).AdrList(0).DataType = IYSS_Host.TE_PARA_TYPE.type_SELECT Then
             Else
                 '固定少数
                 If _CommType(CommTypesWrite).AdrList(0).IsFloat Then
@@ -179,7 +177,7 @@ Partial Public Class ModuleProgram
             Return
         End If
 
-        If Me.WindowType = ITELDATOR.ModuleWindowType.PasswordMODULE Then Exit Sub
+        If Me.WindowType = ITELDATOR.ModuleWindowType.ProgramSettingWindow Then Exit Sub
 
         'シート上の表示はD,DI表示,インテリセンスはX表示.だけど本検索用にD,DIを探す?
 
@@ -227,10 +225,10 @@ Partial Public Class ModuleProgram
     '通信フォームを閉じる
     Private Sub ModuleProgram_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
         ' Only monitor windows that are not running hide the communication form when closed.
-        If WindowType = YSSAddin.ITELDATOR.ModuleWindowType.MonitorMODULE Then
+        If WindowType = YSSAddin.ITELDATOR.ModuleWindowType.ModuleMonitorWindow Then
             '通信中以外の時
-            If CtrlStatus <> TypeCtrlStatus.ptnRUN AndAlso WindowType = YSSAddin.ITELDATOR.ModuleWindowType.MonitorMODULE Then
-                MyOwner.Host.ShowCommunicationForm(YSSAddin.IYSS_Host.CommunicationFormOopenType.SystemProcess_HideCommunicationFrom, MyOwner.PARA_VER)
+            If InitCtrlStatus <> TypeCtrlStatus.ptnRUN AndAlso WindowType = YSSAddin.ITELDATOR.ModuleWindowType.ModuleMonitorWindow Then
+                MyOwner.Host.ShowCommunicationForm(YSSAddin.IYSS_Host.CommunicationFormOopenType.Monitor_Module, MyOwner.PARA_VER)
             End If
         End If
     End Sub
@@ -239,7 +237,7 @@ Partial Public Class ModuleProgram
 #Region "StatusBar_Cycle_DoubleClick"
     Private Sub StatusBar_Cycle_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles StatusBar_Cycle.DoubleClick
         ' The read cycle can be set only from monitor windows.
-        If _WindowType <> ITELDATOR.ModuleWindowType.MonitorMODULE Then Exit Sub
+        If _WindowType <> ITELDATOR.ModuleWindowType.ModuleMonitorWindow Then Exit Sub
         ShowDialog_CommCycle()
     End Sub
 #End Region
@@ -247,21 +245,21 @@ Partial Public Class ModuleProgram
 #Region "StatusBar_Cycle_MouseEnter"
     Private Sub StatusBar_Cycle_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles StatusBar_Cycle.MouseEnter
         ' The hand cursor marks the cycle label as clickable, except in password windows.
-        If WindowType = ITELDATOR.ModuleWindowType.PasswordMODULE Then Exit Sub
+        If WindowType = ITELDATOR.ModuleWindowType.ProgramSettingWindow Then Exit Sub
         Me.Cursor = Cursors.Hand
     End Sub
 #End Region
 
 #Region "StatusBar_Cycle_MouseLeave"
     Private Sub StatusBar_Cycle_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles StatusBar_Cycle.MouseLeave
-        If WindowType = ITELDATOR.ModuleWindowType.PasswordMODULE Then Exit Sub
+        If WindowType = ITELDATOR.ModuleWindowType.ProgramSettingWindow Then Exit Sub
         Me.Cursor = Cursors.Default
     End Sub
 #End Region
 
 #Region "DataReadCycleToolStripMenuItem_Click"
     Private Sub DataReadCycleToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataReadCycleToolStripMenuItem.Click
-        If _WindowType <> ITELDATOR.ModuleWindowType.MonitorMODULE Then Exit Sub
+        If _WindowType <> ITELDATOR.ModuleWindowType.ModuleMonitorWindow Then Exit Sub
         ShowDialog_CommCycle()
     End Sub
 #End Region
@@ -270,11 +268,11 @@ Partial Public Class ModuleProgram
     '----------------------------------------------------------------------------
     '　機能：ページ毎のレジスタキー名とパーツIDの一覧を作成する
     '----------------------------------------------------------------------------
-    Private Function getRegKeyNames(ByVal ModuleKeyName As Hashtable, ByVal SheetInfos As SheetInfo(), ByVal PartsInfos As PartsInfo()) As NameValueCollection()
+    Private Function getRegKeyNames(ByVal ModuleKeyName As Hashtable, ByVal SheetInfos As ITELDATOR.SheetInfo(), ByVal PartsInfos As ITELDATOR.PartsInfo()) As NameValueCollection()
         Dim Idx As Integer
         Dim RetNames() As NameValueCollection = Nothing
-        Dim InParts As PartsInfo
-        Dim ParaParts As PartsInfo
+        Dim InParts As ITELDATOR.PartsInfo
+        Dim ParaParts As ITELDATOR.PartsInfo
 
         For i As Integer = 0 To SheetInfos.Length - 1
             For j As Integer = 0 To SheetInfos(i).Title.Length - 1
@@ -288,7 +286,7 @@ Partial Public Class ModuleProgram
                         If SheetInfos(i).SheetNo <> .SheetNO Then Continue For
                         If j <> .PageIndex Then Continue For
                         ' Labels, lines and comments have no register to read.
-                        If .PartsType = TypePartsInfo.Label Or .PartsType = TypePartsInfo.Line Or .PartsType = TypePartsInfo.Comment Then Continue For
+                        If .PartsType = TypePartsInfo.TypePagePrev Or .PartsType = TypePartsInfo.TypePageNext Or .PartsType = TypePartsInfo.TypeComment Then Continue For
                         If IsSARG(.KeyName) Then Continue For
 
                         If IsNothing(RetNames(Idx)) Then RetNames(Idx) = New NameValueCollection
@@ -343,7 +341,7 @@ Partial Public Class ModuleProgram
     Private Function GetKeyName(ByVal KeyName As String, ByVal PartsType As TypePartsInfo, ByVal PartsID As Integer, ByVal ModuleKeyName As Hashtable) As String
         ' Module parts take their key from the module table by part ID, and all other parts use
         ' their own key.
-        If PartsType = TypePartsInfo.Module Then
+        If PartsType = TypePartsInfo.TypeModule Then
             Dim Ret As String = CStr(ModuleKeyName(PartsID))
             Return Ret
         Else
@@ -511,8 +509,8 @@ Partial Public Class ModuleProgram
 #Region "GetDPPlace"
     Private Function GetDPPlace(ByVal DPType As IYSS_Host.TE_PARA_DP) As Integer
         Select Case DPType
-            Case IYSS_Host.TE_PARA_DP.PARA_DP_0, IYSS_Host.TE_PARA_DP.PARA_DP_1, IYSS_Host.TE_PARA_DP.PARA_DP_2,
-                 IYSS_Host.TE_PARA_DP.PARA_DP_3, IYSS_Host.TE_PARA_DP.PARA_DP_4, IYSS_Host.TE_PARA_DP.PARA_DP_5
+            Case IYSS_Host.TE_PARA_DP.dp_0, IYSS_Host.TE_PARA_DP.dp_1, IYSS_Host.TE_PARA_DP.dp_2,
+                 IYSS_Host.TE_PARA_DP.dp_3, IYSS_Host.TE_PARA_DP.dp_4, IYSS_Host.TE_PARA_DP.dp_5
                 ' The fixed types return their own enum value as the place count. Other types are
                 ' looked up in DP_List and fall back to 0.
                 Return DPType
@@ -632,18 +630,18 @@ Partial Public Class ModuleProgram
         Select Case DPNum
             Case -1
                 Select Case DPType
-                    Case IYSS_Host.TE_PARA_DP.PARA_DP_0
+                    Case IYSS_Host.TE_PARA_DP.dp_0
                         ' The value is scaled by the place count and rounded by "F0". For example,
                         ' "12.34" at two places becomes 1234. Integer.TryParse fails once the
                         ' scaled value leaves the Integer range.
                         If Integer.TryParse(CDbl(FData).ToString("F0"), Ret) Then RetData = Ret Else Return False
-                    Case IYSS_Host.TE_PARA_DP.PARA_DP_1
+                    Case IYSS_Host.TE_PARA_DP.dp_1
                         If Integer.TryParse((CDbl(FData) * 10).ToString("F0"), Ret) Then RetData = Ret Else Return False
-                    Case IYSS_Host.TE_PARA_DP.PARA_DP_2
+                    Case IYSS_Host.TE_PARA_DP.dp_2
                         If Integer.TryParse((CDbl(FData) * 100).ToString("F0"), Ret) Then RetData = Ret Else Return False
-                    Case IYSS_Host.TE_PARA_DP.PARA_DP_3
+                    Case IYSS_Host.TE_PARA_DP.dp_3
                         If Integer.TryParse((CDbl(FData) * 1000).ToString("F0"), Ret) Then RetData = Ret Else Return False
-                    Case IYSS_Host.TE_PARA_DP.PARA_DP_4
+                    Case IYSS_Host.TE_PARA_DP.dp_4
                         If Integer.TryParse((CDbl(FData) * 10000).ToString("F0"), Ret) Then RetData = Ret Else Return False
                     ' Any other type is treated as five decimal places.
                     Case Else
@@ -763,6 +761,204 @@ Partial Public Class ModuleProgram
         StatusBAR_ModuleLabel.Text = My.Resources.MSG_TOTAL_MODULES & _ProgramData.PartsInfoModuleCount.ToString() & "/" & _ProgramData.PartsInfoModuleMax.ToString()
         StatusBAR_CommentLabel.Text = My.Resources.MSG_TOTAL_COMMENTBOX & _ProgramData.PartsInfoCommentCount.ToString() & "/" & _ProgramData.PartsInfoCommentMax.ToString()
     End Sub
+#End Region
+
+#Region "Edit_Redo"
+    '----------------------------------------------------------------------------
+    '　機能：編集履歴からやり直す
+    '----------------------------------------------------------------------------
+    Public Sub Edit_Redo()
+        If WindowType = YSSAddin.ITELDATOR.ModuleWindowType.ModuleMonitorWindow Then Exit Sub
+        If _EditBuffer.CanRedo Then
+            _ProgramData = _EditBuffer.redo()
+            Dim SheetType As TypeSheet = _ProgramData.SheetType
+            Dim SheetNo As Integer = _ProgramData.SheetNO
+            Program_Page.setProgramData(_ProgramData)
+            MenuBAR_Edit_Undo.Enabled = _EditBuffer.CanUndo
+            MenuBAR_Edit_Redo.Enabled = _EditBuffer.CanRedo
+            TitleBAR.Text = _ProgramData.PageTitle
+            _selectedIndexChangedSheet = False
+            Program_Sheets.SheetTabSet(_ProgramData)
+            _selectedIndexChangedSheet = True
+            Program_Sheets.SelectedIndex = -1
+            Program_Sheets.SelectSheet(SheetType, SheetNo)
+            TotalRefresh()
+            RaiseEvent ChangedUndoRedo(_EditBuffer.CanUndo, _EditBuffer.CanRedo)
+        End If
+    End Sub
+#End Region
+
+#Region "プロパティ"
+    ''' <summary>
+    ''' In input mode the IME is disabled for the title bar.
+    ''' </summary>
+    Public WriteOnly Property InputMode() As Boolean
+        Set(ByVal value As Boolean)
+            Program_Page.InputMode = value
+            If value Then
+                TitleBAR.ImeMode = Windows.Forms.ImeMode.Disable
+            Else
+                TitleBAR.ImeMode = Windows.Forms.ImeMode.NoControl
+            End If
+        End Set
+    End Property
+
+    Public Property WindowType() As YSSAddin.ITELDATOR.ModuleWindowType
+        Get
+            Return _WindowType
+        End Get
+        Set(ByVal value As YSSAddin.ITELDATOR.ModuleWindowType)
+            _WindowType = value
+        End Set
+    End Property
+
+    Public Property SheetInfos() As YSSAddin.ITELDATOR.SheetInfo()
+        Get
+            If (_ProgramData Is Nothing) Then Return Nothing
+            Return _ProgramData.SheetInfos
+        End Get
+        Set(ByVal value As YSSAddin.ITELDATOR.SheetInfo())
+            If (_ProgramData Is Nothing) Then Exit Property
+            _ProgramData.SheetInfos = value
+        End Set
+    End Property
+
+    Public Property PartsInfos() As YSSAddin.ITELDATOR.PartsInfo()
+        Get
+            If (_ProgramData Is Nothing) Then Return Nothing
+            Return _ProgramData.PartsInfos
+        End Get
+        Set(ByVal value As YSSAddin.ITELDATOR.PartsInfo())
+            If (_ProgramData Is Nothing) Then Exit Property
+            _ProgramData.PartsInfos = value
+        End Set
+    End Property
+
+    Public Property CommSet() As YSSAddin.IYSS_Host.uCommSet
+        Get
+            Return _Commset
+        End Get
+        Set(ByVal value As YSSAddin.IYSS_Host.uCommSet)
+            _Commset = value
+        End Set
+    End Property
+
+    Public Property Activate_CommunicationForm() As Boolean
+        Get
+            Return _Activate_CommunicationForm
+        End Get
+        Set(ByVal value As Boolean)
+            _Activate_CommunicationForm = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Writes monitor values to every matching control in both split panels. ADP leads match by
+    ''' register key name, and other parts match by part ID.
+    ''' </summary>
+    Friend Sub DisplayMonitorValue(ByVal aValue() As TELDATOR.MonitorValue)
+        Dim cCtls() As Control
+
+        For Each PartsInfo As PartsInfo In _ProgramData.PartsInfoList(True)
+
+            ' Module parts show ports 0 to 7, CON and IN leads show port 0, and OUT leads show
+            ' ports 0 and 1. Other types keep -1 and skip the port loop.
+            Dim intPortMax As Integer = -1
+            If (PartsInfo.PartsType = ITELDATOR.TypePartsInfo.TypeInput) Then
+                For Each str As TELDATOR.MonitorValue In aValue
+                    If (String.Equals(str.KeyName, PartsInfo.DRegisterInfo.KeyName)) Then
+                        cCtls = Program_Page.Page_Panel1.Controls.Find(PartsInfo.Name, False)
+                        If (0 < cCtls.Length) Then
+                            Dim cYINP As YSInput.YSInput = CType(cCtls(0), YSInput.YSInput)
+                            cYINP.StrValue = str.MValue
+                        End If
+                        cCtls = Program_Page.Page_Panel2.Controls.Find(PartsInfo.Name, False)
+                        If (0 < cCtls.Length) Then
+                            Dim cYINP As YSInput.YSInput = CType(cCtls(0), YSInput.YSInput)
+                            cYINP.StrValue = str.MValue
+                        End If
+                        Exit For
+                    End If
+                Next
+            ElseIf (PartsInfo.PartsType = ITELDATOR.TypePartsInfo.TypeModule) Then
+                For Each str As TELDATOR.MonitorValue In aValue
+                    If (str.PartsID = PartsInfo.PartsID) Then
+                        cCtls = Program_Page.Page_Panel1.Controls.Find(PartsInfo.Name, False)
+                        If (0 < cCtls.Length) Then
+                            Dim cYMOD As YSModule.YSModule = CType(cCtls(0), YSModule.YSModule)
+                            cYMOD.IOValue(YSModule.YSModule.ModuleIO.Output) = str.MValue
+                        End If
+                        cCtls = Program_Page.Page_Panel2.Controls.Find(PartsInfo.Name, False)
+                        If (0 < cCtls.Length) Then
+                            Dim cYMOD As YSModule.YSModule = CType(cCtls(0), YSModule.YSModule)
+                            cYMOD.IOValue(YSModule.YSModule.ModuleIO.Output) = str.MValue
+                        End If
+                        Exit For
+                    End If
+                Next
+                intPortMax = 7
+            ElseIf (PartsInfo.PartsType = ITELDATOR.TypePartsInfo.TypeOutput) _
+            Or (PartsInfo.PartsType = ITELDATOR.TypePartsInfo.TypeSUBOUT) Then
+                intPortMax = 0
+            ElseIf (PartsInfo.PartsType = ITELDATOR.TypePartsInfo.TypeOutputEN) Then
+                intPortMax = 1
+            End If
+
+            For k As Integer = 0 To intPortMax
+                ' A port with no connected part, or with no matching value, is shown as empty
+                ' text.
+                Dim str As String = ""
+                Dim piIN As PartsInfo = PartsInfo.PartsInfoIn(k)
+
+                If (piIN IsNot Nothing) Then
+                    If (piIN.PartsType = ITELDATOR.TypePartsInfo.TypeInput) Then
+                        For Each val As TELDATOR.MonitorValue In aValue
+                            If (String.Equals(val.KeyName, piIN.DRegisterInfo.KeyName)) Then
+                                str = val.MValue
+                                Exit For
+                            End If
+                        Next
+                    Else
+                        For Each val As TELDATOR.MonitorValue In aValue
+                            If (val.PartsID = piIN.PartsID) Then
+                                str = val.MValue
+                                Exit For
+                            End If
+                        Next
+                    End If
+                End If
+
+                cCtls = Program_Page.Page_Panel1.Controls.Find(PartsInfo.Name, False)
+                If (0 < cCtls.Length) Then
+                    If PartsInfo.PartsType = ITELDATOR.TypePartsInfo.TypeModule Then
+                        Dim cYMOD As YSModule.YSModule = CType(cCtls(0), YSModule.YSModule)
+                        cYMOD.IOValue(CType(k, YSModule.YSModule.ModuleIO)) = str
+                    Else
+                        Dim cYOUT As YSOutput.YSOutput = CType(cCtls(0), YSOutput.YSOutput)
+                        cYOUT.IOValue(CType(k, YSOutput.YSOutput.OutputIO)) = str
+                    End If
+                End If
+
+                cCtls = Program_Page.Page_Panel2.Controls.Find(PartsInfo.Name, False)
+                If (0 < cCtls.Length) Then
+                    If PartsInfo.PartsType = ITELDATOR.TypePartsInfo.TypeModule Then
+                        Dim cYMOD As YSModule.YSModule = CType(cCtls(0), YSModule.YSModule)
+                        cYMOD.IOValue(CType(k, YSModule.YSModule.ModuleIO)) = str
+                    Else
+                        Dim cYOUT As YSOutput.YSOutput = CType(cCtls(0), YSOutput.YSOutput)
+                        cYOUT.IOValue(CType(k, YSOutput.YSOutput.OutputIO)) = str
+                    End If
+                End If
+            Next k
+        Next PartsInfo
+    End Sub
+
+    ''' <summary>パーツ保存時のコメント（コメント入力ウィンドウが設定する）</summary>
+    Public WriteOnly Property SetCommentText() As String
+        Set(ByVal value As String)
+            _CommentText = value
+        End Set
+    End Property
 #End Region
 
 End Class

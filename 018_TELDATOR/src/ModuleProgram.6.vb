@@ -1,4 +1,4 @@
-Imports TELVOTORAddin
+Imports YSSAddin
 
 Partial Public Class ModuleProgram
     Inherits System.Windows.Forms.Form
@@ -30,17 +30,17 @@ Partial Public Class ModuleProgram
         PartsInfos = _ProgramData.PartsInfos
         Dim SheetNo As Integer
 
-        If CheckSheet = ITELDATOR.TypeSheet.SUB3_CSCPR Then
+        If CheckSheet = ITELDATOR.TypeSheet.TypeCSCPR Then
             ' Only the first CSCPR sheet in the incoming set is checked; if there is none, SheetNo
             ' stays 0 and the test is against an existing CSCPR sheet numbered 0.
             For i = 0 To Sinfos.Length - 1
-                If Sinfos(i).SheetType = ITELDATOR.TypeSheet.SUB3_CSCPR Then
+                If Sinfos(i).SheetType = ITELDATOR.TypeSheet.TypeCSCPR Then
                     SheetNo = Sinfos(i).SheetNo
                     Exit For
                 End If
             Next
             For i = 0 To SheetInfos.Length - 1
-                If SheetInfos(i).SheetType = ITELDATOR.TypeSheet.SUB3_CSCPR And SheetInfos(i).SheetNo = SheetNo Then
+                If SheetInfos(i).SheetType = ITELDATOR.TypeSheet.TypeCSCPR And SheetInfos(i).SheetNo = SheetNo Then
                     Return False
                 End If
             Next
@@ -103,7 +103,7 @@ Partial Public Class ModuleProgram
             _ProgramData.SheetInfos = Sinfos
             _ProgramData.PartsInfos = Pinfos
         Else
-            If CheckSheet = ITELDATOR.TypeSheet.MAIN Then
+            If CheckSheet = ITELDATOR.TypeSheet.TypeMAIN Then
                 'NEW
                 ReDim Preserve SheetInfos(SheetInfos.Length + Sinfos.Length - 2)
                 For j = 1 To Sinfos.Length - 1
@@ -151,7 +151,7 @@ Partial Public Class ModuleProgram
         ' Clearing the selection first makes the next assignment a real change even when the index
         ' is the same, so SelectedIndexChanged fires.
         Me.Program_Sheets.SelectedIndex = -1
-        If CheckSheet = ITELDATOR.TypeSheet.MAIN Then
+        If CheckSheet = ITELDATOR.TypeSheet.TypeMAIN Then
             Me.Program_Sheets.SelectedIndex = 0
             ' The last page is the one just added for the merged main sheet.
             Me.Program_Pages.SelectedIndex = Me.Program_Pages.TabCount - 1
@@ -163,11 +163,11 @@ Partial Public Class ModuleProgram
             Dim i As Integer
             Dim SheetName As String
             Dim CheckSheetLen As Integer
-            If CheckSheet = ITELDATOR.TypeSheet.SUB1 Then
+            If CheckSheet = ITELDATOR.TypeSheet.TypeSUB Then
                 SheetName = "SUB@"
-            ElseIf CheckSheet = ITELDATOR.TypeSheet.SUB2 Then
+            ElseIf CheckSheet = ITELDATOR.TypeSheet.TypeSSUB Then
                 SheetName = "SSUB@"
-            ElseIf CheckSheet = ITELDATOR.TypeSheet.SUB3_CSCPR Then
+            ElseIf CheckSheet = ITELDATOR.TypeSheet.TypeCSCPR Then
                 SheetName = "SUB@CSCPR"
             Else
                 SheetName = "SUB@SIMPR"
@@ -206,11 +206,11 @@ Partial Public Class ModuleProgram
         Dim SheetKey1 As String = "@SUB1@"
         Dim SheetKey2 As String = "@SUB2@"
         Dim SheetName As String
-        If SheetType = ITELDATOR.TypeSheet.SUB1 Then
+        If SheetType = ITELDATOR.TypeSheet.TypeSUB Then
             SheetName = "SUB@"
-        ElseIf SheetType = ITELDATOR.TypeSheet.SUB2 Then
+        ElseIf SheetType = ITELDATOR.TypeSheet.TypeSSUB Then
             SheetName = "SSUB@"
-        ElseIf SheetType = ITELDATOR.TypeSheet.SUB3_CSCPR Then
+        ElseIf SheetType = ITELDATOR.TypeSheet.TypeCSCPR Then
             SheetName = "SUB@CSCPR"
         Else
             SheetName = "SUB@SIMPR"
@@ -228,7 +228,7 @@ Partial Public Class ModuleProgram
             AddMessage(AddMessage.Length - 1) = Message
         End If
         ' SELF messages carry only the sheet name, without numbers.
-        If SheetType = ITELDATOR.TypeSheet.SELF Then
+        If SheetType = ITELDATOR.TypeSheet.TypeSIMPR Then
             AddMessage(AddMessage.Length - 1) = Replace(AddMessage(AddMessage.Length - 1), SheetKey1, SheetName)
             AddMessage(AddMessage.Length - 1) = Replace(AddMessage(AddMessage.Length - 1), SheetKey2, SheetName)
         Else
@@ -248,7 +248,7 @@ Partial Public Class ModuleProgram
         Dim OldSubNo As Integer
         Dim SheetName As String
 
-        If CheckSheet = ITELDATOR.TypeSheet.SUB3_CSCPR Then
+        If CheckSheet = ITELDATOR.TypeSheet.TypeCSCPR Then
             ' CSCPR numbers are only 1 or 2: 2 when the open program already has CSCPR sheet 1.
             SubNo = 1
             SheetName = "SUB@"
@@ -259,7 +259,7 @@ Partial Public Class ModuleProgram
                 End If
             Next
         Else
-            If CheckSheet = ITELDATOR.TypeSheet.SUB2 Then
+            If CheckSheet = ITELDATOR.TypeSheet.TypeSSUB Then
                 ' SSUB numbers begin above 200 and SUB numbers above 0, each one past the highest
                 ' existing number of that type; e.g. existing SUB 1 and 3 make the incoming ones
                 ' 4, 5, ...
@@ -322,13 +322,13 @@ Partial Public Class ModuleProgram
         sh = CurProgramData.SheetInfos
         pa = CurProgramData.PartsInfos
 
-        If CheckSheet = ITELDATOR.TypeSheet.MAIN Then
-            CurProgramData.SheetSelect(ITELDATOR.TypeSheet.MAIN, 1)
+        If CheckSheet = ITELDATOR.TypeSheet.TypeMAIN Then
+            CurProgramData.SheetSelect(ITELDATOR.TypeSheet.TypeMAIN, 1)
             PageCount = CurProgramData.PageCount
             For j = 0 To PInfos.Length - 1
                 ' Incoming main parts are placed on the page after the existing main-sheet pages;
                 ' parts with PageIndex -1 keep it.
-                If PInfos(j).SheetType = ITELDATOR.TypeSheet.MAIN And PInfos(j).PageIndex <> -1 Then
+                If PInfos(j).SheetType = ITELDATOR.TypeSheet.TypeMAIN And PInfos(j).PageIndex <> -1 Then
                     PInfos(j).PageIndex = PageCount
                 End If
             Next
@@ -342,21 +342,21 @@ Partial Public Class ModuleProgram
                 ' at 1.
                 For j = 1 To SInfos.Length - 1
                     If SubFlg And SsubFlg Then Exit For
-                    If SInfos(j).SheetType = ITELDATOR.TypeSheet.SUB1 Then SubFlg = True
-                    If SInfos(j).SheetType = ITELDATOR.TypeSheet.SUB2 Then SsubFlg = True
+                    If SInfos(j).SheetType = ITELDATOR.TypeSheet.TypeSUB Then SubFlg = True
+                    If SInfos(j).SheetType = ITELDATOR.TypeSheet.TypeSSUB Then SsubFlg = True
                 Next
                 If SubFlg Then
-                    SubNoChange(sh, SInfos, PInfos, ITELDATOR.TypeSheet.SUB1, AddMessage, True)
+                    SubNoChange(sh, SInfos, PInfos, ITELDATOR.TypeSheet.TypeSUB, AddMessage, True)
                 End If
                 If SsubFlg Then
-                    SubNoChange(sh, SInfos, PInfos, ITELDATOR.TypeSheet.SUB2, AddMessage, True)
+                    SubNoChange(sh, SInfos, PInfos, ITELDATOR.TypeSheet.TypeSSUB, AddMessage, True)
                 End If
             End If
 
         Else
-            If CheckSheet = ITELDATOR.TypeSheet.SUB3_CSCPR Then
+            If CheckSheet = ITELDATOR.TypeSheet.TypeCSCPR Then
                 For j = 0 To SInfos.Length - 1
-                    If SInfos(j).SheetType = ITELDATOR.TypeSheet.SUB3_CSCPR Then
+                    If SInfos(j).SheetType = ITELDATOR.TypeSheet.TypeCSCPR Then
                         ' CSCPR sheets keep their number; passing SheetNo + 1 makes both
                         ' placeholders show that same number once 1 is subtracted.
                         PartsMessageAdd(AddMessage, CheckSheet, SInfos(j).SheetNo, SInfos(j).SheetNo + 1)
@@ -371,7 +371,7 @@ Partial Public Class ModuleProgram
             If SInfos.Length > 1 Then
                 ' With more than one incoming sheet, SSUB sheets are renumbered and their keys
                 ' rewritten after the other types.
-                SubNoChange(sh, SInfos, PInfos, ITELDATOR.TypeSheet.SUB2, AddMessage, True)
+                SubNoChange(sh, SInfos, PInfos, ITELDATOR.TypeSheet.TypeSSUB, AddMessage, True)
             End If
         End If
 
@@ -380,9 +380,9 @@ Partial Public Class ModuleProgram
             ' free ID; e.g. NewPartsID 51 gives offset 50 and incoming ID 3 becomes 53.
             SheetNo = CurProgramData.NewPartsID - 1
             If SheetNo > 0 Then
-                If CheckSheet = ITELDATOR.TypeSheet.MAIN Then
+                If CheckSheet = ITELDATOR.TypeSheet.TypeMAIN Then
                     For i = 0 To pa.Length - 1
-                        If pa(i).SheetType = ITELDATOR.TypeSheet.MAIN Then
+                        If pa(i).SheetType = ITELDATOR.TypeSheet.TypeMAIN Then
                             If pa(i).Order > OrderNo Then
                                 OrderNo = pa(i).Order
                             End If
@@ -414,7 +414,7 @@ Partial Public Class ModuleProgram
                     ' Incoming main parts with a nonzero order run after the highest existing main
                     ' order, e.g. max 12 turns order 3 into 15; order 0 is left as is. For other
                     ' sheet types OrderNo stays 0 and orders do not change.
-                    If PInfos(i).SheetType = ITELDATOR.TypeSheet.MAIN And PInfos(i).Order <> 0 Then
+                    If PInfos(i).SheetType = ITELDATOR.TypeSheet.TypeMAIN And PInfos(i).Order <> 0 Then
                         PInfos(i).Order = PInfos(i).Order + OrderNo
                     End If
                 Next
@@ -453,12 +453,12 @@ Partial Public Class ModuleProgram
     Private Function GetScalingHiValue(ByVal DPType As IYSS_Host.TE_PARA_DP) As Single
         Dim i As Integer
         Select Case DPType
-            Case IYSS_Host.TE_PARA_DP.DP_TEMP, _
-                 IYSS_Host.TE_PARA_DP.DP_PRESS, _
-                 IYSS_Host.TE_PARA_DP.DP_FLOW, _
-                 IYSS_Host.TE_PARA_DP.DP_POSTION, _
-                 IYSS_Host.TE_PARA_DP.DP_FORCE, _
-                 IYSS_Host.TE_PARA_DP.DP_NONE
+            Case IYSS_Host.TE_PARA_DP.dp_0, _
+                 IYSS_Host.TE_PARA_DP.dp_1, _
+                 IYSS_Host.TE_PARA_DP.dp_2, _
+                 IYSS_Host.TE_PARA_DP.dp_3, _
+                 IYSS_Host.TE_PARA_DP.dp_4, _
+                 IYSS_Host.TE_PARA_DP.dp_5
                 ' These types always scale 0 to 100; other types take their range from DP_List.
                 Return 100
             Case Else
@@ -466,7 +466,7 @@ Partial Public Class ModuleProgram
                 ' UBound fails on Nothing; an unlisted type gives 0.
                 For i = 0 To UBound(DP_List)
                     If DPType = DP_List(i).DPType Then
-                        Return DP_List(i).ScalingHi
+                        Return DP_List(i).ScalingHi.Value
                     End If
                 Next
         End Select
@@ -476,18 +476,18 @@ Partial Public Class ModuleProgram
     Private Function GetScalingLoValue(ByVal DPType As IYSS_Host.TE_PARA_DP) As Single
         Dim i As Integer
         Select Case DPType
-            Case IYSS_Host.TE_PARA_DP.DP_TEMP, _
-                 IYSS_Host.TE_PARA_DP.DP_PRESS, _
-                 IYSS_Host.TE_PARA_DP.DP_FLOW, _
-                 IYSS_Host.TE_PARA_DP.DP_POSTION, _
-                 IYSS_Host.TE_PARA_DP.DP_FORCE, _
-                 IYSS_Host.TE_PARA_DP.DP_NONE
+            Case IYSS_Host.TE_PARA_DP.dp_0, _
+                 IYSS_Host.TE_PARA_DP.dp_1, _
+                 IYSS_Host.TE_PARA_DP.dp_2, _
+                 IYSS_Host.TE_PARA_DP.dp_3, _
+                 IYSS_Host.TE_PARA_DP.dp_4, _
+                 IYSS_Host.TE_PARA_DP.dp_5
                 Return 0
             Case Else
                 ' Same lookup as GetScalingHiValue; an unlisted type gives a low value of 0.
                 For i = 0 To UBound(DP_List)
                     If DPType = DP_List(i).DPType Then
-                        Return DP_List(i).ScalingLo
+                        Return DP_List(i).ScalingLo.Value
                     End If
                 Next
         End Select
@@ -501,5 +501,287 @@ Partial Public Class ModuleProgram
 
     Public Delegate Sub ShowCommentWindowEventHandler(ByRef Ret As DialogResult, ByVal test As String)
 
+
+#Region "パーツファイル"
+    ''' <summary>ホストから渡されたデータで画面を作り直す</summary>
+    Public Sub ReloadProgram()
+        If Program_Page Is Nothing Then Exit Sub
+        _ProgramData.SheetSelect(ITELDATOR.TypeSheet.TypeMAIN, 1)
+        _ProgramData.PageSelectedIndex = 0
+        Program_Page.setProgramData(_ProgramData)
+        _selectedIndexChangedSheet = False
+        Program_Sheets.SheetTabSet(_ProgramData)
+        _selectedIndexChangedSheet = True
+        Program_Sheets.SelectedIndex = -1
+        Program_Sheets.SelectSheet(ITELDATOR.TypeSheet.TypeMAIN, 1)
+        TitleBAR.Text = _ProgramData.PageTitle
+        TotalRefresh()
+    End Sub
+
+    Private Sub MenuBAR_File_SaveParts_DropDownOpening(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuBAR_File_SaveParts.DropDownOpening
+        ' A sheet can be saved as parts except MAIN; the whole program and a page always.
+        MenuBAR_File_SaveParts_Sheet.Enabled = (_ProgramData.SheetType <> ITELDATOR.TypeSheet.TypeMAIN)
+    End Sub
+
+    Private Sub MenuBAR_File_SaveParts_AllProgram_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuBAR_File_SaveParts_AllProgram.Click
+        If MsgBox(My.Resources.MSG_PARTS_ALL, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, Me.Text) <> MsgBoxResult.Yes Then Exit Sub
+        SaveParts(IYSS_Host.PartsKind.Program)
+    End Sub
+
+    Private Sub MenuBAR_File_SaveParts_Sheet_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuBAR_File_SaveParts_Sheet.Click
+        Dim kind As IYSS_Host.PartsKind
+        Select Case _ProgramData.SheetType
+            Case ITELDATOR.TypeSheet.TypeSUB
+                kind = IYSS_Host.PartsKind.SheetSub
+            Case ITELDATOR.TypeSheet.TypeSSUB
+                kind = IYSS_Host.PartsKind.SheetSSub
+            Case ITELDATOR.TypeSheet.TypeCSCPR
+                kind = If(_ProgramData.SheetNO = 2, IYSS_Host.PartsKind.SheetCSCPR2, IYSS_Host.PartsKind.SheetCSCPR1)
+            Case ITELDATOR.TypeSheet.TypeSIMPR
+                kind = IYSS_Host.PartsKind.SheetSIMPR
+            Case Else
+                MsgBox(My.Resources.MSG_PARTS_ERR_MAIN, MsgBoxStyle.Exclamation, Me.Text)
+                Exit Sub
+        End Select
+        If MsgBox(My.Resources.MSG_PARTS_SHEET, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, Me.Text) <> MsgBoxResult.Yes Then Exit Sub
+        SaveParts(kind)
+    End Sub
+
+    Private Sub MenuBAR_File_SaveParts_Page_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuBAR_File_SaveParts_Page.Click
+        If MsgBox(My.Resources.Msg_Parts_Page, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, Me.Text) <> MsgBoxResult.Yes Then Exit Sub
+        SaveParts(IYSS_Host.PartsKind.Page)
+    End Sub
+
+    ''' <summary>コメント入力 → 保存先ダイアログ → ホストに保存させる</summary>
+    Private Sub SaveParts(ByVal kind As IYSS_Host.PartsKind)
+        Dim ret As DialogResult = DialogResult.Cancel
+        _CommentText = ""
+        RaiseEvent ShowCommentWindow(ret, "")
+        If ret <> DialogResult.OK Then Exit Sub
+
+        Dim saveOK As Boolean = False
+        Dim path As String = ""
+        RaiseEvent PartsFileSaveDialog(saveOK, path, kind)
+        If Not saveOK Then Exit Sub
+
+        Dim sheets() As ITELDATOR.SheetInfo = Nothing
+        Dim parts() As ITELDATOR.PartsInfo = Nothing
+        GetPartsData(kind, sheets, parts)
+        If parts Is Nothing OrElse parts.Length = 0 Then
+            MsgBox(My.Resources.MSG_ERR_PartsNothing, MsgBoxStyle.Exclamation, Me.Text)
+            Exit Sub
+        End If
+
+        Dim ps As IYSS_Host.PartsStruct
+        ps.PartsKind = kind
+        ps.Comment = _CommentText
+        Try
+            RaiseEvent PartsFileSave(path, ps, sheets, parts)
+        Catch ex As Exception
+            MsgBox(My.Resources.Msg_Parts_Err, MsgBoxStyle.Exclamation, Me.Text)
+        End Try
+    End Sub
+
+    ''' <summary>保存するシートとパーツ（プログラム全体、選択シートと呼び出すシート、選択ページ）</summary>
+    Private Sub GetPartsData(ByVal kind As IYSS_Host.PartsKind, ByRef sheets() As ITELDATOR.SheetInfo, ByRef parts() As ITELDATOR.PartsInfo)
+        Dim allSheets() As ITELDATOR.SheetInfo = _ProgramData.SheetInfos
+        Dim allParts() As ITELDATOR.PartsInfo = _ProgramData.PartsInfos
+        If kind = IYSS_Host.PartsKind.Program Then
+            sheets = allSheets
+            parts = allParts
+            Exit Sub
+        End If
+
+        Dim keep As New List(Of ITELDATOR.SheetInfo)
+        Dim pageParts As New List(Of ITELDATOR.PartsInfo)
+        If kind = IYSS_Host.PartsKind.Page Then
+            ' The page goes out as MAIN page 1 with its title; called SUB/SSUB sheets go with it.
+            Dim main As ITELDATOR.SheetInfo
+            main.SheetType = ITELDATOR.TypeSheet.TypeMAIN
+            main.SheetNo = 1
+            main.Title = New String() {"" & _ProgramData.PageTitle}
+            main.SubName = Nothing
+            keep.Add(main)
+            For Each p As ITELDATOR.PartsInfo In allParts
+                If p.SheetType = _ProgramData.SheetType AndAlso p.SheetNO = _ProgramData.SheetNO AndAlso p.PageIndex = _ProgramData.PageSelectedIndex Then
+                    pageParts.Add(p)
+                End If
+            Next
+            AddCalledSheets(pageParts, allSheets, keep)
+        Else
+            Dim saveSheets() As ITELDATOR.SheetInfo = Nothing
+            _ProgramData.CheckParts(_ProgramData, kind, saveSheets)
+            For Each s As ITELDATOR.SheetInfo In saveSheets
+                For Each a As ITELDATOR.SheetInfo In allSheets
+                    If a.SheetType = s.SheetType AndAlso a.SheetNo = s.SheetNo AndAlso Not ContainsSheet(keep, a) Then keep.Add(a)
+                Next
+            Next
+        End If
+
+        Dim ids As New HashSet(Of Integer)
+        Dim result As New List(Of ITELDATOR.PartsInfo)
+        For Each p As ITELDATOR.PartsInfo In allParts
+            Dim take As Boolean = False
+            If kind = IYSS_Host.PartsKind.Page Then
+                take = pageParts.Contains(p)
+                If take Then
+                    p.SheetType = ITELDATOR.TypeSheet.TypeMAIN
+                    p.SheetNO = 1
+                    p.PageIndex = 0
+                End If
+            End If
+            For i As Integer = If(kind = IYSS_Host.PartsKind.Page, 1, 0) To keep.Count - 1
+                If p.SheetType = keep(i).SheetType AndAlso p.SheetNO = keep(i).SheetNo AndAlso Not pageParts.Contains(p) Then take = True
+            Next
+            If take Then
+                result.Add(p)
+                ids.Add(p.PartsID)
+            End If
+        Next
+        ' Sources that stay outside (other pages) are kept only when hidden (no page); other links
+        ' are cut.
+        For Each p As ITELDATOR.PartsInfo In allParts
+            If p.PageIndex < 0 AndAlso Not ids.Contains(p.PartsID) AndAlso IsSourceOf(p.PartsID, result) Then
+                result.Add(p)
+                ids.Add(p.PartsID)
+            End If
+        Next
+        For i As Integer = 0 To result.Count - 1
+            Dim p As ITELDATOR.PartsInfo = result(i)
+            p.PartsIDIn = CutLinks(p.PartsIDIn, ids)
+            p.PartsIDPara = CutLinks(p.PartsIDPara, ids)
+            result(i) = p
+        Next
+        sheets = keep.ToArray
+        parts = result.ToArray
+    End Sub
+
+    Private Shared Function ContainsSheet(ByVal list As List(Of ITELDATOR.SheetInfo), ByVal s As ITELDATOR.SheetInfo) As Boolean
+        For Each a As ITELDATOR.SheetInfo In list
+            If a.SheetType = s.SheetType AndAlso a.SheetNo = s.SheetNo Then Return True
+        Next
+        Return False
+    End Function
+
+    Private Shared Sub AddCalledSheets(ByVal parts As List(Of ITELDATOR.PartsInfo), ByVal allSheets() As ITELDATOR.SheetInfo, ByVal keep As List(Of ITELDATOR.SheetInfo))
+        For Each p As ITELDATOR.PartsInfo In parts
+            If p.PartsType <> ITELDATOR.TypePartsInfo.TypeModule Then Continue For
+            Dim m As System.Text.RegularExpressions.Match = ProgramData.CheckSubProgram("" & p.KeyName)
+            If Not m.Success Then Continue For
+            Dim st As ITELDATOR.TypeSheet = If(m.Groups("SheetType").Value = "SUB", ITELDATOR.TypeSheet.TypeSUB, ITELDATOR.TypeSheet.TypeSSUB)
+            Dim no As Integer = CInt(m.Groups("SheetNO").Value)
+            For Each a As ITELDATOR.SheetInfo In allSheets
+                If a.SheetType = st AndAlso a.SheetNo = no AndAlso Not ContainsSheet(keep, a) Then keep.Add(a)
+            Next
+        Next
+    End Sub
+
+    Private Shared Function IsSourceOf(ByVal id As Integer, ByVal parts As List(Of ITELDATOR.PartsInfo)) As Boolean
+        For Each p As ITELDATOR.PartsInfo In parts
+            If p.PartsIDIn IsNot Nothing AndAlso Array.IndexOf(p.PartsIDIn, id) >= 0 Then Return True
+            If p.PartsIDPara IsNot Nothing AndAlso Array.IndexOf(p.PartsIDPara, id) >= 0 Then Return True
+        Next
+        Return False
+    End Function
+
+    Private Shared Function CutLinks(ByVal links() As Integer, ByVal ids As HashSet(Of Integer)) As Integer()
+        If links Is Nothing Then Return Nothing
+        Dim r() As Integer = CType(links.Clone, Integer())
+        For i As Integer = 0 To r.Length - 1
+            If r(i) <> -1 AndAlso Not ids.Contains(r(i)) Then r(i) = -1
+        Next
+        Return r
+    End Function
+
+    ''' <summary>
+    ''' パーツファイルをプログラムで使う。bCheck: 制限の確認と使用の問い合わせを行う
+    ''' (プログラム全体のファイルは問い合わせ済みで置き換える)。使ったらTrue
+    ''' </summary>
+    Public Function UseParts(ByVal Sinfos() As ITELDATOR.SheetInfo, ByVal Pinfos() As ITELDATOR.PartsInfo, ByVal kind As IYSS_Host.PartsKind, ByVal bCheck As Boolean) As Boolean
+        If Sinfos Is Nothing OrElse Pinfos Is Nothing Then Return False
+        Dim checkSheet As ITELDATOR.TypeSheet
+        Dim msg As String
+        Select Case kind
+            Case IYSS_Host.PartsKind.Program
+                PartsSheetUse(Sinfos, Pinfos, CType(-1, ITELDATOR.TypeSheet), Nothing)
+                Return True
+            Case IYSS_Host.PartsKind.Page
+                checkSheet = ITELDATOR.TypeSheet.TypeMAIN
+                msg = My.Resources.MSG_PARTSUSE_A_Page
+            Case IYSS_Host.PartsKind.SheetSub
+                checkSheet = ITELDATOR.TypeSheet.TypeSUB
+                msg = My.Resources.MSG_PARTSUSE_A_SUB
+            Case IYSS_Host.PartsKind.SheetSSub
+                checkSheet = ITELDATOR.TypeSheet.TypeSSUB
+                msg = My.Resources.MSG_PARTSUSE_A_SSUB
+            Case IYSS_Host.PartsKind.SheetCSCPR1, IYSS_Host.PartsKind.SheetCSCPR2
+                checkSheet = ITELDATOR.TypeSheet.TypeCSCPR
+                msg = My.Resources.MSG_PARTSUSE_A_CSCPR
+            Case IYSS_Host.PartsKind.SheetSIMPR
+                checkSheet = ITELDATOR.TypeSheet.TypeSIMPR
+                msg = My.Resources.MSG_PARTSUSE_A_SIMPR
+            Case Else
+                MsgBox(My.Resources.MSG_E_DONTOPEN_PARTSFILE, MsgBoxStyle.Exclamation, Me.Text)
+                Return False
+        End Select
+
+        If bCheck Then
+            If MsgBox(msg, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, Me.Text) <> MsgBoxResult.Yes Then Return False
+            Select Case checkSheet
+                Case ITELDATOR.TypeSheet.TypeMAIN
+                    _ProgramData.SheetSelect(ITELDATOR.TypeSheet.TypeMAIN, 1)
+                    If _ProgramData.PageCount >= 256 Then
+                        MsgBox(My.Resources.Msg_PartsUse_MAINPage, MsgBoxStyle.Exclamation, Me.Text)
+                        Return False
+                    End If
+                Case ITELDATOR.TypeSheet.TypeCSCPR
+                    If Not PartsSheetCountCheck(Sinfos, Pinfos, checkSheet) Then
+                        MsgBox(If(kind = IYSS_Host.PartsKind.SheetCSCPR2, My.Resources.Msg_PartsUse_CSCPRSheet2, My.Resources.Msg_PartsUse_CSCPRSheet1), MsgBoxStyle.Exclamation, Me.Text)
+                        Return False
+                    End If
+                Case ITELDATOR.TypeSheet.TypeSIMPR
+                    If _ProgramData.SheetExists(ITELDATOR.TypeSheet.TypeSIMPR, 1) Then
+                        MsgBox(My.Resources.Msg_PartsUse_SIMPRSheet, MsgBoxStyle.Exclamation, Me.Text)
+                        Return False
+                    End If
+                Case Else
+                    If Not PartsSheetCountCheck(Sinfos, Pinfos, checkSheet, True) Then
+                        MsgBox(My.Resources.Msg_PartsUse_SubSheet, MsgBoxStyle.Exclamation, Me.Text)
+                        Return False
+                    End If
+            End Select
+            ' Sheets called by the parts need free numbers as well.
+            If checkSheet <> ITELDATOR.TypeSheet.TypeSUB AndAlso Not PartsSheetCountCheck(Sinfos, Pinfos, ITELDATOR.TypeSheet.TypeSUB, True) OrElse _
+               checkSheet <> ITELDATOR.TypeSheet.TypeSSUB AndAlso Not PartsSheetCountCheck(Sinfos, Pinfos, ITELDATOR.TypeSheet.TypeSSUB, True) Then
+                MsgBox(My.Resources.Msg_PartsUse_SubSheet, MsgBoxStyle.Exclamation, Me.Text)
+                Return False
+            End If
+            Dim modules As Integer = 0
+            Dim comments As Integer = 0
+            For Each p As ITELDATOR.PartsInfo In Pinfos
+                If p.PartsType = ITELDATOR.TypePartsInfo.TypeModule Then modules += 1
+                If p.PartsType = ITELDATOR.TypePartsInfo.TypeComment Then comments += 1
+            Next
+            If _ProgramData.PartsInfoModuleCount + modules > _ProgramData.PartsInfoModuleMax Then
+                MsgBox(My.Resources.Msg_PartsUse_ModeleCount, MsgBoxStyle.Exclamation, Me.Text)
+                Return False
+            End If
+            If _ProgramData.PartsInfoCommentCount + comments > _ProgramData.PartsInfoCommentMax Then
+                MsgBox(My.Resources.Msg_PartsUse_CommentCount, MsgBoxStyle.Exclamation, Me.Text)
+                Return False
+            End If
+        End If
+
+        Dim addMessage() As String = Nothing
+        PartsSheetUse(Sinfos, Pinfos, checkSheet, addMessage)
+        If addMessage IsNot Nothing Then
+            Dim f As New PartsAddMessageForm
+            f.AddMessage = addMessage
+            f.ShowDialog(Me)
+            f.Dispose()
+        End If
+        Return True
+    End Function
+#End Region
 
 End Class

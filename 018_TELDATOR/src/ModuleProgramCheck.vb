@@ -1,11 +1,11 @@
-Imports TELVOTORAddin
+Imports YSSAddin
 Imports YSModule
 Imports TELDATOR.TELDATOR
 
 Public Class ModuleProgramCheck
     Private Structure CommType
         Friend Type As Integer
-        Friend AdrList() As TELVOTORAddin.IYSS_Host.CommList
+        Friend AdrList() As YSSAddin.IYSS_Host.CommList
     End Structure
     Private Enum CommTypes As Integer
         GetDPData = 0
@@ -26,13 +26,13 @@ Public Class ModuleProgramCheck
     Friend WithEvents Program_Sheets As ProgramSheets
     Friend WithEvents Program_Pages As ProgramPages
     Friend WithEvents Program_Page As ProgramPage
-    Private _WindowType As TELVOTORAddin.ITELDATOR.ModuleWindowType
+    Private _WindowType As YSSAddin.ITELDATOR.ModuleWindowType
     Private _Modified As Boolean
-    Private _Host As TELVOTORAddin.IYSS_Host
+    Private _Host As YSSAddin.IYSS_Host
     Private _EditBuffer As New EditHistory
-    Private DP_List() As TELVOTORAddin.IYSS_Host.DPList
-    Private CommRequest As TELVOTORAddin.IYSS_Host.uCommRequest
-    Private _Commset As TELVOTORAddin.IYSS_Host.uCommSet
+    Private DP_List() As YSSAddin.IYSS_Host.DPList
+    Private CommRequest As YSSAddin.IYSS_Host.uCommRequest
+    Private _Commset As YSSAddin.IYSS_Host.uCommSet
     Private _CommRequestTime As Date
     Private _intCycleSecond As Integer = 1000
     Private CommCycleRecived As Boolean
@@ -71,9 +71,9 @@ Public Class ModuleProgramCheck
     ''' A Read window has every editing command disabled here, and DropDownOpening leaves them as
     ''' they are. MaxComment is the comment limit shown in the status bar.
     ''' </summary>
-    Public Sub New(ByVal WindowType As TELVOTORAddin.ITELDATOR.ModuleWindowType, _
+    Public Sub New(ByVal WindowType As YSSAddin.ITELDATOR.ModuleWindowType, _
                    ByVal moduleWindowForm As ModuleWindowForm, _
-                   ByVal host As TELVOTORAddin.IYSS_Host, _
+                   ByVal host As YSSAddin.IYSS_Host, _
                    ByVal MaxComment As Integer, _
     Optional ByVal MainFlg As Boolean = False)
 
@@ -89,7 +89,7 @@ Public Class ModuleProgramCheck
         MsgToolStripStatusLabel.Image = My.Resources.ICON_WarningHS
 
         '読み込み専用
-        If (Me.WindowType = TELVOTORAddin.ITELDATOR.ModuleWindowType.Read) Then
+        If (Me.WindowType = YSSAddin.ITELDATOR.ModuleWindowType.ModuleMonitorWindow) Then
             NewProgramToolStripMenuItem.Enabled = False
             MenuBAR_Edit_AddPage.Enabled = False
             MenuBAR_Edit_AddSheet.Enabled = False
@@ -126,18 +126,18 @@ Public Class ModuleProgramCheck
         Me.Program_Page.ShortCutMenu.Enabled = False
 
         '読み込み専用
-        If (_WindowType = TELVOTORAddin.ITELDATOR.ModuleWindowType.Read) Then
+        If (_WindowType = YSSAddin.ITELDATOR.ModuleWindowType.ModuleMonitorWindow) Then
             StatusBAR_CommentLabel.Visible = False
             StatusBAR_ProgressBarPerformance.Visible = False
             StatusBAR_ModuleLabel.Visible = False
-            Dim currentSheetInfos As TELVOTORAddin.ITELDATOR.SheetInfo() = Me.SheetInfos
-            Dim currentPartsInfos As TELVOTORAddin.ITELDATOR.PartsInfo() = PartsInfos
+            Dim currentSheetInfos As YSSAddin.ITELDATOR.SheetInfo() = Me.SheetInfos
+            Dim currentPartsInfos As YSSAddin.ITELDATOR.PartsInfo() = PartsInfos
             Me.Text = My.Resources.ModuleProgramText
         End If
 
         Me.Cursor = Cursors.Default
 
-        If Me.WindowType = ITELDATOR.ModuleWindowType.Read Then
+        If Me.WindowType = ITELDATOR.ModuleWindowType.ModuleMonitorWindow Then
             ThisFormTitle = Me.Text
         End If
 
@@ -157,7 +157,7 @@ Public Class ModuleProgramCheck
         GetPageIdx = GetPageIdx + PageIdx
     End Function
 
-    Private Function GetPartsInfo(ByVal PartsInfos() As TELVOTORAddin.ITELDATOR.PartsInfo, ByVal ID As Integer) As TELVOTORAddin.ITELDATOR.PartsInfo
+    Private Function GetPartsInfo(ByVal PartsInfos() As YSSAddin.ITELDATOR.PartsInfo, ByVal ID As Integer) As YSSAddin.ITELDATOR.PartsInfo
 
         Dim i As Integer
         For i = 0 To PartsInfos.Length - 1
@@ -178,21 +178,26 @@ Public Class ModuleProgramCheck
         Me.SuspendLayout()
         ViewArea.SuspendLayout()
 
-        StatusBAR_ProgressBarPerformance.Visible = WindowType = ITELDATOR.ModuleWindowType.Read
+        StatusBAR_ProgressBarPerformance.Visible = WindowType = ITELDATOR.ModuleWindowType.ModuleMonitorWindow
 
         'シートの設定
         Program_Sheets = New ProgramSheets
         Program_Sheets.Parent = ViewArea
         _ProgramData.SheetSelect(SheetInfos(0).SheetType, SheetInfos(0).SheetNo)
         _ProgramData.PageSelectedIndex = 0
+        ' Tab events wait until the page control exists (Mono raises them while tabs are added).
+        _selectedIndexChangedSheet = False
         Program_Sheets.SheetTabSet(_ProgramData)
         Program_Sheets.SelectedIndex = 0
+        _selectedIndexChangedSheet = True
 
         'ページの設定
         Program_Pages = New ProgramPages
         Program_Pages.Parent = Program_Sheets.SelectedTab
+        _selectedIndexChangedPage = False
         Program_Pages.PageTabSet(_ProgramData.PageCount)
         Program_Pages.SelectedIndex = 0
+        _selectedIndexChangedPage = True
         TitleBAR.Text = _ProgramData.PageTitle
         'プログラムの設定
         Program_Page = New ProgramPage(_ProgramData, _Host, Me.WindowType)
@@ -244,10 +249,10 @@ Public Class ModuleProgramCheck
         MenuBAR_View_ControlFunc.Checked = MyOwner.IsRunCtlModeWindow
         MenuBAR_View_ControlBlockWindow.Checked = MyOwner.IsRunCtlBlockWindow
 
-        MenuBAR_View_FileWindow.Checked = MyOwner.Host.VisibleWindow(IYSS_Host.TypeSubWindow.File)
-        MenuBAR_View_PartsWindow.Checked = MyOwner.Host.VisibleWindow(IYSS_Host.TypeSubWindow.Parts)
-        MenuBAR_View_ModuleWindow.Checked = MyOwner.Host.VisibleWindow(IYSS_Host.TypeSubWindow.Module)
-        MenuBAR_View_RegisterWindow.Checked = MyOwner.Host.VisibleWindow(IYSS_Host.TypeSubWindow.Register)
+        MenuBAR_View_FileWindow.Checked = MyOwner.Host.VisibleWindow(IYSS_Host.TypeSubWindow.FileWindow)
+        MenuBAR_View_PartsWindow.Checked = MyOwner.Host.VisibleWindow(IYSS_Host.TypeSubWindow.PartsWindow)
+        MenuBAR_View_ModuleWindow.Checked = MyOwner.Host.VisibleWindow(IYSS_Host.TypeSubWindow.ModuleWindow)
+        MenuBAR_View_RegisterWindow.Checked = MyOwner.Host.VisibleWindow(IYSS_Host.TypeSubWindow.RegisterWindow)
         MenuBAR_View_ToolBar.Checked = MyOwner.Host.ToolBar_Visible
         MenuBAR_View_StatusBar.Checked = MyOwner.Host.StatusBar_Visible
 
@@ -354,7 +359,7 @@ Public Class ModuleProgramCheck
     Private Sub ProgramCheckToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ProgramCheckToolStripMenuItem.Click
         Dim MSG As String
         Dim References As Boolean = True
-        If MyOwner.ModifiedCheck(ITELDATOR.ModiChkType.ProgramCheck, References) Then
+        If MyOwner.ModifiedCheck(ITELDATOR.ModiChkType.PgErrChk, References) Then
             If (References) Then
                 MSG = My.Resources.MSG_PROGRAMCHECK_OK
                 MsgBox(MSG, MsgBoxStyle.Information, Me.Text)
@@ -404,6 +409,35 @@ Public Class ModuleProgramCheck
 
     Private Sub _AddingSheetHandler(ByVal bTabChange As Boolean, ByVal sheetType As ITELDATOR.TypeSheet, ByVal sheetNO As Integer) Handles Program_Page.AddingSheet
         _AddingSheet(bTabChange, sheetType, sheetNO, "")
+    End Sub
+
+    ''' <summary>
+    ''' シートを追加する。bTabChange が False のときは元のシートを選択したままにする。
+    ''' </summary>
+    Private Sub _AddingSheet(ByVal bTabChange As Boolean, ByVal sheetType As YSSAddin.ITELDATOR.TypeSheet, ByVal sheetNO As Integer, ByVal subName As String)
+        Dim prevType As YSSAddin.ITELDATOR.TypeSheet = _ProgramData.SheetType
+        Dim prevNO As Integer = _ProgramData.SheetNO
+
+        _ProgramData.SheetAdd(sheetType, sheetNO)
+        If Not String.IsNullOrEmpty(subName) Then _ProgramData.SheetSubName(sheetType, sheetNO) = subName
+        If Not bTabChange Then _ProgramData.SheetSelect(prevType, prevNO)
+
+        _selectedIndexChangedSheet = False
+        Me.Program_Sheets.SheetTabSet(_ProgramData)
+        Me.Program_Sheets.SelectSheet(_ProgramData.SheetType, _ProgramData.SheetNO)
+        _selectedIndexChangedSheet = True
+
+        If bTabChange Then
+            _selectedIndexChangedPage = False
+            Me.Program_Pages.PageTabSet(_ProgramData.PageCount)
+            Me.Program_Pages.SelectedIndex = _ProgramData.PageSelectedIndex
+            _selectedIndexChangedPage = True
+            Me.Program_Page.ClearParts()
+            Me.Program_Page.ProtAllParts()
+            Me.TitleBAR.Text = _ProgramData.PageTitle
+        Else
+            Me.Program_Pages.Parent = Me.Program_Sheets.SelectedTab
+        End If
     End Sub
 
     ''' <summary>
@@ -462,7 +496,7 @@ Public Class ModuleProgramCheck
     ''' </summary>
     Private Sub Handler_DeleteSheet(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuBAR_Edit_DeleteSheet.Click
         Program_Sheets.SelectedTab.Select()
-        If (_ProgramData.SheetType = TELVOTORAddin.ITELDATOR.TypeSheet.ITELDATOR_TypeSheet_Main) Then
+        If (_ProgramData.SheetType = YSSAddin.ITELDATOR.TypeSheet.TypeMAIN) Then
             MsgBox(My.Resources.MSG_CANT_DELETE_MAIN, MsgBoxStyle.Information, Me.Text)
         Else
             If (_ProgramData.ClipPasteSheetType = _ProgramData.SheetType) And (_ProgramData.ClipPasteSheetNO = _ProgramData.SheetNO) Then
@@ -563,10 +597,10 @@ Public Class ModuleProgramCheck
         If (_ProgramData.PageCount = 1) Then
             Return
         End If
-        If _ProgramData.SheetType = TELVOTORAddin.ITELDATOR.TypeSheet.ITELDATOR_TypeSheet_Sub _
-            Or _ProgramData.SheetType = TELVOTORAddin.ITELDATOR.TypeSheet.ITELDATOR_TypeSheet_SubSub Then
+        If _ProgramData.SheetType = YSSAddin.ITELDATOR.TypeSheet.TypeSUB _
+            Or _ProgramData.SheetType = YSSAddin.ITELDATOR.TypeSheet.TypeSSUB Then
             For Each pi As PartsInfo In _ProgramData.PartsInfoList(True)
-                If pi.PartsType = TELVOTORAddin.ITELDATOR.TypePartsInfo.ITELDATOR_Lead_IN Then
+                If pi.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.TypeSUBOUT Then
                     MsgBox(My.Resources.MSG_CANT_DELETE_SUBOUT_SHEET, MsgBoxStyle.Exclamation, Me.Text)
                     Exit Sub
                 End If
@@ -672,7 +706,7 @@ Public Class ModuleProgramCheck
     ''' Only a Yes result counts as an edit. The dialog is disposed either way.
     ''' </summary>
     Private Sub ToolBAR_OrderChange_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuBAR_Edit_OrderChange.Click
-        If WindowType = TELVOTORAddin.ITELDATOR.ModuleWindowType.Read Then
+        If WindowType = YSSAddin.ITELDATOR.ModuleWindowType.ModuleMonitorWindow Then
             Exit Sub
         End If
         Dim OrderChangeForm As New OrderChange(_ProgramData)
@@ -822,7 +856,7 @@ Public Class ModuleProgramCheck
         Dim SheetType_ As ITELDATOR.TypeSheet
 
         If sender Is MenuBAR_Edit_SUB_SetSubName Then
-            SheetType_ = TELVOTORAddin.ITELDATOR.TypeSheet.ITELDATOR_TypeSheet_Sub
+            SheetType_ = YSSAddin.ITELDATOR.TypeSheet.TypeSUB
             iStart = 1
             iEnd = 200
             If sender Is MenuBAR_Edit_SUB_SetSubName Then
@@ -831,7 +865,7 @@ Public Class ModuleProgramCheck
                 _Mode = SelectSubprogram.TypeMode.SUBModSheetNO
             End If
         ElseIf sender Is MenuBAR_Edit_SSUB_SetSubName Then
-            SheetType_ = TELVOTORAddin.ITELDATOR.TypeSheet.ITELDATOR_TypeSheet_SubSub
+            SheetType_ = YSSAddin.ITELDATOR.TypeSheet.TypeSSUB
             iStart = 201
             iEnd = 256
             If sender Is MenuBAR_Edit_SSUB_SetSubName Then
@@ -897,19 +931,19 @@ Public Class ModuleProgramCheck
     ''' These items use CheckOnClick, so Checked already holds the new state when Click runs.
     ''' </summary>
     Private Sub MenuBAR_View_FileWindow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuBAR_View_FileWindow.Click
-        MyOwner.Host.VisibleWindow(IYSS_Host.TypeSubWindow.File) = MenuBAR_View_FileWindow.Checked
+        MyOwner.Host.VisibleWindow(IYSS_Host.TypeSubWindow.FileWindow) = MenuBAR_View_FileWindow.Checked
     End Sub
 
     Private Sub MenuBAR_View_PartsWindow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuBAR_View_PartsWindow.Click
-        MyOwner.Host.VisibleWindow(IYSS_Host.TypeSubWindow.Parts) = MenuBAR_View_PartsWindow.Checked
+        MyOwner.Host.VisibleWindow(IYSS_Host.TypeSubWindow.PartsWindow) = MenuBAR_View_PartsWindow.Checked
     End Sub
 
     Private Sub MenuBAR_View_ModuleWindow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuBAR_View_ModuleWindow.Click
-        MyOwner.Host.VisibleWindow(IYSS_Host.TypeSubWindow.Module) = MenuBAR_View_ModuleWindow.Checked
+        MyOwner.Host.VisibleWindow(IYSS_Host.TypeSubWindow.ModuleWindow) = MenuBAR_View_ModuleWindow.Checked
     End Sub
 
     Private Sub MenuBAR_View_RegisterWindow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuBAR_View_RegisterWindow.Click
-        MyOwner.Host.VisibleWindow(IYSS_Host.TypeSubWindow.Register) = MenuBAR_View_RegisterWindow.Checked
+        MyOwner.Host.VisibleWindow(IYSS_Host.TypeSubWindow.RegisterWindow) = MenuBAR_View_RegisterWindow.Checked
     End Sub
 
     Private Sub MenuBAR_View_ToolBar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuBAR_View_ToolBar.Click
@@ -925,7 +959,7 @@ Public Class ModuleProgramCheck
     ''' </summary>
     Private Sub MenuBAR_Edit_DropDownOpening(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuBAR_Edit.DropDownOpening
 
-        If WindowType = TELVOTORAddin.ITELDATOR.ModuleWindowType.Read Then
+        If WindowType = YSSAddin.ITELDATOR.ModuleWindowType.ModuleMonitorWindow Then
             Exit Sub
         End If
 
@@ -948,14 +982,14 @@ Public Class ModuleProgramCheck
         End If
 
         ' The CSCPR sheet item is disabled once Lead sheets 1 and 2 both exist.
-        If _ProgramData.SheetExists(TELVOTORAddin.ITELDATOR.TypeSheet.ITELDATOR_TypeSheet_Lead, 1) And _
-            _ProgramData.SheetExists(TELVOTORAddin.ITELDATOR.TypeSheet.ITELDATOR_TypeSheet_Lead, 2) Then
+        If _ProgramData.SheetExists(YSSAddin.ITELDATOR.TypeSheet.TypeCSCPR, 1) And _
+            _ProgramData.SheetExists(YSSAddin.ITELDATOR.TypeSheet.TypeCSCPR, 2) Then
             MenuBAR_Edit_AddSheet_CSCPR.Enabled = False
         Else
             MenuBAR_Edit_AddSheet_CSCPR.Enabled = True
         End If
 
-        If _ProgramData.SheetExists(TELVOTORAddin.ITELDATOR.TypeSheet.ITELDATOR_TypeSheet_SIMPR, 1) Then
+        If _ProgramData.SheetExists(YSSAddin.ITELDATOR.TypeSheet.TypeSIMPR, 1) Then
             MenuBAR_Edit_AddSheet_SIMPR.Enabled = False
         Else
             MenuBAR_Edit_AddSheet_SIMPR.Enabled = True
@@ -967,7 +1001,7 @@ Public Class ModuleProgramCheck
             MenuBAR_Edit_DeletePage.Enabled = True
         End If
 
-        If (_ProgramData.SheetType = TELVOTORAddin.ITELDATOR.TypeSheet.ITELDATOR_TypeSheet_Main) Then
+        If (_ProgramData.SheetType = YSSAddin.ITELDATOR.TypeSheet.TypeMAIN) Then
             MenuBAR_Edit_DeleteSheet.Enabled = False
         Else
             MenuBAR_Edit_DeleteSheet.Enabled = True
@@ -1026,7 +1060,7 @@ Public Class ModuleProgramCheck
     End Sub
 
     Private Sub ShortCutMenu_Page_Opening(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs)
-        If WindowType = TELVOTORAddin.ITELDATOR.ModuleWindowType.Read Then
+        If WindowType = YSSAddin.ITELDATOR.ModuleWindowType.ModuleMonitorWindow Then
             e.Cancel = True
             Exit Sub
         End If
@@ -1079,9 +1113,9 @@ Public Class ModuleProgramCheck
         If SubProgramMatch.Success Then
             Dim bSuccess As Boolean = False
             If SubProgramMatch.Groups("SheetType").Value.Equals("SUB") Then
-                bSuccess = Program_Sheets.SelectSheet(TELVOTORAddin.ITELDATOR.TypeSheet.ITELDATOR_TypeSheet_Sub, CInt(SubProgramMatch.Groups("SheetNO").Value))
+                bSuccess = Program_Sheets.SelectSheet(YSSAddin.ITELDATOR.TypeSheet.TypeSUB, CInt(SubProgramMatch.Groups("SheetNO").Value))
             Else
-                bSuccess = Program_Sheets.SelectSheet(TELVOTORAddin.ITELDATOR.TypeSheet.ITELDATOR_TypeSheet_SubSub, CInt(SubProgramMatch.Groups("SheetNO").Value))
+                bSuccess = Program_Sheets.SelectSheet(YSSAddin.ITELDATOR.TypeSheet.TypeSSUB, CInt(SubProgramMatch.Groups("SheetNO").Value))
             End If
             If bSuccess Then
                 Program_Pages.SelectedIndex = 0
@@ -1131,14 +1165,14 @@ Public Class ModuleProgramCheck
     ''' Active windows leave the cursor unchanged.
     ''' </summary>
     Private Sub StatusBar_Cycle_MouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        If Me.WindowType = TELVOTORAddin.ITELDATOR.ModuleWindowType.Active Then
+        If Me.WindowType = YSSAddin.ITELDATOR.ModuleWindowType.ProgramSettingWindow Then
             Exit Sub
         End If
         Me.Cursor = Cursors.Hand
     End Sub
 
     Private Sub StatusBar_Cycle_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        If Me.WindowType = TELVOTORAddin.ITELDATOR.ModuleWindowType.Active Then
+        If Me.WindowType = YSSAddin.ITELDATOR.ModuleWindowType.ProgramSettingWindow Then
             Exit Sub
         End If
         Me.Cursor = Cursors.Default
@@ -1149,8 +1183,8 @@ Public Class ModuleProgramCheck
     ''' them. Example: sheets of 2 and 3 pages give five entries, and the first page of the second
     ''' sheet is entry 2. An entry stays Nothing when its page has no part that qualifies.
     ''' </summary>
-    Private Function getRegKeyNames(ByVal ModuleKeyName As Hashtable, ByVal SheetInfos() As TELVOTORAddin.ITELDATOR.SheetInfo, _
-                                    ByVal PartsInfos() As TELVOTORAddin.ITELDATOR.PartsInfo) As System.Collections.Specialized.NameValueCollection()
+    Private Function getRegKeyNames(ByVal ModuleKeyName As Hashtable, ByVal SheetInfos() As YSSAddin.ITELDATOR.SheetInfo, _
+                                    ByVal PartsInfos() As YSSAddin.ITELDATOR.PartsInfo) As System.Collections.Specialized.NameValueCollection()
         Dim Index As Integer
         Dim Ret() As System.Collections.Specialized.NameValueCollection = Nothing
 
@@ -1168,9 +1202,9 @@ Public Class ModuleProgramCheck
                         ElseIf i2 <> .PageIndex Then
                             Continue For
                         ' BW, CH and BA leads and SARG keys add no register keys.
-                        ElseIf .PartsType = TELVOTORAddin.ITELDATOR.TypePartsInfo.ITELDATOR_Lead_BW Or _
-                            .PartsType = TELVOTORAddin.ITELDATOR.TypePartsInfo.ITELDATOR_Lead_CH Or _
-                            .PartsType = TELVOTORAddin.ITELDATOR.TypePartsInfo.ITELDATOR_Lead_BA Then
+                        ElseIf .PartsType = YSSAddin.ITELDATOR.TypePartsInfo.TypeComment Or _
+                            .PartsType = YSSAddin.ITELDATOR.TypePartsInfo.TypePagePrev Or _
+                            .PartsType = YSSAddin.ITELDATOR.TypePartsInfo.TypePageNext Then
                             Continue For
                         ElseIf IsSARG(.KeyName) Then
                             Continue For
@@ -1191,7 +1225,7 @@ Public Class ModuleProgramCheck
                             If Not IsNothing(.PartsIDIn) Then
                                 For i4 As Integer = 0 To .PartsIDIn.Length - 1
                                     If IsNothing(.PartsIDIn(i4)) Then Continue For
-                                    Dim _PartsInfo As TELVOTORAddin.ITELDATOR.PartsInfo = GetPartsInfo(PartsInfos, .PartsIDIn(i4))
+                                    Dim _PartsInfo As YSSAddin.ITELDATOR.PartsInfo = GetPartsInfo(PartsInfos, .PartsIDIn(i4))
                                     If IsNothing(_PartsInfo) Then Continue For
                                     If _PartsInfo.KeyName = "" Then Continue For
                                     If IsSARG(_PartsInfo.KeyName) Then Continue For
@@ -1201,7 +1235,7 @@ Public Class ModuleProgramCheck
                             If Not IsNothing(.PartsIDPara) Then
                                 For i4 As Integer = 0 To .PartsIDPara.Length - 1
                                     If IsNothing(.PartsIDPara(i4)) Then Continue For
-                                    Dim _PartsInfo As TELVOTORAddin.ITELDATOR.PartsInfo = GetPartsInfo(PartsInfos, .PartsIDPara(i4))
+                                    Dim _PartsInfo As YSSAddin.ITELDATOR.PartsInfo = GetPartsInfo(PartsInfos, .PartsIDPara(i4))
                                     If IsNothing(_PartsInfo) Then Continue For
                                     If _PartsInfo.KeyName = "" Then Continue For
                                     If IsSARG(_PartsInfo.KeyName) Then Continue For
@@ -1239,8 +1273,8 @@ Public Class ModuleProgramCheck
     ''' Module interface parts are listed under the name stored for their part ID in ModuleKeyName.
     ''' All other parts use their own key name.
     ''' </summary>
-    Private Function GetKeyName(ByVal KeyName As String, ByVal PartsType As TELVOTORAddin.ITELDATOR.TypePartsInfo, ByVal PartsID As Integer, ByVal ModuleKeyName As Hashtable) As String
-        If PartsType = TELVOTORAddin.ITELDATOR.TypePartsInfo.ITELDATOR_Module_Interface_Module Then
+    Private Function GetKeyName(ByVal KeyName As String, ByVal PartsType As YSSAddin.ITELDATOR.TypePartsInfo, ByVal PartsID As Integer, ByVal ModuleKeyName As Hashtable) As String
+        If PartsType = YSSAddin.ITELDATOR.TypePartsInfo.TypeModule Then
             Dim Ret As String = CStr(ModuleKeyName(PartsID))
             Return Ret
         Else
@@ -1411,7 +1445,7 @@ Public Class ModuleProgramCheck
     ''' Types 0 to 5 are already point counts and pass through unchanged. Other types are looked up
     ''' in DP_List, and the result is 0 when none matches.
     ''' </summary>
-    Private Function GetDPPlace(ByVal DPType As TELVOTORAddin.IYSS_Host.TE_PARA_DP) As Integer
+    Private Function GetDPPlace(ByVal DPType As YSSAddin.IYSS_Host.TE_PARA_DP) As Integer
         Select Case DPType
             Case 0, 1, 2, 3, 4, 5
                 Return DPType
@@ -1432,7 +1466,7 @@ Public Class ModuleProgramCheck
     ''' leaving RetData unchanged, when the scaled value does not fit in an Integer. CDbl throws for
     ''' text that is not a number.
     ''' </summary>
-    Private Function DataFormatInt(ByVal DPType As TELVOTORAddin.IYSS_Host.TE_PARA_DP, ByVal FData As String, ByRef RetData As Integer) As Boolean
+    Private Function DataFormatInt(ByVal DPType As YSSAddin.IYSS_Host.TE_PARA_DP, ByVal FData As String, ByRef RetData As Integer) As Boolean
         Dim ModuleDP As Integer = -1
         For i As Integer = 0 To UBound(DP_List)
             If DP_List(i).DPType = DPType Then
@@ -1446,43 +1480,43 @@ Public Class ModuleProgramCheck
         Select Case ModuleDP
             Case -1
                 Select Case DPType
-                    Case TELVOTORAddin.IYSS_Host.TE_PARA_DP.DP_0
+                    Case YSSAddin.IYSS_Host.TE_PARA_DP.dp_0
                         If Integer.TryParse(CDbl(FData).ToString("F0"), TmpData) = True Then
                             RetData = TmpData
                         Else
                             Return False
                         End If
 
-                    Case TELVOTORAddin.IYSS_Host.TE_PARA_DP.DP_1
+                    Case YSSAddin.IYSS_Host.TE_PARA_DP.dp_1
                         If Integer.TryParse((CDbl(FData) * 10).ToString("F0"), TmpData) = True Then
                             RetData = TmpData
                         Else
                             Return False
                         End If
 
-                    Case TELVOTORAddin.IYSS_Host.TE_PARA_DP.DP_2
-                        If Integer.TryParse((CDbl(FData) * 20).ToString("F0"), TmpData) = True Then
+                    Case YSSAddin.IYSS_Host.TE_PARA_DP.dp_2
+                        If Integer.TryParse((CDbl(FData) * 100).ToString("F0"), TmpData) = True Then
                             RetData = TmpData
                         Else
                             Return False
                         End If
 
-                    Case TELVOTORAddin.IYSS_Host.TE_PARA_DP.DP_3
-                        If Integer.TryParse((CDbl(FData) * 30).ToString("F0"), TmpData) = True Then
+                    Case YSSAddin.IYSS_Host.TE_PARA_DP.dp_3
+                        If Integer.TryParse((CDbl(FData) * 1000).ToString("F0"), TmpData) = True Then
                             RetData = TmpData
                         Else
                             Return False
                         End If
 
-                    Case TELVOTORAddin.IYSS_Host.TE_PARA_DP.DP_4
-                        If Integer.TryParse((CDbl(FData) * 40).ToString("F0"), TmpData) = True Then
+                    Case YSSAddin.IYSS_Host.TE_PARA_DP.dp_4
+                        If Integer.TryParse((CDbl(FData) * 10000).ToString("F0"), TmpData) = True Then
                             RetData = TmpData
                         Else
                             Return False
                         End If
 
                     Case Else
-                        If Integer.TryParse((CDbl(FData) * 50).ToString("F0"), TmpData) = True Then
+                        If Integer.TryParse((CDbl(FData) * 100000).ToString("F0"), TmpData) = True Then
                             RetData = TmpData
                         Else
                             Return False
@@ -1614,42 +1648,42 @@ Public Class ModuleProgramCheck
         End Set
     End Property
 
-    Public Property WindowType() As TELVOTORAddin.ITELDATOR.ModuleWindowType
+    Public Property WindowType() As YSSAddin.ITELDATOR.ModuleWindowType
         Get
             Return _WindowType
         End Get
-        Set(ByVal value As TELVOTORAddin.ITELDATOR.ModuleWindowType)
+        Set(ByVal value As YSSAddin.ITELDATOR.ModuleWindowType)
             _WindowType = value
         End Set
     End Property
 
-    Public Property SheetInfos() As TELVOTORAddin.ITELDATOR.SheetInfo()
+    Public Property SheetInfos() As YSSAddin.ITELDATOR.SheetInfo()
         Get
             If (_ProgramData Is Nothing) Then Return Nothing
             Return _ProgramData.SheetInfos
         End Get
-        Set(ByVal value As TELVOTORAddin.ITELDATOR.SheetInfo())
+        Set(ByVal value As YSSAddin.ITELDATOR.SheetInfo())
             If (_ProgramData Is Nothing) Then Exit Property
             _ProgramData.SheetInfos = value
         End Set
     End Property
 
-    Public Property PartsInfos() As TELVOTORAddin.ITELDATOR.PartsInfo()
+    Public Property PartsInfos() As YSSAddin.ITELDATOR.PartsInfo()
         Get
             If (_ProgramData Is Nothing) Then Return Nothing
             Return _ProgramData.PartsInfos
         End Get
-        Set(ByVal value As TELVOTORAddin.ITELDATOR.PartsInfo())
+        Set(ByVal value As YSSAddin.ITELDATOR.PartsInfo())
             If (_ProgramData Is Nothing) Then Exit Property
             _ProgramData.PartsInfos = value
         End Set
     End Property
 
-    Public Property CommSet() As TELVOTORAddin.IYSS_Host.uCommSet
+    Public Property CommSet() As YSSAddin.IYSS_Host.uCommSet
         Get
             Return _Commset
         End Get
-        Set(ByVal value As TELVOTORAddin.IYSS_Host.uCommSet)
+        Set(ByVal value As YSSAddin.IYSS_Host.uCommSet)
             _Commset = value
         End Set
     End Property
@@ -1675,7 +1709,7 @@ Public Class ModuleProgramCheck
             ' Module parts show ports 0 to 7, CON and IN leads show port 0, and OUT leads show
             ' ports 0 and 1. Other types keep -1 and skip the port loop.
             Dim intPortMax As Integer = -1
-            If (PartsInfo.PartsType = ITELDATOR.TypePartsInfo.ITELDATOR_Lead_ADP) Then
+            If (PartsInfo.PartsType = ITELDATOR.TypePartsInfo.TypeInput) Then
                 For Each str As MonitorValue In aValue
                     If (String.Equals(str.KeyName, PartsInfo.DRegisterInfo.KeyName)) Then
                         cCtls = Program_Page.Page_Panel1.Controls.Find(PartsInfo.Name, False)
@@ -1691,27 +1725,27 @@ Public Class ModuleProgramCheck
                         Exit For
                     End If
                 Next
-            ElseIf (PartsInfo.PartsType = ITELDATOR.TypePartsInfo.ITELDATOR_Module_Interface_Module) Then
+            ElseIf (PartsInfo.PartsType = ITELDATOR.TypePartsInfo.TypeModule) Then
                 For Each str As MonitorValue In aValue
                     If (str.PartsID = PartsInfo.PartsID) Then
                         cCtls = Program_Page.Page_Panel1.Controls.Find(PartsInfo.Name, False)
                         If (0 < cCtls.Length) Then
                             Dim cYMOD As YSModule.YSModule = CType(cCtls(0), YSModule.YSModule)
-                            cYMOD.IOValue(YSModule.YSModule.ModuleIO.ITELDATOR_Output_Status) = str.MValue
+                            cYMOD.IOValue(YSModule.YSModule.ModuleIO.Output) = str.MValue
                         End If
                         cCtls = Program_Page.Page_Panel2.Controls.Find(PartsInfo.Name, False)
                         If (0 < cCtls.Length) Then
                             Dim cYMOD As YSModule.YSModule = CType(cCtls(0), YSModule.YSModule)
-                            cYMOD.IOValue(YSModule.YSModule.ModuleIO.ITELDATOR_Output_Status) = str.MValue
+                            cYMOD.IOValue(YSModule.YSModule.ModuleIO.Output) = str.MValue
                         End If
                         Exit For
                     End If
                 Next
                 intPortMax = 7
-            ElseIf (PartsInfo.PartsType = ITELDATOR.TypePartsInfo.ITELDATOR_Lead_CON) _
-            Or (PartsInfo.PartsType = ITELDATOR.TypePartsInfo.ITELDATOR_Lead_IN) Then
+            ElseIf (PartsInfo.PartsType = ITELDATOR.TypePartsInfo.TypeOutput) _
+            Or (PartsInfo.PartsType = ITELDATOR.TypePartsInfo.TypeSUBOUT) Then
                 intPortMax = 0
-            ElseIf (PartsInfo.PartsType = ITELDATOR.TypePartsInfo.ITELDATOR_Lead_OUT) Then
+            ElseIf (PartsInfo.PartsType = ITELDATOR.TypePartsInfo.TypeOutputEN) Then
                 intPortMax = 1
             End If
 
@@ -1722,7 +1756,7 @@ Public Class ModuleProgramCheck
                 Dim piIN As PartsInfo = PartsInfo.PartsInfoIn(k)
 
                 If (piIN IsNot Nothing) Then
-                    If (piIN.PartsType = ITELDATOR.TypePartsInfo.ITELDATOR_Lead_ADP) Then
+                    If (piIN.PartsType = ITELDATOR.TypePartsInfo.TypeInput) Then
                         For Each val As TELDATOR.MonitorValue In aValue
                             If (String.Equals(val.KeyName, piIN.DRegisterInfo.KeyName)) Then
                                 str = val.MValue
@@ -1741,7 +1775,7 @@ Public Class ModuleProgramCheck
 
                 cCtls = Program_Page.Page_Panel1.Controls.Find(PartsInfo.Name, False)
                 If (0 < cCtls.Length) Then
-                    If PartsInfo.PartsType = ITELDATOR.TypePartsInfo.ITELDATOR_Module_Interface_Module Then
+                    If PartsInfo.PartsType = ITELDATOR.TypePartsInfo.TypeModule Then
                         Dim cYMOD As YSModule.YSModule = CType(cCtls(0), YSModule.YSModule)
                         cYMOD.IOValue(CType(k, YSModule.YSModule.ModuleIO)) = str
                     Else
@@ -1752,7 +1786,7 @@ Public Class ModuleProgramCheck
 
                 cCtls = Program_Page.Page_Panel2.Controls.Find(PartsInfo.Name, False)
                 If (0 < cCtls.Length) Then
-                    If PartsInfo.PartsType = ITELDATOR.TypePartsInfo.ITELDATOR_Module_Interface_Module Then
+                    If PartsInfo.PartsType = ITELDATOR.TypePartsInfo.TypeModule Then
                         Dim cYMOD As YSModule.YSModule = CType(cCtls(0), YSModule.YSModule)
                         cYMOD.IOValue(CType(k, YSModule.YSModule.ModuleIO)) = str
                     Else

@@ -50,12 +50,12 @@ Public Class OrderChange
         For Each info As PartsInfo In arrayPartsInfo
             ' Only module and register parts are listed; all other part types are skipped and keep
             ' their Order.
-            If info.PartsType = ITELDATOR.TypePartsInfo.Module Or
-               info.PartsType = ITELDATOR.TypePartsInfo.NsModule Or
-               info.PartsType = ITELDATOR.TypePartsInfo.VsModule Then
+            If info.PartsType = ITELDATOR.TypePartsInfo.TypeModule Or
+               info.PartsType = ITELDATOR.TypePartsInfo.TypeOutput Or
+               info.PartsType = ITELDATOR.TypePartsInfo.TypeOutputEN Then
                 Dim lvItem As ListViewItem = New ListViewItem(info.Order.ToString())
                 lvItem.Tag = info
-                If info.PartsType = ITELDATOR.TypePartsInfo.Module Then
+                If info.PartsType = ITELDATOR.TypePartsInfo.TypeModule Then
                     lvItem.SubItems.Add(info.ModuleInfo.sModuleMark)
                 Else
                     lvItem.SubItems.Add(info.DRegisterInfo.sDRegMark)
@@ -156,7 +156,7 @@ Public Class OrderChange
             For Each item As ListViewItem In PartsOrderList.Items
                 Dim info As PartsInfo = item.Tag
                 info.Order = item.Index + 1
-                If info.PartsType = ITELDATOR.TypePartsInfo.Module Then
+                If info.PartsType = ITELDATOR.TypePartsInfo.TypeModule Then
                     info.DRegisterInfo = _ProgramData.ModuleDRegisterInfo(info)
                 End If
                 item.Text = info.Order.ToString()

@@ -3,7 +3,7 @@ Public Class PartsCommentForm
     ' 定数
     '==================================================
     ''' <summary>設定を記載したXMLファイルのファイル名</summary>
-    Private XMLFileName As String = "TELVOTORSetting.xml"
+    Private XMLFileName As String = "YSSSetting.xml"
     ''' <summary>最大コメント文字数のノード名</summary>
     Private XMLNode As String = "PartsMaxComment"
 

@@ -446,20 +446,20 @@ Public Class PartsFileWindow
                 br.Close()
                 ' An unlisted kind leaves typestr empty, which never matches, so the type message
                 ' is shown.
-                Select Case PartsStruct.PartsKind()
+                Select Case PartsStruct.PartsKind
                     Case YSSAddin.IYSS_Host.PartsKind.Page
                         typestr = "PPG"
                     Case YSSAddin.IYSS_Host.PartsKind.Program
                         typestr = "PPR"
-                    Case YSSAddin.IYSS_Host.PartsKind.CheckSheet1
+                    Case YSSAddin.IYSS_Host.PartsKind.SheetCSCPR1
                         typestr = "1SC"
-                    Case YSSAddin.IYSS_Host.PartsKind.CheckSheet2
+                    Case YSSAddin.IYSS_Host.PartsKind.SheetCSCPR2
                         typestr = "2SC"
-                    Case YSSAddin.IYSS_Host.PartsKind.SimplePrintSheet
+                    Case YSSAddin.IYSS_Host.PartsKind.SheetSIMPR
                         typestr = "SSI"
-                    Case YSSAddin.IYSS_Host.PartsKind.SubSheet
+                    Case YSSAddin.IYSS_Host.PartsKind.SheetSSub
                         typestr = "SSS"
-                    Case YSSAddin.IYSS_Host.PartsKind.UserSubSheet
+                    Case YSSAddin.IYSS_Host.PartsKind.SheetSub
                         typestr = "SSU"
                 End Select
 

@@ -72,14 +72,14 @@ Imports YSSAddin
         Get
             Dim temp As Integer = 0
             Select Case SheetType
-                Case ITELDATOR.TypeSheet.DE
+                Case ITELDATOR.TypeSheet.TypeMAIN
                     temp = temp + 65536
                 ' FB and MW_FB share the same code.
-                Case ITELDATOR.TypeSheet.FB, ITELDATOR.TypeSheet.MW_FB
+                Case ITELDATOR.TypeSheet.TypeSUB, ITELDATOR.TypeSheet.TypeSSUB
                     temp = temp + 131072
-                Case ITELDATOR.TypeSheet.MW_TOP
+                Case ITELDATOR.TypeSheet.TypeCSCPR
                     temp = temp + 196608
-                Case ITELDATOR.TypeSheet.IB
+                Case ITELDATOR.TypeSheet.TypeSIMPR
                     temp = temp + 262144
                 Case Else
                     Return temp

@@ -64,13 +64,13 @@ Public Class ProgramData
     Default Public ReadOnly Property GetSheetMaxNo(ByVal SheetType As ITELDATOR.TypeSheet) As Integer
         Get
             Dim iMaxNo As Integer
-            If SheetType = ITELDATOR.TypeSheet.[Sub] Then
+            If SheetType = ITELDATOR.TypeSheet.TypeSUB Then
                 iMaxNo = SheetSub_MaxNum
-            ElseIf SheetType = ITELDATOR.TypeSheet.SSub Then
+            ElseIf SheetType = ITELDATOR.TypeSheet.TypeSSUB Then
                 iMaxNo = SheetSSub_MaxNum
-            ElseIf SheetType = ITELDATOR.TypeSheet.CSCPR Then
+            ElseIf SheetType = ITELDATOR.TypeSheet.TypeCSCPR Then
                 iMaxNo = SheetCSCPR_MaxNum
-            ElseIf SheetType = ITELDATOR.TypeSheet.SIMPR Then
+            ElseIf SheetType = ITELDATOR.TypeSheet.TypeSIMPR Then
                 iMaxNo = SheetSIMPR_MaxNum
             End If
             Return iMaxNo
@@ -84,15 +84,15 @@ Public Class ProgramData
     Private WriteOnly Property PartsSheetDel(ByVal sheetType As ITELDATOR.TypeSheet, ByVal sheetNo As Integer) As SheetInfo
         Set(ByVal value As SheetInfo)
             Select Case sheetType
-                Case ITELDATOR.TypeSheet.Main
+                Case ITELDATOR.TypeSheet.TypeMAIN
                     _objSheetMain = value
-                Case ITELDATOR.TypeSheet.[Sub]
+                Case ITELDATOR.TypeSheet.TypeSUB
                     _objSheetSub(sheetNo) = value
-                Case ITELDATOR.TypeSheet.SSub
+                Case ITELDATOR.TypeSheet.TypeSSUB
                     _objSheetSub(sheetNo) = value
-                Case ITELDATOR.TypeSheet.CSCPR
+                Case ITELDATOR.TypeSheet.TypeCSCPR
                     _objSheetCSCPR(sheetNo) = value
-                Case ITELDATOR.TypeSheet.SIMPR
+                Case ITELDATOR.TypeSheet.TypeSIMPR
                     _objSheetSIMPR(sheetNo) = value
             End Select
         End Set
@@ -117,7 +117,7 @@ Public Class ProgramData
         Dim J As Integer
         Dim K As Integer
 
-        If PartsKind = IYSS_Host.PartsKind.SubSheet Or PartsKind = IYSS_Host.PartsKind.SSubSheet Or PartsKind = IYSS_Host.PartsKind.SIMPRSheet Then
+        If PartsKind = IYSS_Host.PartsKind.SheetSub Or PartsKind = IYSS_Host.PartsKind.SheetSSub Or PartsKind = IYSS_Host.PartsKind.SheetSIMPR Then
             objWorkArray = New PartsInfo(_PartsInfoList.Count - 1) {}
             _PartsInfoList.CopyTo(objWorkArray, 0)
             For Each objPartsInfo As PartsInfo In objWorkArray
@@ -130,37 +130,37 @@ Public Class ProgramData
                             ' matches SSub sheet 201. One entry is appended per matching sheet.
                             ' Because the test is a suffix test, "SUB@12" matches Sub sheets 2 and
                             ' 12 and appends two entries.
-                            If Pdata.SheetInfos(I).SheetType = ITELDATOR.TypeSheet.SSub And Pdata.SheetInfos(I).SheetNo.ToString().Equals(Right(objPartsInfo.ModuleInfo.sModuleMark, Pdata.SheetInfos(I).SheetNo.ToString().Length)) Then
+                            If Pdata.SheetInfos(I).SheetType = ITELDATOR.TypeSheet.TypeSSUB And Pdata.SheetInfos(I).SheetNo.ToString().Equals(Right(objPartsInfo.ModuleInfo.sModuleMark, Pdata.SheetInfos(I).SheetNo.ToString().Length)) Then
                                 ReDim Preserve SaveSheetInfo(SaveSheetInfo.Length)
                                 ' The stored number is read from the mark, not from the matched
                                 ' sheet. IndexOf is 0-based and Mid is 1-based, so +2 starts just
                                 ' after "@": "SSUB@201" gives IndexOf 4, Mid from 6, "201".
                                 SaveSheetInfo(SaveSheetInfo.Length - 1).SheetNo = CInt(Mid(objPartsInfo.ModuleInfo.sModuleMark, objPartsInfo.ModuleInfo.sModuleMark.IndexOf("@") + 2))
-                                SaveSheetInfo(SaveSheetInfo.Length - 1).SheetType = ITELDATOR.TypeSheet.SSub
+                                SaveSheetInfo(SaveSheetInfo.Length - 1).SheetType = ITELDATOR.TypeSheet.TypeSSUB
                             End If
                         Next
                     End If
                 End If
             Next
-        ElseIf PartsKind = IYSS_Host.PartsKind.MainSheet Then
+        ElseIf PartsKind = IYSS_Host.PartsKind.Program Then
             ' The Main branch reads the exported PartsInfos, where a module's KeyName is its
             ' module mark.
             For I = 0 To Pdata.PartsInfos.Length - 1
-                If Pdata.PartsInfos(I).SheetType = ITELDATOR.TypeSheet.Main Then
+                If Pdata.PartsInfos(I).SheetType = ITELDATOR.TypeSheet.TypeMAIN Then
                     If Left(Pdata.PartsInfos(I).KeyName, 4).Equals("SSUB", StringComparison.CurrentCultureIgnoreCase) Or Left(Pdata.PartsInfos(I).KeyName, 6).Equals("IFSSUB", StringComparison.CurrentCultureIgnoreCase) Or Left(Pdata.PartsInfos(I).KeyName, 6).Equals("GTSSUB", StringComparison.CurrentCultureIgnoreCase) Then
                         For J = 0 To Pdata.SheetInfos.Length - 1
-                            If Pdata.SheetInfos(J).SheetType = ITELDATOR.TypeSheet.SSub And Pdata.SheetInfos(J).SheetNo.ToString().Equals(Right(Pdata.PartsInfos(I).KeyName, Pdata.SheetInfos(J).SheetNo.ToString().Length)) Then
+                            If Pdata.SheetInfos(J).SheetType = ITELDATOR.TypeSheet.TypeSSUB And Pdata.SheetInfos(J).SheetNo.ToString().Equals(Right(Pdata.PartsInfos(I).KeyName, Pdata.SheetInfos(J).SheetNo.ToString().Length)) Then
                                 ReDim Preserve SaveSheetInfo(SaveSheetInfo.Length)
                                 SaveSheetInfo(SaveSheetInfo.Length - 1).SheetNo = CInt(Mid(Pdata.PartsInfos(I).KeyName, Pdata.PartsInfos(I).KeyName.IndexOf("@") + 2))
-                                SaveSheetInfo(SaveSheetInfo.Length - 1).SheetType = ITELDATOR.TypeSheet.SSub
+                                SaveSheetInfo(SaveSheetInfo.Length - 1).SheetType = ITELDATOR.TypeSheet.TypeSSUB
                             End If
                         Next
                     ElseIf Left(Pdata.PartsInfos(I).KeyName, 3).Equals("SUB", StringComparison.CurrentCultureIgnoreCase) Or Left(Pdata.PartsInfos(I).KeyName, 5).Equals("IFSUB", StringComparison.CurrentCultureIgnoreCase) Or Left(Pdata.PartsInfos(I).KeyName, 5).Equals("GTSUB", StringComparison.CurrentCultureIgnoreCase) Then
                         For K = 0 To Pdata.SheetInfos.Length - 1
-                            If Pdata.SheetInfos(K).SheetType = ITELDATOR.TypeSheet.[Sub] And Pdata.SheetInfos(K).SheetNo.ToString().Equals(Right(Pdata.PartsInfos(I).KeyName, Pdata.SheetInfos(K).SheetNo.ToString().Length)) Then
+                            If Pdata.SheetInfos(K).SheetType = ITELDATOR.TypeSheet.TypeSUB And Pdata.SheetInfos(K).SheetNo.ToString().Equals(Right(Pdata.PartsInfos(I).KeyName, Pdata.SheetInfos(K).SheetNo.ToString().Length)) Then
                                 ReDim Preserve SaveSheetInfo(SaveSheetInfo.Length)
                                 SaveSheetInfo(SaveSheetInfo.Length - 1).SheetNo = CInt(Mid(Pdata.PartsInfos(I).KeyName, Pdata.PartsInfos(I).KeyName.IndexOf("@") + 2))
-                                SaveSheetInfo(SaveSheetInfo.Length - 1).SheetType = ITELDATOR.TypeSheet.[Sub]
+                                SaveSheetInfo(SaveSheetInfo.Length - 1).SheetType = ITELDATOR.TypeSheet.TypeSUB
                             End If
                         Next
                     End If
@@ -218,7 +218,7 @@ Public Class ProgramData
         Me._PartsInfoList.CopyTo(MAINPartsInfo, 0)
 
         For Each objPartsInfo As PartsInfo In MAINPartsInfo
-            If objPartsInfo.SheetType = ITELDATOR.TypeSheet.Main Then
+            If objPartsInfo.SheetType = ITELDATOR.TypeSheet.TypeMAIN Then
 
             End If
         Next
@@ -302,17 +302,17 @@ Public Class ProgramData
     ''' <summary>制御モジュールかどうかを調べる</summary>
     Public Shared Function CheckControlBlock(ByVal sModuleMark As String) As IYSS_Host.ControlFunction
         ' Exact, case-sensitive comparison. Any other mark, including "bsc1", returns
-        ' ControlFunction.None.
+        ' ControlFunction.NoUseControl.
         If String.Equals(sModuleMark, "BSC1") Then
-            Return IYSS_Host.ControlFunction.BSC1
+            Return IYSS_Host.ControlFunction.SingleLoopControl
         ElseIf String.Equals(sModuleMark, "BSC2") Then
-            Return IYSS_Host.ControlFunction.BSC2
+            Return IYSS_Host.ControlFunction.TwoLoopControl
         ElseIf String.Equals(sModuleMark, "CSC") Then
-            Return IYSS_Host.ControlFunction.CSC
+            Return IYSS_Host.ControlFunction.CascadeControl
         ElseIf String.Equals(sModuleMark, "SSC") Then
-            Return IYSS_Host.ControlFunction.SSC
+            Return IYSS_Host.ControlFunction.SelectorControl
         Else
-            Return IYSS_Host.ControlFunction.None
+            Return IYSS_Host.ControlFunction.NoUseControl
         End If
     End Function
 
@@ -325,7 +325,7 @@ Public Class ProgramData
         _PartsInfoList = New Collection(Of PartsInfo)
         _Host = host
         If Not MainFlg Then
-            SheetAdd(ITELDATOR.TypeSheet.Main, 1)
+            SheetAdd(ITELDATOR.TypeSheet.TypeMAIN, 1)
         End If
     End Sub
 
@@ -365,18 +365,18 @@ Public Class ProgramData
     Public Property SheetInfos() As ITELDATOR.SheetInfo()
         Get
             Dim arySheetInfos() As ITELDATOR.SheetInfo = Nothing
-            _SheetInfosGet(_Sheet(ITELDATOR.TypeSheet.Main, 1), arySheetInfos)
+            _SheetInfosGet(_Sheet(ITELDATOR.TypeSheet.TypeMAIN, 1), arySheetInfos)
             For iSheetNo As Integer = SheetSub_MinNum To SheetSub_MaxNum
-                _SheetInfosGet(_Sheet(ITELDATOR.TypeSheet.[Sub], iSheetNo), arySheetInfos)
+                _SheetInfosGet(_Sheet(ITELDATOR.TypeSheet.TypeSUB, iSheetNo), arySheetInfos)
             Next
             For iSheetNo As Integer = SheetSSub_MinNum To SheetSSub_MaxNum
-                _SheetInfosGet(_Sheet(ITELDATOR.TypeSheet.SSub, iSheetNo), arySheetInfos)
+                _SheetInfosGet(_Sheet(ITELDATOR.TypeSheet.TypeSSUB, iSheetNo), arySheetInfos)
             Next
             For iSheetNo As Integer = SheetCSCPR_MinNum To SheetCSCPR_MaxNum
-                _SheetInfosGet(_Sheet(ITELDATOR.TypeSheet.CSCPR, iSheetNo), arySheetInfos)
+                _SheetInfosGet(_Sheet(ITELDATOR.TypeSheet.TypeCSCPR, iSheetNo), arySheetInfos)
             Next
             For iSheetNo As Integer = SheetSIMPR_MinNum To SheetSIMPR_MaxNum
-                _SheetInfosGet(_Sheet(ITELDATOR.TypeSheet.SIMPR, iSheetNo), arySheetInfos)
+                _SheetInfosGet(_Sheet(ITELDATOR.TypeSheet.TypeSIMPR, iSheetNo), arySheetInfos)
             Next
             Return arySheetInfos
         End Get
@@ -385,16 +385,16 @@ Public Class ProgramData
             ' replaced only when value contains a Main entry. Rebuilt sheets start with
             ' PageSelectedIndex 0 and Order 0.
             For iSheetNo As Integer = SheetSub_MinNum To SheetSub_MaxNum
-                _Sheet(ITELDATOR.TypeSheet.[Sub], iSheetNo) = Nothing
+                _Sheet(ITELDATOR.TypeSheet.TypeSUB, iSheetNo) = Nothing
             Next
             For iSheetNo As Integer = SheetSSub_MinNum To SheetSSub_MaxNum
-                _Sheet(ITELDATOR.TypeSheet.SSub, iSheetNo) = Nothing
+                _Sheet(ITELDATOR.TypeSheet.TypeSSUB, iSheetNo) = Nothing
             Next
             For iSheetNo As Integer = SheetCSCPR_MinNum To SheetCSCPR_MaxNum
-                _Sheet(ITELDATOR.TypeSheet.CSCPR, iSheetNo) = Nothing
+                _Sheet(ITELDATOR.TypeSheet.TypeCSCPR, iSheetNo) = Nothing
             Next
             For iSheetNo As Integer = SheetSIMPR_MinNum To SheetSIMPR_MaxNum
-                _Sheet(ITELDATOR.TypeSheet.SIMPR, iSheetNo) = Nothing
+                _Sheet(ITELDATOR.TypeSheet.TypeSIMPR, iSheetNo) = Nothing
             Next
 
             Dim objSheetInfo As SheetInfo
@@ -434,9 +434,9 @@ Public Class ProgramData
         mngPartsInfo.BackColorARGB = objPartsInfo.BackColor.ToArgb()
         mngPartsInfo.Data = objPartsInfo.Comment
         Select Case objPartsInfo.PartsType
-            Case ITELDATOR.TypePartsInfo.[Module]
+            Case ITELDATOR.TypePartsInfo.TypeModule
                 mngPartsInfo.KeyName = objPartsInfo.ModuleInfo.sModuleMark
-            Case ITELDATOR.TypePartsInfo.Input, ITELDATOR.TypePartsInfo.Output, ITELDATOR.TypePartsInfo.OutputParam
+            Case ITELDATOR.TypePartsInfo.TypeInput, ITELDATOR.TypePartsInfo.TypeOutput, ITELDATOR.TypePartsInfo.TypeOutputEN
                 mngPartsInfo.KeyName = objPartsInfo.DRegisterInfo.KeyName
         End Select
         mngPartsInfo.Location = objPartsInfo.Location
@@ -467,9 +467,9 @@ Public Class ProgramData
         objPartsInfo.BackColor = Color.FromArgb(mngPartsInfo.BackColorARGB)
         objPartsInfo.Comment = mngPartsInfo.Data
         Select Case objPartsInfo.PartsType
-            Case ITELDATOR.TypePartsInfo.[Module]
+            Case ITELDATOR.TypePartsInfo.TypeModule
                 objPartsInfo.ModuleInfo = _Host.GetModuleInfo(mngPartsInfo.KeyName)
-            Case ITELDATOR.TypePartsInfo.Input, ITELDATOR.TypePartsInfo.Output, ITELDATOR.TypePartsInfo.OutputParam
+            Case ITELDATOR.TypePartsInfo.TypeInput, ITELDATOR.TypePartsInfo.TypeOutput, ITELDATOR.TypePartsInfo.TypeOutputEN
                 objPartsInfo.DRegisterInfo = _Host.GetDRegInfoByKeyname(mngPartsInfo.KeyName, "")
         End Select
         Return objPartsInfo
@@ -510,7 +510,7 @@ Public Class ProgramData
                         mngPartsInfos(iIndex).PartsIDPara(I) = -1
                     Next
 
-                    If objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.[Module] Then
+                    If objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.TypeModule Then
                         For iIn = objPartsInfo.PartsInfoIn.GetLowerBound(0) To objPartsInfo.PartsInfoIn.GetUpperBound(0)
                             objIn = objPartsInfo.PartsInfoIn(iIn)
                             If objIn IsNot Nothing Then
@@ -610,7 +610,7 @@ Public Class ProgramData
                             Next
                         End If
                         If mngPartsInfo.PartsIDPara IsNot Nothing Then
-                            If mngPartsInfo.PartsType = ITELDATOR.TypePartsInfo.[Module] Then
+                            If mngPartsInfo.PartsType = ITELDATOR.TypePartsInfo.TypeModule Then
                                 For iPara = mngPartsInfo.PartsIDPara.GetLowerBound(0) To mngPartsInfo.PartsIDPara.GetUpperBound(0)
                                     iIndex = iPara + PartsInfo.ParamStartNum
                                     ' Parameter IDs that do not fit the module's slot count are
@@ -665,22 +665,22 @@ Public Class ProgramData
     Public ReadOnly Property DefaultSheetNo(ByVal sheetType As ITELDATOR.TypeSheet) As Integer
         Get
             Select Case sheetType
-                Case ITELDATOR.TypeSheet.[Sub]
+                Case ITELDATOR.TypeSheet.TypeSUB
                     For iSheetNo As Integer = SheetSub_MinNum To SheetSub_MaxNum
                         If IsNothing(_objSheetSub(iSheetNo)) Then Return iSheetNo
                     Next
                     Return SheetSub_MaxNum
-                Case ITELDATOR.TypeSheet.SSub
+                Case ITELDATOR.TypeSheet.TypeSSUB
                     For iSheetNo As Integer = SheetSSub_MinNum To SheetSSub_MaxNum
                         If IsNothing(_objSheetSub(iSheetNo)) Then Return iSheetNo
                     Next
                     Return SheetSSub_MaxNum
-                Case ITELDATOR.TypeSheet.CSCPR
+                Case ITELDATOR.TypeSheet.TypeCSCPR
                     For iSheetNo As Integer = SheetCSCPR_MinNum To SheetCSCPR_MaxNum
                         If IsNothing(_objSheetCSCPR(iSheetNo)) Then Return iSheetNo
                     Next
                     Return SheetCSCPR_MaxNum
-                Case ITELDATOR.TypeSheet.SIMPR
+                Case ITELDATOR.TypeSheet.TypeSIMPR
                     For iSheetNo As Integer = SheetSIMPR_MinNum To SheetSIMPR_MaxNum
                         If IsNothing(_objSheetSIMPR(iSheetNo)) Then Return iSheetNo
                     Next
@@ -698,15 +698,15 @@ Public Class ProgramData
     Private Property _Sheet(ByVal sheetType As ITELDATOR.TypeSheet, ByVal sheetNo As Integer) As SheetInfo
         Get
             Select Case sheetType
-                Case ITELDATOR.TypeSheet.Main
+                Case ITELDATOR.TypeSheet.TypeMAIN
                     Return _objSheetMain
-                Case ITELDATOR.TypeSheet.[Sub]
+                Case ITELDATOR.TypeSheet.TypeSUB
                     Return _objSheetSub(sheetNo)
-                Case ITELDATOR.TypeSheet.SSub
+                Case ITELDATOR.TypeSheet.TypeSSUB
                     Return _objSheetSub(sheetNo)
-                Case ITELDATOR.TypeSheet.CSCPR
+                Case ITELDATOR.TypeSheet.TypeCSCPR
                     Return _objSheetCSCPR(sheetNo)
-                Case ITELDATOR.TypeSheet.SIMPR
+                Case ITELDATOR.TypeSheet.TypeSIMPR
                     Return _objSheetSIMPR(sheetNo)
                 Case Else
                     Return Nothing
@@ -720,16 +720,16 @@ Public Class ProgramData
                 value.SheetNO = sheetNo
             End If
             Select Case sheetType
-                Case ITELDATOR.TypeSheet.Main
+                Case ITELDATOR.TypeSheet.TypeMAIN
                     value.SheetNO = 1
                     _objSheetMain = value
-                Case ITELDATOR.TypeSheet.[Sub]
+                Case ITELDATOR.TypeSheet.TypeSUB
                     _objSheetSub(sheetNo) = value
-                Case ITELDATOR.TypeSheet.SSub
+                Case ITELDATOR.TypeSheet.TypeSSUB
                     _objSheetSub(sheetNo) = value
-                Case ITELDATOR.TypeSheet.CSCPR
+                Case ITELDATOR.TypeSheet.TypeCSCPR
                     _objSheetCSCPR(sheetNo) = value
-                Case ITELDATOR.TypeSheet.SIMPR
+                Case ITELDATOR.TypeSheet.TypeSIMPR
                     _objSheetSIMPR(sheetNo) = value
             End Select
         End Set
@@ -1031,11 +1031,11 @@ Public Class ProgramData
         Dim objDRegisterInfo As IYSS_Host.DRegisterInfo = objPartsInfo.DRegisterInfo
         Dim sKeyName As String
         Select Case objPartsInfo.PartsType
-            Case ITELDATOR.TypePartsInfo.[Module]
+            Case ITELDATOR.TypePartsInfo.TypeModule
                 Select Case objPartsInfo.SheetType
-                    Case ITELDATOR.TypeSheet.Main
+                    Case ITELDATOR.TypeSheet.TypeMAIN
                         sKeyName = "MM"
-                    Case ITELDATOR.TypeSheet.SIMPR
+                    Case ITELDATOR.TypeSheet.TypeSIMPR
                         sKeyName = "SM"
                     Case Else
                         sKeyName = "SS"
@@ -1088,7 +1088,7 @@ Public Class ProgramData
         _PartsInfoAdd(sheetType, sheetNO, iPageIndex, objPartsInfo)
 
         Select Case objPartsInfo.PartsType
-            Case ITELDATOR.TypePartsInfo.[Module], ITELDATOR.TypePartsInfo.Input
+            Case ITELDATOR.TypePartsInfo.TypeModule, ITELDATOR.TypePartsInfo.TypeInput
                 ' Hidden placeholders with the same register key are now replaced by the new part.
                 ' PartsInfoList(True) scans the selected sheet's selected page, not the page given
                 ' by the arguments, and it throws when no sheet is selected.
@@ -1104,7 +1104,7 @@ Public Class ProgramData
                 Next
                 ' A new Input takes over placeholders on the current page only. A new Module also
                 ' takes them over on every sheet.
-                If objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.Input Then
+                If objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.TypeInput Then
                 Else
                     For Each objParts As PartsInfo In _PartsInfoList
                         For I As Integer = objParts.PartsInfoIn.GetLowerBound(0) To objParts.PartsInfoIn.GetUpperBound(0)
@@ -1142,7 +1142,7 @@ Public Class ProgramData
     Private Sub PartsInfoOrderSet(ByVal objSheetInfo As SheetInfo, ByVal objPartsInfo As PartsInfo)
         If objSheetInfo Is Nothing Then Return
         Select Case objPartsInfo.PartsType
-            Case ITELDATOR.TypePartsInfo.[Module], ITELDATOR.TypePartsInfo.Output, ITELDATOR.TypePartsInfo.OutputParam
+            Case ITELDATOR.TypePartsInfo.TypeModule, ITELDATOR.TypePartsInfo.TypeOutput, ITELDATOR.TypePartsInfo.TypeOutputEN
                 objSheetInfo.Order += 1
                 objPartsInfo.Order = objSheetInfo.Order
         End Select
@@ -1180,7 +1180,7 @@ Public Class ProgramData
             Else
                 isMain = CheckRegisterModuleMAIN(dRegisterInfo)
                 For Each objPartsInfo As PartsInfo In _PartsInfoList
-                    If 0 <= objPartsInfo.PageIndex AndAlso (isMain Or (_SelectedSheet.SheetType = objPartsInfo.SheetType And _SelectedSheet.SheetNO = objPartsInfo.SheetNO And (objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.[Module] Or (objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.Input And _SelectedSheet.PageSelectedIndex = objPartsInfo.PageIndex)))) AndAlso String.Equals(objPartsInfo.DRegisterInfo.KeyName, dRegisterInfo.KeyName) Then
+                    If 0 <= objPartsInfo.PageIndex AndAlso (isMain Or (_SelectedSheet.SheetType = objPartsInfo.SheetType And _SelectedSheet.SheetNO = objPartsInfo.SheetNO And (objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.TypeModule Or (objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.TypeInput And _SelectedSheet.PageSelectedIndex = objPartsInfo.PageIndex)))) AndAlso String.Equals(objPartsInfo.DRegisterInfo.KeyName, dRegisterInfo.KeyName) Then
                         Return objPartsInfo
                     End If
                 Next
@@ -1198,9 +1198,9 @@ Public Class ProgramData
             Dim iCount As Integer = 0
             Dim eSheetType As ITELDATOR.TypeSheet = SheetType
             For Each objPartsInfo As PartsInfo In _PartsInfoList
-                If (objPartsInfo.SheetType = ITELDATOR.TypeSheet.SIMPR) = (eSheetType = ITELDATOR.TypeSheet.SIMPR) And 0 <= objPartsInfo.PageIndex Then
+                If (objPartsInfo.SheetType = ITELDATOR.TypeSheet.TypeSIMPR) = (eSheetType = ITELDATOR.TypeSheet.TypeSIMPR) And 0 <= objPartsInfo.PageIndex Then
                     Select Case objPartsInfo.PartsType
-                        Case ITELDATOR.TypePartsInfo.[Module], ITELDATOR.TypePartsInfo.Output, ITELDATOR.TypePartsInfo.OutputParam
+                        Case ITELDATOR.TypePartsInfo.TypeModule, ITELDATOR.TypePartsInfo.TypeOutput, ITELDATOR.TypePartsInfo.TypeOutputEN
                             iCount += 1
                     End Select
                 End If
@@ -1216,7 +1216,7 @@ Public Class ProgramData
     Public ReadOnly Property PartsInfoModuleMax() As Integer
         Get
             Dim eSheetType As ITELDATOR.TypeSheet = SheetType
-            If eSheetType = ITELDATOR.TypeSheet.SIMPR Then
+            If eSheetType = ITELDATOR.TypeSheet.TypeSIMPR Then
                 Return 10
             Else
                 Return 400
@@ -1231,7 +1231,7 @@ Public Class ProgramData
         Get
             Dim iCount As Integer = 0
             For Each objPartsInfo As PartsInfo In _PartsInfoList
-                If objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.Comment And 0 <= objPartsInfo.PageIndex Then
+                If objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.TypeComment And 0 <= objPartsInfo.PageIndex Then
                     iCount += 1
                 End If
             Next
@@ -1366,10 +1366,10 @@ Public Class ProgramData
                 iSheetNo = objPartsInfo.SheetNO
                 objSheetInfo = _Sheet(eSheetType, iSheetNo)
             End If
-            If objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.[Module] Or objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.Output Or objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.OutputParam Then
+            If objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.TypeModule Or objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.TypeOutput Or objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.TypeOutputEN Then
                 iOrder += 1
                 objPartsInfo.Order = iOrder
-                If objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.[Module] Then
+                If objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.TypeModule Then
                     objPartsInfo.DRegisterInfo = ModuleDRegisterInfo(objPartsInfo)
                 End If
             End If
@@ -1396,15 +1396,15 @@ Public Class ProgramData
 
         Dim I As Integer
         For Each objPartsInfo As PartsInfo In PartsInfoListAll
-            If objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.Comment Then
+            If objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.TypeComment Then
                 objComment.Comment = objPartsInfo.Comment
                 objComment.Location = ProgramPanel.AreaPointToPanelPoint(objPartsInfo.PartsType, objPartsInfo.Location)
                 objPartsInfo.Size = objComment.Size
-            ElseIf objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.Input Then
+            ElseIf objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.TypeInput Then
                 objInput.Location = ProgramPanel.AreaPointToPanelPoint(objPartsInfo.PartsType, objPartsInfo.Location)
                 objPartsInfo.PartsPointOut = objInput.ConnectPoint
                 objPartsInfo.Size = objInput.Size
-            ElseIf objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.[Module] Then
+            ElseIf objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.TypeModule Then
                 objModule.ModuleInfo = objPartsInfo.ModuleInfo
                 objModule.Location = ProgramPanel.AreaPointToPanelPoint(objPartsInfo.PartsType, objPartsInfo.Location)
                 For I = 0 To objPartsInfo.PartsInfoIn.Length - 1
@@ -1417,22 +1417,22 @@ Public Class ProgramData
                 Next
                 objPartsInfo.PartsPointOut = objModule.ConnectPoint(YSModule.YSModule.ModuleIO.Output)
                 objPartsInfo.Size = objModule.Size
-            ElseIf objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.Output Then
-                objOutput.TerminalType = YSOutput.YSOutput.TypeTerminal.Output
+            ElseIf objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.TypeOutput Then
+                objOutput.TerminalType = YSOutput.YSOutput.TypeTerminal.RegisterTerminal
                 objOutput.Location = ProgramPanel.AreaPointToPanelPoint(objPartsInfo.PartsType, objPartsInfo.Location)
                 For I = objPartsInfo.PartsInfoIn.GetLowerBound(0) To objPartsInfo.PartsInfoIn.GetUpperBound(0)
                     objPartsInfo.PartsPointIn(I) = objOutput.ConnectPoint(CType(I, YSOutput.YSOutput.OutputIO))
                 Next
                 objPartsInfo.Size = objOutput.Size
-            ElseIf objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.OutputParam Then
-                objOutput.TerminalType = YSOutput.YSOutput.TypeTerminal.Param
+            ElseIf objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.TypeOutputEN Then
+                objOutput.TerminalType = YSOutput.YSOutput.TypeTerminal.EnableSwitchRegisterTerminal
                 objOutput.Location = ProgramPanel.AreaPointToPanelPoint(objPartsInfo.PartsType, objPartsInfo.Location)
                 For I = objPartsInfo.PartsInfoIn.GetLowerBound(0) To objPartsInfo.PartsInfoIn.GetUpperBound(0)
                     objPartsInfo.PartsPointIn(I) = objOutput.ConnectPoint(CType(I, YSOutput.YSOutput.OutputIO))
                 Next
                 objPartsInfo.Size = objOutput.Size
-            ElseIf objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.SubOut Then
-                objOutput.TerminalType = YSOutput.YSOutput.TypeTerminal.SubOut
+            ElseIf objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.TypeSUBOUT Then
+                objOutput.TerminalType = YSOutput.YSOutput.TypeTerminal.SUBOutTerminal
                 objOutput.Location = ProgramPanel.AreaPointToPanelPoint(objPartsInfo.PartsType, objPartsInfo.Location)
                 objPartsInfo.Size = objOutput.Size
                 For I = objPartsInfo.PartsInfoIn.GetLowerBound(0) To objPartsInfo.PartsInfoIn.GetUpperBound(0)
@@ -1535,8 +1535,8 @@ Public Class ProgramData
             Dim eType As ITELDATOR.TypePartsInfo
             For Each objPartsInfo As PartsInfo In objList
                 eType = objPartsInfo.PartsType
-                If eType = ITELDATOR.TypePartsInfo.Comment Then
-                    eType = ITELDATOR.TypePartsInfo.[Module]
+                If eType = ITELDATOR.TypePartsInfo.TypeComment Then
+                    eType = ITELDATOR.TypePartsInfo.TypeModule
                 End If
                 If CInt(eFirstType) = -1 Then
                     eFirstType = eType
@@ -1666,9 +1666,9 @@ Public Class ProgramData
             ' Maps every non-comment part on the target page to itself, and every input there by
             ' register key. Hashtable.Add throws if two inputs on the page share a key.
             For Each objPartsInfo As PartsInfo In PartsInfoList(True)
-                If objPartsInfo.PartsType <> ITELDATOR.TypePartsInfo.Comment Then
+                If objPartsInfo.PartsType <> ITELDATOR.TypePartsInfo.TypeComment Then
                     htParts.Add(objPartsInfo, objPartsInfo)
-                    If objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.Input Then
+                    If objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.TypeInput Then
                         htInput.Add(objPartsInfo.DRegisterInfo.KeyName, objPartsInfo)
                     End If
                 End If
@@ -1693,18 +1693,18 @@ Public Class ProgramData
 
             ' Validation pass. It only sets flags and counters; no part is changed here.
             For Each objPartsInfo As PartsInfo In objWorkArray
-                If objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.[Module] Or objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.Output Or objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.OutputParam Then
+                If objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.TypeModule Or objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.TypeOutput Or objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.TypeOutputEN Then
                     For I = objPartsInfo.PartsInfoIn.GetLowerBound(0) To objPartsInfo.PartsInfoIn.GetUpperBound(0)
                         objIn = objPartsInfo.PartsInfoIn(I)
-                        If objIn IsNot Nothing AndAlso objIn.PartsType = ITELDATOR.TypePartsInfo.Input Then
+                        If objIn IsNot Nothing AndAlso objIn.PartsType = ITELDATOR.TypePartsInfo.TypeInput Then
                             ' SUB parameter registers may be pasted only onto Sub sheets, except
                             ' that PNO_SARG01 is also allowed on CSCPR. SSUB parameter registers
                             ' may be pasted only onto SSub sheets. These rules apply to wired
                             ' inputs and to selected inputs alike.
-                            If eSheetType <> ITELDATOR.TypeSheet.[Sub] AndAlso CheckRegisterParamSub(objIn.DRegisterInfo) AndAlso Not (eSheetType = ITELDATOR.TypeSheet.CSCPR And CheckRegisterParamCSCPR(objIn.DRegisterInfo)) Then
+                            If eSheetType <> ITELDATOR.TypeSheet.TypeSUB AndAlso CheckRegisterParamSub(objIn.DRegisterInfo) AndAlso Not (eSheetType = ITELDATOR.TypeSheet.TypeCSCPR And CheckRegisterParamCSCPR(objIn.DRegisterInfo)) Then
                                 blnCantPaste = True
                             End If
-                            If eSheetType <> ITELDATOR.TypeSheet.SSub AndAlso CheckRegisterParamSSub(objIn.DRegisterInfo) Then
+                            If eSheetType <> ITELDATOR.TypeSheet.TypeSSUB AndAlso CheckRegisterParamSSub(objIn.DRegisterInfo) Then
                                 blnCantPaste = True
                             End If
                         End If
@@ -1713,22 +1713,22 @@ Public Class ProgramData
 
                 ' Counts rise only in modes that create new parts. Cut moves existing ones and
                 ' leaves the totals unchanged.
-                If objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.Comment Then
+                If objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.TypeComment Then
                     If _ClipParts.ClipMode = ModeClip.CommentAddMode Or _ClipParts.ClipMode = ModeClip.CopyMode Then
                         iCommentCount += 1
                     End If
-                ElseIf objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.Input Then
+                ElseIf objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.TypeInput Then
                     ' The target page may not already hold an input with the same register key.
                     If htInput.ContainsKey(objPartsInfo.DRegisterInfo.KeyName) Then
                         blnSameDReg = True
                     End If
-                    If eSheetType <> ITELDATOR.TypeSheet.[Sub] AndAlso CheckRegisterParamSub(objPartsInfo.DRegisterInfo) AndAlso Not (eSheetType = ITELDATOR.TypeSheet.CSCPR And CheckRegisterParamCSCPR(objPartsInfo.DRegisterInfo)) Then
+                    If eSheetType <> ITELDATOR.TypeSheet.TypeSUB AndAlso CheckRegisterParamSub(objPartsInfo.DRegisterInfo) AndAlso Not (eSheetType = ITELDATOR.TypeSheet.TypeCSCPR And CheckRegisterParamCSCPR(objPartsInfo.DRegisterInfo)) Then
                         blnCantPaste = True
                     End If
-                    If eSheetType <> ITELDATOR.TypeSheet.SSub AndAlso CheckRegisterParamSSub(objPartsInfo.DRegisterInfo) Then
+                    If eSheetType <> ITELDATOR.TypeSheet.TypeSSUB AndAlso CheckRegisterParamSSub(objPartsInfo.DRegisterInfo) Then
                         blnCantPaste = True
                     End If
-                ElseIf objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.SubOut Then
+                ElseIf objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.TypeSUBOUT Then
                     ' A SubOut part can never be copied and can be cut only within its own sheet.
                     ' The loop stops at the first offending SubOut.
                     If _ClipParts.ClipMode = ModeClip.CopyMode Then
@@ -1739,7 +1739,7 @@ Public Class ProgramData
                         blnSubOut = True
                         Exit For
                     End If
-                ElseIf objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.[Module] Then
+                ElseIf objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.TypeModule Then
                     If _ClipParts.ClipMode = ModeClip.CommentAddMode Or _ClipParts.ClipMode = ModeClip.CopyMode Then
                         iModuleCount += 1
                     End If
@@ -1748,18 +1748,18 @@ Public Class ProgramData
                     objMatch = CheckSubProgram(objPartsInfo.ModuleInfo.sModuleMark)
                     If objMatch.Success Then
                         If objMatch.Groups("SheetType").Value.Equals("SUB") Then
-                            If SheetType <> ITELDATOR.TypeSheet.Main Then
+                            If SheetType <> ITELDATOR.TypeSheet.TypeMAIN Then
                                 blnCantPaste = True
                             End If
-                        ElseIf objMatch.Groups("SheetType").Value.Equals("SSUB") AndAlso (SheetType = ITELDATOR.TypeSheet.SSub Or SheetType = ITELDATOR.TypeSheet.SIMPR) Then
+                        ElseIf objMatch.Groups("SheetType").Value.Equals("SSUB") AndAlso (SheetType = ITELDATOR.TypeSheet.TypeSSUB Or SheetType = ITELDATOR.TypeSheet.TypeSIMPR) Then
                             blnCantPaste = True
                         End If
                     End If
-                ElseIf objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.Output Then
+                ElseIf objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.TypeOutput Then
                     If _ClipParts.ClipMode = ModeClip.CommentAddMode Or _ClipParts.ClipMode = ModeClip.CopyMode Then
                         iModuleCount += 1
                     End If
-                ElseIf objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.OutputParam Then
+                ElseIf objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.TypeOutputEN Then
                     If _ClipParts.ClipMode = ModeClip.CommentAddMode Or _ClipParts.ClipMode = ModeClip.CopyMode Then
                         iModuleCount += 1
                     End If
@@ -1802,7 +1802,7 @@ Public Class ProgramData
                         Else
                             htParts.Add(objPartsInfo, objPartsInfo)
                         End If
-                        If objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.Input Then
+                        If objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.TypeInput Then
                             If htInput.Contains(objPartsInfo.DRegisterInfo.KeyName) Then
                                 htInput(objPartsInfo.DRegisterInfo.KeyName) = objPartsInfo
                             Else
@@ -1838,7 +1838,7 @@ Public Class ProgramData
                         Else
                             htParts.Add(objOrg, objNew)
                         End If
-                        If objOrg.PartsType = ITELDATOR.TypePartsInfo.Input Then
+                        If objOrg.PartsType = ITELDATOR.TypePartsInfo.TypeInput Then
                             If htInput.Contains(objOrg.DRegisterInfo.KeyName) Then
                                 htInput(objOrg.DRegisterInfo.KeyName) = objNew
                             Else
@@ -1871,7 +1871,7 @@ Public Class ProgramData
                                         objIn.SheetNO = objNew.SheetNO
                                         objIn.PageIndex = -1
                                         objIn.PartsID = NewPartsID
-                                        objIn.PartsType = ITELDATOR.TypePartsInfo.Input
+                                        objIn.PartsType = ITELDATOR.TypePartsInfo.TypeInput
                                         objIn.DRegisterInfo = objOrg.PartsInfoIn(I).DRegisterInfo
                                     End If
                                     objNew.PartsInfoIn(I) = objIn
@@ -1884,11 +1884,11 @@ Public Class ProgramData
                 ' Final pass over every part now on the page. It settles each part's sources, then
                 ' prunes the links from this part to consumers elsewhere.
                 For Each objPartsInfo As PartsInfo In PartsInfoList(True)
-                    If objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.[Module] Or objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.Output Or objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.OutputParam Or objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.SubOut Then
+                    If objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.TypeModule Or objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.TypeOutput Or objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.TypeOutputEN Or objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.TypeSUBOUT Then
                         For I = objPartsInfo.PartsInfoIn.GetLowerBound(0) To objPartsInfo.PartsInfoIn.GetUpperBound(0)
                             objIn = objPartsInfo.PartsInfoIn(I)
                             If objIn IsNot Nothing Then
-                                If objIn.PartsType = ITELDATOR.TypePartsInfo.Input Then
+                                If objIn.PartsType = ITELDATOR.TypePartsInfo.TypeInput Then
                                     objInNew = CType(htInput(objIn.DRegisterInfo.KeyName), PartsInfo)
                                     ' No input with this key is on the page, so the consumer gets
                                     ' a hidden copy on this sheet and is detached from the old
@@ -1903,10 +1903,10 @@ Public Class ProgramData
                                         Loop
                                     End If
                                     objIn = objInNew
-                                ElseIf objIn.PartsType = ITELDATOR.TypePartsInfo.[Module] Then
+                                ElseIf objIn.PartsType = ITELDATOR.TypePartsInfo.TypeModule Then
                                     ' A module source is kept only when it sits on Main or on this
                                     ' same sheet. Links to modules on any other sheet are dropped.
-                                    If objIn.SheetType <> ITELDATOR.TypeSheet.Main Then
+                                    If objIn.SheetType <> ITELDATOR.TypeSheet.TypeMAIN Then
                                         If Not (objIn.SheetType = eSheetType And objIn.SheetNO = iSheetNo) Then
                                             Do While objIn.PartsInfoOut.Contains(objPartsInfo)
                                                 objIn.PartsInfoOut.Remove(objPartsInfo)
@@ -1932,11 +1932,11 @@ Public Class ProgramData
                         blnRemove = False
                         ' Pasted onto a non-Main sheet, a module stops feeding consumers on other
                         ' sheets, and those slots become Nothing.
-                        If objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.[Module] Then
-                            If Not (objOut.SheetType = eSheetType And objOut.SheetNO = iSheetNo) And Not (eSheetType = ITELDATOR.TypeSheet.Main) Then
+                        If objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.TypeModule Then
+                            If Not (objOut.SheetType = eSheetType And objOut.SheetNO = iSheetNo) And Not (eSheetType = ITELDATOR.TypeSheet.TypeMAIN) Then
                                 blnRemove = True
                             End If
-                        ElseIf objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.Input Then
+                        ElseIf objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.TypeInput Then
                             If Not (objOut.SheetType = eSheetType And objOut.SheetNO = iSheetNo And objOut.PageIndex = iPageIndex) Then
                                 blnRemove = True
                             End If
@@ -1944,7 +1944,7 @@ Public Class ProgramData
                         If blnRemove Then
                             For I = objOut.PartsInfoIn.GetLowerBound(0) To objOut.PartsInfoIn.GetUpperBound(0)
                                 If Object.ReferenceEquals(objOut.PartsInfoIn(I), objPartsInfo) Then
-                                    If objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.Input Then
+                                    If objPartsInfo.PartsType = ITELDATOR.TypePartsInfo.TypeInput Then
                                         objClone = objPartsInfo.Clone()
                                         objClone.SheetType = objOut.SheetType
                                         objClone.SheetNO = objOut.SheetNO
@@ -2164,21 +2164,21 @@ Public Class ProgramData
                 ' Names follow the call-mark form: SSub 205 gives "SSUB@205" and Sub 3 gives
                 ' "SUB@3". A number outside the type's range gives Nothing.
                 Select Case SheetType
-                    Case ITELDATOR.TypeSheet.Main
+                    Case ITELDATOR.TypeSheet.TypeMAIN
                         Return "MAIN"
-                    Case ITELDATOR.TypeSheet.[Sub]
+                    Case ITELDATOR.TypeSheet.TypeSUB
                         If SheetSub_MinNum <= SheetNO And SheetNO <= SheetSub_MaxNum Then
                             Return "SUB@" & SheetNO.ToString()
                         End If
-                    Case ITELDATOR.TypeSheet.SSub
+                    Case ITELDATOR.TypeSheet.TypeSSUB
                         If SheetSSub_MinNum <= SheetNO And SheetNO <= SheetSSub_MaxNum Then
                             Return "SSUB@" & SheetNO.ToString()
                         End If
-                    Case ITELDATOR.TypeSheet.CSCPR
+                    Case ITELDATOR.TypeSheet.TypeCSCPR
                         If SheetCSCPR_MinNum <= SheetNO And SheetNO <= SheetCSCPR_MaxNum Then
                             Return "SUB@CSCPR" & SheetNO.ToString()
                         End If
-                    Case ITELDATOR.TypeSheet.SIMPR
+                    Case ITELDATOR.TypeSheet.TypeSIMPR
                         If SheetSIMPR_MinNum <= SheetNO And SheetNO <= SheetSIMPR_MaxNum Then
                             Return "SUB@SIMPR"
                         End If

@@ -234,22 +234,22 @@ Partial Public Class ProgramErrListForm
     Private Function GetSheetNameByID(ByVal SheetType As YSSAddin.ITELDATOR.TypeSheet, ByVal SheetNo As Integer) As String
         Dim SheetName As String = ""
         Select Case SheetType
-            Case YSSAddin.ITELDATOR.TypeSheet.YSO_TSHEET_MAIN
+            Case YSSAddin.ITELDATOR.TypeSheet.TypeMAIN
                 ' MAIN
                 SheetName = "MAIN"
 
-            Case YSSAddin.ITELDATOR.TypeSheet.YSO_TSHEET_SUB
+            Case YSSAddin.ITELDATOR.TypeSheet.TypeSUB
                 ' SUB
                 SheetName = "SUB@" & SheetNo.ToString
 
-            Case YSSAddin.ITELDATOR.TypeSheet.YSO_TSHEET_SSUB
+            Case YSSAddin.ITELDATOR.TypeSheet.TypeSSUB
                 ' SSUB
                 SheetName = "SSUB@" & SheetNo.ToString
 
-            Case YSSAddin.ITELDATOR.TypeSheet.YSO_TSHEET_SUB_CSCPR
+            Case YSSAddin.ITELDATOR.TypeSheet.TypeCSCPR
                 SheetName = "SUB@CSCPR" & SheetNo.ToString
 
-            Case YSSAddin.ITELDATOR.TypeSheet.YSO_TSHEET_SUB_SIMPR
+            Case YSSAddin.ITELDATOR.TypeSheet.TypeSIMPR
                 SheetName = "SUB@SIMPR"
 
             Case Else
@@ -279,13 +279,13 @@ Partial Public Class ProgramErrListForm
                 State = TELDATOR.ErrState.W_NOSetting_SUBOUT Then
             ' 未設定
             Select Case ErrList.PartsInfoData.PartsType
-                Case YSSAddin.ITELDATOR.TypePartsInfo.YSO_TPARTS_COMMENT
+                Case YSSAddin.ITELDATOR.TypePartsInfo.TypeModule
                     Return ErrList.PartsInfoData.KeyName
-                Case YSSAddin.ITELDATOR.TypePartsInfo.YSO_TPARTS_CALL_SSUB, YSSAddin.ITELDATOR.TypePartsInfo.YSO_TPARTS_BRANCH_SSUB
+                Case YSSAddin.ITELDATOR.TypePartsInfo.TypeOutput, YSSAddin.ITELDATOR.TypePartsInfo.TypeOutputEN
                     '　Mod 2015/08/03 Host.GetDRegInfoByKeynameは2つのパラメータが必要
                     Dim RegInfo As YSSAddin.IYSS_Host.DRegisterInfo = MyOwner.Host.GetDRegInfoByKeyname(ErrList.PartsInfoData.KeyName, MyOwner.PARA_VER)
                     Return RegInfo.sDRegMark
-                Case YSSAddin.ITELDATOR.TypePartsInfo.YSO_TPARTS_SUBOUT
+                Case YSSAddin.ITELDATOR.TypePartsInfo.TypeSUBOUT
                     Return "SUB OUT"
                 Case Else
                     Return ""

@@ -69,6 +69,53 @@ Public Class ProgramPage
     ''' <summary> 入力ブロックをダブルクリック </summary>
     Public Event YSInputDoubleClick(ByVal sender As YSInput.YSInput, ByVal e As EventArgs)
 
+    ''' <summary> ペア部品の左右間隔 </summary>
+    Private Const PAIRS_SPAN As Integer = 20
+
+    ''' -----------------------------------------------------------------------------
+    ''' <summary>
+    '''     コンストラクタ：パネル、メニュー、寸法取得用の部品、移動・選択ボックスを作る
+    ''' </summary>
+    ''' -----------------------------------------------------------------------------
+    Public Sub New(ByVal programData As ProgramData, ByVal host As YSSAddin.IYSS_Host, ByVal windowType As YSSAddin.ITELDATOR.ModuleWindowType)
+        InitializeComponent()
+
+        _ProgramData = programData
+        _Host = host
+        _WindowType = windowType
+        _MyScale = New SizeF(1.0F, 1.0F)
+
+        _ConnectLine = New ConnectorLine(programData)
+        _orgSizeBrisaFen = New BrisaFen.BrisaFen
+        _orgSizeYSInput = New YSInput.YSInput
+        _orgSizeYSModule = New YSModule.YSModule
+        _orgSizeYSOutput = New YSOutput.YSOutput
+        _moveAreaBox = New MouseMoveBox(_MyScale)
+        _selectAreaBox = New MouseSelectBox(_MyScale)
+
+        ' Pairs are the module marks X for which both X & "A" and X & "B" exist.
+        Dim pairs As New List(Of String)
+        Dim marks As New List(Of String)
+        If host IsNot Nothing AndAlso host.ModuleInfoArray IsNot Nothing Then
+            For Each mi As YSSAddin.ITELDATOR.ModuleInfo In host.ModuleInfoArray
+                If Not String.IsNullOrEmpty(mi.sModuleMark) Then marks.Add(mi.sModuleMark)
+            Next
+        End If
+        For Each mark As String In marks
+            If 1 < mark.Length AndAlso mark.EndsWith("A") Then
+                Dim baseName As String = mark.Substring(0, mark.Length - 1)
+                If marks.Contains(baseName & "B") AndAlso Not pairs.Contains(baseName) Then pairs.Add(baseName)
+            End If
+        Next
+        _ModulePairs = pairs.ToArray()
+        _PairsSpan = PAIRS_SPAN
+
+        Page_Panel1.MyScale(_MyScale)
+        Page_Panel2.MyScale(_MyScale)
+        Me.Panel2Collapsed = True
+    End Sub
+
+
     ''' -----------------------------------------------------------------------------
     ''' <summary>
     '''     ページかレームの元データを参照し，部品にデータを変換するメソッド
@@ -177,7 +224,7 @@ Public Class ProgramPage
                 Else
                     ' ペースト移動中ならペースト処理実行
 
-                    _Parts_Paste(ProgramPanel.get_PanelAreaOffset(_moveAreaBox.Rectangle.Location, _MyScale))
+                    _Parts_Paste(ProgramPanel.PanelAreaOffset(_moveAreaBox.Rectangle.Location, _MyScale))
 
                 End If
 
@@ -253,8 +300,8 @@ Public Class ProgramPage
                 objPanel.Focus()
 
                 Dim rcBox, rcPanelRect As Rectangle
-                rcBox = _moveAreaBox(ptPoint)
-                rcPanelRect = ProgramPanel.get_PanelAreaRectangle(_moveAreaBox.PanelType, _MyScale)
+                rcBox = _moveAreaBox.Rectangle(ptPoint)
+                rcPanelRect = ProgramPanel.PanelAreaRectangle(_moveAreaBox.PanelType, _MyScale)
 
                 ' 現在のＢｏｘがパネル内に収まるようにする
                 If rcBox.Left < rcPanelRect.Left Then
@@ -386,7 +433,7 @@ Public Class ProgramPage
 
 
         objPartsInfo = New PartsInfo
-        objPartsInfo.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.BRISAFEN
+        objPartsInfo.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.TypeComment
         objPartsInfo.Location = location
         _ProgramData.PartsInfoAdd(objPartsInfo)     'PartsInfoに追加
         ' PartsID is read only after PartsInfoAdd has run.
@@ -477,7 +524,7 @@ Public Class ProgramPage
             Or (bTarget = False And objControl.Name.Equals(objSource.Name)) _
             Then
                 ' A part control's Name is its PartsID as text.
-                objPartsInfo = _ProgramData.get_PartsInfoByID(CType(objControl.Name, Integer))
+                objPartsInfo = _ProgramData.PartsInfoByID(CType(objControl.Name, Integer))
                 If objPartsInfo IsNot Nothing Then
                     objPartsInfo.BackColor = dlg.Color
                     ' Both panels hold a copy of each part, so both copies are recoloured along
@@ -661,7 +708,7 @@ Public Class ProgramPage
         Dim ctrls() As Control
         Dim objPartsInfo As PartsInfo
 
-        objPartsInfo = _ProgramData.get_PartsInfoByID(iPartsID)
+        objPartsInfo = _ProgramData.PartsInfoByID(iPartsID)
         If Not IsNothing(objPartsInfo) Then
 
             If Page_Panel2.ContainsFocus Then
@@ -723,7 +770,7 @@ Public Class ProgramPage
         If e.KeyCode = Keys.Delete Then
 
             ' Delete is ignored on a sheet window.
-            If _WindowType = YSSAddin.ITELDATOR.ModuleWindowType.Wnd_Sheet Then Exit Sub
+            If _WindowType = YSSAddin.ITELDATOR.ModuleWindowType.ModuleMonitorWindow Then Exit Sub
 
             ' デリートキーの場合
             _Parts_Delete(sender)
@@ -780,7 +827,7 @@ Public Class ProgramPage
         strName = objPartsInfo.Name
         ' PartsInfo.Location is in area coordinates and is converted to a panel point according to
         ' the part type.
-        ptLocation = ProgramPanel.get_AreaPointToPanelPoint(objPartsInfo.PartsType, objPartsInfo.Location)
+        ptLocation = ProgramPanel.AreaPointToPanelPoint(objPartsInfo.PartsType, objPartsInfo.Location)
 
         Dim objBrisaFen As BrisaFen.BrisaFen
 
@@ -848,7 +895,7 @@ Public Class ProgramPage
 
         ' シート名（モジュール名）を設定
         strName = objPartsInfo.Name
-        ptLocation = ProgramPanel.get_AreaPointToPanelPoint(objPartsInfo.PartsType, objPartsInfo.Location)
+        ptLocation = ProgramPanel.AreaPointToPanelPoint(objPartsInfo.PartsType, objPartsInfo.Location)
 
         Dim objYSModule As YSModule.YSModule
         Dim objRegex As System.Text.RegularExpressions.Match
@@ -883,13 +930,13 @@ Public Class ProgramPage
         objRegex = ProgramData.CheckSubProgram(objPartsInfo.ModuleInfo.sModuleMark)
         If objRegex.Success Then
             If objRegex.Groups("SheetType").Value.Equals("SUB") Then
-                SheetType = YSSAddin.ITELDATOR.TypeSheet.Sheet_Sub
+                SheetType = YSSAddin.ITELDATOR.TypeSheet.TypeSUB
             Else
-                SheetType = YSSAddin.ITELDATOR.TypeSheet.Sheet_Ssub
+                SheetType = YSSAddin.ITELDATOR.TypeSheet.TypeSSUB
             End If
             iSheetNO = CType(objRegex.Groups("SheetNO").Value, Integer)
-            If _ProgramData.get_SheetExists(SheetType, iSheetNO) Then
-                objYSModule.ModuleSubName = _ProgramData.get_SheetSubName(SheetType, iSheetNO)
+            If _ProgramData.SheetExists(SheetType, iSheetNO) Then
+                objYSModule.ModuleSubName = _ProgramData.SheetSubName(SheetType, iSheetNO)
             End If
         End If
 
@@ -906,23 +953,23 @@ Public Class ProgramPage
             End If
             objPartsInfo.PartsPointIn(idx) = _orgSizeYSModule.ConnectPoint(CType(idx, YSModule.YSModule.ModuleIO))
         Next
-        objPartsInfo.PartsPointOut = _orgSizeYSModule.ConnectPoint(YSModule.YSModule.ModuleIO.OUT)
+        objPartsInfo.PartsPointOut = _orgSizeYSModule.ConnectPoint(YSModule.YSModule.ModuleIO.Output)
         objPartsInfo.Size = _orgSizeYSModule.Size
 
         ' Connection points are highlighted only for the pending target slot. A reset _ConnectToIO
         ' of -1 matches no slot.
-        objYSModule.PointColor(YSModule.YSModule.ModuleIO.IN0) = (_ConnectToPartsID = objPartsInfo.PartsID) And (_ConnectToIO = YSModule.YSModule.ModuleIO.IN0)
-        objYSModule.PointColor(YSModule.YSModule.ModuleIO.IN1) = (_ConnectToPartsID = objPartsInfo.PartsID) And (_ConnectToIO = YSModule.YSModule.ModuleIO.IN1)
-        objYSModule.PointColor(YSModule.YSModule.ModuleIO.IN2) = (_ConnectToPartsID = objPartsInfo.PartsID) And (_ConnectToIO = YSModule.YSModule.ModuleIO.IN2)
-        objYSModule.PointColor(YSModule.YSModule.ModuleIO.IN3) = (_ConnectToPartsID = objPartsInfo.PartsID) And (_ConnectToIO = YSModule.YSModule.ModuleIO.IN3)
+        objYSModule.PointColor(YSModule.YSModule.ModuleIO.Input1) = (_ConnectToPartsID = objPartsInfo.PartsID) And (_ConnectToIO = YSModule.YSModule.ModuleIO.Input1)
+        objYSModule.PointColor(YSModule.YSModule.ModuleIO.Input2) = (_ConnectToPartsID = objPartsInfo.PartsID) And (_ConnectToIO = YSModule.YSModule.ModuleIO.Input2)
+        objYSModule.PointColor(YSModule.YSModule.ModuleIO.Input3) = (_ConnectToPartsID = objPartsInfo.PartsID) And (_ConnectToIO = YSModule.YSModule.ModuleIO.Input3)
+        objYSModule.PointColor(YSModule.YSModule.ModuleIO.Input4) = (_ConnectToPartsID = objPartsInfo.PartsID) And (_ConnectToIO = YSModule.YSModule.ModuleIO.Input4)
 
-        objYSModule.PointColor(YSModule.YSModule.ModuleIO.IN4) = (_ConnectToPartsID = objPartsInfo.PartsID) And (_ConnectToIO = YSModule.YSModule.ModuleIO.IN4)
-        objYSModule.PointColor(YSModule.YSModule.ModuleIO.IN5) = (_ConnectToPartsID = objPartsInfo.PartsID) And (_ConnectToIO = YSModule.YSModule.ModuleIO.IN5)
-        objYSModule.PointColor(YSModule.YSModule.ModuleIO.IN6) = (_ConnectToPartsID = objPartsInfo.PartsID) And (_ConnectToIO = YSModule.YSModule.ModuleIO.IN6)
-        objYSModule.PointColor(YSModule.YSModule.ModuleIO.IN7) = (_ConnectToPartsID = objPartsInfo.PartsID) And (_ConnectToIO = YSModule.YSModule.ModuleIO.IN7)
+        objYSModule.PointColor(YSModule.YSModule.ModuleIO.Parameter1) = (_ConnectToPartsID = objPartsInfo.PartsID) And (_ConnectToIO = YSModule.YSModule.ModuleIO.Parameter1)
+        objYSModule.PointColor(YSModule.YSModule.ModuleIO.Parameter2) = (_ConnectToPartsID = objPartsInfo.PartsID) And (_ConnectToIO = YSModule.YSModule.ModuleIO.Parameter2)
+        objYSModule.PointColor(YSModule.YSModule.ModuleIO.Parameter3) = (_ConnectToPartsID = objPartsInfo.PartsID) And (_ConnectToIO = YSModule.YSModule.ModuleIO.Parameter3)
+        objYSModule.PointColor(YSModule.YSModule.ModuleIO.Parameter4) = (_ConnectToPartsID = objPartsInfo.PartsID) And (_ConnectToIO = YSModule.YSModule.ModuleIO.Parameter4)
 
         ' The OUT point is highlighted when this module is the pending connection source.
-        objYSModule.PointColor(YSModule.YSModule.ModuleIO.OUT) = (_ConnectFromPartsID = objPartsInfo.PartsID)
+        objYSModule.PointColor(YSModule.YSModule.ModuleIO.Output) = (_ConnectFromPartsID = objPartsInfo.PartsID)
 
         If isNew Then
             objPartsInfo.BackColor = objYSModule.BackColor
@@ -959,7 +1006,7 @@ Public Class ProgramPage
 
         ' シート名（モジュール名）を設定
         strName = objPartsInfo.Name
-        ptLocation = ProgramPanel.get_AreaPointToPanelPoint(objPartsInfo.PartsType, objPartsInfo.Location)
+        ptLocation = ProgramPanel.AreaPointToPanelPoint(objPartsInfo.PartsType, objPartsInfo.Location)
 
         Dim objYSInput As YSInput.YSInput
 
@@ -1013,7 +1060,7 @@ Public Class ProgramPage
 
         strName = objPartsInfo.Name
         objDRegisterInfo = objPartsInfo.DRegisterInfo
-        ptLocation = ProgramPanel.get_AreaPointToPanelPoint(objPartsInfo.PartsType, objPartsInfo.Location)
+        ptLocation = ProgramPanel.AreaPointToPanelPoint(objPartsInfo.PartsType, objPartsInfo.Location)
 
         Dim objYSOutput As YSOutput.YSOutput
 
@@ -1038,12 +1085,12 @@ Public Class ProgramPage
         ' Only these three part types set a terminal type. Any other type leaves the control's
         ' current value.
         Select Case objPartsInfo.PartsType
-            Case YSSAddin.ITELDATOR.TypePartsInfo.DCTRLWR
-                objYSOutput.TerminalType = YSOutput.YSOutput.TypeTerminal.en
-            Case YSSAddin.ITELDATOR.TypePartsInfo.FDTRANING
-                objYSOutput.TerminalType = YSOutput.YSOutput.TypeTerminal.fs
-            Case YSSAddin.ITELDATOR.TypePartsInfo.SUBOUT
-                objYSOutput.TerminalType = YSOutput.YSOutput.TypeTerminal.[sub]
+            Case YSSAddin.ITELDATOR.TypePartsInfo.TypeOutput
+                objYSOutput.TerminalType = YSOutput.YSOutput.TypeTerminal.RegisterTerminal
+            Case YSSAddin.ITELDATOR.TypePartsInfo.TypeOutputEN
+                objYSOutput.TerminalType = YSOutput.YSOutput.TypeTerminal.EnableSwitchRegisterTerminal
+            Case YSSAddin.ITELDATOR.TypePartsInfo.TypeSUBOUT
+                objYSOutput.TerminalType = YSOutput.YSOutput.TypeTerminal.SUBOutTerminal
         End Select
 
         ' The template must get the terminal type before connector points and size are read from
@@ -1059,8 +1106,8 @@ Public Class ProgramPage
         Next
         objPartsInfo.Size = _orgSizeYSOutput.Size
         objYSOutput.DRegisterInfo = objDRegisterInfo
-        objYSOutput.PointColor(YSOutput.YSOutput.OutputIO.IN0) = (_ConnectToPartsID = objPartsInfo.PartsID) And (_ConnectToIO = YSOutput.YSOutput.OutputIO.IN0)
-        objYSOutput.PointColor(YSOutput.YSOutput.OutputIO.[STEP]) = (_ConnectToPartsID = objPartsInfo.PartsID) And (_ConnectToIO = YSOutput.YSOutput.OutputIO.[STEP])
+        objYSOutput.PointColor(YSOutput.YSOutput.OutputIO.Input) = (_ConnectToPartsID = objPartsInfo.PartsID) And (_ConnectToIO = YSOutput.YSOutput.OutputIO.Input)
+        objYSOutput.PointColor(YSOutput.YSOutput.OutputIO.InputEN) = (_ConnectToPartsID = objPartsInfo.PartsID) And (_ConnectToIO = YSOutput.YSOutput.OutputIO.InputEN)
         objYSOutput.Order = objPartsInfo.Order
         objYSOutput.BringToFront()
 
@@ -1090,29 +1137,29 @@ Public Class ProgramPage
 
         ' Scale is applied after every draw. Unknown part types return Nothing and draw nothing.
         Select Case objPartsInfo.PartsType
-            Case YSSAddin.ITELDATOR.TypePartsInfo.BRISAFEN
+            Case YSSAddin.ITELDATOR.TypePartsInfo.TypeComment
                 Dim objComment As BrisaFen.BrisaFen = _ProtBrisaFen(objProgramPanel, objPartsInfo, isNew)
                 If objComment IsNot Nothing Then
                     objComment.MyScale(_MyScale)
                 End If
                 Return objComment
-            Case YSSAddin.ITELDATOR.TypePartsInfo.YSMODULE
+            Case YSSAddin.ITELDATOR.TypePartsInfo.TypeModule
                 Dim objModule As YSModule.YSModule = _ProtYsModule(objProgramPanel, objPartsInfo, isNew)
                 If objModule IsNot Nothing Then
                     objModule.MyScale(_MyScale)
                 End If
                 Return objModule
 
-            Case YSSAddin.ITELDATOR.TypePartsInfo.YSINPUT
+            Case YSSAddin.ITELDATOR.TypePartsInfo.TypeInput
                 Dim objInput As YSInput.YSInput = _ProtYsInput(objProgramPanel, objPartsInfo)
                 If objInput IsNot Nothing Then
                     objInput.MyScale(_MyScale)
                 End If
                 Return objInput
 
-            Case YSSAddin.ITELDATOR.TypePartsInfo.DCTRLWR, _
-            YSSAddin.ITELDATOR.TypePartsInfo.FDTRANING, _
-            YSSAddin.ITELDATOR.TypePartsInfo.SUBOUT
+            Case YSSAddin.ITELDATOR.TypePartsInfo.TypeOutput, _
+            YSSAddin.ITELDATOR.TypePartsInfo.TypeOutputEN, _
+            YSSAddin.ITELDATOR.TypePartsInfo.TypeSUBOUT
 
                 Dim objOutput As YSOutput.YSOutput = _ProtYsOutput(objProgramPanel, objPartsInfo)
                 If objOutput IsNot Nothing Then
@@ -1223,7 +1270,7 @@ Public Class ProgramPage
         For Each objPartsInfo As PartsInfo In _ProgramData.ClipPartsList
             ' A selection containing any SUBOUT part is refused as a whole, before the
             ' confirmation is shown.
-            If objPartsInfo.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.SUBOUT Then
+            If objPartsInfo.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.TypeSUBOUT Then
                 MsgBox(My.Resources.CantDelSUBOUT, MsgBoxStyle.Information, My.Resources.MSG_Title_CreateProgram)
                 Exit Sub
             End If
@@ -1259,7 +1306,7 @@ Public Class ProgramPage
                         ' A deleted input is not cleared from downstream slots. It stays
                         ' referenced there with PageIndex -1, so downstream parts keep its
                         ' register.
-                        If objPartsInfo.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.YSINPUT Then
+                        If objPartsInfo.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.TypeInput Then
                             objPartsInfoOut.PartsInfoIn(objPartsInfoOutIO).PageIndex = -1
                         Else
                             objPartsInfoOut.PartsInfoIn(objPartsInfoOutIO) = Nothing
@@ -1302,7 +1349,7 @@ Public Class ProgramPage
             Exit Sub
         End If
 
-        objToParts = _ProgramData.get_PartsInfoByID(_ConnectToPartsID)
+        objToParts = _ProgramData.PartsInfoByID(_ConnectToPartsID)
         If objToParts IsNot Nothing Then
 
             '自依存(IN)を上依存先から解く
@@ -1320,7 +1367,7 @@ Public Class ProgramPage
             End If
         End If
 
-        objFromParts = _ProgramData.get_PartsInfoByID(_ConnectFromPartsID)
+        objFromParts = _ProgramData.PartsInfoByID(_ConnectFromPartsID)
         If objFromParts IsNot Nothing Then
 
             '下依存先の上依存関係(OUT)を切る
@@ -1358,7 +1405,7 @@ Public Class ProgramPage
 
         ' Every part is drawn in both panels. Connector lines are calculated once and drawn on
         ' each panel.
-        For Each objPartsInfo As PartsInfo In _ProgramData.get_PartsInfoList(True)
+        For Each objPartsInfo As PartsInfo In _ProgramData.PartsInfoList(True)
             _Parts_Prot(Page_Panel1, objPartsInfo, False)
             _Parts_Prot(Page_Panel2, objPartsInfo, False)
         Next
@@ -1449,7 +1496,7 @@ Public Class ProgramPage
                 End If
 
                 ' クリップ領域全体の位置と大きさを計算
-                Dim pnlRC As Rectangle = ProgramPanel.get_PanelAreaRectangle(ptPoint, _MyScale)
+                Dim pnlRC As Rectangle = ProgramPanel.PanelAreaRectangle(ptPoint, _MyScale)
                 Dim objRC As Rectangle = _ProgramData.ClipAreaSize
 
                 ptCPoint.X = pnlRC.Location.X + CInt(objRC.Location.X * _MyScale.Width)
@@ -1526,7 +1573,7 @@ Public Class ProgramPage
         objControl = CType(sender, Control)
 
         ' Connecting is not allowed on a sheet window.
-        If _WindowType = YSSAddin.ITELDATOR.ModuleWindowType.Wnd_Sheet Then            'シート作成時は結線操作NG
+        If _WindowType = YSSAddin.ITELDATOR.ModuleWindowType.ModuleMonitorWindow Then            'シート作成時は結線操作NG
             Exit Sub
         End If
 
@@ -1573,13 +1620,13 @@ Public Class ProgramPage
         Dim objControl As Control
         objControl = CType(sender, Control)
 
-        If _WindowType = YSSAddin.ITELDATOR.ModuleWindowType.Wnd_Sheet Then            'シート作成時は結線操作NG
+        If _WindowType = YSSAddin.ITELDATOR.ModuleWindowType.ModuleMonitorWindow Then            'シート作成時は結線操作NG
             Exit Sub
         End If
 
 
         '結線先または元になる場合
-        If type = YSModule.YSModule.ModuleIO.OUT Then
+        If type = YSModule.YSModule.ModuleIO.Output Then
             '結線元(ソース)
             If _ConnectFromPartsID < 0 Then
                 _ConnectFromPartsID = CType(objControl.Name, Integer)
@@ -1615,7 +1662,7 @@ Public Class ProgramPage
         Dim objRegRelation As YSSAddin.IYSS_Host.DRegisterInfo   '仮ハードウェア情報
         If CheckWindowFlg < 0 Then Exit Sub
 
-        If _WindowType = YSSAddin.ITELDATOR.ModuleWindowType.Wnd_Sheet Then
+        If _WindowType = YSSAddin.ITELDATOR.ModuleWindowType.ModuleMonitorWindow Then
             e.Effect = DragDropEffects.None
             Exit Sub
         End If
@@ -1634,18 +1681,18 @@ Public Class ProgramPage
             End If
             If ProgramData.CheckRegisterModuleMAIN(objRegRelation) Then
                 ' MAIN部品
-                If _ProgramData.get_PartsInfoByDRegisterInfo(objRegRelation) Is Nothing Then
+                If _ProgramData.PartsInfoByDRegisterInfo(objRegRelation) Is Nothing Then
                     ' 登録されていないMAIN部品はNG
                     e.Effect = DragDropEffects.None
                     Exit Sub
                 End If
             ElseIf ProgramData.CheckRegisterModuleSUB(objRegRelation) Then
                 ' SUBモジュール
-                If _ProgramData.SheetType = YSSAddin.ITELDATOR.TypeSheet.Sheet_Sub Or _
-                _ProgramData.SheetType = YSSAddin.ITELDATOR.TypeSheet.Sheet_Ssub Or _
-                _ProgramData.SheetType = YSSAddin.ITELDATOR.TypeSheet.Sheet_Foot Then
+                If _ProgramData.SheetType = YSSAddin.ITELDATOR.TypeSheet.TypeSUB Or _
+                _ProgramData.SheetType = YSSAddin.ITELDATOR.TypeSheet.TypeSSUB Or _
+                _ProgramData.SheetType = YSSAddin.ITELDATOR.TypeSheet.TypeCSCPR Then
                     ' SUB.SSUB.FOOTシート上なら
-                    If _ProgramData.get_PartsInfoByDRegisterInfo(objRegRelation) Is Nothing Then
+                    If _ProgramData.PartsInfoByDRegisterInfo(objRegRelation) Is Nothing Then
                         ' 登録されていないSUB部品はNG
                         e.Effect = DragDropEffects.None
                         Exit Sub
@@ -1657,9 +1704,9 @@ Public Class ProgramPage
                 End If
             ElseIf ProgramData.CheckRegisterModuleSIM(objRegRelation) Then
                 ' SIMモジュール
-                If _ProgramData.SheetType = YSSAddin.ITELDATOR.TypeSheet.Sheet_Sim Then
+                If _ProgramData.SheetType = YSSAddin.ITELDATOR.TypeSheet.TypeSIMPR Then
                     ' SIMシート上なら
-                    If _ProgramData.get_PartsInfoByDRegisterInfo(objRegRelation) Is Nothing Then
+                    If _ProgramData.PartsInfoByDRegisterInfo(objRegRelation) Is Nothing Then
                         ' 登録されていないSIM部品はNG
                         e.Effect = DragDropEffects.None
                         Exit Sub
@@ -1671,8 +1718,8 @@ Public Class ProgramPage
                 End If
             ElseIf ProgramData.CheckRegisterParamSub(objRegRelation) Then
                 ' SUBプログラム部品
-                If _ProgramData.SheetType = YSSAddin.ITELDATOR.TypeSheet.Sheet_Sub OrElse _
-                (_ProgramData.SheetType = YSSAddin.ITELDATOR.TypeSheet.Sheet_Foot And _
+                If _ProgramData.SheetType = YSSAddin.ITELDATOR.TypeSheet.TypeSUB OrElse _
+                (_ProgramData.SheetType = YSSAddin.ITELDATOR.TypeSheet.TypeCSCPR And _
                  ProgramData.CheckRegisterParamCSCPR(objRegRelation)) _
                 Then
                     ' SUBシート上またはFOOTシート上のCSC用PRなら
@@ -1683,7 +1730,7 @@ Public Class ProgramPage
                 End If
             ElseIf ProgramData.CheckRegisterParamSSub(objRegRelation) Then
                 ' SSUBコード番号
-                If _ProgramData.SheetType = YSSAddin.ITELDATOR.TypeSheet.Sheet_Ssub Then
+                If _ProgramData.SheetType = YSSAddin.ITELDATOR.TypeSheet.TypeSSUB Then
                     ' SSUBシート上なら
                 Else
                     ' SSUBシート上以外ならNG
@@ -1724,7 +1771,7 @@ Public Class ProgramPage
         Dim objRegRelation As YSSAddin.IYSS_Host.DRegisterInfo   '仮ハードウェア情報
 
         objModule = CType(sender, YSModule.YSModule)
-        objTargetPartsInfo = _ProgramData.get_PartsInfoByID(CType(objModule.Name, Integer))
+        objTargetPartsInfo = _ProgramData.PartsInfoByID(CType(objModule.Name, Integer))
         objSourcePartsInfo = Nothing
 
         If e.Data.GetDataPresent(GetType(YSSAddin.IYSS_Host.DRegisterInfo)) Then
@@ -1732,7 +1779,7 @@ Public Class ProgramPage
 
             objRegRelation = CType(e.Data.GetData(GetType(YSSAddin.IYSS_Host.DRegisterInfo)), YSSAddin.IYSS_Host.DRegisterInfo)
             '既存パーツを取得：なければNOTHING
-            objSourcePartsInfo = _ProgramData.get_PartsInfoByDRegisterInfo(objRegRelation)
+            objSourcePartsInfo = _ProgramData.PartsInfoByDRegisterInfo(objRegRelation)
             ' The new input is referenced only from the target's slot. It is not passed to
             ' PartsInfoAdd here, and its PageIndex is -1.
             If objSourcePartsInfo Is Nothing Then
@@ -1744,7 +1791,7 @@ Public Class ProgramPage
                 objSourcePartsInfo.SheetNO = objTargetPartsInfo.SheetNO
                 objSourcePartsInfo.PageIndex = -1
                 objSourcePartsInfo.PartsID = _ProgramData.NewPartsID
-                objSourcePartsInfo.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.YSINPUT
+                objSourcePartsInfo.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.TypeInput
                 objSourcePartsInfo.DRegisterInfo = objRegRelation
             End If
 
@@ -1753,14 +1800,14 @@ Public Class ProgramPage
 
             Dim iID As Integer
             iID = CType(CType(e.Data.GetData(GetType(YSInput.YSInput)), YSInput.YSInput).Name, Integer)
-            objSourcePartsInfo = _ProgramData.get_PartsInfoByID(iID)
+            objSourcePartsInfo = _ProgramData.PartsInfoByID(iID)
 
         ElseIf e.Data.GetDataPresent(GetType(YSModule.YSModule)) Then
             '同じシートコントロール内からの移動かクリップデータ
 
             Dim iID As Integer
             iID = CType(CType(e.Data.GetData(GetType(YSModule.YSModule)), YSModule.YSModule).Name, Integer)
-            objSourcePartsInfo = _ProgramData.get_PartsInfoByID(iID)
+            objSourcePartsInfo = _ProgramData.PartsInfoByID(iID)
 
         Else
             Exit Sub
@@ -1828,7 +1875,7 @@ Public Class ProgramPage
         objControl = CType(sender, Control)
 
         ' シート作成時は結線操作NG
-        If _WindowType = YSSAddin.ITELDATOR.ModuleWindowType.Wnd_Sheet Then Exit Sub
+        If _WindowType = YSSAddin.ITELDATOR.ModuleWindowType.ModuleMonitorWindow Then Exit Sub
 
         If _ConnectToPartsID < 0 Then
             _ConnectToPartsID = CType(objControl.Name, Integer)
@@ -1855,7 +1902,7 @@ Public Class ProgramPage
 
         If CheckWindowFlg < 0 Then Exit Sub
 
-        If _WindowType = YSSAddin.ITELDATOR.ModuleWindowType.Wnd_Sheet Then
+        If _WindowType = YSSAddin.ITELDATOR.ModuleWindowType.ModuleMonitorWindow Then
             e.Effect = DragDropEffects.None
             Exit Sub
         Else
@@ -1869,18 +1916,18 @@ Public Class ProgramPage
                 End If
                 If ProgramData.CheckRegisterModuleMAIN(objRegRelation) Then
                     ' MAIN部品
-                    If _ProgramData.get_PartsInfoByDRegisterInfo(objRegRelation) Is Nothing Then
+                    If _ProgramData.PartsInfoByDRegisterInfo(objRegRelation) Is Nothing Then
                         ' 登録されていないMAIN部品はNG
                         e.Effect = DragDropEffects.None
                         Exit Sub
                     End If
                 ElseIf ProgramData.CheckRegisterModuleSUB(objRegRelation) Then
                     ' SUBモジュール
-                    If _ProgramData.SheetType = YSSAddin.ITELDATOR.TypeSheet.Sheet_Sub Or _
-                    _ProgramData.SheetType = YSSAddin.ITELDATOR.TypeSheet.Sheet_Ssub Or _
-                    _ProgramData.SheetType = YSSAddin.ITELDATOR.TypeSheet.Sheet_Foot Then
+                    If _ProgramData.SheetType = YSSAddin.ITELDATOR.TypeSheet.TypeSUB Or _
+                    _ProgramData.SheetType = YSSAddin.ITELDATOR.TypeSheet.TypeSSUB Or _
+                    _ProgramData.SheetType = YSSAddin.ITELDATOR.TypeSheet.TypeCSCPR Then
                         ' SUB.SSUB.FOOTシート上なら
-                        If _ProgramData.get_PartsInfoByDRegisterInfo(objRegRelation) Is Nothing Then
+                        If _ProgramData.PartsInfoByDRegisterInfo(objRegRelation) Is Nothing Then
                             ' 登録されていないSUB部品はNG
                             e.Effect = DragDropEffects.None
                             Exit Sub
@@ -1892,9 +1939,9 @@ Public Class ProgramPage
                     End If
                 ElseIf ProgramData.CheckRegisterModuleSIM(objRegRelation) Then
                     ' SIMモジュール
-                    If _ProgramData.SheetType = YSSAddin.ITELDATOR.TypeSheet.Sheet_Sim Then
+                    If _ProgramData.SheetType = YSSAddin.ITELDATOR.TypeSheet.TypeSIMPR Then
                         ' SIMシート上なら
-                        If _ProgramData.get_PartsInfoByDRegisterInfo(objRegRelation) Is Nothing Then
+                        If _ProgramData.PartsInfoByDRegisterInfo(objRegRelation) Is Nothing Then
                             ' 登録されていないSIM部品はNG
                             e.Effect = DragDropEffects.None
                             Exit Sub
@@ -1906,8 +1953,8 @@ Public Class ProgramPage
                     End If
                 ElseIf ProgramData.CheckRegisterParamSub(objRegRelation) Then
                     ' SUBプログラム部品
-                    If _ProgramData.SheetType = YSSAddin.ITELDATOR.TypeSheet.Sheet_Sub OrElse _
-                    (_ProgramData.SheetType = YSSAddin.ITELDATOR.TypeSheet.Sheet_Foot And _
+                    If _ProgramData.SheetType = YSSAddin.ITELDATOR.TypeSheet.TypeSUB OrElse _
+                    (_ProgramData.SheetType = YSSAddin.ITELDATOR.TypeSheet.TypeCSCPR And _
                      ProgramData.CheckRegisterParamCSCPR(objRegRelation)) _
                     Then
                         ' SUBシート上またはFOOTシート上のCSC用PRなら
@@ -1918,7 +1965,7 @@ Public Class ProgramPage
                     End If
                 ElseIf ProgramData.CheckRegisterParamSSub(objRegRelation) Then
                     ' SSUBコード番号
-                    If _ProgramData.SheetType = YSSAddin.ITELDATOR.TypeSheet.Sheet_Ssub Then
+                    If _ProgramData.SheetType = YSSAddin.ITELDATOR.TypeSheet.TypeSSUB Then
                         ' SSUBシート上なら
                     Else
                         ' SSUBシート上以外ならNG
@@ -1959,7 +2006,7 @@ Public Class ProgramPage
         Dim objRegRelation As YSSAddin.IYSS_Host.DRegisterInfo   '仮ハードウェア情報
 
         objOutput = CType(sender, YSOutput.YSOutput)
-        objTargetPartsInfo = _ProgramData.get_PartsInfoByID(CType(objOutput.Name, Integer))
+        objTargetPartsInfo = _ProgramData.PartsInfoByID(CType(objOutput.Name, Integer))
 
         objSourcePartsInfo = Nothing
 
@@ -1968,7 +2015,7 @@ Public Class ProgramPage
 
             objRegRelation = CType(e.Data.GetData(GetType(YSSAddin.IYSS_Host.DRegisterInfo)), YSSAddin.IYSS_Host.DRegisterInfo)
             '既存パーツを取得：なければNOTHING
-            objSourcePartsInfo = _ProgramData.get_PartsInfoByDRegisterInfo(objRegRelation)
+            objSourcePartsInfo = _ProgramData.PartsInfoByDRegisterInfo(objRegRelation)
             If objSourcePartsInfo Is Nothing Then
 
 
@@ -1979,7 +2026,7 @@ Public Class ProgramPage
                 objSourcePartsInfo.SheetType = objTargetPartsInfo.SheetType
                 objSourcePartsInfo.SheetNO = objTargetPartsInfo.SheetNO
                 objSourcePartsInfo.PartsID = _ProgramData.NewPartsID
-                objSourcePartsInfo.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.YSINPUT
+                objSourcePartsInfo.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.TypeInput
                 objSourcePartsInfo.DRegisterInfo = objRegRelation
                 ' Here, unlike the module drop, the new input is registered in program data.
                 _ProgramData.PartsInfoAdd(_ProgramData.SheetType, _ProgramData.SheetNO, -1, objSourcePartsInfo)
@@ -1991,7 +2038,7 @@ Public Class ProgramPage
 
             Dim iID As Integer
             iID = CType(CType(e.Data.GetData(GetType(YSInput.YSInput)), YSInput.YSInput).Name, Integer)
-            objSourcePartsInfo = _ProgramData.get_PartsInfoByID(iID)
+            objSourcePartsInfo = _ProgramData.PartsInfoByID(iID)
 
 
         ElseIf e.Data.GetDataPresent(GetType(YSModule.YSModule)) Then
@@ -1999,7 +2046,7 @@ Public Class ProgramPage
 
             Dim iID As Integer
             iID = CType(CType(e.Data.GetData(GetType(YSModule.YSModule)), YSModule.YSModule).Name, Integer)
-            objSourcePartsInfo = _ProgramData.get_PartsInfoByID(iID)
+            objSourcePartsInfo = _ProgramData.PartsInfoByID(iID)
 
         Else
             Exit Sub
@@ -2056,7 +2103,7 @@ Public Class ProgramPage
         _NowEditCommentObject.InputMode = _Host.InputMode
 
         ' On a sheet window, editing is stopped as soon as it starts.
-        If _WindowType = YSSAddin.ITELDATOR.ModuleWindowType.Wnd_Sheet Then Call _NowEditCommentObject.InputStop()
+        If _WindowType = YSSAddin.ITELDATOR.ModuleWindowType.ModuleMonitorWindow Then Call _NowEditCommentObject.InputStop()
 
     End Sub
 
@@ -2072,7 +2119,7 @@ Public Class ProgramPage
         Dim objPartsInfo As PartsInfo
 
         objBrisaFen = CType(sender, BrisaFen.BrisaFen)
-        objPartsInfo = _ProgramData.get_PartsInfoByID(CType(objBrisaFen.Name, Integer))
+        objPartsInfo = _ProgramData.PartsInfoByID(CType(objBrisaFen.Name, Integer))
 
         If objPartsInfo IsNot Nothing Then
 
@@ -2207,7 +2254,7 @@ Public Class ProgramPage
         e_IsYSOutput = e.Data.GetDataPresent(GetType(YSOutput.YSOutput))
 
         Dim enumPanel As ProgramPanel.TypePanelArea
-        enumPanel = ProgramPanel.get_PanelAreaType(ptPoint, _MyScale)
+        enumPanel = ProgramPanel.PanelAreaType(ptPoint, _MyScale)
 
         Dim objPanel_BOX As Rectangle
         Dim ctlSize As Size
@@ -2222,7 +2269,7 @@ Public Class ProgramPage
 
         ' On a sheet window every drop is refused, and neither the guide box nor scrolling is
         ' updated.
-        If _WindowType = YSSAddin.ITELDATOR.ModuleWindowType.Wnd_Sheet Then
+        If _WindowType = YSSAddin.ITELDATOR.ModuleWindowType.ModuleMonitorWindow Then
             e.Effect = DragDropEffects.None
         Else
             e.Effect = DragDropEffects.Copy Or DragDropEffects.Move
@@ -2262,8 +2309,8 @@ Public Class ProgramPage
                                 e.Effect = DragDropEffects.None
                             ElseIf ProgramData.CheckRegisterParamSub(objRegRelation) Then
                                 ' サブプログラムパラメータ部品
-                                If _ProgramData.SheetType = YSSAddin.ITELDATOR.TypeSheet.Sheet_Sub OrElse _
-                                (_ProgramData.SheetType = YSSAddin.ITELDATOR.TypeSheet.Sheet_Foot And _
+                                If _ProgramData.SheetType = YSSAddin.ITELDATOR.TypeSheet.TypeSUB OrElse _
+                                (_ProgramData.SheetType = YSSAddin.ITELDATOR.TypeSheet.TypeCSCPR And _
                                  ProgramData.CheckRegisterParamCSCPR(objRegRelation)) _
                                 Then
                                     ' SUBシート上またはFOOTシート上のCSC用PRなら
@@ -2273,7 +2320,7 @@ Public Class ProgramPage
                                 End If
                             ElseIf ProgramData.CheckRegisterParamSSub(objRegRelation) Then
                                 ' SSUBコード番号
-                                If _ProgramData.SheetType <> YSSAddin.ITELDATOR.TypeSheet.Sheet_Ssub Then
+                                If _ProgramData.SheetType <> YSSAddin.ITELDATOR.TypeSheet.TypeSSUB Then
                                     ' SSUBシートの入力端子以外ならNG
                                     e.Effect = DragDropEffects.None
                                 End If
@@ -2370,13 +2417,13 @@ Public Class ProgramPage
                                     If objRegex.Groups("SheetType").Value.Equals("SUB") Then
                                         ' SUB references may be dropped only on a MAIN sheet. SSUB
                                         ' references are refused on SSUB and SIM sheets.
-                                        If _ProgramData.SheetType <> YSSAddin.ITELDATOR.TypeSheet.Sheet_Main Then
+                                        If _ProgramData.SheetType <> YSSAddin.ITELDATOR.TypeSheet.TypeMAIN Then
                                             ' MAINシート上のSUB参照のみOK
                                             e.Effect = DragDropEffects.None
                                         End If
                                     ElseIf objRegex.Groups("SheetType").Value.Equals("SSUB") Then
                                         SheetType = _ProgramData.SheetType
-                                        If SheetType = YSSAddin.ITELDATOR.TypeSheet.Sheet_Ssub Or SheetType = YSSAddin.ITELDATOR.TypeSheet.Sheet_Sim Then
+                                        If SheetType = YSSAddin.ITELDATOR.TypeSheet.TypeSSUB Or SheetType = YSSAddin.ITELDATOR.TypeSheet.TypeSIMPR Then
                                             ' SSUB,SIMシート上のSSUB参照はNG
                                             e.Effect = DragDropEffects.None
                                         End If
@@ -2409,7 +2456,7 @@ Public Class ProgramPage
             objProgramPanel.SuspendLayout()
 
             _moveAreaBox.CurrentPoint(ptPoint)              'Box 位置設定
-            objPanel_BOX = ProgramPanel.get_PanelAreaRectangle(enumPanel, _MyScale)
+            objPanel_BOX = ProgramPanel.PanelAreaRectangle(enumPanel, _MyScale)
 
             Dim iMouseRectangle As New Rectangle(_moveAreaBox.Location, _moveAreaBox.Size)
             ' The drop is refused unless the whole guide box lies within the area rectangle.
@@ -2505,9 +2552,9 @@ Public Class ProgramPage
 
         ' The target area is decided by the drop point. The guide box only supplies the stored
         ' location.
-        Dim GRID_IN As Boolean = ProgramPanel.get_RECTANGLE_Input(_MyScale).Contains(ptPoint)
-        Dim GRID_MODULE As Boolean = ProgramPanel.get_RECTANGLE_Module(_MyScale).Contains(ptPoint)
-        Dim GRID_OUT As Boolean = ProgramPanel.get_RECTANGLE_Output(_MyScale).Contains(ptPoint)
+        Dim GRID_IN As Boolean = ProgramPanel.RECTANGLE_Input(_MyScale).Contains(ptPoint)
+        Dim GRID_MODULE As Boolean = ProgramPanel.RECTANGLE_Module(_MyScale).Contains(ptPoint)
+        Dim GRID_OUT As Boolean = ProgramPanel.RECTANGLE_Output(_MyScale).Contains(ptPoint)
 
         _moveAreaBox.CurrentPoint(ptPoint)          'Box 位置設定
 
@@ -2521,7 +2568,7 @@ Public Class ProgramPage
             objPartsInfo = New PartsInfo
             ' The stored location is the guide box position converted to area coordinates with the
             ' current scale.
-            objPartsInfo.Location = ProgramPanel.get_PanelAreaOffset(_moveAreaBox.Location, _MyScale)
+            objPartsInfo.Location = ProgramPanel.PanelAreaOffset(_moveAreaBox.Location, _MyScale)
 
             If GRID_IN Then
                 ' 入力エリアならコピー用部品情報を作成
@@ -2540,8 +2587,8 @@ Public Class ProgramPage
 
                 ' An input register may appear only once among the listed parts, compared by
                 ' KeyName. A second drop is refused with a warning.
-                For Each objTestInfo In _ProgramData.get_PartsInfoList(True)
-                    If objTestInfo.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.YSINPUT Then
+                For Each objTestInfo In _ProgramData.PartsInfoList(True)
+                    If objTestInfo.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.TypeInput Then
                         If objTestInfo.DRegisterInfo.KeyName.Equals(objRegRelation.KeyName) Then
                             ' 入力部品が重複したらNG
                             _moveAreaBox.Reset()
@@ -2554,7 +2601,7 @@ Public Class ProgramPage
                 Next
 
 
-                objPartsInfo.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.YSINPUT
+                objPartsInfo.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.TypeInput
 
                 objPartsInfo.DRegisterInfo = objRegRelation
 
@@ -2587,7 +2634,7 @@ Public Class ProgramPage
                 End If
 
                 ' Every new output starts as DCTRLWR, whatever the drag source was.
-                objPartsInfo.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.DCTRLWR   ' 種類
+                objPartsInfo.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.TypeOutput   ' 種類
                 objPartsInfo.DRegisterInfo = objRegRelation
 
             ElseIf GRID_MODULE Then
@@ -2608,7 +2655,7 @@ Public Class ProgramPage
                         MsgBox(My.Resources.MSG_ERR_CommentCountOver.Replace("@MAX@", iLimit.ToString), MsgBoxStyle.Exclamation, My.Resources.MSG_Title_CreateProgram)
                         Exit Sub
                     End If
-                    objPartsInfo.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.BRISAFEN   ' 種類
+                    objPartsInfo.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.TypeComment   ' 種類
                 Else
                     ' モジュールを追加する
                     If (e_IsYSModule Or e_IsModuleInfo) Then
@@ -2660,7 +2707,7 @@ Public Class ProgramPage
                         If bBlnPair = True Then
 
                             ' ペアコントロールの左側
-                            objPartsInfo.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.YSMODULE
+                            objPartsInfo.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.TypeModule
                             objPartsInfo.ModuleInfo = _Host.GetModuleInfo(strBaseName & "A")
                             _ProgramData.PartsInfoAdd(objPartsInfo)
                             objControlIN = _Parts_Prot(Page_Panel1, objPartsInfo, True)
@@ -2668,14 +2715,14 @@ Public Class ProgramPage
 
                             ' ペアコントロールの右側
                             objPartsInfo = New PartsInfo
-                            objPartsInfo.Location = ProgramPanel.get_PanelAreaOffset(_moveAreaBox.Location, _MyScale)
+                            objPartsInfo.Location = ProgramPanel.PanelAreaOffset(_moveAreaBox.Location, _MyScale)
                             ' B is placed to the right of A, offset by the width of A's control in
                             ' Page_Panel1 plus _PairsSpan.
                             objPartsInfo.Location.X += objControlIN.Size.Width + _PairsSpan
-                            objPartsInfo.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.YSMODULE
+                            objPartsInfo.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.TypeModule
                             objPartsInfo.ModuleInfo = _Host.GetModuleInfo(strBaseName & "B")
                         Else
-                            objPartsInfo.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.YSMODULE   ' 種類
+                            objPartsInfo.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.TypeModule   ' 種類
                             objPartsInfo.ModuleInfo = objYSModuleInf
 
                             Dim objRegex As System.Text.RegularExpressions.Match
@@ -2685,14 +2732,14 @@ Public Class ProgramPage
                                 Dim iSheetNO As Integer
 
                                 If objRegex.Groups("SheetType").Value.Equals("SUB") Then
-                                    SheetType = YSSAddin.ITELDATOR.TypeSheet.Sheet_Sub
+                                    SheetType = YSSAddin.ITELDATOR.TypeSheet.TypeSUB
                                 Else
-                                    SheetType = YSSAddin.ITELDATOR.TypeSheet.Sheet_Ssub
+                                    SheetType = YSSAddin.ITELDATOR.TypeSheet.TypeSSUB
                                 End If
                                 iSheetNO = CType(objRegex.Groups("SheetNO").Value, Integer)
                                 ' A reference to a sheet that does not exist yet raises
                                 ' AddingSheet. The module is still added below.
-                                If _ProgramData.get_SheetExists(SheetType, iSheetNO) = False Then
+                                If _ProgramData.SheetExists(SheetType, iSheetNO) = False Then
                                     RaiseEvent AddingSheet(False, SheetType, iSheetNO)
                                 End If
                             Else
@@ -2793,7 +2840,7 @@ Public Class ProgramPage
 
                 If objControl IsNot Nothing Then
                     Dim objPartsInfo As PartsInfo
-                    objPartsInfo = _ProgramData.get_PartsInfoByID(CType(objControl.Name, Integer))
+                    objPartsInfo = _ProgramData.PartsInfoByID(CType(objControl.Name, Integer))
                     If objPartsInfo IsNot Nothing Then
                         objPartsInfo.Location.X += objMoveDistance.X
                         objPartsInfo.Location.Y += objMoveDistance.Y
@@ -2932,7 +2979,7 @@ Public Class ProgramPage
 
             objPanel = CType(objSourceControl, ProgramPanel)            'クリックされたパネル
             ptPoint = objPanel.PointToClient(MousePosition)
-            enumPanel = ProgramPanel.get_PanelAreaType(ptPoint, _MyScale)
+            enumPanel = ProgramPanel.PanelAreaType(ptPoint, _MyScale)
             Dim enumClipType As YSSAddin.ITELDATOR.TypePartsInfo         ' クリップ中のコントロール種類
             enumClipType = _ProgramData.ClipPastePartsType
 
@@ -2940,7 +2987,7 @@ Public Class ProgramPage
                 '入力エリアで右クリック
                 ShortCutMenu_Paste.Visible = True                       '貼り付けメニュー：表示
                 ' Paste is enabled only when the clipped type suits the area under the pointer.
-                If 0 < _ProgramData.ClipPasteCount And enumClipType = YSSAddin.ITELDATOR.TypePartsInfo.YSINPUT Then
+                If 0 < _ProgramData.ClipPasteCount And enumClipType = YSSAddin.ITELDATOR.TypePartsInfo.TypeInput Then
                     ' クリップ中なら貼り付けメニュー：Active
                     ShortCutMenu_Paste.Enabled = True
                 End If
@@ -2948,7 +2995,7 @@ Public Class ProgramPage
                 'モジュールエリアで右クリック
                 ShortCutMenu_Paste.Visible = True                                   '貼り付けメニュー：表示
                 ShortCutMenu_AddComment.Visible = True                              'コメント追加メニュー：表示
-                If 0 < _ProgramData.ClipPasteCount And (enumClipType = YSSAddin.ITELDATOR.TypePartsInfo.BRISAFEN Or enumClipType = YSSAddin.ITELDATOR.TypePartsInfo.YSMODULE) Then
+                If 0 < _ProgramData.ClipPasteCount And (enumClipType = YSSAddin.ITELDATOR.TypePartsInfo.TypeComment Or enumClipType = YSSAddin.ITELDATOR.TypePartsInfo.TypeModule) Then
                     ' モジュール＆コメント => ok
                     ShortCutMenu_Paste.Enabled = True
                 End If
@@ -2962,9 +3009,9 @@ Public Class ProgramPage
 
                 '貼り付け時の物体の種類
                 If 0 < _ProgramData.ClipPasteCount And _
-                (enumClipType = YSSAddin.ITELDATOR.TypePartsInfo.DCTRLWR _
-                Or enumClipType = YSSAddin.ITELDATOR.TypePartsInfo.FDTRANING _
-                Or enumClipType = YSSAddin.ITELDATOR.TypePartsInfo.SUBOUT) Then
+                (enumClipType = YSSAddin.ITELDATOR.TypePartsInfo.TypeOutput _
+                Or enumClipType = YSSAddin.ITELDATOR.TypePartsInfo.TypeOutputEN _
+                Or enumClipType = YSSAddin.ITELDATOR.TypePartsInfo.TypeSUBOUT) Then
                     ShortCutMenu_Paste.Enabled = True
                 End If
             End If
@@ -3085,10 +3132,10 @@ Public Class ProgramPage
             If iSelect = 1 Then
                 ' 単独選択の出力端子での右クリックメニュー
                 Select Case objTarget.TerminalType
-                    Case YSOutput.YSOutput.TypeTerminal.fs
+                    Case YSOutput.YSOutput.TypeTerminal.EnableSwitchRegisterTerminal
                         ShortCutMenu_ChangeRegister.Visible = True
                         ShortCutMenu_ChangeRegister.Enabled = True
-                    Case YSOutput.YSOutput.TypeTerminal.en
+                    Case YSOutput.YSOutput.TypeTerminal.RegisterTerminal
                         ShortCutMenu_ChangeENRegister.Visible = True
                         ShortCutMenu_ChangeENRegister.Enabled = True
                 End Select
@@ -3114,7 +3161,7 @@ Public Class ProgramPage
             If String.Equals(objSourceControl.Name, _ConnectToPartsID.ToString) Then
                 '結線先部品の場合
                 ' 入力先インデックスにあたる前の部品があればメニューOK
-                objRemoveInfo = _ProgramData.get_PartsInfoByID(_ConnectToPartsID)
+                objRemoveInfo = _ProgramData.PartsInfoByID(_ConnectToPartsID)
                 If objRemoveInfo IsNot Nothing Then
                     If objRemoveInfo.PartsInfoIn(_ConnectToIO) IsNot Nothing Then
                         ShortCutMenu_ConnectorDelete.Enabled = True
@@ -3125,7 +3172,7 @@ Public Class ProgramPage
             If String.Equals(objSourceControl.Name, _ConnectFromPartsID.ToString) Then
                 '結線元部品の場合
                 ' 次以降の部品が一つでもあればＯＫ
-                objRemoveInfo = _ProgramData.get_PartsInfoByID(_ConnectFromPartsID)
+                objRemoveInfo = _ProgramData.PartsInfoByID(_ConnectFromPartsID)
                 If objRemoveInfo IsNot Nothing Then
                     If 0 < objRemoveInfo.PartsInfoOut.Count Then
                         ShortCutMenu_ConnectorDelete.Enabled = True
@@ -3147,7 +3194,7 @@ Public Class ProgramPage
 
         ' These are disabled after the cancel test, so on a sheet window the menu can still open
         ' with every item greyed out.
-        If _WindowType = YSSAddin.ITELDATOR.ModuleWindowType.Wnd_Sheet Then
+        If _WindowType = YSSAddin.ITELDATOR.ModuleWindowType.ModuleMonitorWindow Then
             ShortCutMenu_AddComment.Enabled = False
             ShortCutMenu_ChangeENRegister.Enabled = False
             ShortCutMenu_ChangeNumber.Enabled = False
@@ -3188,18 +3235,18 @@ Public Class ProgramPage
         If objSource.GetType.Equals(GetType(YSOutput.YSOutput)) = False Then Exit Sub
 
         '出力種別切り替え
-        objPartsInfo = _ProgramData.get_PartsInfoByID(CType(objSource.Name, Integer))
+        objPartsInfo = _ProgramData.PartsInfoByID(CType(objSource.Name, Integer))
         If objPartsInfo Is Nothing Then Exit Sub
 
         ' The terminal type toggles. DCTRLWR becomes FDTRANING, and any other type, including
         ' SUBOUT, becomes DCTRLWR.
-        If objPartsInfo.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.DCTRLWR Then
-            objPartsInfo.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.FDTRANING
-            type = YSOutput.YSOutput.TypeTerminal.fs
+        If objPartsInfo.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.TypeOutput Then
+            objPartsInfo.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.TypeOutputEN
+            type = YSOutput.YSOutput.TypeTerminal.EnableSwitchRegisterTerminal
         Else
             'モジュール種類を変更
-            objPartsInfo.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.DCTRLWR
-            type = YSOutput.YSOutput.TypeTerminal.en
+            objPartsInfo.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.TypeOutput
+            type = YSOutput.YSOutput.TypeTerminal.RegisterTerminal
             '入力先の依存を解除
             objIn = objPartsInfo.PartsInfoIn(1)
             If objIn IsNot Nothing Then
@@ -3263,9 +3310,9 @@ Public Class ProgramPage
         objPanel = _GetActivePanel()
         ptPoint = objPanel.PointToClient(MousePosition)
         ' モジュールエリアなら
-        If ProgramPanel.get_PanelAreaType(ptPoint, _MyScale) = ProgramPanel.TypePanelArea.AreaModule Then
+        If ProgramPanel.PanelAreaType(ptPoint, _MyScale) = ProgramPanel.TypePanelArea.AreaModule Then
             ' コメントの追加
-            ptOffset = ProgramPanel.get_PanelAreaOffset(ptPoint, _MyScale)
+            ptOffset = ProgramPanel.PanelAreaOffset(ptPoint, _MyScale)
             _EditCommentAdd(objPanel, ptOffset)
         End If
 
@@ -3345,19 +3392,19 @@ Public Class ProgramPage
         ' start the paste.
         Select Case _ProgramData.ClipPastePartsType
 
-            Case YSSAddin.ITELDATOR.TypePartsInfo.YSINPUT
+            Case YSSAddin.ITELDATOR.TypePartsInfo.TypeInput
                 If _moveAreaBox.PanelType <> ProgramPanel.TypePanelArea.AreaInput Then
                     bPasting = False
                 End If
 
-            Case YSSAddin.ITELDATOR.TypePartsInfo.YSMODULE
+            Case YSSAddin.ITELDATOR.TypePartsInfo.TypeModule
                 If _moveAreaBox.PanelType <> ProgramPanel.TypePanelArea.AreaModule Then
                     bPasting = False
                 End If
 
-            Case YSSAddin.ITELDATOR.TypePartsInfo.DCTRLWR, _
-                 YSSAddin.ITELDATOR.TypePartsInfo.FDTRANING, _
-                 YSSAddin.ITELDATOR.TypePartsInfo.SUBOUT
+            Case YSSAddin.ITELDATOR.TypePartsInfo.TypeOutput, _
+                 YSSAddin.ITELDATOR.TypePartsInfo.TypeOutputEN, _
+                 YSSAddin.ITELDATOR.TypePartsInfo.TypeSUBOUT
 
                 If _moveAreaBox.PanelType <> ProgramPanel.TypePanelArea.AreaOutput Then
                     bPasting = False
@@ -3520,8 +3567,8 @@ Public Class ProgramPage
         Dim objPartsInfoIn As PartsInfo
         Dim objPartsInfoOut As PartsInfo
 
-        objFromParts = _ProgramData.get_PartsInfoByID(_ConnectFromPartsID)
-        objToParts = _ProgramData.get_PartsInfoByID(_ConnectToPartsID)
+        objFromParts = _ProgramData.PartsInfoByID(_ConnectFromPartsID)
+        objToParts = _ProgramData.PartsInfoByID(_ConnectToPartsID)
 
         ' A link is only written when the call is not a cancel and both pending ends resolve to
         ' parts. A single pending end falls through so the page keeps waiting for the other click.
@@ -3529,7 +3576,7 @@ Public Class ProgramPage
             'キャンセルでなく入力が揃っているなら
             '     下依存先モジュールの上依存先を自依存先に書き換える
 
-            If objFromParts.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.YSINPUT Then
+            If objFromParts.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.TypeInput Then
                 ' 依存元が入力ブロックなら
 
                 If objFromParts.SheetType = objToParts.SheetType _
@@ -3546,7 +3593,7 @@ Public Class ProgramPage
                     objFromParts.PageIndex = -1
 
                     '入力先のシート内の同じハードウェア情報を検索し、もし登録があればそれに置き換える
-                    For Each objPartsInfoIn In _ProgramData.get_PartsInfoList(objToParts.SheetType, objToParts.SheetNO, objToParts.PageIndex)
+                    For Each objPartsInfoIn In _ProgramData.PartsInfoList(objToParts.SheetType, objToParts.SheetNO, objToParts.PageIndex)
                         If objFromParts.PartsType = objPartsInfoIn.PartsType _
                         And objFromParts.DRegisterInfo.KeyName.Equals(objPartsInfoIn.DRegisterInfo.KeyName) Then
                             objFromParts = objPartsInfoIn
@@ -3554,7 +3601,7 @@ Public Class ProgramPage
                         End If
                     Next
                 End If
-            ElseIf objFromParts.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.YSMODULE Then
+            ElseIf objFromParts.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.TypeModule Then
                 ' A module source on a different sheet is refused unless its register is a MAIN
                 ' one. The recursive cancel clears the pending IDs and redraws both ends before
                 ' returning.
@@ -3691,7 +3738,7 @@ Public Class ProgramPage
     ''' -----------------------------------------------------------------------------
     Public Sub EditFillColor()
 
-        If _WindowType = YSSAddin.ITELDATOR.ModuleWindowType.Wnd_Sheet Then Exit Sub
+        If _WindowType = YSSAddin.ITELDATOR.ModuleWindowType.ModuleMonitorWindow Then Exit Sub
 
         ' 現在フォーカスのある画面内のコントロールを取得
         Dim objActivePanel As ProgramPanel
@@ -3755,7 +3802,7 @@ Public Class ProgramPage
 
         _GetActivePanel()
 
-        If _WindowType = YSSAddin.ITELDATOR.ModuleWindowType.Wnd_Sheet Then Exit Sub
+        If _WindowType = YSSAddin.ITELDATOR.ModuleWindowType.ModuleMonitorWindow Then Exit Sub
 
         _ProgramData.ClipInit(ProgramData.ModeClip.CopyMode)
 
@@ -3777,7 +3824,7 @@ Public Class ProgramPage
 
         _GetActivePanel()
 
-        If _WindowType = YSSAddin.ITELDATOR.ModuleWindowType.Wnd_Sheet Then Exit Sub
+        If _WindowType = YSSAddin.ITELDATOR.ModuleWindowType.ModuleMonitorWindow Then Exit Sub
 
         _ProgramData.ClipInit(ProgramData.ModeClip.CutMode)
 
@@ -3798,7 +3845,7 @@ Public Class ProgramPage
         End If
 
         ' 入力不許可モード
-        If _WindowType = YSSAddin.ITELDATOR.ModuleWindowType.Wnd_Sheet Then Exit Sub
+        If _WindowType = YSSAddin.ITELDATOR.ModuleWindowType.ModuleMonitorWindow Then Exit Sub
 
 
         ' クリップカット・コピーモードで図面貼り付け開始
@@ -3828,7 +3875,7 @@ Public Class ProgramPage
         End If
 
         ' 入力不許可モード
-        If _WindowType = YSSAddin.ITELDATOR.ModuleWindowType.Wnd_Sheet Then Exit Sub
+        If _WindowType = YSSAddin.ITELDATOR.ModuleWindowType.ModuleMonitorWindow Then Exit Sub
 
         ' 現在フォーカスのある画面内のコントロールを取得
         Dim objActivePanel As ProgramPanel
@@ -3854,7 +3901,7 @@ Public Class ProgramPage
     Public Sub EditConnectorDelete()
 
         ' 入力不許可モード
-        If _WindowType = YSSAddin.ITELDATOR.ModuleWindowType.Wnd_Sheet Then Exit Sub
+        If _WindowType = YSSAddin.ITELDATOR.ModuleWindowType.ModuleMonitorWindow Then Exit Sub
 
         _ConnectorDelete()
 
@@ -3881,12 +3928,12 @@ Public Class ProgramPage
             Dim iSheetNO As Integer
             If objRegex.Groups("SheetType").Value.Equals("SUB") Then
                 selectMode = SelectSubprogram.TypeMode.SUBModSheetNO
-                sheetType = YSSAddin.ITELDATOR.TypeSheet.Sheet_Sub
+                sheetType = YSSAddin.ITELDATOR.TypeSheet.TypeSUB
                 minSheetNO = 1
                 maxSheetNO = 200
             Else
                 selectMode = SelectSubprogram.TypeMode.SSUBModSheetNO
-                sheetType = YSSAddin.ITELDATOR.TypeSheet.Sheet_Ssub
+                sheetType = YSSAddin.ITELDATOR.TypeSheet.TypeSSUB
                 minSheetNO = 201
                 maxSheetNO = 256
             End If
@@ -3896,8 +3943,8 @@ Public Class ProgramPage
 
             frmSelect = New SelectSubprogram(selectMode, minSheetNO, maxSheetNO, iOldSheetNO)
             For iSheetNO = minSheetNO To maxSheetNO
-                If _ProgramData.get_SheetExists(sheetType, iSheetNO) Then
-                    frmSelect.SetSheetInfo(iSheetNO, True, _ProgramData.get_SheetSubName(sheetType, iSheetNO))
+                If _ProgramData.SheetExists(sheetType, iSheetNO) Then
+                    frmSelect.SetSheetInfo(iSheetNO, True, _ProgramData.SheetSubName(sheetType, iSheetNO))
                 End If
             Next iSheetNO
             frmSelect.ShowDialog()
@@ -3908,7 +3955,7 @@ Public Class ProgramPage
 
 
             iPartsID = CType(objYSModule.Name, Integer)
-            objPartsInfo = _ProgramData.get_PartsInfoByID(iPartsID)
+            objPartsInfo = _ProgramData.PartsInfoByID(iPartsID)
             ' This parses as (iOldSheetNO = result) = False. Only a non-negative result different
             ' from the old number is applied.
             If 0 <= result And iOldSheetNO = result = False And objPartsInfo IsNot Nothing Then
@@ -3922,7 +3969,7 @@ Public Class ProgramPage
 
                     ' For a sheet that does not exist yet, AddingSheet is raised instead of
                     ' redrawing.
-                    If _ProgramData.get_SheetExists(sheetType, result) = False Then
+                    If _ProgramData.SheetExists(sheetType, result) = False Then
                         RaiseEvent AddingSheet(False, sheetType, result)
                     Else
                         _Parts_Prot(Page_Panel1, objPartsInfo, False)
@@ -3947,38 +3994,38 @@ Public Class ProgramPage
         ' SSC need an exact match. Other marks keep the current function.
         Select Case sModuleName
             Case "BSC1"
-                If _MyOwner.ControlFunc = YSSAddin.IYSS_Host.ControlFunction.BSC1_POINT _
-                Or _MyOwner.ControlFunc = YSSAddin.IYSS_Host.ControlFunction.BSC2_POINT Then
+                If _MyOwner.ControlFunc = YSSAddin.IYSS_Host.ControlFunction.SingleLoopControl _
+                Or _MyOwner.ControlFunc = YSSAddin.IYSS_Host.ControlFunction.TwoLoopControl Then
                     ' BSC1に対してBSC1かBSC2なら現状を維持
                     Return _MyOwner.ControlFunc
                 Else
                     ' 変更
-                    Return YSSAddin.IYSS_Host.ControlFunction.BSC1_POINT
+                    Return YSSAddin.IYSS_Host.ControlFunction.SingleLoopControl
 
                 End If
             Case "BSC2"
-                If _MyOwner.ControlFunc = YSSAddin.IYSS_Host.ControlFunction.BSC2_POINT Then
+                If _MyOwner.ControlFunc = YSSAddin.IYSS_Host.ControlFunction.TwoLoopControl Then
                     ' BSC2に対してBSC2なら現状を維持
                     Return _MyOwner.ControlFunc
                 Else
                     ' 変更
-                    Return YSSAddin.IYSS_Host.ControlFunction.BSC2_POINT
+                    Return YSSAddin.IYSS_Host.ControlFunction.TwoLoopControl
                 End If
             Case "CSC"
-                If _MyOwner.ControlFunc = YSSAddin.IYSS_Host.ControlFunction.CSC_POINT Then
+                If _MyOwner.ControlFunc = YSSAddin.IYSS_Host.ControlFunction.CascadeControl Then
                     ' CSCに対してCSCなら現状を維持
                     Return _MyOwner.ControlFunc
                 Else
                     ' 変更
-                    Return YSSAddin.IYSS_Host.ControlFunction.CSC_POINT
+                    Return YSSAddin.IYSS_Host.ControlFunction.CascadeControl
                 End If
             Case "SSC"
-                If _MyOwner.ControlFunc = YSSAddin.IYSS_Host.ControlFunction.SSC_POINT Then
+                If _MyOwner.ControlFunc = YSSAddin.IYSS_Host.ControlFunction.SelectorControl Then
                     ' SSCに対してSSCなら現状を維持
                     Return _MyOwner.ControlFunc
                 Else
                     ' 変更
-                    Return YSSAddin.IYSS_Host.ControlFunction.SSC_POINT
+                    Return YSSAddin.IYSS_Host.ControlFunction.SelectorControl
                 End If
             Case Else
 

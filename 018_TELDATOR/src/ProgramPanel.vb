@@ -246,15 +246,15 @@ Partial Public Class ProgramPanel
             ' Uses unscaled origins, so location and result are both unscaled; an Input part at
             ' (10, 5) becomes (160, 5).
             Select Case partsType
-                Case ITELDATOR.TypePartsInfo.Page
+                Case ITELDATOR.TypePartsInfo.TypePagePrev
                     Return New Point(location.X + RECTANGLE_PageInput.X, location.Y + RECTANGLE_PageInput.Y)
-                Case ITELDATOR.TypePartsInfo.Input
+                Case ITELDATOR.TypePartsInfo.TypeInput
                     Return New Point(location.X + RECTANGLE_Input.X, location.Y + RECTANGLE_Input.Y)
-                Case ITELDATOR.TypePartsInfo.Calc, ITELDATOR.TypePartsInfo.RefVar
+                Case ITELDATOR.TypePartsInfo.TypeModule, ITELDATOR.TypePartsInfo.TypeComment
                     Return New Point(location.X + RECTANGLE_Module.X, location.Y + RECTANGLE_Module.Y)
-                Case ITELDATOR.TypePartsInfo.Output, ITELDATOR.TypePartsInfo.RltPart, ITELDATOR.TypePartsInfo.CapPart
+                Case ITELDATOR.TypePartsInfo.TypeOutput, ITELDATOR.TypePartsInfo.TypeOutputEN, ITELDATOR.TypePartsInfo.TypeSUBOUT
                     Return New Point(location.X + RECTANGLE_Output.X, location.Y + RECTANGLE_Output.Y)
-                Case ITELDATOR.TypePartsInfo.PageNext
+                Case ITELDATOR.TypePartsInfo.TypePageNext
                     Return New Point(location.X + RECTANGLE_PageOutput.X, location.Y + RECTANGLE_PageOutput.Y)
                 Case Else
                     ' Point.Empty equals the result for a Page part at (0, 0), so callers cannot

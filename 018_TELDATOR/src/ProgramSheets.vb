@@ -42,7 +42,7 @@ Public Class ProgramSheets
         Me.TabPages.Clear()         ' タブページの削除
 
         ' Summary Sheet ( Vestigial )
-        sheetType = ITELDATOR.TypeSheet.Summary
+        sheetType = ITELDATOR.TypeSheet.TypeMAIN
         sheetName = objProgramData.SheetName(sheetType, 1)
         If sheetName IsNot Nothing AndAlso (Not Me.TabPages.ContainsKey(sheetName)) Then
             Dim tabPageSummary As New ProgramSheet(sheetName, sheetType, 1)
@@ -50,7 +50,7 @@ Public Class ProgramSheets
         End If
 
         ' Calculation Sheet
-        sheetType = ITELDATOR.TypeSheet.Calc
+        sheetType = ITELDATOR.TypeSheet.TypeSUB
         For sheetNO As Integer = 1 To 200
             sheetName = objProgramData.SheetName(sheetType, sheetNO)
             If sheetName IsNot Nothing Then
@@ -63,7 +63,7 @@ Public Class ProgramSheets
         Next
 
         ' Relay Sheet
-        sheetType = ITELDATOR.TypeSheet.RelayPart
+        sheetType = ITELDATOR.TypeSheet.TypeSSUB
         ' Relay numbers follow on from the calculation range, while capture and general reuse 1,
         ' so lookups always match type and number together.
         For sheetNO As Integer = 201 To 256
@@ -76,7 +76,7 @@ Public Class ProgramSheets
         Next
 
         ' Cap Sheet (Poin)
-        sheetType = ITELDATOR.TypeSheet.CapPart
+        sheetType = ITELDATOR.TypeSheet.TypeCSCPR
         For sheetNO As Integer = 1 To 2
             sheetName = objProgramData.SheetName(sheetType, sheetNO)
             If sheetName IsNot Nothing Then
@@ -86,7 +86,7 @@ Public Class ProgramSheets
         Next
 
         ' General
-        sheetType = ITELDATOR.TypeSheet.General
+        sheetType = ITELDATOR.TypeSheet.TypeSIMPR
         For sheetNO As Integer = 1 To 1
             sheetName = objProgramData.SheetName(sheetType, sheetNO)
             If sheetName IsNot Nothing Then

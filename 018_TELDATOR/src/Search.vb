@@ -1,5 +1,4 @@
-Imports YSSAddin.ITELDATOR
-Imports YSSAddin.IYSS_Host
+Imports YSSAddin
 
 ''' <summary>
 ''' This search window lists parts of the owner's program that match a condition, by sheet, page and
@@ -94,15 +93,15 @@ Public Class Search
         For i = 0 To _Owner._ProgramData.SheetInfos.Length - 1
             'MAIN,SUB,SSUBが存在すればチェック
             Select Case _Owner._ProgramData.SheetInfos(i).SheetType
-                Case TypeSheet.MAIN
+                Case TypeSheet.TypeMAIN
                     _CheckBox(CheckBoxIndex.MainProg).Checked = True
-                Case TypeSheet.SUB
+                Case TypeSheet.TypeSUB
                     _CheckBox(CheckBoxIndex.SubProg).Checked = True
-                Case TypeSheet.SSUB
+                Case TypeSheet.TypeSSUB
                     _CheckBox(CheckBoxIndex.SSubProg).Checked = True
-                Case TypeSheet.CSCPR
+                Case TypeSheet.TypeCSCPR
                     _CheckBox(CheckBoxIndex.CSCPR).Checked = True
-                Case TypeSheet.SIMPR
+                Case TypeSheet.TypeSIMPR
                     _CheckBox(CheckBoxIndex.SIMPR).Checked = True
             End Select
         Next
@@ -141,7 +140,7 @@ Public Class Search
         Find(FindType)
     End Sub
 
-    Private _PartsInfos() As PartsInfo
+    Private _PartsInfos() As ITELDATOR.PartsInfo
     ''' <summary>
     ''' Hits go into _PartsInfos, and the list is filled only when at least one part matched.
     ''' </summary>
@@ -154,7 +153,7 @@ Public Class Search
         ' This is reset before the early exits, so a click on the results never uses hits from an
         ' earlier search.
         _PartsInfos = Nothing
-        Dim PartsInf() As PartsInfo
+        Dim PartsInf() As ITELDATOR.PartsInfo
         PartsInf = _Owner._ProgramData.PartsInfos
 
         Dim idx As Integer
@@ -252,10 +251,10 @@ Public Class Search
     ''' Coils, setting coils and sub inputs match on their own register mark. Any part that has
     ''' input IDs also matches when one of its input or parameter operands has that mark.
     ''' </summary>
-    Private Function RegisterHitTest(ByVal Condition As String, ByVal PartsInf() As PartsInfo, ByVal CheckIndex As Integer) As Boolean
+    Private Function RegisterHitTest(ByVal Condition As String, ByVal PartsInf() As ITELDATOR.PartsInfo, ByVal CheckIndex As Integer) As Boolean
         Dim IsRegisterObj As Boolean = False
         Select Case PartsInf(CheckIndex).PartsType
-            Case TypePartsInfo.SubInputObject, TypePartsInfo.Coil, TypePartsInfo.SettingCoil
+            Case TypePartsInfo.TypeInput, TypePartsInfo.TypeOutput, TypePartsInfo.TypeOutputEN
                 IsRegisterObj = True
         End Select
         If IsRegisterObj Then
@@ -284,7 +283,7 @@ Public Class Search
     ''' Operand parts are looked up by ID across all parts, with no sheet or page filter of their
     ''' own.
     ''' </summary>
-    Private Function Find_PartsID(ByVal IDs() As Integer, ByVal Condition As String, ByVal PartsInf() As PartsInfo) As Boolean
+    Private Function Find_PartsID(ByVal IDs() As Integer, ByVal Condition As String, ByVal PartsInf() As ITELDATOR.PartsInfo) As Boolean
         Dim idx As Integer
         Dim j As Integer
         Dim sOpe As String
@@ -306,52 +305,52 @@ Public Class Search
         Return False
     End Function
 
-    Private Function CheckFindPlace(ByVal PartsInfo As PartsInfo) As Boolean
+    Private Function CheckFindPlace(ByVal PartsInfo As ITELDATOR.PartsInfo) As Boolean
         ' Parts with a negative page index are not on any page and are never listed.
         If PartsInfo.PageIndex < 0 Then Return False
 
         Select Case PartsInfo.SheetType
-            Case TypeSheet.MAIN
+            Case TypeSheet.TypeMAIN
                 Return CheckBoxMain.Checked
-            Case TypeSheet.SUB
+            Case TypeSheet.TypeSUB
                 Return CheckBoxSub.Checked
-            Case TypeSheet.SSUB
+            Case TypeSheet.TypeSSUB
                 Return CheckBoxSSub.Checked
-            Case TypeSheet.CSCPR
+            Case TypeSheet.TypeCSCPR
                 Return CheckBoxCSCPR.Checked
-            Case TypeSheet.SIMPR
+            Case TypeSheet.TypeSIMPR
                 Return CheckBoxSIMPR.Checked
         End Select
         Return False
     End Function
 
-    Private Function CheckFindDataType(ByVal FindType As FindCond, ByVal PartsInfo As PartsInfo) As Boolean
+    Private Function CheckFindDataType(ByVal FindType As FindCond, ByVal PartsInfo As ITELDATOR.PartsInfo) As Boolean
         If CheckFindPlace(PartsInfo) = False Then Return False
 
         Select Case FindType
             Case FindCond.ModuleName
-                Return PartsInfo.PartsType = TypePartsInfo.Module_
+                Return PartsInfo.PartsType = TypePartsInfo.TypeModule
             Case FindCond.Outputterminal
                 Select Case PartsInfo.PartsType
-                    Case TypePartsInfo.Coil, TypePartsInfo.SettingCoil, TypePartsInfo.SubOutputObject
+                    Case TypePartsInfo.TypeOutput, TypePartsInfo.TypeOutputEN, TypePartsInfo.TypeSUBOUT
                         Return True
                     Case Else
                         Return False
                 End Select
             Case FindCond.Moduleoutputname
-                Return PartsInfo.PartsType = TypePartsInfo.Module_
+                Return PartsInfo.PartsType = TypePartsInfo.TypeModule
             Case FindCond.Registername
                 Select Case PartsInfo.PartsType
-                    Case TypePartsInfo.Module_, TypePartsInfo.SubInputObject, TypePartsInfo.Coil, TypePartsInfo.SettingCoil, TypePartsInfo.SubOutputObject
+                    Case TypePartsInfo.TypeModule, TypePartsInfo.TypeInput, TypePartsInfo.TypeOutput, TypePartsInfo.TypeOutputEN, TypePartsInfo.TypeSUBOUT
                         Return True
                     Case Else
                         Return False
                 End Select
             Case FindCond.Ordernumber
                 Select Case PartsInfo.PartsType
-                    Case TypePartsInfo.Module_, TypePartsInfo.Coil, TypePartsInfo.SettingCoil
+                    Case TypePartsInfo.TypeModule, TypePartsInfo.TypeOutput, TypePartsInfo.TypeOutputEN
                         Return True
-                    Case TypePartsInfo.SubInputObject
+                    Case TypePartsInfo.TypeInput
                         Return False
                     Case Else
                         Return False
@@ -434,55 +433,55 @@ Public Class Search
             Next
         Next
     End Sub
-    Private Function GetSheetName(ByVal PartsInfo As PartsInfo) As String
+    Private Function GetSheetName(ByVal PartsInfo As ITELDATOR.PartsInfo) As String
         Select Case PartsInfo.SheetType
-            Case TypeSheet.MAIN
+            Case TypeSheet.TypeMAIN
                 Return "MAIN"
-            Case TypeSheet.SUB
+            Case TypeSheet.TypeSUB
                 Return "SUB@" & PartsInfo.SheetNO.ToString
-            Case TypeSheet.SSUB
+            Case TypeSheet.TypeSSUB
                 Return "SSUB@" & PartsInfo.SheetNO.ToString
-            Case TypeSheet.CSCPR
+            Case TypeSheet.TypeCSCPR
                 ' CSCPR labels carry the sheet number, while SIMPR labels do not.
                 Return "SUB@CSCPR" & PartsInfo.SheetNO.ToString
-            Case TypeSheet.SIMPR
+            Case TypeSheet.TypeSIMPR
                 Return "SUB@SIMPR"
             Case Else
                 Return ""
         End Select
     End Function
-    Private Function GetPage(ByVal PartsInfo As PartsInfo) As String
+    Private Function GetPage(ByVal PartsInfo As ITELDATOR.PartsInfo) As String
         ' Pages are shown 1-based, so PageIndex 0 is listed as "1".
         Return (PartsInfo.PageIndex + 1).ToString
     End Function
-    Private Function GetOrder(ByVal PartsInfo As PartsInfo) As String
+    Private Function GetOrder(ByVal PartsInfo As ITELDATOR.PartsInfo) As String
         Return PartsInfo.Order.ToString
     End Function
-    Private Function GetObjectName(ByVal PartsInfo As PartsInfo) As String
+    Private Function GetObjectName(ByVal PartsInfo As ITELDATOR.PartsInfo) As String
         Select Case PartsInfo.PartsType
-            Case TypePartsInfo.Module_
+            Case TypePartsInfo.TypeModule
                 Return PartsInfo.KeyName
-            Case TypePartsInfo.Coil
+            Case TypePartsInfo.TypeOutput
                 Return Host.GetDRegInfoByKeyname(PartsInfo.KeyName, USE_PARA_VER).sDRegMark
-            Case TypePartsInfo.SettingCoil
+            Case TypePartsInfo.TypeOutputEN
                 Return Host.GetDRegInfoByKeyname(PartsInfo.KeyName, USE_PARA_VER).sDRegMark
-            Case TypePartsInfo.SubInputObject
+            Case TypePartsInfo.TypeInput
                 Return My.Resources.FINDHEADER_INPUT
-            Case TypePartsInfo.SubOutputObject
+            Case TypePartsInfo.TypeSUBOUT
                 Return My.Resources.FINDHEADER_SUBOUT
             Case Else
                 Return ""
         End Select
     End Function
-    Private Function GetModuleoutRegistername(ByVal PartsInfo As PartsInfo) As String
+    Private Function GetModuleoutRegistername(ByVal PartsInfo As ITELDATOR.PartsInfo) As String
         '戻り値はフォーマット済み文字列
         Dim FormatText As String = ""
         Select Case PartsInfo.SheetType
-            Case TypeSheet.MAIN
+            Case TypeSheet.TypeMAIN
                 FormatText = "MM000"
-            Case TypeSheet.SSUB, TypeSheet.SUB, TypeSheet.CSCPR
+            Case TypeSheet.TypeSSUB, TypeSheet.TypeSUB, TypeSheet.TypeCSCPR
                 FormatText = "SS000"
-            Case TypeSheet.SIMPR
+            Case TypeSheet.TypeSIMPR
                 FormatText = "SM000"
             Case Else
                 Return ""
@@ -492,7 +491,7 @@ Public Class Search
         ' match.
         Return Format(PartsInfo.Order, FormatText)
     End Function
-    Private Sub JumpFindObject(ByVal PartsInfo As PartsInfo)
+    Private Sub JumpFindObject(ByVal PartsInfo As ITELDATOR.PartsInfo)
         Dim i As Integer = 0
         Dim Sheet As ProgramSheet
         Dim FoundIndex As Integer = -1

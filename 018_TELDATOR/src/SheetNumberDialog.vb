@@ -24,13 +24,13 @@ Public Class SheetNumberDialog
         InitializeComponent()
 
         Dim sheetTypeString As String = ""
-        If sheetType = YSSAddin.ITELDATOR.TypeSheet.MODULEE Then
+        If sheetType = YSSAddin.ITELDATOR.TypeSheet.TypeSUB Then
             sheetTypeString = "SUB@"
-        ElseIf sheetType = YSSAddin.ITELDATOR.TypeSheet.SHEET_SUB Then
+        ElseIf sheetType = YSSAddin.ITELDATOR.TypeSheet.TypeSSUB Then
             sheetTypeString = "SSUB@"
-        ElseIf sheetType = YSSAddin.ITELDATOR.TypeSheet.MODULEE_CSCPR Then
+        ElseIf sheetType = YSSAddin.ITELDATOR.TypeSheet.TypeCSCPR Then
             sheetTypeString = "SUB@CSCPR"
-        ElseIf sheetType = YSSAddin.ITELDATOR.TypeSheet.MODULEE_SIMPR Then
+        ElseIf sheetType = YSSAddin.ITELDATOR.TypeSheet.TypeSIMPR Then
             sheetTypeString = "SUB@SIMPR"
         End If
 
@@ -167,7 +167,7 @@ Public Class SheetNumberDialog
     Private Sub Input_SheetNumber_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Input_SheetNumber.KeyPress
         ' Digit filtering and the 3-character limit are left to the host. Host must be assigned
         ' before the user types, because this handler uses _host directly.
-        If _host.NumKeyPressCheck(AscW(e.KeyChar), YSSAddin.IYSS_Host.InputType.Number_If_Number_Negative_Not, Me.Input_SheetNumber.Text, Me.Input_SheetNumber.SelectionStart, Me.Input_SheetNumber.SelectionLength, 3, 0) = YSSAddin.IYSS_Host.ReturnValue.NG Then
+        If _host.NumKeyPressCheck(AscW(e.KeyChar), YSSAddin.IYSS_Host.InputType.Num_BS, Me.Input_SheetNumber.Text, Me.Input_SheetNumber.SelectionStart, Me.Input_SheetNumber.SelectionLength, 3, 0) = 0 Then
             e.Handled = True
         End If
     End Sub

@@ -27,7 +27,8 @@ echoes tid, pid and unit.  Functions (payload / reply payload):
 Wire register addresses are the table's 1-based register numbers minus 1; a 32-bit value at
 register number R occupies wire words R-1 (high word) and R (low word).  Unknown words read 0.
 Writing n to PNO_FLERASE erases flash sector n (fills 0xFF); writing n to PNO_FLCOPY copies sector
-n to the next sector (its backup copy).  Both registers then read back -1 (done).
+n to the next sector (its backup copy).  Both registers then read back -1 (done).  Writing
+PNO_RSCOMM (RUN 0 / STOP 1 / TEST1 2 / TEST2 3) sets the reported status PNO_RSDISP to the same value.
 """
 import argparse, os, socket, struct, sys, threading, time
 
@@ -118,6 +119,11 @@ class Device:
             d = [0, 0, 0, 0]
         return bytes([(d[0] & 15) << 4 | (d[1] & 15), (d[2] & 15) << 4 | (d[3] & 15)])
 
+    def command_request(self, regno):
+        # a run/stop command (PNO_RSCOMM) changes the control status the device reports (PNO_RSDISP)
+        if 'PNO_RSCOMM' in self.keys and self.keys['PNO_RSCOMM'][0] == regno and 'PNO_RSDISP' in self.keys:
+            self.set32(self.keys['PNO_RSDISP'][0], self.get32(regno))
+
     def flash_request(self, regno):
         for key in ('PNO_FLERASE', 'PNO_FLCOPY'):
             if key in self.keys and self.keys[key][0] == regno:
@@ -149,6 +155,7 @@ class Device:
                 touched.add(a | 1 if a % 2 == 0 else a)   # low word of the 32-bit entry
             for a in sorted(touched):
                 self.flash_request(a)
+                self.command_request(a)
             return struct.pack('>H', cnt)
         if func == 0x68:
             addr, cnt = struct.unpack('>I', p[4:8])[0], struct.unpack('>H', p[10:12])[0]

@@ -141,10 +141,9 @@ Public Class TextProgramForm
             _Data.Rtf(TabControl1.SelectedIndex) = RichTextBox2.Rtf
             ReDim wkData(_Data.Rtf.Length - 1)
 
-            ' Mono's RichTextBox adds a line break on each RTF round trip: the trip is tried once, the
-            ' break it adds is taken off each page, and the page shown is read as it stands.
-            wkRtf.Text = "A" : wkRtf.Rtf = wkRtf.Rtf
-            Dim AddedLf As Boolean = (wkRtf.Text <> "A")
+            ' Mono's RichTextBox adds a line break on each RTF round trip: the break is taken off each
+            ' page, and the page shown is read as it stands.
+            Dim AddedLf As Boolean = RtfAddsLineBreak()
             For DataIndex = 0 To _Data.Rtf.Length - 1
                 wkRtf.Rtf = _Data.Rtf(DataIndex)
                 wkData(DataIndex) = wkRtf.Text
@@ -159,6 +158,27 @@ Public Class TextProgramForm
             _Data.Rtf = Value
         End Set
     End Property 'TextData
+
+    ''' <summary>
+    ''' Mono's RichTextBox adds a line break at the end of the text each time RTF is loaded; a trip
+    ''' of "A" shows whether this one does.
+    ''' </summary>
+    Private Function RtfAddsLineBreak() As Boolean
+        Dim wkRtf As New System.Windows.Forms.RichTextBox
+        wkRtf.Text = "A" : wkRtf.Rtf = wkRtf.Rtf
+        Return wkRtf.Text <> "A"
+    End Function
+
+    ''' <summary>
+    ''' Loads one page's RTF into the editor, without the line break Mono adds on loading.
+    ''' </summary>
+    Private Sub LoadPageRtf(ByVal PageRtf As String)
+        RichTextBox2.Rtf = PageRtf
+        If RtfAddsLineBreak() AndAlso RichTextBox2.Text.EndsWith(vbLf) Then
+            RichTextBox2.Select(RichTextBox2.TextLength - 1, 1)
+            RichTextBox2.SelectedText = ""
+        End If
+    End Sub
 
     Property ControlModeFormChecked() As Boolean
         Get
@@ -656,7 +676,13 @@ Public Class TextProgramForm
         DisplayRowNumber()
         cp = RichTextBox2.SelectionStart
         cl = RichTextBox2.SelectionLength
-        seldColor = RichTextBox2.SelectionColor
+        ' Mono's RichTextBox throws here while the caret is on a new empty last line; the box's own
+        ' colour stands in then.
+        Try
+            seldColor = RichTextBox2.SelectionColor
+        Catch ex As NullReferenceException
+            seldColor = RichTextBox2.ForeColor
+        End Try
 
         richTextBoxLines = RichTextBox2.Lines
         If richTextBoxLines.Length > 0 Then
@@ -781,7 +807,7 @@ Public Class TextProgramForm
 
         ' The zoom is read before Clear and put back after loading, so the new page keeps the same
         ' zoom.
-        RichTextBox2.Rtf = _Data.Rtf(e.TabPageIndex)
+        LoadPageRtf(_Data.Rtf(e.TabPageIndex))
         RichTextBox2.ZoomFactor = zoom
 
 
@@ -877,7 +903,7 @@ Public Class TextProgramForm
 
             End If
             Panel1.Parent = TabControl1.SelectedTab
-            Me.RichTextBox2.Rtf = Me._Data.Rtf(Me._Data.PageIndex)
+            Me.LoadPageRtf(Me._Data.Rtf(Me._Data.PageIndex))
             Me.TabControl1.SelectedIndex = Me._Data.PageIndex
             Me.RichTextBox2.SelectionStart = Me._Data.SelectionStart
             Me.RichTextBox2.SelectionLength = Me._Data.SelectionLength
@@ -924,7 +950,7 @@ Public Class TextProgramForm
 
             End If
             Me.Panel1.Parent = Me.TabControl1.SelectedTab
-            Me.RichTextBox2.Rtf = Me._Data.Rtf(Me._Data.PageIndex)
+            Me.LoadPageRtf(Me._Data.Rtf(Me._Data.PageIndex))
             Me.TabControl1.SelectedIndex = Me._Data.PageIndex
             Me.RichTextBox2.SelectionStart = Me._Data.SelectionStart
             Me.RichTextBox2.SelectionLength = Me._Data.SelectionLength
@@ -1154,7 +1180,7 @@ Public Class TextProgramForm
                 Me.SetUndoData()
             Else
                 MsgBox(My.Resources.MSG_PASTELIMIT, MsgBoxStyle.Information, Me.Text)
-                RichTextBox2.Rtf = _Data.Rtf(TabControl1.SelectedIndex)
+                LoadPageRtf(_Data.Rtf(TabControl1.SelectedIndex))
                 Me.RichTextBox2.SelectionStart = nowStart
                 Me.RichTextBox2.SelectionLength = nowLength
             End If

@@ -325,12 +325,12 @@ Public Class TuningForm
         _mdi = DirectCast(Me.MdiParent, YSSAddin.IYSS_Host)
         ToolStripStatusLabelTime.Anchor = AnchorStyles.Right
         TrendGraph1.TrendModeProperty(0) = DigitalLoop.DigitalLoop.TrendModes.CircleTrend   'トレンドモード(円形トレンド)
-        TrendGraph1.TrendColor(0) = Color.Green
-        TrendGraph1.TrendColor(1) = Color.Blue
-        TrendGraph1.TrendColor(2) = Color.Pink
-        TrendGraph1.TrendColor(3) = Color.Orange
-        TrendGraph1.TrendColor(4) = Color.Violet
-        TrendGraph1.TrendColor(5) = Color.Yellow
+        TrendGraph1.degitalloop_TrendColor(0) = Color.Green
+        TrendGraph1.degitalloop_TrendColor(1) = Color.Blue
+        TrendGraph1.degitalloop_TrendColor(2) = Color.Pink
+        TrendGraph1.degitalloop_TrendColor(3) = Color.Orange
+        TrendGraph1.degitalloop_TrendColor(4) = Color.Violet
+        TrendGraph1.degitalloop_TrendColor(5) = Color.Yellow
         Call Load_GraphColor()
         DPParam = _mdi.GetDpSourceInfo(USE_PARA_VER)
         '通信項目を作成

@@ -54,10 +54,6 @@ Partial Public Class CommunicationForm
         ''' ステータスボタン
         ''' </summary>
         CtlStatusButton = 4
-        ''' <summary>
-        ''' 応答のないコマンド (a reply source only, never an index into _CommExecType)
-        ''' </summary>
-        Sleep = 5
     End Enum
 
     Private Enum AlarmStatus As Integer

@@ -420,8 +420,8 @@ Partial Public Class CommunicationForm
                 Call Recived_ExecButton()
 
                 '応答のないコマンドがある
-            Case CommTypes.Sleep
-                ' No reply is expected for Sleep, so the next command is not requested.
+            Case CommTypes.CtlStatusButton
+                ' The RUN/STOP/TEST write is a single command, so no next command is requested.
                 Exit Sub
 
         End Select

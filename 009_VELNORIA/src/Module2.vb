@@ -51,7 +51,7 @@ Module Module2
 
 #Region "Convert files"
     Public Const BINARYFILE As String = ".bin"      'YS80 (SLPC) ROM file
-    Public Const HEDDERFILE As String = ".hed"      'YSS20 header file
+    Public Const HEDDERFILE As String = ".hd"       'YSS20 header file (TELDATEC reads <name>.HD/.PMT/.PRG/.OBJ)
 #End Region
 
     ''' <summary>

@@ -430,7 +430,7 @@ Public Class Class1
             Case 3, 4
                 retStr = System.Math.Round(CDbl(retStr), CInt(p_scdp(1)), MidpointRounding.AwayFromZero).ToString("F" & CStr(CInt(p_scdp(1))))
 
-            Case -7 ' PSHup?PSLow
+            Case 5 To 12 ' PSHup?PSLow
                 retStr = System.Math.Round(CDbl(retStr), CInt(p_psd(disp_type - 5)), MidpointRounding.AwayFromZero).ToString("F" & CStr(CInt(p_psd(disp_type - 5))))
         End Select
 

@@ -1,6 +1,4 @@
-Imports YSSAddin.ITELDATEC
-Imports YSSAddin.IYSS_Host
-Imports YSSAddin.IELLEZA
+Imports YSSAddin
 Public Class ConvData
     Implements YSSAddin.ITELDATEC
     Private _host As YSSAddin.IYSS_Host
@@ -87,7 +85,7 @@ Public Class ConvData
     Public Sub Run() Implements YSSAddin.ITELDATEC.Run
     End Sub
 
-    Public Sub ShowYS100CommunicationForm()
+    Public Sub ShowYS100CommunicationForm() Implements YSSAddin.ITELDATEC.ShowYS100CommunicationForm
         Try
             _YS100CommForm = New YS100CommunicationForm()
             _YS100CommForm.MyOwner = Me
@@ -126,7 +124,7 @@ Public Class ConvData
     ''' <param name="FilePath"></param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Function ReadYSSConvDataFile(ByVal FilePath As String) As Byte()
+    Public Function ReadYSSConvDataFile(ByVal FilePath As String) As Byte() Implements YSSAddin.ITELDATEC.ReadYSSConvDataFile
         'バイナリーデータのリーダー
         Dim rBinaryReader As System.IO.BinaryReader = Nothing
         Dim ioRes As Integer
@@ -172,7 +170,7 @@ Public Class ConvData
     ''' <param name="PARAData"></param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Function ReadYSS20ConvFile(ByVal FilePath As String, ByRef HDData() As String, ByRef PCmt() As String, ByRef KCmt() As String, ByRef PRGData() As String, ByRef PARAData() As Byte) As Boolean
+    Public Function ReadYSS20ConvFile(ByVal FilePath As String, ByRef HDData() As String, ByRef PCmt() As String, ByRef KCmt() As String, ByRef PRGData() As String, ByRef PARAData() As Byte) As Boolean Implements YSSAddin.ITELDATEC.ReadYSS20ConvFile
         'HDファイル読み込み
         If GetYSS20_HD(FilePath, HDData) = False Then
             ' Files are read in the order HD, PMT, PRG, OBJ. The first failure stops the sequence,
@@ -203,7 +201,7 @@ Public Class ConvData
     ''' <param name="RomType"></param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Function ChkRomType(ByVal FilePath As String, ByRef DataPosition As Integer, Optional ByRef RomType As Rom_Type = Rom_Type.SLPCA) As Boolean
+    Public Function ChkRomType(ByVal FilePath As String, ByRef DataPosition As Integer, Optional ByRef RomType As Rom_Type = Rom_Type.SLPCA) As Boolean Implements YSSAddin.ITELDATEC.ChkRomType
         'バイナリーデータのリーダー
         Dim rBinaryReader As System.IO.BinaryReader = Nothing
         Dim ioRes As Integer
@@ -249,7 +247,7 @@ Public Class ConvData
             RomType = Rom_Type.SLPCA
             Return True
         ElseIf FileData(DataPosition) = &H5A And FileData(DataPosition + 1) = &H5A And FileData(DataPosition + ID) = &H7 Then
-            RomType = Rom_Type.SLPCB
+            RomType = Rom_Type.SLPCE
             Return True
         End If
         Return False
@@ -263,7 +261,7 @@ Public Class ConvData
             RomType = Rom_Type.SLMCA
             Return True
         ElseIf FileData(DataPosition) = &H5A And FileData(DataPosition + 1) = &H5A And FileData(DataPosition + ID) = &H8 Then
-            RomType = Rom_Type.SLMCB
+            RomType = Rom_Type.SLMCE
             Return True
         End If
         Return False
@@ -293,7 +291,7 @@ Public Class ConvData
     ''' <param name="FileData">取得データ</param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Function GetYSS20_HD(FilePath As String, ByRef FileData() As String) As Boolean
+    Public Function GetYSS20_HD(FilePath As String, ByRef FileData() As String) As Boolean Implements YSSAddin.ITELDATEC.GetYSS20_HD
         Dim ErrMessage As String = ""
         Try
             FileData = IO.File.ReadAllLines(System.IO.Path.ChangeExtension(FilePath, ".HD"), System.Text.Encoding.Default)
@@ -433,7 +431,7 @@ Public Class ConvData
     ''' <param name="HDData"></param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Function IsYSS20R104HD(ByVal HDData() As String) As Boolean
+    Public Function IsYSS20R104HD(ByVal HDData() As String) As Boolean Implements YSSAddin.ITELDATEC.IsYSS20R104HD
         If IsNothing(HDData) Then
             Return False
         End If
@@ -456,7 +454,7 @@ Public Class ConvData
     ''' <param name="FilePath"></param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Function ExistYSS20FILES(ByVal FilePath As String) As Boolean
+    Public Function ExistYSS20FILES(ByVal FilePath As String) As Boolean Implements YSSAddin.ITELDATEC.ExistYSS20FILES
         Dim HDFile, PrgFile, PmtFile, ObjFile As String
         HDFile = System.IO.Path.ChangeExtension(FilePath, ".hd")
         PmtFile = System.IO.Path.ChangeExtension(FilePath, ".pmt")
@@ -479,7 +477,7 @@ Public Class ConvData
     ''' <param name="nResult"></param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Function addConvertList_Result(ByRef ConvertData As YSSAddin.ITELDATEC.ParameterChangeList, nResult As YSSAddin.ITELDATEC.result) As Boolean
+    Public Function addConvertList_Result(ByRef ConvertData As YSSAddin.ITELDATEC.ParameterChangeList, nResult As YSSAddin.ITELDATEC.result) As Boolean Implements YSSAddin.ITELDATEC.addConvertList_Result
         ' chgResult must not be Nothing, so callers set it to "" first. Example: "" plus PARAMETER
         ' gives the parameter label, then DATA appends "," and the data label. A repeated result
         ' is not added twice.
@@ -586,7 +584,7 @@ Public Class ConvData
                 Continue For
             End If
             'コントロのF制御において２で上書きが発生しないようにするため
-            If cnvParam.pno.Trim.Equals("PNO_VDIR2") And YSControl = ControllerModes.ModeP And YSGovern = ControlFunction.VDIR2 Then
+            If cnvParam.pno.Trim.Equals("PNO_VDIR2") And YSControl = ControllerModes.ProgramableMode And YSGovern = ControlFunction.CascadeControl Then
                 Continue For
             End If
             '変換テーブルに登録
@@ -608,13 +606,13 @@ Public Class ConvData
                 _host.GetParameterNoByKeyname(cnvParam.pno.Trim, cnvList(ConvData_header).ParameterNo, DLLVer)
                 _host.GetParaData(cnvList(ConvData_header).ParameterNo, cnvList(ConvData_header).afterPara, "", "", "", "", 0, 0, False, False, False, False, False, DLLVer)
                 Select Case cnvParam.obd_type
-                    Case TE_OBJ_TYPE.R1, TE_OBJ_TYPE.R2, TE_OBJ_TYPE.R3, TE_OBJ_TYPE.RW9, TE_OBJ_TYPE.RW11, TE_OBJ_TYPE.RW12
+                    Case TE_OBJ_TYPE.type_BIT0, TE_OBJ_TYPE.type_BIT1, TE_OBJ_TYPE.type_BIT2, TE_OBJ_TYPE.type_BIT3, TE_OBJ_TYPE.type_BIT4, TE_OBJ_TYPE.type_BIT5
                         cnvList(ConvData_header).afterData = convClass.DatatypeConv_Bit(cnvParam.obd_type, obj_Data)
-                    Case TE_OBJ_TYPE.YSW8, TE_OBJ_TYPE.YSW32_1, TE_OBJ_TYPE.YSW32_2, TE_OBJ_TYPE.YSW32_3
+                    Case TE_OBJ_TYPE.type_YS1, TE_OBJ_TYPE.type_YS2, TE_OBJ_TYPE.type_YS3, TE_OBJ_TYPE.type_YS4
                         cnvList(ConvData_header).afterData = convClass.DatatypeConv_YS(cnvParam.obd_type, obj_Data)
-                    Case TE_OBJ_TYPE.INT10, TE_OBJ_TYPE.INT12, TE_OBJ_TYPE.INT14
+                    Case TE_OBJ_TYPE.type_INT1, TE_OBJ_TYPE.type_INT2, TE_OBJ_TYPE.type_INT3
                         cnvList(ConvData_header).afterData = convClass.DatatypeConv_Int(cnvParam.obd_type, obj_Data)
-                    Case TE_OBJ_TYPE.STRING_8, TE_OBJ_TYPE.STRING_16, TE_OBJ_TYPE.STRING_24
+                    Case TE_OBJ_TYPE.type_STR1, TE_OBJ_TYPE.type_STR2, TE_OBJ_TYPE.type_STR3
                         cnvList(ConvData_header).afterData = convClass.DatatypeConv_STR(cnvParam.obd_type, obj_Data)
                 End Select
 
@@ -624,17 +622,17 @@ Public Class ConvData
                 cnvList(ConvData_header).beforeData = cnvList(ConvData_header).afterData
 
                 If cnvList(ConvData_header).beforePara.Trim.Equals(cnvList(ConvData_header).afterPara) = False Then
-                    addConvertList_Result(cnvList(ConvData_header), result.PARAMETER)
+                    addConvertList_Result(cnvList(ConvData_header), result.ChgPara)
                     cnvList(ConvData_header).showFlg = True
                 End If
 
                 '2000の%となっている場合、５０％(コントロー１００ｘ０.５)になっているため100倍する
-                If cnvParam.obd_type = TE_OBJ_TYPE.Presetpcw Then
+                If cnvParam.obd_type = TE_OBJ_TYPE.type_YS4 Then
                     ' Example: afterData "0.5" gives beforeData "50.0", and since the strings
                     ' differ, the row is marked as a DATA change.
                     cnvList(ConvData_header).beforeData = (CDbl(cnvList(ConvData_header).afterData) * &H64).ToString("0.0")
                     If cnvList(ConvData_header).afterData.Equals(cnvList(ConvData_header).beforeData) = False Then
-                        addConvertList_Result(cnvList(ConvData_header), result.DATA)
+                        addConvertList_Result(cnvList(ConvData_header), result.ChgData)
                         cnvList(ConvData_header).showFlg = True
                     End If
                 End If
@@ -643,7 +641,7 @@ Public Class ConvData
                 ' units.
                 getConvertSpecial(cnvList(ConvData_header), cnvParam, convClass, ConvertType, YSModel, YSControl, YSGovern, DLLVer)
                 '単位を設定する必要がある場合
-                If cnvParam.disp_type <> TE_DISP_TYPE.NOSHOW Then
+                If cnvParam.disp_type <> TE_DISP_TYPE.type_NO_DISP Then
                     cnvList(ConvData_header).afterData = convClass.DispConv(cnvParam.disp_type, cnvList(ConvData_header).afterData)
                     cnvList(ConvData_header).afterShowData = convClass.getDPFormatValue(cnvParam.disp_type, cnvList(ConvData_header).afterData)
                     cnvList(ConvData_header).beforeData = convClass.DispConv(cnvParam.disp_type, cnvList(ConvData_header).beforeData)
@@ -693,17 +691,17 @@ L0:
         CommandLine = "      SUB @SIMPR      "
 
 
-        nControl = ControlFunction.None
+        nControl = ControlFunction.NoUseControl
 
         Dim templist(0) As String
         On Error GoTo L0
 
         'プログラムエリアのコマンドエリアを取得する。
-        If ConvertType = Convert_Type.YS80 Then
+        If ConvertType = Convert_Type.YS80Rom Then
             '0.00 0    MAIN PART START
             ProgramAria = SetYS80ProgramAria(RomType, DataPosition)
 
-        ElseIf ConvertType = Convert_Type.YS100 Then
+        ElseIf ConvertType = Convert_Type.YS100Upload Then
             'YS100は位置固定
             ProgramAria = SetYS100ProgramAria(FileData)
 
@@ -734,18 +732,18 @@ L0:
             getCommandMean(FileData, ic1, ConvertType, PRG, CommandTables, PRGFirstGyo, ignorePoint, nControl, -1)
         Next
 
-        If ConvertType = Convert_Type.YS80 Then
+        If ConvertType = Convert_Type.YS80Rom Then
             ignorePoint = PRGFirstGyo
         End If
 
         'SUB処理追加
         '２Kコントロールの場合、SUBの0.***をコマンド追加すんない
-        If ProgramAria.SubEnd > ProgramAria.SimStart And ConvertType = Convert_Type.YS100 Then
+        If ProgramAria.SubEnd > ProgramAria.SimStart And ConvertType = Convert_Type.YS100Upload Then
             ProgramAria.SubEnd = ProgramAria.SubEnd - 2
         End If
         ' A YS100 file whose sub area starts where the sim area starts has no sub program. YS80
         ' always runs this loop.
-        If ProgramAria.SubStart <> ProgramAria.SimStart Or ConvertType = Convert_Type.YS80 Then
+        If ProgramAria.SubStart <> ProgramAria.SimStart Or ConvertType = Convert_Type.YS80Rom Then
             'SUB処理追加
             For ic1 = ProgramAria.SubStart To ProgramAria.SubEnd Step 2
 
@@ -758,7 +756,7 @@ L0:
         End If
 
         'SIM処理追加（SIM開始位置の時の初期化）
-        If ConvertType = Convert_Type.YS80 Then
+        If ConvertType = Convert_Type.YS80Rom Then
             ignorePoint = PRGFirstGyo + 1
         Else
             ignorePoint = PRGFirstGyo
@@ -770,15 +768,15 @@ L0:
             End If
         Next
         ' For YS80, a JAll result is not kept as a governor.
-        If ConvertType = Convert_Type.YS80 And nControl = ControlFunction.JAll Then
-            nControl = ControlFunction.None
+        If ConvertType = Convert_Type.YS80Rom And nControl = ControlFunction.TwoLoopControl Then
+            nControl = ControlFunction.NoUseControl
         End If
         'SLPCAの場合
         If RomType = Rom_Type.SLPCA Or RomType = Rom_Type.SPLR Then
-            If nControl = ControlFunction.VDIR2 Then
+            If nControl = ControlFunction.CascadeControl Then
                 PRG = PRG.Replace("LD FL12", "LD OCF ")
                 PRG = PRG.Replace("ST FL12", "ST OCF ")
-            ElseIf nControl = ControlFunction.ORAT_As Then
+            ElseIf nControl = ControlFunction.SelectorControl Then
                 PRG = PRG.Replace("LD FL12", "LD LRF ")
                 PRG = PRG.Replace("ST FL12", "ST LRF ")
             End If
@@ -810,11 +808,11 @@ L0:
                 ' DataPosition.
                 SetYS80ProgramAria.SubStart = DataPosition : SetYS80ProgramAria.SubEnd = DataPosition
                 SetYS80ProgramAria.SimStart = 308 + DataPosition : SetYS80ProgramAria.SimEnd = 347 + DataPosition
-            Case Rom_Type.SLPCB
+            Case Rom_Type.SLPCE
                 SetYS80ProgramAria.MainStart = 2 + DataPosition : SetYS80ProgramAria.MainEnd = 199 + DataPosition
                 SetYS80ProgramAria.SubStart = 530 + DataPosition : SetYS80ProgramAria.SubEnd = 727 + DataPosition
                 SetYS80ProgramAria.SimStart = 308 + DataPosition : SetYS80ProgramAria.SimEnd = 347 + DataPosition
-            Case Rom_Type.SLMCB
+            Case Rom_Type.SLMCE
                 SetYS80ProgramAria.MainStart = 2 + DataPosition : SetYS80ProgramAria.MainEnd = 199 + DataPosition
                 SetYS80ProgramAria.SubStart = 530 + DataPosition : SetYS80ProgramAria.SubEnd = 727 + DataPosition
                 SetYS80ProgramAria.SimStart = 308 + DataPosition : SetYS80ProgramAria.SimEnd = 347 + DataPosition
@@ -850,13 +848,13 @@ L0:
 
     Public Function getResultName(ByVal result As YSSAddin.ITELDATEC.result) As String
         Select Case result
-            Case YSSAddin.ITELDATEC.result.NOTHING
+            Case YSSAddin.ITELDATEC.result.No
                 Return ""
-            Case YSSAddin.ITELDATEC.result.PARAMETER
+            Case YSSAddin.ITELDATEC.result.ChgPara
                 Return My.Resources.CONVERT_RESULT_PARAMETER
-            Case YSSAddin.ITELDATEC.result.DATA
+            Case YSSAddin.ITELDATEC.result.ChgData
                 Return My.Resources.CONVERT_RESULT_DATA
-            Case YSSAddin.ITELDATEC.result.ERROR
+            Case YSSAddin.ITELDATEC.result.ChgErr
                 Return My.Resources.CONVERT_RESULT_ERROR
             Case Else
                 Return ""
@@ -877,12 +875,12 @@ L0:
     ''' <returns></returns>
     ''' <remarks></remarks>
     Public Function ConvYSS80Data(FileData() As Byte, ConvertType As Convert_Type, RomType As Rom_Type, ByRef cnvParaList() As ParameterChangeList, ByRef textData As String, ByRef ControlMode As ControlFunction, Optional DLLVer As String = "", _
-                                  Optional DataPosition As Integer = 0) As Boolean
+                                  Optional DataPosition As Integer = 0) As Boolean Implements YSSAddin.ITELDATEC.ConvYSS80Data
 
         ' Parameters are converted with a fixed model (YS80_SP, ModeP) and no governor, before the
         ' program is read. This means the VDIR2 handling in convYSParameter and ConvVDIR never
         ' applies on this path.
-        If convYSParameter(cnvParaList, FileData, ConvertType, DataPosition, YS_Model.YS80_SP, ControllerModes.ModeP, ControlFunction.None, RomType, DLLVer) = False Then
+        If convYSParameter(cnvParaList, FileData, ConvertType, DataPosition, YS_Model.YS1700, ControllerModes.ProgramableMode, ControlFunction.NoUseControl, RomType, DLLVer) = False Then
             Return False
         End If
         If convYSProgram(textData, FileData, DataPosition, ConvertType, RomType, ControlMode) = False Then
@@ -906,7 +904,7 @@ L0:
     ''' <param name="DLLVer">PARAのバージョン</param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Function ConvYSS20Data(ConvertType As Convert_Type, YSModel As YS_Model, YSControl As ControllerModes, ParameterData() As Byte, PRGData() As String, ByRef convParaList() As ParameterChangeList, ByRef textData As String, ByRef ControlMode As ControlFunction, Optional DLLVer As String = "") As Boolean
+    Public Function ConvYSS20Data(ConvertType As Convert_Type, YSModel As YS_Model, YSControl As ControllerModes, ParameterData() As Byte, PRGData() As String, ByRef convParaList() As ParameterChangeList, ByRef textData As String, ByRef ControlMode As ControlFunction, Optional DLLVer As String = "") As Boolean Implements YSSAddin.ITELDATEC.ConvYSS20Data
         Dim FunctionProperty() As String = {"BSC1", "BSC2", "CSC", "SSC"}
         'プログラムデータ
         For ic1 As Integer = 0 To UBound(PRGData)
@@ -948,7 +946,7 @@ L0:
     ''' <param name="Comm1">コマンド１</param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Function ConvYSS100Data(ConvertType As Convert_Type, YS100Data() As Byte, ByRef Model As YS_Model, ByRef YSControl As ControllerModes, ByRef convParaList() As ParameterChangeList, ByRef textData As String, ByRef ControlMode As ControlFunction, ByRef UserProgramName As String, ByRef Comm1 As Integer, Optional DLLVer As String = "") As Boolean
+    Public Function ConvYSS100Data(ConvertType As Convert_Type, YS100Data() As Byte, ByRef Model As YS_Model, ByRef YSControl As ControllerModes, ByRef convParaList() As ParameterChangeList, ByRef textData As String, ByRef ControlMode As ControlFunction, ByRef UserProgramName As String, ByRef Comm1 As Integer, Optional DLLVer As String = "") As Boolean Implements YSSAddin.ITELDATEC.ConvYSS100Data
         Dim YSS100Para(1535) As Byte
         Dim YSS100PRGData(1023) As Byte
         Dim YSS100CommData(33) As Byte
@@ -985,10 +983,10 @@ L0:
 
     Public Function GetConvertTable(ByVal ConvertType As Convert_Type, ByRef ConvertTable() As TS_PARACONV_TABLE, ByRef TableIndex As Integer, RomType As Rom_Type) As Boolean
         ' YS100 and YS2000 share one table.
-        If ConvertType = YSSAddin.ITELDATEC.Convert_Type.YS100 Or ConvertType = YSSAddin.ITELDATEC.Convert_Type.YS2000 Then
+        If ConvertType = YSSAddin.ITELDATEC.Convert_Type.YS100Upload Or ConvertType = YSSAddin.ITELDATEC.Convert_Type.YS20File Then
             ConvertTable = paraconv_table_YS100
             TableIndex = ConvertTable.Length - 1
-        ElseIf ConvertType = YSSAddin.ITELDATEC.Convert_Type.YS80 Then
+        ElseIf ConvertType = YSSAddin.ITELDATEC.Convert_Type.YS80Rom Then
             ConvertTable = paraconv_table_YS80
             ' A-type ROMs use only the rows before PNO_GXI101; the later rows serve only the other
             ' ROM types. If PNO_GXI101 is absent, TableIndex keeps its incoming value.
@@ -1022,14 +1020,14 @@ L0:
     Public Function getConvertSpecial(ByRef ConvertData As ParameterChangeList, param As TS_PARACONV_TABLE, ConvertClass As Object, ConvertType As Convert_Type, YSModel As YS_Model, YSControl As ControllerModes, YSGovern As ControlFunction, Optional DLLVer As String = "") As Boolean
         Dim befAfterData As String
         Dim tmpData As Double
-        If param.special = TE_SPECIAL_TYPE.NOSPECIAL Then
+        If param.special = TE_SPECIAL_TYPE.type_NO_SPECIAL Then
             ' PNO_VDIR1 is the only row without a special type that may be retargeted, through
             ' ConvVDIR.
             If param.pno.Trim.Equals("PNO_VDIR1") Then
                 ConvVDIR(ConvertData, YSControl, YSGovern, param.init, DLLVer)
             End If
             Return True
-        ElseIf param.special = TE_SPECIAL_TYPE.SAFETY_SM2 Then
+        ElseIf param.special = TE_SPECIAL_TYPE.type_WARNING Then
             ' Example: afterData "2.04" and init "2.0" both round to 2.0, so the row is shown but
             ' not written.
             tmpData = ToHalfAdjust(ConvertData.afterData, 1)
@@ -1045,7 +1043,7 @@ L0:
         ConvertData.afterData = ConvertClass.SpecialConv(param.special, ConvertData.afterData, param.init, param.dp)
 
         'マスター送信、ファンクチャンミュート or ミュートの場合、
-        If (YSModel = YS_Model.YS100_PID Or YSModel = YS_Model.YS80_LP) And (param.special = TE_SPECIAL_TYPE.SMFUNCMUTE Or param.special = TE_SPECIAL_TYPE.SMMASTER) Then
+        If (YSModel = YS_Model.YS1310_S1 Or YSModel = YS_Model.YS1310_S2) And (param.special = TE_SPECIAL_TYPE.type_YS100_START Or param.special = TE_SPECIAL_TYPE.type_YS80_START) Then
             'マニュアルがある場合、マニュアルに変換する
             If befAfterData.Trim.Equals("0") Or befAfterData.Trim.Equals("2") Then
                 ' Applies after SpecialConv and overrides its result.
@@ -1055,7 +1053,7 @@ L0:
 
         ' The check uses the value from before the special conversion.
         If IsSpecialConvert(param.special, befAfterData) = True Then
-            addConvertList_Result(ConvertData, result.DATA)
+            addConvertList_Result(ConvertData, result.ChgData)
             ConvertData.showFlg = True
         End If
         Return True
@@ -1071,23 +1069,23 @@ L0:
     Public Function IsSpecialConvert(ByVal special As TE_SPECIAL_TYPE, AfterData As String) As Boolean
         ' Comparisons are exact string matches, so values such as "0.0" or " 0" do not count.
         Select Case special
-            Case TE_SPECIAL_TYPE.NOSPECIAL
+            Case TE_SPECIAL_TYPE.type_NO_SPECIAL
                 Return False
-            Case TE_SPECIAL_TYPE.SAFETY_SM1
+            Case TE_SPECIAL_TYPE.type_CALCULUS
                 Return check_SpecialConvert1(AfterData)
-            Case TE_SPECIAL_TYPE.SAFETY_SM2
+            Case TE_SPECIAL_TYPE.type_WARNING
                 Return False
-            Case TE_SPECIAL_TYPE.SMMASTER
+            Case TE_SPECIAL_TYPE.type_YS80_START
                 Return check_SpecialConvert3(AfterData)
-            Case TE_SPECIAL_TYPE.SMFUNCMUTE
+            Case TE_SPECIAL_TYPE.type_YS100_START
                 Return check_SpecialConvert4(AfterData)
-            Case TE_SPECIAL_TYPE.TDDIR
+            Case TE_SPECIAL_TYPE.type_CONTROL
                 Return False
-            Case TE_SPECIAL_TYPE.LCPARA
+            Case TE_SPECIAL_TYPE.type_FEW_POINTS
                 Return False
-            Case TE_SPECIAL_TYPE.PIDCONV
+            Case TE_SPECIAL_TYPE.type_DInF_PARAMETER
                 Return False
-            Case TE_SPECIAL_TYPE.SMMUTE
+            Case TE_SPECIAL_TYPE.type_SCDV
                 Return False
             Case Else
                 Return False
@@ -1144,7 +1142,7 @@ L0:
                 int_dateAll = BitConverter.ToInt16(ObjData, 0)
 
                 ' LCPARA values pass through SpecialConv before they are stored.
-                If ConvertTable(ic1).special = TE_SPECIAL_TYPE.LCPARA Then
+                If ConvertTable(ic1).special = TE_SPECIAL_TYPE.type_FEW_POINTS Then
                     int_dateAll = ConvertClass.SpecialConv(ConvertTable(ic1).special, int_dateAll.ToString, ConvertTable(ic1).init, ConvertTable(ic1).dp)
                 End If
 
@@ -1169,22 +1167,22 @@ L0:
         Dim ParaType As TE_PARA_TYPE
         Dim SelectName() As String = {"TIM1", "AUT", "TIM2"}
         ParaType = _host.GetPType(ConvertData.ParameterNo, DLLVer)
-        If SpecialType = TE_SPECIAL_TYPE.SMMASTER Then
+        If SpecialType = TE_SPECIAL_TYPE.type_YS80_START Then
             ' And binds tighter than Or, so this reads (0 <= x < 2) Or x = 4. beforeData must be 0
             ' to 2 to index SelectName.
             If 0 <= CInt(ConvertData.afterData) And CInt(ConvertData.afterData) < 2 Or CInt(ConvertData.afterData) = 4 Then
                 ConvertData.beforeShowData = SelectName(CInt(ConvertData.beforeData))
                 _host.GetSelectionName(ConvertData.ParameterNo, CInt(ConvertData.afterData), ConvertData.afterShowData, DLLVer)
             End If
-        ElseIf SpecialType = TE_SPECIAL_TYPE.SMFUNCMUTE Then
+        ElseIf SpecialType = TE_SPECIAL_TYPE.type_YS100_START Then
             ' Same grouping as above, with 0 <= x < 3.
             If 0 <= CInt(ConvertData.afterData) And CInt(ConvertData.afterData) < 3 Or CInt(ConvertData.afterData) = 4 Then
                 ConvertData.beforeShowData = SelectName(CInt(ConvertData.beforeData))
                 _host.GetSelectionName(ConvertData.ParameterNo, CInt(ConvertData.afterData), ConvertData.afterShowData, DLLVer)
             End If
-        ElseIf SpecialType = TE_SPECIAL_TYPE.SAFETY_SM2 Then
+        ElseIf SpecialType = TE_SPECIAL_TYPE.type_WARNING Then
             ConvertData.beforeShowData = ConvertData.afterShowData
-        ElseIf ParaType = TE_PARA_TYPE.SELECTION Then
+        ElseIf ParaType = TE_PARA_TYPE.type_SELECT Then
             _host.GetSelectionName(ConvertData.ParameterNo, CInt(ConvertData.beforeData), ConvertData.beforeShowData, DLLVer)
             _host.GetSelectionName(ConvertData.ParameterNo, CInt(ConvertData.afterData), ConvertData.afterShowData, DLLVer)
         Else
@@ -1192,7 +1190,7 @@ L0:
             ConvertData.afterShowData = ConvertData.afterData
         End If
         ' Runs after the branches above, so LCPARA rows always show the raw beforeData.
-        If SpecialType = TE_SPECIAL_TYPE.LCPARA Then
+        If SpecialType = TE_SPECIAL_TYPE.type_FEW_POINTS Then
             ConvertData.beforeShowData = ConvertData.beforeData
         End If
         Return True
@@ -1220,7 +1218,7 @@ L0:
         CommDataAll = convParaList.Length
 
         'デュアル1のインデックスを取得
-        If Model = YS_Model.YS80_LP Then
+        If Model = YS_Model.YS1310_S2 Then
             ' For YS80_LP the first dual entry is looked up as PNO_DUAL, which IsSetYS100CommData
             ' accepts only for that model.
             Dim Dual1Index As Integer = Array.IndexOf(CommParaName, "PNO_DUAL1")
@@ -1261,7 +1259,7 @@ L0:
                         _host.GetSelectionName(convParaList(CommDataAll).ParameterNo, CInt(convParaList(CommDataAll).afterData), convParaList(CommDataAll).afterShowData, DLLVer)
                         convParaList(CommDataAll).showFlg = True
                         convParaList(CommDataAll).setFlg = True
-                        addConvertList_Result(convParaList(CommDataAll), result.DATA)
+                        addConvertList_Result(convParaList(CommDataAll), result.ChgData)
                     End If
 
                 End If
@@ -1282,7 +1280,7 @@ L0:
         Dim UserCommandText, UserCommentText As String
         Dim CommParaName() As String = {"PNO_NAME1", "PNO_DISP1", "PNO_NAME2", "PNO_DISP2"}
         ' Only YS98_SP and YS80_SP in ModeP carry user names.
-        If Not ((Model = YS_Model.YS98_SP Or Model = YS_Model.YS80_SP) And YSControl = ControllerModes.ModeP) Then
+        If Not ((Model = YS_Model.YS1500 Or Model = YS_Model.YS1700) And YSControl = ControllerModes.ProgramableMode) Then
             Return True
         End If
         ' NAME1 text is bytes 24 to 26 and NAME2 text is bytes 29 to 31. The 16-bit words at bytes
@@ -1349,26 +1347,26 @@ L0:
                 Return True
             Case "PNO_LOOP2", "PNO_TRND2"
                 ' ModeF and the YS200 models have no second loop or trend entry.
-                If YSControl = ControllerModes.ModeF Or Model = YS_Model.YS200_JP1 Or Model = YS_Model.YS200J Then
+                If YSControl = ControllerModes.SingleMode Or Model = YS_Model.YS1350 Or Model = YS_Model.YS1360 Then
                     Return False
                 Else
                     Return True
                 End If
             Case "PNO_DUAL1"
-                If YSControl = ControllerModes.ModeF Or Model = YS_Model.YS200_JP1 Or Model = YS_Model.YS200J Or Model = YS_Model.YS100_PID Then
+                If YSControl = ControllerModes.SingleMode Or Model = YS_Model.YS1350 Or Model = YS_Model.YS1360 Or Model = YS_Model.YS1310_S1 Then
                     Return False
                 Else
                     Return True
                 End If
             Case "PNO_DUAL2"
                 ' PNO_DUAL2 is also left out for YS80_LP, which uses PNO_DUAL instead.
-                If YSControl = ControllerModes.ModeF Or Model = YS_Model.YS200_JP1 Or Model = YS_Model.YS200J Or Model = YS_Model.YS100_PID Or Model = YS_Model.YS80_LP Then
+                If YSControl = ControllerModes.SingleMode Or Model = YS_Model.YS1350 Or Model = YS_Model.YS1360 Or Model = YS_Model.YS1310_S1 Or Model = YS_Model.YS1310_S2 Then
                     Return False
                 Else
                     Return True
                 End If
             Case "PNO_DUAL"
-                If Model = YS_Model.YS80_LP Then
+                If Model = YS_Model.YS1310_S2 Then
                     Return True
                 Else
                     Return False
@@ -1387,7 +1385,7 @@ L0:
     ''' <param name="HDData"></param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Function SetYSS20ToDataSheet(ByRef DataSheet As YSSAddin.IELLEZA.DataSheetData, HDData() As String, PCmt() As String, KCmt() As String) As Boolean
+    Public Function SetYSS20ToDataSheet(ByRef DataSheet As YSSAddin.IELLEZA.DataSheetData, HDData() As String, PCmt() As String, KCmt() As String) As Boolean Implements YSSAddin.ITELDATEC.SetYSS20ToDataSheet
         ' HDData needs at least 28 lines (indices up to 27). Lines from 28 on are joined, each
         ' followed by CRLF, and row 8 is always blank.
         If Not IsNothing(HDData) Then
@@ -1428,25 +1426,25 @@ L0:
     ''' <param name="ControlMode"></param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Function GetYSS20Type(ByVal TypeAndControl As String, ByRef YS20Type As YSSAddin.ITELDATEC.YS_Model, ByRef ControlMode As ControllerModes) As Boolean
+    Public Function GetYSS20Type(ByVal TypeAndControl As String, ByRef YS20Type As YSSAddin.ITELDATEC.YS_Model, ByRef ControlMode As ControllerModes) As Boolean Implements YSSAddin.ITELDATEC.GetYSS20Type
         ' CInt throws for text that is not a number, so the caller must pass a numeric string.
         Dim tmp_cmd As Integer = CInt(TypeAndControl)
         'モデルの判定
         Select Case (tmp_cmd Mod &H100)
             Case 1
-                YS20Type = YS_Model.YS80_SP
+                YS20Type = YS_Model.YS1700
             Case 2
-                YS20Type = YS_Model.YS98_SP
+                YS20Type = YS_Model.YS1500
             Case 32
-                YS20Type = YS_Model.YS100_PID
+                YS20Type = YS_Model.YS1310_S1
             Case 4
-                YS20Type = YS_Model.YS80_LP
+                YS20Type = YS_Model.YS1310_S2
             Case 8
-                YS20Type = YS_Model.YS200_JP1
+                YS20Type = YS_Model.YS1350
             Case 16
-                YS20Type = YS_Model.YS200J
+                YS20Type = YS_Model.YS1360
             Case Else
-                YS20Type = YS_Model.NOTHING
+                YS20Type = YS_Model.None
         End Select
 
         ' CInt rounds to nearest, so this gives the upper byte rounded, not truncated. Example:
@@ -1455,15 +1453,15 @@ L0:
         ' code matched above.
         Select Case CInt((tmp_cmd - 0.5) / &H100)
             Case &H8
-                ControlMode = ControllerModes.ModeP
+                ControlMode = ControllerModes.ProgramableMode
             Case &H1
-                ControlMode = ControllerModes.ModeF
+                ControlMode = ControllerModes.SingleMode
             Case &H2
-                ControlMode = ControllerModes.ModeAux
+                ControlMode = ControllerModes.CascadeMode
             Case &H4
-                ControlMode = ControllerModes.AutoTun
+                ControlMode = ControllerModes.SelectorMode
             Case Else
-                ControlMode = ControllerModes.ModeF
+                ControlMode = ControllerModes.SingleMode
         End Select
         Return True
     End Function
@@ -1476,7 +1474,7 @@ L0:
     ''' <param name="YSControl"></param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Function GetYSS20ProgramName(ObjData() As Byte, Model As YS_Model, YSControl As ControllerModes) As String
+    Public Function GetYSS20ProgramName(ObjData() As Byte, Model As YS_Model, YSControl As ControllerModes) As String Implements YSSAddin.ITELDATEC.GetYSS20ProgramName
         Dim ic1 As Integer
         Dim UserProgramName As String = ""
 
@@ -1486,7 +1484,7 @@ L0:
 
         ' The name is at most 8 bytes from offset 544 and ends at the first zero byte. Chr maps
         ' each byte through the system ANSI code page.
-        If Model = YS_Model.YS80_SP And YSControl = ControllerModes.ModeP Then
+        If Model = YS_Model.YS1700 And YSControl = ControllerModes.ProgramableMode Then
             For ic1 = 0 To 7
                 If ObjData(544 + ic1) = 0 Then
                     Exit For
@@ -1510,35 +1508,35 @@ L0:
     ''' <remarks></remarks>
     Public Function GetConvertTypeIndex(ByVal ConvertType As Convert_Type, YSModel As YS_Model, YSControlMode As ControllerModes, RomType As Rom_Type) As Integer
         ' Return values are column indices into each table row's ena flags.
-        If ConvertType = Convert_Type.YS80 Then
+        If ConvertType = Convert_Type.YS80Rom Then
             'SL*C-Aのパラメータ変換を実施
             Return get_YS80_SLPC_Style(RomType)
         Else
             Select Case YSModel
-                Case YS_Model.NOTHING
+                Case YS_Model.None
                     'モデルが特定できないため
                     Return -1
-                Case YS_Model.YS80_SP, YS_Model.YS98_SP
+                Case YS_Model.YS1700, YS_Model.YS1500
                     ' A mode not listed here, or a model not listed below, leaves the Select
                     ' without a Return. The function then returns 0, the ModeP column.
                     Select Case YSControlMode
-                        Case ControllerModes.ModeP
+                        Case ControllerModes.ProgramableMode
                             Return 0
-                        Case ControllerModes.ModeF
+                        Case ControllerModes.SingleMode
                             Return 1
-                        Case ControllerModes.ModeAux
+                        Case ControllerModes.CascadeMode
                             Return 2
-                        Case ControllerModes.AutoTun
+                        Case ControllerModes.SelectorMode
                             Return 3
                     End Select
-                Case YS_Model.YS200J
+                Case YS_Model.YS1360
                     '200Jに指定したパラメータ変換表を追加する。
                     Return 7
-                Case YS_Model.YS200_JP1
+                Case YS_Model.YS1350
                     Return 6
-                Case YS_Model.YS100_PID
+                Case YS_Model.YS1310_S1
                     Return 4
-                Case YS_Model.YS80_LP
+                Case YS_Model.YS1310_S2
                     Return 5
             End Select
 
@@ -1550,7 +1548,7 @@ L0:
         Select Case RomType
             Case Rom_Type.SLPCA, Rom_Type.SLMCA
                 Return 1
-            Case Rom_Type.SLPCB, Rom_Type.SLMCB
+            Case Rom_Type.SLPCE, Rom_Type.SLMCE
                 Return 0
             Case Else
                 Return -1
@@ -1562,22 +1560,22 @@ L0:
         Select Case YS100Data
             Case 0
                 'SP
-                Return YS_Model.YS80_SP
+                Return YS_Model.YS1700
             Case 1
                 'SP
-                Return YS_Model.YS98_SP
+                Return YS_Model.YS1500
             Case 2
                 'PID
-                Return YS_Model.YS100_PID
+                Return YS_Model.YS1310_S1
             Case 3
-                Return YS_Model.YS200_JP1
+                Return YS_Model.YS1350
             Case 4
-                Return YS_Model.YS200J
+                Return YS_Model.YS1360
             Case 5
-                Return YS_Model.YS80_LP
+                Return YS_Model.YS1310_S2
             Case Else
                 '未定義
-                Return YS_Model.NOTHING
+                Return YS_Model.None
         End Select
     End Function
 
@@ -1605,19 +1603,19 @@ L0:
         Select Case YS100Data
             Case 0
                 'P
-                Return ControllerModes.ModeP
+                Return ControllerModes.ProgramableMode
             Case 1
                 'F
-                Return ControllerModes.ModeF
+                Return ControllerModes.SingleMode
             Case 2
                 'Aux
-                Return ControllerModes.ModeAux
+                Return ControllerModes.CascadeMode
             Case 3
                 'オートチューニング
-                Return ControllerModes.AutoTun
+                Return ControllerModes.SelectorMode
             Case Else
                 'F
-                Return ControllerModes.ModeF
+                Return ControllerModes.SingleMode
         End Select
     End Function
 
@@ -1626,7 +1624,7 @@ L0:
         Dim ic1 As Integer
         Dim UserProgramName As String = ""
         ' Same rule at offset 48 of the program block, which is byte 1584 of the YS100 record.
-        If Model = YS_Model.YS80_SP And YSControl = ControllerModes.ModeP Then
+        If Model = YS_Model.YS1700 And YSControl = ControllerModes.ProgramableMode Then
             For ic1 = 0 To 7
                 If YS100PRGData(48 + ic1) = 0 Then
                     Exit For
@@ -1662,7 +1660,7 @@ L0:
     ''' <remarks></remarks>
     Public Sub ConvVDIR(ByRef ConvertData As ParameterChangeList, YSControl As ControllerModes, YSGovern As ControlFunction, paramInit As String, DLLVer As String)
         'F制御
-        If YSControl = ControllerModes.ModeAux Or (YSControl = ControllerModes.ModeP And YSGovern = ControlFunction.VDIR2) Then
+        If YSControl = ControllerModes.CascadeMode Or (YSControl = ControllerModes.ProgramableMode And YSGovern = ControlFunction.CascadeControl) Then
             ' Retargets the entry to PNO_VDIR2 and stores the table init for CheckExistVDIR to
             ' compare against, so this must run first on the same instance. paramInit must be
             ' numeric, because paraVDIR1Init is an Integer.
@@ -1671,7 +1669,7 @@ L0:
             paraVDIR1Init = paramInit
             ConvertData.setFlg = True
             ConvertData.showFlg = True
-            addConvertList_Result(ConvertData, result.PARAMETER)
+            addConvertList_Result(ConvertData, result.ChgPara)
         End If
     End Sub
 
@@ -1685,18 +1683,18 @@ L0:
     ''' <param name="YSControl"></param>
     ''' <param name="DLLVer"></param>
     ''' <remarks></remarks>
-    Public Sub CheckExistVDIR(ByRef convParaList As ParameterChangeList(), Parameter() As YSSAddin.IELLEZA.Parameter, convertType As Convert_Type, YSControl As ControllerModes, DLLVer As String)
+    Public Sub CheckExistVDIR(ByRef convParaList As ParameterChangeList(), Parameter() As YSSAddin.IELLEZA.Parameter, convertType As Convert_Type, YSControl As ControllerModes, DLLVer As String) Implements YSSAddin.ITELDATEC.CheckExistVDIR
         Dim ic1, VDIR2Index As Integer
         Dim ConvAllData As Integer = 0
         Dim chkVDIR As Integer = -1
         Dim ExistFlg As Boolean = False
 
         ' Only YS100 or YS2000 data in ModeAux is checked.
-        If Not (convertType = Convert_Type.YS2000 Or convertType = Convert_Type.YS100) Then
+        If Not (convertType = Convert_Type.YS20File Or convertType = Convert_Type.YS100Upload) Then
             Return
         End If
         'Fコントロールでない場合は
-        If YSControl <> YSSAddin.IYSS_Host.ControllerModes.ModeAux Then
+        If YSControl <> YSSAddin.IYSS_Host.ControllerModes.CascadeMode Then
             Return
         End If
         _host.GetParameterNoByKeyname("PNO_VDIR2", ConvAllData, DLLVer)
@@ -1725,7 +1723,7 @@ L0:
         End If
 
         '消えている場合は3を入れる。
-        addConvertList_Result(convParaList(chkVDIR), result.ERROR)
+        addConvertList_Result(convParaList(chkVDIR), result.ChgErr)
     End Sub
 
     Public Function CheckExistParamNo(Parameter As YSSAddin.IELLEZA.Parameter(), ParamNo As Integer) As Boolean

@@ -666,7 +666,7 @@ Public Class YS100Communication
 
         For i As Integer = 0 To byteData.Length - 1
             ' NUL bytes are skipped; Chr maps each byte through the current ANSI code page.
-            If Not Chr(byteData(i)).Equals(vbNullChar) Then
+            If Not Chr(byteData(i)) = vbNullChar Then
                 result = result + Chr(byteData(i))
             End If
         Next

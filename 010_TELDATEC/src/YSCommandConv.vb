@@ -47,13 +47,13 @@ Module YSCommandConv
         Dim PRGM As String = ""
         Dim PRGAdr As String = ""
         Dim RCFColumn(2) As Integer
-        cmdControl(0) = IYSS_Host.ControlFunction.ecOpen
-        cmdControl(1) = IYSS_Host.ControlFunction.ecClose
-        cmdControl(2) = IYSS_Host.ControlFunction.ecSensAxis
+        cmdControl(0) = IYSS_Host.ControlFunction.SingleLoopControl
+        cmdControl(1) = IYSS_Host.ControlFunction.CascadeControl
+        cmdControl(2) = IYSS_Host.ControlFunction.SelectorControl
 
         ' The special command codes differ by direction, so every later comparison depends on this
         ' choice.
-        If ConvertType = ITELDATEC.Convert_Type.ecYS80toYS1000 Then
+        If ConvertType = ITELDATEC.Convert_Type.YS80Rom Then
             ReDim RUN1(1)
             ReDim RUN2(1)
             ReDim SUBR1(1)
@@ -105,7 +105,7 @@ Module YSCommandConv
 
         On Error GoTo getCommandMean_ERR
         '命令コードの取得
-        If ConvertType = ITELDATEC.Convert_Type.ecYS80toYS1000 Then
+        If ConvertType = ITELDATEC.Convert_Type.YS80Rom Then
             ' The byte order differs by direction. YS80toYS1000 takes the opcode from PAdr+1, the
             ' other direction from PAdr.
             CommandCode0 = FileData(PAdr + 1)
@@ -132,16 +132,16 @@ Module YSCommandConv
             ' YS80toYS1000 keeps the first control function seen and switches to ecMultiple when a
             ' different one follows. The other direction keeps the last one seen.
             If CommandCode0 = RCFColumn(i) Then
-                If ConvertType = ITELDATEC.Convert_Type.ecYS80toYS1000 Then
-                    If nControl = IYSS_Host.ControlFunction.ecNone Then
+                If ConvertType = ITELDATEC.Convert_Type.YS80Rom Then
+                    If nControl = IYSS_Host.ControlFunction.NoUseControl Then
                         nControl = cmdControl(i)
                     ElseIf nControl = cmdControl(i) Then
                     Else
-                        nControl = IYSS_Host.ControlFunction.ecMultiple
+                        nControl = IYSS_Host.ControlFunction.TwoLoopControl
                     End If
-                ElseIf ConvertType = ITELDATEC.Convert_Type.ecYS1000toYS80 Then
+                ElseIf ConvertType = ITELDATEC.Convert_Type.YS100Upload Then
                     nControl = cmdControl(i)
-                    If i = 0 And CommandCode1 = 1 Then nControl = IYSS_Host.ControlFunction.ecMultiple
+                    If i = 0 And CommandCode1 = 1 Then nControl = IYSS_Host.ControlFunction.TwoLoopControl
                 End If
             End If
         Next
@@ -160,7 +160,7 @@ Module YSCommandConv
                 'remark
                 getCommandMean = False
                 Exit Function
-            ElseIf CommandCode0 <> nREM And ConvertType = ITELDATEC.Convert_Type.ecYS80toYS1000 Then
+            ElseIf CommandCode0 <> nREM And ConvertType = ITELDATEC.Convert_Type.YS80Rom Then
                 'plus call address
                 PRGM = "      "
                 PRGAdr = ""
@@ -176,7 +176,7 @@ Module YSCommandConv
 
         If CommandCode0 = nEND Then
             'Return命令(YS1000)を作成。
-            If (ConvertType = ITELDATEC.Convert_Type.ecYS1000toYS80) And (CommandCode1 = 0) Then
+            If (ConvertType = ITELDATEC.Convert_Type.YS100Upload) And (CommandCode1 = 0) Then
                 ' This line carries no label. It keeps the first 4 characters of the text and then
                 ' names its own step: nStep 8 after the increment gives "@007".
                 PRGAdr = "@" & (nStep - 1).ToString("000") & "           "
@@ -194,11 +194,11 @@ Module YSCommandConv
             'RUN
             inStrBuf = Split(rawString, "@")
 
-            If ConvertType = ITELDATEC.Convert_Type.ecYS80toYS1000 Then
+            If ConvertType = ITELDATEC.Convert_Type.YS80Rom Then
                 ' The argument counts from 1: pStep 10 and argument 3 give "@012".
                 PRGAdr = "@" & (pStep + (CommandCode1 - 1)).ToString("000")
 
-            ElseIf ConvertType = ITELDATEC.Convert_Type.ecYS1000toYS80 Then
+            ElseIf ConvertType = ITELDATEC.Convert_Type.YS100Upload Then
                 ' The &H72 and &H74 forms add 256 to the target: pStep 0 and argument 5 give
                 ' "@261".
                 If CommandCode0 = &H71 Or CommandCode0 = &H73 Then
@@ -216,7 +216,7 @@ Module YSCommandConv
 
         ElseIf ((Array.IndexOf(SUBR1, CInt(CommandCode0)) <> -1) Or _
                 (Array.IndexOf(SUBR2, CInt(CommandCode0)) <> -1)) Then
-            If ConvertType = ITELDATEC.Convert_Type.ecYS80toYS1000 Then
+            If ConvertType = ITELDATEC.Convert_Type.YS80Rom Then
 
                 'SUB
                 inStrBuf = Split(rawString, "@SUB")
@@ -224,7 +224,7 @@ Module YSCommandConv
                 ' Two-digit form: pStep 0 and argument 4 give "@SUB03".
                 PRGAdr = "@SUB" & (pStep + (CommandCode1 - 1)).ToString("00")
                 PRG = PRG & PRGM & inStrBuf(0) & PRGAdr & vbNewLine
-            ElseIf ConvertType = ITELDATEC.Convert_Type.ecYS1000toYS80 Then
+            ElseIf ConvertType = ITELDATEC.Convert_Type.YS100Upload Then
                 'SUB
                 PRG = PRG & PRGM & rawString & PRGAdr & vbNewLine
             End If
@@ -286,13 +286,13 @@ getCommandMean_ERR:
         ' returns False.
         If ConvertType = 0 Then
             Select Case RomType
-                Case ITELDATEC.Rom_Type.ecRomLPC, ITELDATEC.Rom_Type.ecRomSP89
+                Case ITELDATEC.Rom_Type.SLPCA, ITELDATEC.Rom_Type.SLPCE
                     wkArrayMean = ReadCommand_YSTable("YS80CMD_SLPC.csv", host)
-                Case ITELDATEC.Rom_Type.ecRomMIC89, ITELDATEC.Rom_Type.ecRomMIC98
+                Case ITELDATEC.Rom_Type.SLMCA, ITELDATEC.Rom_Type.SLMCE
                     wkArrayMean = ReadCommand_YSTable("YS80CMD_SLMC.csv", host)
-                Case ITELDATEC.Rom_Type.ecRomSPLR
+                Case ITELDATEC.Rom_Type.SPLR
                     wkArrayMean = ReadCommand_YSTable("YS80CMD_SPLR.csv", host)
-                Case ITELDATEC.Rom_Type.ecRomCSM
+                Case ITELDATEC.Rom_Type.SCMS
                     wkArrayMean = ReadCommand_YSTable("YS80CMD_SCMS.csv", host)
             End Select
         Else

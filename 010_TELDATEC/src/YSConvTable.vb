@@ -1,4 +1,4 @@
-Imports YSSAddin.ITELDATEC
+Imports YSSAddin
 
 Partial Module YSConvTable
 #Region " パラメータ変換テーブル "

@@ -139,7 +139,12 @@ Public Class CheckGuideWindow
     End Sub
 
     Private Sub CheckGuideWindow_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
-
+        ' Stops the current group's communication and restores its settings; group 0 then makes a
+        ' second closing do nothing.
+        If Not e.Cancel Then
+            CommCheckGroupProcess_2(BeforeCheckGroup)
+            BeforeCheckGroup = 0
+        End If
     End Sub
 
 #Region "CheckNO/Window閉じる等に伴うGuide表示"

@@ -209,6 +209,9 @@ Public Class CheckListWindow
         ' Must be set before RowCount below, because the template applies only to rows created
         ' after it. RowPostPaint reads this bottom padding.
         Me.DataGridView2.RowTemplate.DefaultCellStyle.Padding = pad
+        ' RowPostPaint measures with the inherited row font, which Mono leaves empty unless the
+        ' grid's default cell style names one.
+        Me.DataGridView2.DefaultCellStyle.Font = Me.DataGridView2.Font
         ' ファイルオープン種別の場合のみヘッダーのDataGridView1に表示する
         SetDataGridView1()
         'DataGridView2の設定

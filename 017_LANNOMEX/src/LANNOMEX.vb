@@ -263,6 +263,7 @@ Partial Public Class LANNOMEX
         If IsNothing(_selectcheckwindow) = False Then
             Select Case _selectcheckwindow.RadioSelect
                 Case 0
+                    _selectcheckwindow.ToolStripCheck.Dispose()
                     _selectcheckwindow = Nothing
                     _isRun = False
                     RaiseEvent CheckEnd(False)
@@ -2361,6 +2362,68 @@ Partial Public Class LANNOMEX
         End If
     End Sub
     ''' <summary>
+    ''' Stores the result of the item of CheckNo (a 0-based support file row): 1 OK, 2 NG, 0 not
+    ''' selected, -1 selected but not judged (stored as 0). The list window shows it in column 2.
+    ''' </summary>
+    Public Sub SetCheckData(ByVal CheckNo As Integer, ByVal Result As Integer)
+        Dim GridNo As Integer = 0
+        Dim ResultNo As Integer = GetCheckNoToResultNo(CheckNo, GridNo)
+        If ResultNo = -1 Then
+            Return
+        End If
+        If Result = -1 Then
+            CheckData.Results(ResultNo) = 0
+        Else
+            CheckData.Results(ResultNo) = Result
+        End If
+        If IsNothing(_checklistwindow) = False Then
+            _checklistwindow(1 + GridNo, 2) = ChangeStrResult(Result)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Stores a point of an X or Y step: the step's offset from its item's first row is the point
+    ''' (0/25/50/75/100 %). Y steps also store the percent. NaN shows "-" with Dash, else blank.
+    ''' </summary>
+    Public Sub SetCheckData(ByVal CheckNo As Integer, ByVal Value As Double, ByVal Percent As Double, ByVal Dash As Boolean)
+        Dim Index As Integer
+        Dim Point As Integer
+        Dim NaNText As String = Nothing
+        If Dash Then
+            NaNText = "-"
+        End If
+        If XStartNo <= CheckNo And CheckNo <= XEndNo Then
+            Index = (CheckNo - XStartNo) \ 6
+            Point = (CheckNo - XStartNo) Mod 6
+            If Point > 4 Then
+                Return
+            End If
+            CheckData.X(Index, Point) = Value
+            If IsNothing(_checklistwindow) = False Then
+                _checklistwindow(_checklistwindow.XRowIndex + Index, 3 + Point) = If(Double.IsNaN(Value), NaNText, Value.ToString("0.00"))
+            End If
+        ElseIf YStartNo <= CheckNo And CheckNo <= YEndNo Then
+            Index = (CheckNo - YStartNo) \ 6
+            Point = (CheckNo - YStartNo) Mod 6
+            If Point > 4 Then
+                Return
+            End If
+            CheckData.Y(Index, Point) = Value
+            CheckData.YPercent(Index, Point) = Percent
+            If IsNothing(_checklistwindow) = False Then
+                _checklistwindow(_checklistwindow.YRowIndex + Index * 2, 3 + Point) = If(Double.IsNaN(Value), NaNText, Value.ToString(GetYDataFormat(Index * 2, CheckData.Y3TP)))
+                If Double.IsNaN(Value) Then
+                    _checklistwindow(_checklistwindow.YRowIndex + Index * 2 + 1, 3 + Point) = NaNText
+                ElseIf Double.IsNaN(Percent) Then
+                    _checklistwindow(_checklistwindow.YRowIndex + Index * 2 + 1, 3 + Point) = "-"
+                Else
+                    _checklistwindow(_checklistwindow.YRowIndex + Index * 2 + 1, 3 + Point) = Percent.ToString("0.00")
+                End If
+            End If
+        End If
+    End Sub
+
+    ''' <summary>
     ''' Shows a loaded check in the list window, which must already exist. The result at index cnt
     ''' goes to grid row 1 + CheckItemIndex. That row index gains one extra row for each of the four
     ''' items from YRowIndex on, because each Y item has a percent row.
@@ -2371,7 +2434,7 @@ Partial Public Class LANNOMEX
         Dim Jcnt As Integer = 0
         Dim cntAll As Integer = 0
         Dim YRowStart As Integer
-        YRowStart = _checklistwindow.CustomRowIndex
+        YRowStart = _checklistwindow.YRowIndex
         _checklistwindow.DataGridView1.Item(0, 0).Value = _host.ChangeDateFormat(CheckListData.Date)
         _checklistwindow.DataGridView1.Item(0, 1).Value = CheckListData.Author
         ' Row 6 shows the operation time with three places.
@@ -2962,6 +3025,8 @@ Partial Public Class LANNOMEX
         If SaveCheckFile(CheckDatas, FilePath, True) Then
             CheckFileName = FilePath
             _host.FilePath = CheckFileName
+        Else
+            Return False
         End If
         Return True
     End Function
@@ -4331,6 +4396,137 @@ Partial Public Class LANNOMEX
             End If
 
         Next
+    End Sub
+
+    ''' <summary>
+    ''' Prints the body of one check record in the data area set by WriteHeaderFooter: on the
+    ''' record's first page the date, author, temperature, humidity, tags, operation time and memo,
+    ''' then one line per heading row (group, item, result and the five points of X and Y rows).
+    ''' Rows that do not fit go on the next page from intWritedCnt. With the past data window open
+    ''' the next record (Count) follows on new pages.
+    ''' </summary>
+    Private Sub Print_CheckData(ByVal e As System.Drawing.Printing.PrintPageEventArgs, ByVal PrintCheckData As CheckResult)
+        Dim LinePen As New Pen(Color.Black, 1)
+        Dim LineH As Integer = Font_DataArea.Height + Cyousei_5
+        Dim intY As Integer = intY_DataAreaStart
+        Dim intXRight As Integer = intX_DataAreaStart + intX_Div6 * 3
+        ' Result and the five points share the four sixths right of group and item.
+        intX_ParaDiv = (intX_DataAreaEnd - intX_DataAreaStart - intX_Div6 * 2) / 6
+        Dim intXPara As Integer = intX_DataAreaStart + intX_Div6 * 2
+
+        If intWritedCnt = 0 Then
+            Dim strDate As String = String.Empty
+            If PrintCheckData.Date <> #12:00:00 AM# Then
+                strDate = _host.ChangeDateFormat(PrintCheckData.Date)
+            End If
+            e.Graphics.DrawString(My.Resources.CheckDate & KORON & strDate, Font_DataArea, Brushes.Black, intX_DataAreaStart, intY)
+            e.Graphics.DrawString(My.Resources.CheckMan & KORON & PrintCheckData.Author, Font_DataArea, Brushes.Black, intXRight, intY)
+            intY += LineH
+            e.Graphics.DrawString(My.Resources.Temperature & KORON & PrintCheckData.Temperature, Font_DataArea, Brushes.Black, intX_DataAreaStart, intY)
+            e.Graphics.DrawString(My.Resources.Humidity & KORON & PrintCheckData.Humidity, Font_DataArea, Brushes.Black, intXRight, intY)
+            intY += LineH
+            e.Graphics.DrawString(My.Resources.Tag1 & KORON & PrintCheckData.TAG1, Font_DataArea, Brushes.Black, intX_DataAreaStart, intY)
+            e.Graphics.DrawString(My.Resources.Tag2 & KORON & PrintCheckData.TAG2, Font_DataArea, Brushes.Black, intXRight, intY)
+            intY += LineH
+            e.Graphics.DrawString(My.Resources.OperationTime & KORON & PrintCheckData.OperationTime.ToString("0.000"), Font_DataArea, Brushes.Black, intX_DataAreaStart, intY)
+            intY += LineH
+            e.Graphics.DrawString(My.Resources.Memo & KORON, Font_DataArea, Brushes.Black, intX_DataAreaStart, intY)
+            Dim MemoRows() As String = Nothing
+            If String.IsNullOrEmpty(PrintCheckData.Memo) = False Then
+                Fit_Width(Replace(PrintCheckData.Memo, vbCr, ""), intX_DataAreaEnd - intX_DataAreaStart - intX_Div6, MemoRows, e)
+            End If
+            If IsNothing(MemoRows) = False Then
+                For Each MemoRow As String In MemoRows
+                    e.Graphics.DrawString(MemoRow, Font_DataArea, Brushes.Black, intX_DataAreaStart + intX_Div6, intY)
+                    intY += LineH
+                Next
+            Else
+                intY += LineH
+            End If
+            intY += LineH
+            '列見出し
+            e.Graphics.DrawString(My.Resources.CheckResult, Font_DataArea, Brushes.Black, intXPara, intY)
+            e.Graphics.DrawString(My.Resources.CheckResult_0, Font_DataArea, Brushes.Black, intXPara + intX_ParaDiv, intY)
+            e.Graphics.DrawString(My.Resources.CheckResult_25, Font_DataArea, Brushes.Black, intXPara + intX_ParaDiv * 2, intY)
+            e.Graphics.DrawString(My.Resources.CheckResult_50, Font_DataArea, Brushes.Black, intXPara + intX_ParaDiv * 3, intY)
+            e.Graphics.DrawString(My.Resources.CheckResult_75, Font_DataArea, Brushes.Black, intXPara + intX_ParaDiv * 4, intY)
+            e.Graphics.DrawString(My.Resources.CheckResult_100, Font_DataArea, Brushes.Black, intXPara + intX_ParaDiv * 5, intY)
+            intY += LineH
+            e.Graphics.DrawLine(LinePen, intX_DataAreaStart, intY - Cyousei_5, intX_DataAreaEnd, intY - Cyousei_5)
+        End If
+
+        Dim BeforeGroup As String = Nothing
+        Dim GroupCell As Object = Nothing
+        Dim CheckCell As Object = Nothing
+        For RowNo As Integer = intWritedCnt To HeadDataSetting.Length - 1
+            ' The fixed heading rows (date, author, time, blank) have no check number.
+            If HeadDataSetting(RowNo).CheckNo = 0 Then
+                Continue For
+            End If
+            If intY + LineH > intY_DataAreaEnd Then
+                intWritedCnt = RowNo
+                e.HasMorePages = True
+                Return
+            End If
+            Dim CheckNo As Integer = HeadDataSetting(RowNo).CheckNo - 1
+            SpecialConvHeadData(GroupCell, CheckCell, HeadDataSetting(RowNo))
+            If HeadDataSetting(RowNo).GroupID.Equals("GRP_CUS") AndAlso IsNothing(PrintCheckData.Custom) = False _
+                AndAlso CheckNo - CUSTOMStartNo < PrintCheckData.Custom.Length _
+                AndAlso String.IsNullOrEmpty(PrintCheckData.Custom(CheckNo - CUSTOMStartNo)) = False Then
+                CheckCell = PrintCheckData.Custom(CheckNo - CUSTOMStartNo)
+            End If
+            If IsNothing(GroupCell) = False AndAlso GroupCell.Equals(BeforeGroup) = False Then
+                e.Graphics.DrawString(GroupCell.ToString, Font_DataArea, Brushes.Black, intX_DataAreaStart, intY)
+                BeforeGroup = GroupCell.ToString
+            End If
+            If IsNothing(CheckCell) = False Then
+                e.Graphics.DrawString(CheckCell.ToString, Font_DataArea, Brushes.Black, intX_DataAreaStart + intX_Div6, intY)
+            End If
+            Dim Texts(5) As String
+            If CheckItem(CheckNo).VisibleItem Then
+                Dim ResultNo As Integer = GetCheckNoToResultNo(CheckNo, 0)
+                If PrintCheckData.Results(ResultNo) = 0 And PrintCheckData.SelectionItems(ResultNo) = True Then
+                    Texts(0) = String.Empty
+                Else
+                    Texts(0) = ChangeStrResult(PrintCheckData.Results(ResultNo))
+                End If
+                For Point As Integer = 0 To 4
+                    If XStartNo <= CheckNo And CheckNo <= XEndNo Then
+                        Texts(1 + Point) = GetXData_FromPoint((CheckNo - XStartNo) \ 6, Point, PrintCheckData)
+                    ElseIf YStartNo <= CheckNo And CheckNo <= YEndNo Then
+                        Texts(1 + Point) = GetYData_FromPoint((CheckNo - YStartNo) \ 6, Point, PrintCheckData)
+                    End If
+                Next
+            ElseIf YStartNo <= CheckNo And CheckNo <= YEndNo Then
+                ' The kept hidden row after a Y item holds its percents.
+                For Point As Integer = 0 To 4
+                    Dim Percent As Double = PrintCheckData.YPercent((CheckNo - YStartNo) \ 6, Point)
+                    If Double.IsNaN(Percent) Then
+                        Texts(1 + Point) = "-"
+                    Else
+                        Texts(1 + Point) = Percent.ToString("0.00")
+                    End If
+                Next
+            End If
+            For Col As Integer = 0 To 5
+                If String.IsNullOrEmpty(Texts(Col)) = False Then
+                    e.Graphics.DrawString(Texts(Col), Font_DataArea, Brushes.Black, intXPara + intX_ParaDiv * Col, intY)
+                End If
+            Next
+            intY += LineH
+            e.Graphics.DrawLine(LinePen, intX_DataAreaStart, intY - Cyousei_5, intX_DataAreaEnd, intY - Cyousei_5)
+            VisibleWriteCnt += 1
+        Next
+
+        ' This record is done; with history the next one starts on a new page.
+        intWritedCnt = 0
+        e.HasMorePages = False
+        If IsNothing(_ShowPastDataWindow) = False Then
+            Count += 1
+            If Count < pastData.Length Then
+                e.HasMorePages = True
+            End If
+        End If
     End Sub
 
 #Region "印刷_ヘッダー/フッター"

@@ -417,11 +417,13 @@ Public Class TELDATOR
             _ModuleWindow.ModuleInfoArray = _Host.ModuleInfoArray
             Dim node As TreeNode = _Host.GetModuleNode
             If node IsNot Nothing Then _ModuleWindow.ModuleInfoNode = node
+            _ModuleWindow.TopLevel = False
             _Host.AddSubWindow(IYSS_Host.TypeSubWindow.ModuleWindow, _ModuleWindow)
         End If
         If _PartsWindow Is Nothing OrElse _PartsWindow.IsDisposed Then
             _PartsWindow = New PartsFileWindow
             _PartsWindow.GetPartsFilePath = _Host.PartsPath
+            _PartsWindow.TopLevel = False
             _Host.AddSubWindow(IYSS_Host.TypeSubWindow.PartsWindow, _PartsWindow)
         End If
     End Sub

@@ -1,10 +1,32 @@
 /*
- * Stand-in for the two Windows user32.dll calls of the text program editor (005_CYVILOR, TextProgramForm.vb),
- * which Linux does not have. Both are no-ops here:
+ * Stand-in for the Windows user32.dll and shell32.dll calls that Linux does not have, for the text program editor
+ * (005_CYVILOR, TextProgramForm.vb), the event editor (014_SOLRELIX) and the program (009_VELNORIA). What each does here:
  *   LockWindowUpdate(hwnd)         - stops/starts window redrawing while the editor recolours text; returns nonzero (success).
  *   SendMessageA(hWnd, msg, w, l)  - used only for EM_GETLANGOPTIONS / EM_SETLANGOPTIONS (Rich Edit language options,
  *                                    turning off IMF_DUALFONT); Mono's RichTextBox has no such options, so it returns 0.
- * Built by CYVILOR.vbproj as addins/libcyvilor_user32.so; stubs/CYVILOR.dll.config maps user32.dll to it for CYVILOR.dll.
+ *   PrintWindow(hwnd, hdc, flags)  - VELNORIA CreateBMPForm: copies a window into a bitmap; draws nothing, returns 0,
+ *                                    so the event picture stays blank.
+ *   SHGetFileInfo(path, attr, psfi, cb, flags) - VELNORIA TableList (Help > Table list) asks for each file's shell icon;
+ *                                    there is no shell: it gives one blank 16x16 icon for every file (on Mono an icon
+ *                                    handle is a libgdiplus bitmap) and returns nonzero, so the file's row is listed.
+ * Built by CYVILOR.vbproj as addins/libcyvilor_user32.so; stubs/CYVILOR.dll.config maps user32.dll to it for CYVILOR.dll,
+ * stubs/SOLRELIX.dll.config for SOLRELIX.dll, 009_VELNORIA/src/App.config (VELNORIA.exe.config) user32/shell32 for VELNORIA.exe.
  */
+#include <dlfcn.h>
+
 int LockWindowUpdate(int hwnd) { (void)hwnd; return 1; }
 int SendMessageA(void *hWnd, int wMsg, int wParam, int lParam) { (void)hWnd; (void)wMsg; (void)wParam; (void)lParam; return 0; }
+int PrintWindow(void *hwnd, void *hdc, int flags) { (void)hwnd; (void)hdc; (void)flags; return 0; }
+
+void *SHGetFileInfo(const char *path, int attr, void **psfi, int cb, int flags)
+{
+    static void *blank;  /* GpBitmap*, the first field of SHFILEINFO is hIcon */
+    (void)path; (void)attr; (void)cb; (void)flags;
+    if (!blank) {
+        int (*create)(int, int, int, int, void *, void **) =
+            (int (*)(int, int, int, int, void *, void **))dlsym(dlopen("libgdiplus.so.0", RTLD_LAZY), "GdipCreateBitmapFromScan0");
+        if (!create || create(16, 16, 0, 0x26200A /* PixelFormat32bppARGB */, 0, &blank) != 0) return 0;
+    }
+    psfi[0] = blank;
+    return (void *)1;
+}

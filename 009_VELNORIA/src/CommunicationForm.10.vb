@@ -113,19 +113,19 @@ Partial Public Class CommunicationForm
         '---------------------
         ' DataSheet
         '---------------------
-        If _OpenType = YSSAddin.IYSS_Host.CommunicationFormOopenType.DownloadAll Or _OpenType = YSSAddin.IYSS_Host.CommunicationFormOopenType.DownloadControl1700 Then
+        If _OpenType = YSSAddin.IYSS_Host.CommunicationFormOopenType.Download_AllParameter Or _OpenType = YSSAddin.IYSS_Host.CommunicationFormOopenType.Download_Parameter Then
             ' Sends the numeric value of the ControllerModes member whose name matches the
             ' project's controller mode.
             AddCommand_DRegWrite(_CommExecType(2), "PNO_CTL_1700", Convert.ToUInt16([Enum].Parse(GetType(YSSAddin.IYSS_Host.ControllerModes), Me.Mdi.SystemData.ControllerMode.ToString)), My.Resources.STB_WAIT_CTL1700)
             AddCommand_Download_DataSheet(_CommExecType(2))
         End If
-        If _OpenType = YSSAddin.IYSS_Host.CommunicationFormOopenType.DownloadAll Or _OpenType = YSSAddin.IYSS_Host.CommunicationFormOopenType.Download_Event Then
+        If _OpenType = YSSAddin.IYSS_Host.CommunicationFormOopenType.Download_AllParameter Or _OpenType = YSSAddin.IYSS_Host.CommunicationFormOopenType.Download_Event Then
             AddCommand_Download_Event(_CommExecType(2))
         End If
         '-----------------
         ' User-Program
         '-----------------
-        If (_OpenType = YSSAddin.IYSS_Host.CommunicationFormOopenType.DownloadAll Or _OpenType = YSSAddin.IYSS_Host.CommunicationFormOopenType.DownloadMachineLanguage Or _OpenType = YSSAddin.IYSS_Host.CommunicationFormOopenType.DownloadAssembler) AndAlso ((ModelFlg = YSSAddin.IYSS_Host.YS_Model.YS_1_2_3_A Or ModelFlg = YSSAddin.IYSS_Host.YS_Model.YS_1_2_3_B) And Me.Mdi.SystemData.ControllerMode = YSSAddin.IYSS_Host.ControllerModes.SingleMode) Then
+        If (_OpenType = YSSAddin.IYSS_Host.CommunicationFormOopenType.Download_AllParameter Or _OpenType = YSSAddin.IYSS_Host.CommunicationFormOopenType.Download_TextProgram Or _OpenType = YSSAddin.IYSS_Host.CommunicationFormOopenType.Download_ModuleProgram) AndAlso ((ModelFlg = YSSAddin.IYSS_Host.YS_Model.YS1700 Or ModelFlg = YSSAddin.IYSS_Host.YS_Model.YS1700) And Me.Mdi.SystemData.ControllerMode = YSSAddin.IYSS_Host.ControllerModes.ProgramableMode) Then
             AddCommand_Download_UserProgram(_CommExecType(2))
         End If
         ' The installed UI culture's LCID is written on every download, whatever the open type.
@@ -134,7 +134,7 @@ Partial Public Class CommunicationForm
         '-----------------
         ' PARAMETER 
         '-----------------
-        If _OpenType = YSSAddin.IYSS_Host.CommunicationFormOopenType.DownloadAll Or _OpenType = YSSAddin.IYSS_Host.CommunicationFormOopenType.DownloadControl1700 Then
+        If _OpenType = YSSAddin.IYSS_Host.CommunicationFormOopenType.Download_AllParameter Or _OpenType = YSSAddin.IYSS_Host.CommunicationFormOopenType.Download_Parameter Then
             AddCommand_Download_Parameter(_CommExecType(2))
         Else
             AddCommand_DRegWrite(_CommExecType(2), "PNO_YSSWRITING", 0, "") ' ダウンロード中
@@ -470,7 +470,7 @@ Partial Public Class CommunicationForm
             RequestNextCommand(_Wait_Kbn)
             ' For NewData the form closes itself after the next command is requested, with
             ' _Downloading cleared before Close.
-            If _OpenType = YSSAddin.IYSS_Host.CommunicationFormOopenType.NewData Then
+            If _OpenType = YSSAddin.IYSS_Host.CommunicationFormOopenType.Write_PINT Then
                 SetCommControlEnabled(False) 'メニューに適用するためコントロールをオフ
                 MsgBox(My.Resources.MSG_YS1000_INITIALIZED, MsgBoxStyle.Information, Me.Text)
                 _Downloading = False
@@ -481,7 +481,7 @@ Partial Public Class CommunicationForm
             ' DateDiff counts whole second boundaries, so the label shows whole seconds and can
             ' read 0 while time remains.
             ToolStripStatusWaitLabel.Text = DateDiff(DateInterval.Second, Now, _WaitEnd_Time) & "(s)"
-            If _OpenType = YSSAddin.IYSS_Host.CommunicationFormOopenType.NewData Then
+            If _OpenType = YSSAddin.IYSS_Host.CommunicationFormOopenType.Write_PINT Then
                 RefleshProgressBar()
             End If
         End If
@@ -541,7 +541,7 @@ Partial Public Class CommunicationForm
             sysdata.PARA_VER = _SysData.PARA_VER
             sysdata.COMP_VER = _SysData.COMP_VER
             Dim bUploadProgram As Boolean = False
-            If OpenType = YSSAddin.IYSS_Host.CommunicationFormOopenType.UploadAll Then
+            If OpenType = YSSAddin.IYSS_Host.CommunicationFormOopenType.Compare_Program Then
                 bUploadProgram = True
             End If
             Select Case Mdi.CheckCanCompare(Mdi.SystemData, sysdata, bUploadProgram)
@@ -561,9 +561,9 @@ Partial Public Class CommunicationForm
                         CheckFlg = True
                     End If
             End Select
-            If OpenType = YSSAddin.IYSS_Host.CommunicationFormOopenType.UploadAll Then
+            If OpenType = YSSAddin.IYSS_Host.CommunicationFormOopenType.Compare_Program Then
                 If CheckFlg Then
-                    ' The program password is checked only for UploadAll, and only after the
+                    ' The program password is checked only for the program compare, and only after the
                     ' compare check passed.
                     CheckFlg = Check_ProgramPassword(False)
                 End If

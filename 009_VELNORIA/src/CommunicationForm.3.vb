@@ -31,7 +31,7 @@ Partial Public Class CommunicationForm
                 PARA_VERMode = PARA_VERMode.Comm_ParameterUpload
                 COMP_VERMode = IYSS_Host.COMP_VERMode.None
 
-            Case CommunicationFormOopenType.AutoParametarDataRead : '補正パラメータテーブル読込
+            Case CommunicationFormOopenType.Compare_Parameter : '補正パラメータテーブル読込
                 btnText = My.Resources.COMMBUTTON_COMP_PARAM
                 PARA_VERMode = PARA_VERMode.Comm_ParameterUpload
                 COMP_VERMode = IYSS_Host.COMP_VERMode.None
@@ -41,7 +41,7 @@ Partial Public Class CommunicationForm
                 PARA_VERMode = PARA_VERMode.Comm_EventUpload
                 COMP_VERMode = IYSS_Host.COMP_VERMode.None
 
-            Case CommunicationFormOopenType.AutoEventParameterDataRead : '補正イベントパラメータテーブル読込
+            Case CommunicationFormOopenType.Compare_Event : '補正イベントパラメータテーブル読込
                 btnText = My.Resources.COMMBUTTON_COMP_EVENT
                 PARA_VERMode = PARA_VERMode.Comm_EventUpload
                 COMP_VERMode = IYSS_Host.COMP_VERMode.None
@@ -51,7 +51,7 @@ Partial Public Class CommunicationForm
                 PARA_VERMode = PARA_VERMode.Comm_ProgramUpload
                 COMP_VERMode = IYSS_Host.COMP_VERMode.Comm_ProgramUpload
 
-            Case CommunicationFormOopenType.AutoNativeProgramCodeRead : '補正ネイティブプログラムコード読込
+            Case CommunicationFormOopenType.Compare_Program : '補正ネイティブプログラムコード読込
                 btnText = My.Resources.COMMBUTTON_COMP_PROGDATA
                 PARA_VERMode = PARA_VERMode.Comm_ProgramUpload
                 COMP_VERMode = IYSS_Host.COMP_VERMode.Comm_ProgramUpload
@@ -534,9 +534,9 @@ Partial Public Class CommunicationForm
                     Update_ParameterDLL(False)
                 End If
 
-            Case CommunicationFormOopenType.Upload_Parameter, CommunicationFormOopenType.AutoParametarDataRead, _
-                 CommunicationFormOopenType.Upload_Event, CommunicationFormOopenType.AutoEventParameterDataRead, _
-                 CommunicationFormOopenType.Upload_TextProgram, CommunicationFormOopenType.AutoNativeProgramCodeRead, _
+            Case CommunicationFormOopenType.Upload_Parameter, CommunicationFormOopenType.Compare_Parameter, _
+                 CommunicationFormOopenType.Upload_Event, CommunicationFormOopenType.Compare_Event, _
+                 CommunicationFormOopenType.Upload_TextProgram, CommunicationFormOopenType.Compare_Program, _
                  CommunicationFormOopenType.Upload_ModuleProgram  '各種データ読込
                 If Not ExecButton_Upload(OpenType) Then
                     Exit Sub

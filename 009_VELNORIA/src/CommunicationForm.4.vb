@@ -349,16 +349,16 @@ Partial Public Class CommunicationForm
 				' non-empty.
 				CommExec._CommMode(0).CommFuncCode = CType(-1, CommFuncCode)
 				ReDim CommExec._CommMode(0).AdrList(0)
-			Case CommunicationFormOopenType.LOAD_OPEN
+			Case CommunicationFormOopenType.Upload_AllParameter
 				' LOAD_OPEN switches the stored open type to LOAD, then builds the same sequence
 				' as LOAD.
-				_OpenType_All = CommunicationFormOopenType.LOAD
+				_OpenType_All = CommunicationFormOopenType.Upload_Parameter
 				SetExecAddress_Upload_Parameter(CommExec)
-			Case CommunicationFormOopenType.LOAD, CommunicationFormOopenType.UPLOAD
+			Case CommunicationFormOopenType.Upload_Parameter, CommunicationFormOopenType.Compare_Parameter
 				SetExecAddress_Upload_Parameter(CommExec)
-			Case CommunicationFormOopenType.ALLUPLOAD, CommunicationFormOopenType.ALLUPLOAD_END, CommunicationFormOopenType.COMMUNICATION
+			Case CommunicationFormOopenType.Upload_Event, CommunicationFormOopenType.ALLUPLOAD_END, CommunicationFormOopenType.Compare_Event
 				SetExecAddress_Upload_Event(CommExec, OpenType)
-			Case CommunicationFormOopenType.DOWNLOAD, CommunicationFormOopenType.PROG_DOWNLOAD, CommunicationFormOopenType.DOWNLOAD_ONLY, CommunicationFormOopenType.ALL_DOWNLOAD
+			Case CommunicationFormOopenType.Upload_TextProgram, CommunicationFormOopenType.Upload_ModuleProgram, CommunicationFormOopenType.Compare_Program, CommunicationFormOopenType.Monitor_Module
 				SetExecAddress_Upload_Userprogram(CommExec)
 			Case CommunicationFormOopenType.PREF, CommunicationFormOopenType.NAVI, CommunicationFormOopenType.UPGRADE
 				ReDim CommExec._CommMode(0)
@@ -375,10 +375,10 @@ Partial Public Class CommunicationForm
 					.AdrList(0).KeyName = "PNO_PINIT"
 					.AdrList(0).Data = "1"
 				End With
-			Case CommunicationFormOopenType.DOWNCHECK_OPEN
+			Case CommunicationFormOopenType.DOWNCHECK_OPEN, CommunicationFormOopenType.Check_Start
 				SetExecAddress_Check_Start(CommExec)
 			Case CommunicationFormOopenType.UPCHECK_OPEN
-			Case CommunicationFormOopenType.UPCHECK
+			Case CommunicationFormOopenType.UPCHECK, CommunicationFormOopenType.Check_Upload
 				SetExecAddress_Check_UpLoad(CommExec)
 		End Select
 

@@ -515,27 +515,27 @@ Partial Public Class CommunicationForm
         '正常に処理が終了した場合データが存在すれば更新
         '成功時の処理
         Select Case OpenType
-            Case YSSAddin.IYSS_Host.CommunicationFormOopenType.UpLoad_WIndow
+            Case YSSAddin.IYSS_Host.CommunicationFormOopenType.Upload_AllParameter
                 ' Values of _OpenType_All not listed here fall through to Return False.
                 Select Case _OpenType_All
                     Case CommunicationFormOopenType.Upload_Parameter
                         Return Recived_Exec_UploadParameter()
                     Case CommunicationFormOopenType.UpLoad_Event
                         Return Recived_Exec_UploadEvent()
-                    Case CommunicationFormOopenType.Upload_UserPrgram_UPLOADER, CommunicationFormOopenType.Upload_UserPrgram_STB
+                    Case CommunicationFormOopenType.Upload_TextProgram, CommunicationFormOopenType.Upload_ModuleProgram
                         Return Recived_Exec_Upload_Userprogram()
                 End Select
-            Case YSSAddin.IYSS_Host.CommunicationFormOopenType.Upload_Parameter, YSSAddin.IYSS_Host.CommunicationFormOopenType.GetCurrentParameterData
+            Case YSSAddin.IYSS_Host.CommunicationFormOopenType.Upload_Parameter, YSSAddin.IYSS_Host.CommunicationFormOopenType.Compare_Parameter
                 Return Recived_Exec_UploadParameter()
             Case CommunicationFormOopenType.UpLoad_Event,
-                 CommunicationFormOopenType.Upload_Parameter_To_Event_Connect, CommunicationFormOopenType.UpLoad_Event_OFF
+                 CommunicationFormOopenType.Upload_Parameter_To_Event_Connect, CommunicationFormOopenType.Compare_Event
                 Return Recived_Exec_UploadEvent()
-            Case CommunicationFormOopenType.Upload_UserPrgram_UPLOADER, CommunicationFormOopenType.Upload_UserPrgram_STB, CommunicationFormOopenType.Upload_UserPrgram_INITIALIZE,
-                 CommunicationFormOopenType.Upload_UserPrgram_STB_UPLOAD_OFF
+            Case CommunicationFormOopenType.Upload_TextProgram, CommunicationFormOopenType.Upload_ModuleProgram, CommunicationFormOopenType.Compare_Program,
+                 CommunicationFormOopenType.Monitor_Module
                 Return Recived_Exec_Upload_Userprogram()
-            Case CommunicationFormOopenType.DownLoad_UserProgram_UPLOADER_FROM_FRONT, CommunicationFormOopenType.DownLoad_UserProgram_STB_FROM_FRONT,
-                    CommunicationFormOopenType.DownLoad_ParameterBlock_FROM_FRONT, CommunicationFormOopenType.DownLoad_Event_FROM_FRONT,
-                    CommunicationFormOopenType.DownLoad_UserProgram_INITIALIZE_FROM_FRONT
+            Case CommunicationFormOopenType.Download_TextProgram, CommunicationFormOopenType.Download_ModuleProgram,
+                    CommunicationFormOopenType.Download_Parameter, CommunicationFormOopenType.Download_Event,
+                    CommunicationFormOopenType.Download_AllParameter
                 Return Recived_Exec_Download()
             Case CommunicationFormOopenType.Write_PINT
                 Return Recived_Exec_YS1000Initialize()

@@ -21,13 +21,13 @@ Partial Public Class CommunicationForm
             End If
 
             '全アップロード中なら次の処理を行う
-            If (_OpenType = CommunicationFormOopenType.UpLoadAllEvent) _
-                Or (_OpenType = CommunicationFormOopenType.UpLoadAllEventTimed) Then
+            If (_OpenType = CommunicationFormOopenType.Upload_AllParameter) _
+                Or (_OpenType = CommunicationFormOopenType.Compare_Event) Then
                 '進捗メッセージバー非表示
                 InitProgressBar()
 
                 'アップロードデータを本データにコピーして上書き
-                If _OpenType = CommunicationFormOopenType.UpLoadAllEvent Then
+                If _OpenType = CommunicationFormOopenType.Upload_AllParameter Then
                     Mdi.Copy_TmpYSS_Data_to_YSS_Data(_OpenType)
                     '終了メッセージ表示
                     Dim TextConvCSV As String = My.Resources.MSG_UPLOAD_SUCCESS
@@ -46,11 +46,11 @@ Partial Public Class CommunicationForm
                 ' An offline YSL/YSM continues into the user program upload instead of finishing.
                 If (_SysData.Model = YS_Model.YSL Or _SysData.Model = YS_Model.YSM) And (_SysData.ContMode = ControllerModes.Offline) Then
                     If _SysData.PRGType = 0 Then
-                        _OpenType_All = CommunicationFormOopenType.UpLoadAllModuleProgramMode1
-                        SetExecAddress(_CommExecType(2), CommunicationFormOopenType.UpLoadAllModuleProgramMode1)
+                        _OpenType_All = CommunicationFormOopenType.Upload_TextProgram
+                        SetExecAddress(_CommExecType(2), CommunicationFormOopenType.Upload_TextProgram)
                     Else
-                        _OpenType_All = CommunicationFormOopenType.UpLoadAllModuleProgramMode2
-                        SetExecAddress(_CommExecType(2), CommunicationFormOopenType.UpLoadAllModuleProgramMode2)
+                        _OpenType_All = CommunicationFormOopenType.Upload_ModuleProgram
+                        SetExecAddress(_CommExecType(2), CommunicationFormOopenType.Upload_ModuleProgram)
                     End If
                     SetCommAdress(False, 2)
                     SetProgressBarSetting(_CommExecType(2))
@@ -152,7 +152,7 @@ Partial Public Class CommunicationForm
                 'モジュールの読み込み
                 Mdi.GetBinaryToModuledata(tmp, _SysData.IsLowLevelPassword, _SysData.UserprogramPassword)
                 'モジュールプログラムをテキスト化
-                If _OpenType <> CommunicationFormOopenType.UploadModulEvent Then
+                If _OpenType <> CommunicationFormOopenType.Compare_Program Then
                     ' The module program is turned into a single text entry so it can go through
                     ' the same compile check. For UploadModulEvent, TextList stays Nothing and the
                     ' check below is skipped.
@@ -161,7 +161,7 @@ Partial Public Class CommunicationForm
                     TextList(0) = ret1
                 End If
             End If
-            If _OpenType <> CommunicationFormOopenType.UploadModulEvent Then
+            If _OpenType <> CommunicationFormOopenType.Compare_Program Then
                 Dim DoCompile As Boolean = False 'False=コンパイルした事なし
                 Mdi.TextProgramDataCompileCheck(TextList, False, DoCompile, Kind, _USE_COMP_VER)
                 ' A True DoCompile cancels the upload before anything is copied into the main
@@ -178,7 +178,7 @@ Partial Public Class CommunicationForm
                 End If
             End If
 
-            If _OpenType = CommunicationFormOopenType.Transmit_LadderProgram Then 'アップロードコマンド内の通信処理終了
+            If _OpenType = CommunicationFormOopenType.Monitor_Module Then 'アップロードコマンド内の通信処理終了
                 _CTLRunCheck = False
                 ' For Transmit_LadderProgram the module editor is opened instead of copying data,
                 ' and only this form closes.
@@ -187,7 +187,7 @@ Partial Public Class CommunicationForm
                 '進捗メッセージバー非表示
                 InitProgressBar()
                 'アップロードデータを本データにコピーして上書き
-                If _OpenType <> CommunicationFormOopenType.UploadModulEvent Then
+                If _OpenType <> CommunicationFormOopenType.Compare_Program Then
                     Mdi.Copy_TmpYSS_Data_to_YSS_Data(_OpenType)
                     '終了メッセージ表示
                     Dim TextConvCSV As String = My.Resources.MSG_UPLOAD_SUCCESS
@@ -270,18 +270,18 @@ Partial Public Class CommunicationForm
         Select Case _OpenType
             ' This only parses into working data and then chains to the event upload. The copy and
             ' the success message happen later.
-            Case CommunicationFormOopenType.UpLoadAllParameter
+            Case CommunicationFormOopenType.Upload_AllParameter
                 'アップロードデータの解析のみ実行
                 _SysData.COMP_VER = _USE_COMP_VER
                 _SysData.PARA_VER = _USE_PARA_VER
                 Mdi.GetBinaryToSystemdata(_SysData, _USE_PARA_VER, _USE_COMP_VER, False)
                 Mdi.GetBinaryToParameterData(CommExecType._CommMode(0).AdrList, _USE_PARA_VER, False)
                 '次の処理を設定し、処理を継続
-                _OpenType_All = CommunicationFormOopenType.UpLoadAllEvent
-                SetExecAddress(CommExecType, CommunicationFormOopenType.UpLoadAllEvent)
+                _OpenType_All = CommunicationFormOopenType.Upload_Event
+                SetExecAddress(CommExecType, CommunicationFormOopenType.Upload_Event)
                 SetProgressBarSetting(CommExecType)
 
-            Case CommunicationFormOopenType.UpLoadAllParameterTimed
+            Case CommunicationFormOopenType.Compare_Parameter
                 'アップロードした内容を元の_SysDataに上書
                 Mdi.GetBinaryToSystemdata(_SysData, _USE_PARA_VER, _USE_COMP_VER, True)
                 Mdi.GetBinaryToParameterData(CommExecType._CommMode(0).AdrList, _USE_PARA_VER, True)
@@ -295,14 +295,14 @@ Partial Public Class CommunicationForm
                 Return False '次のプロトコルはない
 
             Case Else
-                If _OpenType = CommunicationFormOopenType.UpLoadProcessCntrlDataOnce Then
+                If _OpenType = CommunicationFormOopenType.Upload_Parameter Then
                     Mdi.GetBinaryToParameterData(CommExecType._CommMode(0).AdrList, _USE_PARA_VER, False)
                 End If
                 '進捗メッセージバー非表示
                 InitProgressBar()
 
                 'アップロードデータを本データにコピーして上書き
-                If _OpenType = CommunicationFormOopenType.UpLoadProcessCntrlDataOnce Then
+                If _OpenType = CommunicationFormOopenType.Upload_Parameter Then
                     Mdi.Copy_TmpYSS_Data_to_YSS_Data(_OpenType)
                     '終了メッセージ表示
                     Dim TextConvCSV As String = My.Resources.MSG_UPLOAD_SUCCESS

@@ -675,7 +675,7 @@ Partial Public Class CommunicationForm
             Case IYSS_Host.CommunicationFormOopenType.編集, IYSS_Host.CommunicationFormOopenType.編集_その他, IYSS_Host.CommunicationFormOopenType.画面操作_手動, _
              IYSS_Host.CommunicationFormOopenType.画面操作_通常, IYSS_Host.CommunicationFormOopenType.画面操作_オート, IYSS_Host.CommunicationFormOopenType.自動_単動, _
              IYSS_Host.CommunicationFormOopenType.抜取検査, IYSS_Host.CommunicationFormOopenType.Check_Download, IYSS_Host.CommunicationFormOopenType.アップロード, _
-             IYSS_Host.CommunicationFormOopenType.Check_Upload, IYSS_Host.CommunicationFormOopenType.HOLD消去確認
+             IYSS_Host.CommunicationFormOopenType.Check_Upload, IYSS_Host.CommunicationFormOopenType.HOLD消去確認, IYSS_Host.CommunicationFormOopenType.Check_Start, IYSS_Host.CommunicationFormOopenType.Check_Erase
                 'コントローラプログラムのパターン
                 _USE_PARA_VER = Mdi._CommUtil.USE_PARA_VER
 

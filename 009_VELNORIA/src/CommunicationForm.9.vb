@@ -348,7 +348,7 @@ Partial Public Class CommunicationForm
                 '「操作」で設定された管理ユーザープログラムのパスワードをYS-1700にダウンロードを試みようとしていますが・・
                 If (bDownload = False) And (_SysData.IsLowLevelPassword = True) Then
                     strMessage = My.Resources.MSG_Q_CONFIRM_PASSWDLEVEL
-                    If _OpenType = IYSS_Host.CommunicationFormOopenType.Compare1700RomAndParameter Then
+                    If _OpenType = IYSS_Host.CommunicationFormOopenType.Compare_Program Then
                         '比較の場合は比較用のメッセージ
                         strMessage = My.Resources.MSG_Q_CONFIRM_PASSWDLEVEL_COMP
                     End If
@@ -721,9 +721,9 @@ Partial Public Class CommunicationForm
     ''' 比較画面か否か
     ''' </summary>
     Private Function IsCompare(ByVal OpenType As IYSS_Host.CommunicationFormOopenType) As Boolean
-        If OpenType = IYSS_Host.CommunicationFormOopenType.Compare1700Rom Or _
-           OpenType = IYSS_Host.CommunicationFormOopenType.Compare1700Rom9 Or _
-           OpenType = IYSS_Host.CommunicationFormOopenType.Compare1700RomAndParameter Then
+        If OpenType = IYSS_Host.CommunicationFormOopenType.Compare_Program Or _
+           OpenType = IYSS_Host.CommunicationFormOopenType.Compare_Event Or _
+           OpenType = IYSS_Host.CommunicationFormOopenType.Compare_Parameter Then
             Return True
         End If
         Return False
@@ -742,7 +742,7 @@ Partial Public Class CommunicationForm
             Return False
         End If
         'パラメータの有無で処理を分岐
-        If OpenType = IYSS_Host.CommunicationFormOopenType.CompareRom1700AndParameter Then
+        If OpenType = IYSS_Host.CommunicationFormOopenType.Upload_Parameter Then
             'パラメータ有りの場合、形式、 Version も比較が必要
             If _SysData.Type <> Mdi.SystemData.Type Then
                 MsgBox(My.Resources.MSG_DIFFTYPE_UPLOAD, MsgBoxStyle.Information, Me.Text)
@@ -754,9 +754,9 @@ Partial Public Class CommunicationForm
             End If
         End If
 
-        If OpenType = IYSS_Host.CommunicationFormOopenType.CompareRom1700AndParameter Or _
-            OpenType = IYSS_Host.CommunicationFormOopenType.CompareRom1700Rom9 Or _
-            OpenType = IYSS_Host.CommunicationFormOopenType.CompareRom1700 Then
+        If OpenType = IYSS_Host.CommunicationFormOopenType.Upload_Parameter Or _
+            OpenType = IYSS_Host.CommunicationFormOopenType.Upload_Event Or _
+            OpenType = IYSS_Host.CommunicationFormOopenType.Upload_TextProgram Then
             If Check_ControllerMode() = False Then
                 Dim strCTL As String()
                 strCTL = Mdi.GetParaSelectionByName("PNO_CTL_1700", _USE_PARA_VER)
@@ -777,9 +777,9 @@ Partial Public Class CommunicationForm
         End If
 
         ' The program type and program password checks apply only to these three open types.
-        If OpenType = IYSS_Host.CommunicationFormOopenType.CompareRom1700Rom9 Or _
-           OpenType = IYSS_Host.CommunicationFormOopenType.CompareRom1700 Or _
-           OpenType = IYSS_Host.CommunicationFormOopenType.Compare1700RomAndParameter Then
+        If OpenType = IYSS_Host.CommunicationFormOopenType.Upload_Event Or _
+           OpenType = IYSS_Host.CommunicationFormOopenType.Upload_TextProgram Or _
+           OpenType = IYSS_Host.CommunicationFormOopenType.Upload_ModuleProgram Then
 
             If _SysData.PRGType <> Mdi.SystemData.Program_Type Then
                 MsgBox(My.Resources.MSG_DIFF_PROGTYPE_UPLOAD, MsgBoxStyle.Information, Me.Text)

@@ -295,7 +295,7 @@ Partial Public Class MDIParent
 
         ' Only the YS1000 model in YS1000 controller mode is checked. Any other pair returns True,
         ' and in the download modes argCOMPVER then still holds SystemData.USE_COMP_VER.
-        If argModel = YSSAddin.IYSS_Host.YS_Model.YS1000 And argCtrlMode = YSSAddin.IYSS_Host.ControllerModes.ProgramableMode Then
+        If argModel = YSSAddin.IYSS_Host.YS_Model.YS1700 And argCtrlMode = YSSAddin.IYSS_Host.ControllerModes.ProgramableMode Then
             '制御 ＆ YS-1000
             '存在するVer.とV_REFが異なるVer.を使用る時
             Dim Path_COMP_MODE As String = GetCompilePath(YSSAddin.IYSS_Host.GetFile.CompFile, argCOMPVER, argCOMPVER_old, False)

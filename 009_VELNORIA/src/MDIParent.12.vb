@@ -28,7 +28,8 @@ Partial Public Class MDIParent
             strSearchName = "TELDATOR*.xml"
         End If
 
-        For Each Path_YSS_CMD As String In Directory.GetFiles(strFilePath_XPE, strSearchName)
+        ' An empty pattern finds no file (as on .NET Framework; Mono throws on it).
+        For Each Path_YSS_CMD As String In If(strSearchName = "", New String() {}, Directory.GetFiles(strFilePath_XPE, strSearchName))
 
             ' Unreadable or malformed files are skipped without any message.
             Try
@@ -195,7 +196,8 @@ Partial Public Class MDIParent
                     If (IsNothing(Me._filewindow)) Then
                         Me._filewindow = New FileWindow
                     End If
-                    Me._filewindow.MdiParent = Me
+                    ' A child form docked in the side panel (Mono refuses an MDI child there).
+                    Me._filewindow.TopLevel = False
                     Me._filewindow.MDIParentForm = Me
                     addForm = Me._filewindow
 
@@ -205,7 +207,7 @@ Partial Public Class MDIParent
                         Me._registerwindow = New RegisterWindowForm
                         Me._registerwindow.DebugRegister = Me.DebugRegister
                         Me._registerwindow.SetRegisterInfo(Me.strDRegInfo, Me.addNode.Clone())
-                        Me._registerwindow.MdiParent = Me
+                        Me._registerwindow.TopLevel = False
                         addForm = Me._registerwindow
                     End If
             End Select

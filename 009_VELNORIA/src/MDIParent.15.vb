@@ -457,7 +457,7 @@ Partial Public Class MDIParent
 
     Friend Sub Copy_TmpYSS_Data_to_YSS_Data(ByVal OpenType As YSSAddin.IYSS_Host.CommunicationFormOopenType)
         Select Case OpenType
-            Case CommunicationFormOopenType.Upload_Systemdata
+            Case CommunicationFormOopenType.Upload_AllParameter
                 ' Outside programmable mode the user program name is cleared before the whole uploaded
                 ' data set replaces the project.
                 If _tmp_YSS_Data.SystemData.ControllerMode <> YSSAddin.IYSS_Host.ControllerModes.ProgramableMode Then _tmp_YSS_Data.SystemData.UserProgramName = ""

@@ -776,7 +776,7 @@ Partial Public Class MDIParent
         'アップロード直前にファイルを閉じる
         If FileClose_YSS() = False Then Exit Sub
 
-        ShowCommunicationForm(CommunicationFormOopenType.Upload_Systemdata, m_YSS_Data.SystemData.USE_PARA_VER)
+        ShowCommunicationForm(CommunicationFormOopenType.Upload_AllParameter, m_YSS_Data.SystemData.USE_PARA_VER)
     End Sub
     ''' <summary>
     ''' 比較

@@ -80,9 +80,12 @@ Public Class PathForm
         ' The parts subfolders are created before anything is saved, so a parts folder that cannot
         ' be populated is never stored.
         Dim mXML As New XMLIO
+        ' The folders not edited here are written back as read, so saving one does not reset the others.
+        Dim mDirSetting As New XMLIO.DirSetting
+        mXML.RoadSetting(mDirSetting)
         If (CheckSupportFlg = True) Then
             'INIファイルにパスを書き込む
-            mXML.SaveSetting("", "", "", "", strUserPath)
+            mXML.SaveSetting(mDirSetting.UsrFileDirPath, mDirSetting.PartsPGFileDirPath, mDirSetting.ConvertFileDirPath, mDirSetting.ComponentsDirPath, strUserPath)
         Else
             'パーツフォルダの下位フォルダを生成する
             If (Not CreatePartsDirectory(strPartsPath)) Then
@@ -92,7 +95,7 @@ Public Class PathForm
             End If
 
             'INIファイルにパスを書き込む
-            mXML.SaveSetting(strUserPath, "", "", strPartsPath, "")
+            mXML.SaveSetting(strUserPath, mDirSetting.PartsPGFileDirPath, mDirSetting.ConvertFileDirPath, strPartsPath, mDirSetting.CheckDirPath)
             '効果線チューニングフォルダを生成する
             CreateTuningDirectory(strUserPath)
         End If

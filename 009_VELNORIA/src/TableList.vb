@@ -82,7 +82,8 @@ Public Class TableList
                 End If
                 ico = Icon.FromHandle(info.hIcon)
                 Bmp = ico.ToBitmap()
-                ImageList1.Images.Add(Bmp)
+                ' A copy: Bmp is disposed below, and Mono's ImageList keeps the image it is given (.NET copies it).
+                ImageList1.Images.Add(CType(Bmp.Clone(), Image))
                 lin1 = New String() {Path.GetFileName(GetfilName(idx)), FileSize.ToString & sizeUnit}
                 ListViewTableInfo.Items.Add(New ListViewItem(lin1))
                 ' Uses i rather than idx because skipped files add neither a row nor an image, so

@@ -328,7 +328,7 @@ Public Class YSS_SystemData
     ''' Resets every field except InputMode and Modified, which keep their current values.
     ''' </summary>
     Public Sub Initialize()
-        Model = IYSS_Host.YS_Model.None
+        Model = IYSS_Host.YS_Model.YS1700
         Usage = 0
         [Type] = IYSS_Host.YS_TYPE.Basic
         Power = 0

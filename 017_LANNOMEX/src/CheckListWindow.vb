@@ -209,9 +209,11 @@ Public Class CheckListWindow
         ' Must be set before RowCount below, because the template applies only to rows created
         ' after it. RowPostPaint reads this bottom padding.
         Me.DataGridView2.RowTemplate.DefaultCellStyle.Padding = pad
-        ' RowPostPaint measures with the inherited row font, which Mono leaves empty unless the
-        ' grid's default cell style names one.
-        Me.DataGridView2.DefaultCellStyle.Font = Me.DataGridView2.Font
+        ' RowPostPaint draws with the inherited row font and colors, which Mono leaves empty unless
+        ' the row style names them.
+        Me.DataGridView2.RowTemplate.DefaultCellStyle.Font = Me.DataGridView2.Font
+        Me.DataGridView2.RowTemplate.DefaultCellStyle.ForeColor = Me.DataGridView2.DefaultCellStyle.ForeColor
+        Me.DataGridView2.RowTemplate.DefaultCellStyle.SelectionForeColor = Me.DataGridView2.DefaultCellStyle.SelectionForeColor
         ' ファイルオープン種別の場合のみヘッダーのDataGridView1に表示する
         SetDataGridView1()
         'DataGridView2の設定
@@ -656,7 +658,7 @@ Public Class CheckListWindow
         ' Rows that IsRowLine accepts with column 99 get their column-2 text drawn here, not in
         ' CellPainting. The rectangle spans all visible columns, so the text is not limited to
         ' column 2.
-        Dim headerBounds As Rectangle = New Rectangle(DataGridView2.Left, e.RowBounds.Top, DataGridView2.Columns.GetColumnsWidth(DataGridViewElementStates.Visible) - _
+        Dim headerBounds As Rectangle = New Rectangle(DataGridView2.Left, e.RowBounds.Top, DataGridView2.Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).Sum(Function(c) c.Width) - _
                                                       DataGridView2.HorizontalScrollingOffset + 1, e.RowBounds.Height)
         Dim headerBrush As SolidBrush = Nothing
 

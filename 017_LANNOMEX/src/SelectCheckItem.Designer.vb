@@ -126,6 +126,7 @@ Partial Class SelectCheckItem
         Me.Controls.Add(Me.DataGridItems)
         Me.Controls.Add(Me.PanelTop)
         Me.Name = "SelectCheckItem"
+        Me.TopLevel = False
         Me.Text = "Check items"
         Me.PanelTop.ResumeLayout(False)
         Me.PanelTop.PerformLayout()

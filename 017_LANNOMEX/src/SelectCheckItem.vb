@@ -35,6 +35,12 @@ Public Class SelectCheckItem
         End Set
     End Property
 
+    ''' <summary>
+    ''' The host's main window. The window is not an MDI child: the host docks it in its sub
+    ''' window panel (AddSubWindow), which takes only forms without an MDI parent.
+    ''' </summary>
+    Public Shadows Property MdiParent() As Form
+
     Public Property MyOwner() As LANNOMEX
         Get
             Return _myOwner

@@ -269,7 +269,7 @@ Public Class ShowPastDataWindow
         '行ヘッダーの矩形
         Dim headerBounds As New Rectangle(Me.gridPastData.RowHeadersWidth, _
                 e.RowBounds.Top, _
-                gridPastData.Columns.GetColumnsWidth(DataGridViewElementStates.Visible) - _
+                gridPastData.Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).Sum(Function(c) c.Width) - _
                 gridPastData.HorizontalScrollingOffset + 1, _
                 e.RowBounds.Height)
 

@@ -84,6 +84,10 @@ Public Class ProgramPage
         _Host = host
         _WindowType = windowType
         _MyScale = New SizeF(1.0F, 1.0F)
+        ' No connection pending (-1), as ConnectFine leaves it.
+        _ConnectFromPartsID = -1
+        _ConnectToPartsID = -1
+        _ConnectToIO = -1
 
         _ConnectLine = New ConnectorLine(programData)
         _orgSizeBrisaFen = New BrisaFen.BrisaFen

@@ -292,7 +292,7 @@ static int check(const Param *p, const char *value, double *num)
     if (isstring(p)) return (int)strlen(value) <= maxbytes(p) ? 0 : -6;
     char *end;
     double v = strtod_l(value, &end, cloc);
-    if (end == value) return -6;
+    if (end == value && *value) return -6;   /* an empty text reads as 0, as C's atof does */
     while (*end == ' ') end++;
     if (*end) return -6;
     if (isselect(p) && v != floor(v)) return -6;
@@ -353,6 +353,7 @@ int funcParaNoGet(int gno, int no, int *atb, int *keta)
             return P[i].pno;
         }
     }
+    *atb = 0;   /* no attribute after the last one: the host filters -1 by attr and would loop */
     return -1;
 }
 

@@ -39,6 +39,43 @@ Public Class CommTests
             th.Start()
         End Sub
 
+        ''' <summary>One frame to the device, as the program frames it (Modbus/TCP header, unit 1); returns the reply payload.</summary>
+        Private Function Frame(func As Byte, payload As Byte()) As Byte()
+            Using c As New Net.Sockets.TcpClient("127.0.0.1", Port)
+                Dim s As Net.Sockets.NetworkStream = c.GetStream()
+                Dim req As New List(Of Byte)({0, 0, 0, 0, CByte((payload.Length + 2) >> 8), CByte((payload.Length + 2) And 255), 1, func})
+                req.AddRange(payload)
+                s.Write(req.ToArray(), 0, req.Count)
+                Dim head(5) As Byte
+                s.Read(head, 0, 6)
+                Dim body((head(4) << 8 Or head(5)) - 1) As Byte
+                Dim n As Integer = 0
+                While n < body.Length
+                    n += s.Read(body, n, body.Length - n)
+                End While
+                Return body.Skip(2).ToArray()
+            End Using
+        End Function
+
+        ''' <summary>The 32-bit value of register number regno (high word first), read with function 0x66.</summary>
+        Public Function Reg(regno As Integer) As Integer
+            Dim a As Integer = regno - 1
+            Dim r As Byte() = Frame(&H66, {0, 2, 4, CByte(a >> 8), CByte(a And 255), CByte((a + 1) >> 8), CByte((a + 1) And 255)})
+            Return CInt(r(1)) << 24 Or CInt(r(2)) << 16 Or CInt(r(3)) << 8 Or CInt(r(4))
+        End Function
+
+        ''' <summary>Writes the 32-bit value of register number regno with function 0x67.</summary>
+        Public Sub SetReg(regno As Integer, value As Integer)
+            Dim a As Integer = regno - 1
+            Frame(&H67, {0, 2, 0, 8, CByte(a >> 8), CByte(a And 255), CByte((value >> 24) And 255), CByte((value >> 16) And 255),
+                         CByte((a + 1) >> 8), CByte((a + 1) And 255), CByte((value >> 8) And 255), CByte(value And 255)})
+        End Sub
+
+        ''' <summary>Bytes of the device memory, read with function 0x68.</summary>
+        Public Function Mem(address As Integer, count As Integer) As Byte()
+            Return Frame(&H68, {0, 0, 0, 0, CByte(address >> 24), CByte((address >> 16) And 255), CByte((address >> 8) And 255), CByte(address And 255), 0, 2, CByte(count >> 8), CByte(count And 255)}).Skip(2).ToArray()
+        End Function
+
         Public Sub [Stop]()
             If Not Proc.HasExited Then Proc.Kill()
         End Sub
@@ -73,8 +110,48 @@ Public Class CommTests
         Return cond()
     End Function
 
+    Private Shared Sub Log(s As String)
+        If Environment.GetEnvironmentVariable("COMM_DEVICE_LOG") Is Nothing Then Return
+        Console.WriteLine(s)
+        Console.Out.Flush()
+    End Sub
+
+    ''' <summary>Texts of the message boxes answered while a form was driven.</summary>
+    Private ReadOnly Messages As New List(Of String)
+
+    Private ReadOnly _handled As New HashSet(Of Form)
+    ''' <summary>The compare lists the program showed.</summary>
+    Private ReadOnly Lists As New List(Of CompareList)
+
+    ''' <summary>How a message box is answered: OK (Yes where the box asks) unless the test says otherwise.</summary>
+    Private Answer As Func(Of String, DialogResult) = Function(t) If(t.Contains("error list"), DialogResult.No, DialogResult.OK)
+
+    Private Shared Function MessageText(f As Form) As String
+        For Each fi As Reflection.FieldInfo In f.GetType().GetFields(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            If fi.FieldType Is GetType(String) AndAlso fi.Name.ToLower().Contains("text") Then Return CStr(fi.GetValue(f))
+        Next
+        Return f.Text
+    End Function
+
     ''' <summary>Answers the message boxes that open (also inside the program's own modal loops) by the rule Answer.</summary>
     Private Sub AnswerMessages(sender As Object, e As EventArgs)
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+            If Not f.Visible OrElse _handled.Contains(f) Then Continue For
+            If TypeOf f Is CompareForm Then
+                _handled.Add(f)
+                Dim cmp As CompareForm = DirectCast(f, CompareForm)
+                cmp.RadioButton1.Checked = True
+                cmp.BeginInvoke(New Action(Sub() cmp.OK_Button.PerformClick()))
+            ElseIf TypeOf f Is CompareList Then
+                _handled.Add(f)
+                Lists.Add(DirectCast(f, CompareList))
+                f.BeginInvoke(New Action(Sub() f.Close()))
+            ElseIf TypeOf f Is PasswordForm Then
+                _handled.Add(f)
+                DirectCast(f, PasswordForm).TextBoxPassword.Text = "not-the-password"
+                f.DialogResult = DialogResult.OK
+            End If
+        Next
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
             If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible AndAlso f.DialogResult = DialogResult.None Then
                 Dim t As String = MessageText(f)
@@ -89,18 +166,26 @@ Public Class CommTests
 
     ''' <summary>
     ''' Runs the job that opens the modal CommunicationForm (a menu click) and drives the form with the script once it
-    ''' shows; the form is closed afterwards if the script left it open.
+    ''' shows; message boxes are answered meanwhile; the form is closed afterwards if the script left it open.
     ''' </summary>
     Private Sub Drive(open As Action, script As Action(Of CommunicationForm))
+        If Environment.GetEnvironmentVariable("COMM_DEVICE_LOG") IsNot Nothing Then
+            AddHandler AppDomain.CurrentDomain.FirstChanceException, Sub(o, e) Log("exception: " & e.Exception.GetType().Name & " " & e.Exception.Message & " " & New StackTrace(1, False).ToString().Split(CChar(vbLf)).Take(6).Aggregate(Function(a, b) a & b))
+        End If
         Dim answerer As New Timer With {.Interval = 50}
         AddHandler answerer.Tick, AddressOf AnswerMessages
         answerer.Start()
+        Dim failure As Exception = Nothing
         Dim t As New Timer With {.Interval = 50}
         AddHandler t.Tick, Sub()
                                Dim cf As CommunicationForm = Application.OpenForms.OfType(Of CommunicationForm)().FirstOrDefault(Function(x) x.Visible)
                                If cf Is Nothing Then Return
                                t.Stop()
-                               script(cf)
+                               Try
+                                   script(cf)
+                               Catch ex As Exception
+                                   failure = ex
+                               End Try
                                If Not cf.IsDisposed AndAlso cf.Visible Then cf.Close()
                            End Sub
         t.Start()
@@ -110,36 +195,394 @@ Public Class CommTests
         Pump(Function() False, 0.1)
         answerer.Stop()
         answerer.Dispose()
+        If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
+    End Sub
+
+    ''' <summary>Closes the main window at a test's end, declining to save the project, so the next test starts clean.</summary>
+    Private Sub Finish(mdi As MDIParent, dev As Device)
+        dev.Stop()
+        If mdi Is Nothing OrElse mdi.IsDisposed Then Return
+        Answer = Function(t) DialogResult.No
+        Dim answerer As New Timer With {.Interval = 50}
+        AddHandler answerer.Tick, AddressOf AnswerMessages
+        answerer.Start()
+        mdi.Close()
+        Pump(Function() mdi.IsDisposed, 2)
+        answerer.Stop()
+        answerer.Dispose()
     End Sub
 
     ''' <summary>Waits for the connect sequence that the form starts when it opens (or after Connect): Exec enabled.</summary>
-    Private Function Connected(cf As CommunicationForm) As Boolean
+    Private Shared Function Connected(cf As CommunicationForm) As Boolean
         Return Pump(Function() cf.ButtonExec.Enabled, 10)
+    End Function
+
+    ''' <summary>Presses Exec and waits until the form has closed itself (the job's end).</summary>
+    Private Shared Function Exec(cf As CommunicationForm, Optional seconds As Double = 20) As Boolean
+        cf.ButtonExec.PerformClick()
+        Return Pump(Function() cf.IsDisposed OrElse Not cf.Visible, seconds)
+    End Function
+
+    ''' <summary>Presses Exec for a download and waits for its end (the form stays open and reads the controller again).</summary>
+    Private Function Download(cf As CommunicationForm, Optional seconds As Double = 20) As Boolean
+        cf.ButtonExec.PerformClick()
+        Dim ok As Boolean = Pump(Function() Said(Global.VELNORIA.My.Resources.MSG_DOWNLOAD_SUCCESS), seconds)
+        Pump(Function() False, 0.5)
+        Return ok
     End Function
 
     Private Shared Function Status(cf As CommunicationForm, row As Integer) As String
         Return cf.ListView1.Items(row).SubItems(1).Text
     End Function
 
-    Public Sub TestExplore()
-        Dim dev As New Device()
+    ''' <summary>The value of a parameter of the open project, by key.</summary>
+    Private Shared Function Para(mdi As MDIParent, key As String, Optional value As String = Nothing) As String
+        Dim groups As IELLEZA.Parameter() = mdi.m_YSS_Data.ParameterData
+        For i As Integer = 0 To If(groups Is Nothing, -1, groups.Length - 1)
+            If groups(i).ParaDisp Is Nothing Then Continue For
+            For j As Integer = 0 To groups(i).ParaDisp.Length - 1
+                If groups(i).ParaDisp(j).ParaInfo Is Nothing Then Continue For
+                For k As Integer = 0 To groups(i).ParaDisp(j).ParaInfo.Length - 1
+                    If groups(i).ParaDisp(j).ParaInfo(k).ParaKeyName = key Then
+                        If value IsNot Nothing Then groups(i).ParaDisp(j).ParaInfo(k).ParaData = value
+                        Return groups(i).ParaDisp(j).ParaInfo(k).ParaData
+                    End If
+                Next
+            Next
+        Next
+        Return Nothing
+    End Function
+
+    ' Register numbers of the stand-in's parameter table (stubs/yspar/YSPAR020101.txt).
+    Private Const REG_ADRS As Integer = 101, REG_RSDISP As Integer = 401, REG_RSCOMM As Integer = 403, REG_PINIT As Integer = 423
+
+    ''' <summary>Communication ▸ Upload all data, Connect, Exec: the controller's data becomes the open project.</summary>
+    Private Function UploadAll(mdi As MDIParent) As Boolean
+        Dim closed As Boolean
+        Drive(Sub() mdi.UploadAlldataToolStripMenuItem.PerformClick(),
+              Sub(cf) closed = Connected(cf) AndAlso Exec(cf))
+        ' Under Mono the side panel hides itself when the file window is added while the modal form is open (a
+        ' child's Enabled reads False then; see the report): the window is shown again as the host does.
+        If Not mdi.SubWindowPanel1.Visible Then
+            mdi.RemoveWindow(IYSS_Host.TypeSubWindow.FileWindow)
+            mdi.ShowFileWindow()
+            Pump(Function() mdi._filewindow.TreeView1.Nodes.Count > 0, 2)
+        End If
+        Return closed
+    End Function
+
+    Private Function Said(resourceText As String) As Boolean
+        Return Messages.Any(Function(m) m = resourceText.Replace("@CRLF@", vbCrLf))
+    End Function
+
+    Public Sub TestConnectReadsModelAndPolls()
+        Dim dev As New Device("PNO_ETRWR=0")
+        Dim mdi As MDIParent = Nothing
         Try
             WriteCommSetting(dev.Port)
-            Dim mdi As MDIParent = Host.Configuration()
-            Log("configured; data " & (mdi.m_YSS_Data IsNot Nothing))
+            mdi = Host.Configuration()
+            Dim model As String = Nothing, online As String = Nothing, peak As String = Nothing
             Drive(Sub() mdi.UploadAlldataToolStripMenuItem.PerformClick(),
                   Sub(cf)
-                      Log("connected " & Connected(cf))
-                      For i As Integer = 0 To cf.ListView1.Items.Count - 1
-                          Log(i & " " & cf.ListView1.Items(i).Text & " = " & Status(cf, i))
-                      Next
-                      cf.ButtonExec.PerformClick()
-                      Log("closed " & Pump(Function() cf.IsDisposed OrElse Not cf.Visible, 5))
-                      Log("status " & cf.ToolStripStatusLabelMsg.Text & " exec " & cf.ButtonExec.Enabled)
+                      Connected(cf)
+                      online = Status(cf, 0)
+                      model = Status(cf, 1)
+                      ' the 1-second poll reads the status registers: a changed peak load shows
+                      dev.SetReg(405, 777)
+                      Pump(Function() Status(cf, 12) = "77.7%", 3)
+                      peak = Status(cf, 12)
                   End Sub)
-            Log("params " & If(mdi.m_YSS_Data.ParameterData Is Nothing, -1, mdi.m_YSS_Data.ParameterData.Length))
+            Check(online = Global.VELNORIA.My.Resources.ONLINE, "status row is online: " & online)
+            Check(model = "YS1700", "model row shows the controller's model: " & model)
+            Check(peak = "77.7%", "the poll shows the new peak load: " & peak)
         Finally
-            dev.Stop()
+            Finish(mdi, dev)
+        End Try
+    End Sub
+
+    Public Sub TestUploadAllMakesControllerDataTheProject()
+        Dim dev As New Device("PNO_ADRS=7")
+        Dim mdi As MDIParent = Nothing
+        Try
+            WriteCommSetting(dev.Port)
+            mdi = Host.Configuration()
+            Check(UploadAll(mdi), "the form closes after the upload")
+            Check(Said(Global.VELNORIA.My.Resources.MSG_UPLOAD_SUCCESS), "success is reported")
+            Check(mdi.m_YSS_Data.Upload, "the project is marked uploaded")
+            Check(Para(mdi, "PNO_ADRS") = "7", "the project holds the controller's station address: " & Para(mdi, "PNO_ADRS"))
+        Finally
+            Finish(mdi, dev)
+        End Try
+    End Sub
+
+    Public Sub TestUploadParametersBringsChangedValue()
+        Dim dev As New Device("PNO_ETRWR=0")
+        Dim mdi As MDIParent = Nothing
+        Try
+            WriteCommSetting(dev.Port)
+            mdi = Host.Configuration()
+            UploadAll(mdi)
+            dev.SetReg(REG_ADRS, 42)
+            Messages.Clear()
+            Drive(Sub() mdi.UploadParameterDataToolStripMenuItem.PerformClick(), Sub(cf) Check(Connected(cf) AndAlso Exec(cf), "upload ends"))
+            Check(Said(Global.VELNORIA.My.Resources.MSG_UPLOAD_SUCCESS), "success is reported: " & String.Join("|", Messages))
+            Check(Para(mdi, "PNO_ADRS") = "42", "the project holds the new value: " & Para(mdi, "PNO_ADRS"))
+        Finally
+            Finish(mdi, dev)
+        End Try
+    End Sub
+
+    Public Sub TestRunStopWritesCommandRegister()
+        Dim dev As New Device("PNO_ETRWR=0")
+        Dim mdi As MDIParent = Nothing
+        Try
+            WriteCommSetting(dev.Port)
+            mdi = Host.Configuration()
+            Dim stopped, ran As Integer
+            Drive(Sub() mdi.UploadAlldataToolStripMenuItem.PerformClick(),
+                  Sub(cf)
+                      Connected(cf)
+                      cf.ButtonSTOP.PerformClick()
+                      Pump(Function() dev.Reg(REG_RSCOMM) = 1, 3)
+                      stopped = dev.Reg(REG_RSCOMM)
+                      Pump(Function() cf.ButtonRUN.Enabled, 3)
+                      cf.ButtonRUN.PerformClick()
+                      Pump(Function() dev.Reg(REG_RSCOMM) = 0, 3)
+                      ran = dev.Reg(REG_RSCOMM)
+                  End Sub)
+            Check(stopped = 1, "STOP writes 1 to PNO_RSCOMM: " & stopped)
+            Check(ran = 0, "RUN writes 0 to PNO_RSCOMM: " & ran)
+        Finally
+            Finish(mdi, dev)
+        End Try
+    End Sub
+
+    Public Sub TestDownloadParametersWritesProjectValue()
+        Dim dev As New Device("PNO_ETRWR=0")
+        Dim mdi As MDIParent = Nothing
+        Try
+            WriteCommSetting(dev.Port)
+            mdi = Host.Configuration()
+            UploadAll(mdi)
+            dev.SetReg(REG_RSCOMM, 1)   ' stopped: a download needs a stopped controller
+            ' a download needs a saved project: the path a File ▸ Save leaves
+            mdi.FilePath = Path.Combine(Path.GetTempPath(), "comm" & dev.Port & ".xip")
+            Para(mdi, "PNO_ADRS", "23")
+            Messages.Clear()
+            Drive(Sub() mdi.ParameterDownloadToolStripMenuItem.PerformClick(), Sub(cf) Check(Connected(cf) AndAlso Download(cf), "download ends"))
+            Check(Said(Global.VELNORIA.My.Resources.MSG_DOWNLOAD_SUCCESS), "success is reported: " & String.Join("|", Messages))
+            Check(dev.Reg(REG_ADRS) = 23, "the controller holds the project's value: " & dev.Reg(REG_ADRS))
+        Finally
+            Finish(mdi, dev)
+        End Try
+    End Sub
+
+    ''' <summary>A started configuration tool with the controller's data uploaded as the open project.</summary>
+    Private Function Project(dev As Device) As MDIParent
+        WriteCommSetting(dev.Port)
+        Dim mdi As MDIParent = Host.Configuration()
+        Check(UploadAll(mdi), "upload all ends")
+        Messages.Clear()
+        Return mdi
+    End Function
+
+    Public Sub TestUploadEventsReadsEventArea()
+        Dim dev As New Device("PNO_ETRWR=0")
+        Dim mdi As MDIParent = Nothing
+        Try
+            mdi = Project(dev)
+            Drive(Sub() mdi.UploadEventdataToolStripMenuItem.PerformClick(), Sub(cf) Check(Connected(cf) AndAlso Exec(cf), "upload ends"))
+            Check(Said(Global.VELNORIA.My.Resources.MSG_UPLOAD_SUCCESS), "success is reported: " & String.Join("|", Messages))
+        Finally
+            Finish(mdi, dev)
+        End Try
+    End Sub
+
+    Public Sub TestUploadUserProgram()
+        Dim dev As New Device("PNO_ETRWR=0", "PNO_COMP_VER=R1.00.00")
+        Dim mdi As MDIParent = Nothing
+        Try
+            mdi = Project(dev)
+            Drive(Sub() mdi.UploadUserProgramDataToolStripMenuItem.PerformClick(), Sub(cf) Check(Connected(cf) AndAlso Exec(cf), "upload ends"))
+            Check(Said(Global.VELNORIA.My.Resources.MSG_UPLOAD_SUCCESS), "success is reported: " & String.Join("|", Messages))
+        Finally
+            Finish(mdi, dev)
+        End Try
+    End Sub
+
+    Public Sub TestDownloadEventsWritesFlashSector()
+        Dim dev As New Device("PNO_ETRWR=0")
+        Dim mdi As MDIParent = Nothing
+        Try
+            mdi = Project(dev)
+            dev.SetReg(REG_RSCOMM, 1)
+            mdi.FilePath = Path.Combine(Path.GetTempPath(), "comm" & dev.Port & ".xip")
+            Messages.Clear()
+            Drive(Sub() mdi.EventDownloadToolStripMenuItem.PerformClick(), Sub(cf) Check(Connected(cf) AndAlso Download(cf), "download ends: " & String.Join("|", Messages)))
+            Check(dev.Reg(419) = -1 AndAlso dev.Reg(421) = -1, "sector erased and copied (PNO_FLERASE/PNO_FLCOPY done)")
+        Finally
+            Finish(mdi, dev)
+        End Try
+    End Sub
+
+    Public Sub TestDownloadAll()
+        Dim dev As New Device("PNO_ETRWR=0")
+        Dim mdi As MDIParent = Nothing
+        Try
+            mdi = Project(dev)
+            dev.SetReg(REG_RSCOMM, 1)
+            mdi.FilePath = Path.Combine(Path.GetTempPath(), "comm" & dev.Port & ".xip")
+            Para(mdi, "PNO_ADRS", "31")
+            Messages.Clear()
+            Drive(Sub() mdi.AllDownloadToolStripMenuItem.PerformClick(), Sub(cf) Check(Connected(cf) AndAlso Download(cf, 40), "download ends: " & String.Join("|", Messages)))
+            Check(dev.Reg(REG_ADRS) = 31, "the controller holds the project's value: " & dev.Reg(REG_ADRS))
+        Finally
+            Finish(mdi, dev)
+        End Try
+    End Sub
+
+    Public Sub TestDownloadUserProgram()
+        Dim dev As New Device("PNO_ETRWR=0")
+        Dim mdi As MDIParent = Nothing
+        Try
+            mdi = Project(dev)
+            dev.SetReg(REG_RSCOMM, 1)
+            mdi.FilePath = Path.Combine(Path.GetTempPath(), "comm" & dev.Port & ".xip")
+            Drive(Sub() mdi.UserProgramDownloadToolStripMenuItem.PerformClick(), Sub(cf) Check(Connected(cf) AndAlso Download(cf, 40), "download ends: " & String.Join("|", Messages)))
+        Finally
+            Finish(mdi, dev)
+        End Try
+    End Sub
+
+    Public Sub TestCompareListsChangedParameter()
+        Dim dev As New Device("PNO_ETRWR=0")
+        Dim mdi As MDIParent = Nothing
+        Try
+            mdi = Project(dev)
+            dev.SetReg(REG_ADRS, 55)
+            Drive(Sub() mdi.CompareToolStripMenuItem1.PerformClick(), Sub(cf) Check(Connected(cf) AndAlso Exec(cf), "read ends: " & String.Join("|", Messages)))
+            Pump(Function() Lists.Count > 0, 3)
+            Check(Lists.Count = 1, "a compare list is shown: " & String.Join("|", Messages))
+        Finally
+            Finish(mdi, dev)
+        End Try
+    End Sub
+
+    Public Sub TestSettingsAreSavedAndReadBack()
+        Dim dev As New Device("PNO_ETRWR=0")
+        Dim mdi As MDIParent = Nothing
+        Try
+            WriteCommSetting(dev.Port)
+            mdi = Host.Configuration()
+            Drive(Sub() mdi.UploadAlldataToolStripMenuItem.PerformClick(),
+                  Sub(cf)
+                      Connected(cf)
+                      cf.TextBoxDecimal.Text = "5021"
+                  End Sub)
+            Dim xml As String = File.ReadAllText(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "VELNORIA", "CommSetting.xml"))
+            Check(xml.Contains("<Et_lPort>5021</Et_lPort>"), "the port is saved: " & xml)
+            Dim shown As String = Nothing
+            Drive(Sub() mdi.UploadAlldataToolStripMenuItem.PerformClick(), Sub(cf) shown = cf.TextBoxDecimal.Text)
+            Check(shown = "5021", "the saved port is shown again: " & shown)
+        Finally
+            Finish(mdi, dev)
+        End Try
+    End Sub
+
+    Public Sub TestInitializeWritesPinit()
+        Dim dev As New Device("PNO_ETRWR=0")
+        Dim mdi As MDIParent = Nothing
+        Try
+            mdi = Project(dev)
+            dev.SetReg(REG_RSCOMM, 1)
+            ' Initialize ▸ YS1000 asks for its password (kept in force); the job behind it is the form's Write_PINT
+            Drive(Sub() mdi.ShowCommunicationForm(IYSS_Host.CommunicationFormOopenType.Write_PINT, mdi.SystemData.USE_PARA_VER),
+                  Sub(cf)
+                      Connected(cf)
+                      cf.ButtonExec.PerformClick()
+                      Check(Pump(Function() dev.Reg(REG_PINIT) = 1, 5), "PNO_PINIT is written 1")
+                      Check(Pump(Function() cf.IsDisposed OrElse Not cf.Visible, 25), "the form closes after the wait")
+                  End Sub)
+            Check(Said(Global.VELNORIA.My.Resources.MSG_YS1000_INITIALIZED), "initialised is reported: " & String.Join("|", Messages))
+        Finally
+            Finish(mdi, dev)
+        End Try
+    End Sub
+
+    Public Sub TestInitializeMenuRefusesWrongPassword()
+        Dim dev As New Device()
+        Dim mdi As MDIParent = Nothing
+        Try
+            WriteCommSetting(dev.Port)
+            mdi = Host.Configuration()
+            Dim opened As Boolean = False
+            Drive(Sub() mdi.InitializeYS1000ToolStripMenuItem.PerformClick(), Sub(cf) opened = True)
+            Check(Not opened, "no communication without the password")
+            Check(Said(Global.VELNORIA.My.Resources.MSG_ABORT_YS1000_INIT), "the abort is reported: " & String.Join("|", Messages))
+        Finally
+            Finish(mdi, dev)
+        End Try
+    End Sub
+
+    Public Sub TestCommunicationLogIsWritten()
+        Dim dev As New Device()
+        Dim mdi As MDIParent = Nothing
+        Try
+            WriteCommSetting(dev.Port)
+            mdi = Host.Configuration()
+            mdi.CommunicationLOGToolStripMenuItem.PerformClick()
+            Check(mdi.CommunicationLOGToolStripMenuItem.Checked, "log switched on")
+            Drive(Sub() mdi.UploadAlldataToolStripMenuItem.PerformClick(), Sub(cf) Connected(cf))
+            Dim dir As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "VELNORIA", "Temp")
+            Dim logs As String() = If(Directory.Exists(dir), Directory.GetFiles(dir), New String() {})
+            Check(logs.Length > 0 AndAlso New FileInfo(logs(0)).Length > 0, "a log file is written in " & dir)
+        Finally
+            Finish(mdi, dev)
+        End Try
+    End Sub
+
+    Public Sub TestSilentDeviceEndsInErrorNotHang()
+        Dim silent As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        silent.Start()
+        Dim dev As New Device()
+        Dim mdi As MDIParent = Nothing
+        Try
+            WriteCommSetting(CType(silent.LocalEndpoint, Net.IPEndPoint).Port)
+            mdi = Host.Configuration()
+            mdi._Timeout = 300
+            Dim st As String = Nothing
+            Dim t0 As Date = Now
+            Drive(Sub() mdi.UploadAlldataToolStripMenuItem.PerformClick(),
+                  Sub(cf)
+                      Pump(Function() Messages.Count > 0, 10)
+                      st = Status(cf, 0)
+                  End Sub)
+            Check(Said(Global.VELNORIA.My.Resources.MSG_ERR_COMMCONDITION), "the communication error is reported: " & String.Join("|", Messages))
+            Check(st = Global.VELNORIA.My.Resources.OFFLINE, "status row is offline: " & st)
+            Check((Now - t0).TotalSeconds < 10, "ends within the timeouts")
+        Finally
+            silent.Stop()
+            Finish(mdi, dev)
+        End Try
+    End Sub
+
+    Public Sub TestUploadRefusesOtherModel()
+        Dim dev As New Device("PNO_ETRWR=0")
+        Dim other As Device = Nothing
+        Dim mdi As MDIParent = Nothing
+        Try
+            mdi = Project(dev)
+            other = New Device("PNO_MODEL=2", "PNO_ADRS=9")
+            WriteCommSetting(other.Port)
+            Drive(Sub() mdi.UploadParameterDataToolStripMenuItem.PerformClick(), Sub(cf)
+                                                                                 Check(Connected(cf), "connects")
+                                                                                 Exec(cf, 3)
+                                                                             End Sub)
+            Check(Said(Global.VELNORIA.My.Resources.MSG_DIFFMODEL_UPLOAD), "the other model is refused: " & String.Join("|", Messages))
+            Check(Para(mdi, "PNO_ADRS") <> "9", "the project keeps its values")
+        Finally
+            If other IsNot Nothing Then other.Stop()
+            Finish(mdi, dev)
         End Try
     End Sub
 

@@ -1,7 +1,6 @@
 ''' <summary>
 ''' Answers the modal windows (message boxes, dialogs) that the program opens while a test drives it: each queued
-''' answer is applied, in order, to the next modal form that shows; once they are used up, a modal form that shows is
-''' cancelled (so a test never hangs on an unexpected one). The caption of each such form is kept.
+''' answer is applied, in order, to the next modal form that shows. The caption of each answered form is kept.
 ''' </summary>
 Public Module Dialogs
 
@@ -19,16 +18,25 @@ Public Module Dialogs
         _timer.Start()
     End Sub
 
+    ''' <summary>Drops the answers a test left unused (a fresh main window starts with none).</summary>
+    Public Sub Reset()
+        _answers.Clear()
+        Captions.Clear()
+    End Sub
+
     ''' <summary>An answer that closes the form with the given result (Yes/No/OK/Cancel of a message box).</summary>
     Public Function Press(result As DialogResult) As Action(Of Form)
         Return Sub(f) f.DialogResult = result
     End Function
 
-    ''' <summary>An answer for a file dialog: types the path into its file-name box and presses its Open/Save button.</summary>
+    ''' <summary>
+    ''' An answer for a file dialog: types the path into its file-name box and presses its Open/Save button (after this
+    ''' answer returns, so that a question it raises, e.g. replace the file, is answered by the next one).
+    ''' </summary>
     Public Function ChooseFile(path As String) As Action(Of Form)
         Return Sub(f)
                    f.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = path
-                   f.AcceptButton.PerformClick()
+                   f.BeginInvoke(Sub() f.AcceptButton.PerformClick())
                End Sub
     End Function
 
@@ -43,13 +51,14 @@ Public Module Dialogs
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
             If Not f.Modal OrElse Not f.Visible OrElse _seen.Contains(f) Then Continue For
             _seen.Add(f)
-            Captions.Add(f.Text)
             If _answers.Count = 0 Then
                 f.DialogResult = DialogResult.Cancel
                 Continue For
             End If
+            Captions.Add(f.Text)
             _answers.Dequeue().Invoke(f)
         Next
+        If _answers.Count = 0 Then _timer.Stop()
     End Sub
 
 End Module

@@ -1,5 +1,6 @@
 Imports System.IO
 Imports VELNORIA
+Imports Res = VELNORIA.My.Resources.Resources
 
 ''' <summary>
 ''' Issue 4: the project-file jobs of the configuration tool, driven through the main window's File and View menus,
@@ -14,13 +15,23 @@ Public Class FileTests
         Return dir
     End Function
 
-    ''' <summary>File > New, then OK on the System data screen (the compile-version question answered No: take the
-    ''' installed version).</summary>
+    ''' <summary>
+    ''' The answers to the System data screen's OK for the compile version: when the version that the parameter table
+    ''' pairs with its parameter version has no compile table installed, the program asks, and No takes the installed one.
+    ''' </summary>
+    Private Shared Function CompileVersionAnswer(mdi As MDIParent) As Action(Of Form)()
+        Dim paired As String = mdi.pluginYSP.GetVersionCombinationList().Last().COMP_VER.Last()
+        Dim found As String = ""
+        If mdi.GetCompilePath(YSSAddin.IYSS_Host.GetFile.CompFile, paired, found, False) <> "" Then Return {}
+        Return {Press(DialogResult.No)}
+    End Function
+
+    ''' <summary>File > New, then OK on the System data screen.</summary>
     Private Shared Function NewProject() As MDIParent
         Dim mdi As MDIParent = Host.Configuration()
         mdi.NewToolStripMenuItem.PerformClick()
         Application.DoEvents()
-        Dialogs.Answer(Press(DialogResult.No))
+        Dialogs.Answer(CompileVersionAnswer(mdi))
         mdi.MdiChildren.OfType(Of SystemdataForm)().Single().ButtonOK.PerformClick()
         Application.DoEvents()
         Return mdi
@@ -49,17 +60,10 @@ Public Class FileTests
         Return list
     End Function
 
-    ''' <summary>Sets one parameter of the open project, as the parameter editor hands it back.</summary>
+    ''' <summary>Sets one parameter of the open project in the parameter table, as the parameter editor does.</summary>
     Private Shared Sub SetParameter(mdi As MDIParent, key As String, value As String)
-        For Each group As YSSAddin.IELLEZA.Parameter In mdi.m_YSS_Data.ParameterData
-            If group.ParaDisp Is Nothing Then Continue For
-            For Each disp As YSSAddin.IELLEZA.DParameter In group.ParaDisp
-                If disp.ParaInfo Is Nothing Then Continue For
-                For k As Integer = 0 To disp.ParaInfo.Length - 1
-                    If disp.ParaInfo(k).ParaKeyName = key Then disp.ParaInfo(k).ParaData = value
-                Next
-            Next
-        Next
+        Dim pno As Integer
+        Check(mdi.GetParmNoByName(pno, key) = 0 AndAlso mdi.SetWritePara(pno, value) = 0, "the table takes " & key & "=" & value)
     End Sub
 
     ''' <summary>The File window's node with this text.</summary>
@@ -102,7 +106,7 @@ Public Class FileTests
         Check(sdf IsNot Nothing AndAlso sdf.FileMode = SystemdataForm.ShowMode.NewMode, "the toolbar New opens the System data screen in New mode")
         Check(mdi.m_YSS_Data.ParameterData.Length <= 1, "no parameters before OK")
 
-        Dialogs.Answer(Press(DialogResult.No))
+        Dialogs.Answer(CompileVersionAnswer(mdi))
         sdf.ButtonOK.PerformClick()
         Application.DoEvents()
 
@@ -131,14 +135,16 @@ Public Class FileTests
         Dim file As String = Path.Combine(dir, "plant.xip")
         Dim mdi As MDIParent = SavedProject(file)
 
-        ClickNode(mdi, Node(mdi, Global.VELNORIA.My.Resources.FOLDER_SYSTEM))
+        ClickNode(mdi, Node(mdi, Res.FOLDER_SYSTEM))
         Dim sdf As SystemdataForm = mdi.MdiChildren.OfType(Of SystemdataForm)().SingleOrDefault()
         Check(sdf IsNot Nothing AndAlso sdf.FileMode = SystemdataForm.ShowMode.FixMode, "the System node opens the System data screen to change it")
 
         ' Power supply: AC -> DC (the grid's fourth column), then leave the cell as a user does.
         sdf.DataGridView1.CurrentCell = sdf.DataGridView1.Item(3, 0)
-        sdf.DataGridView1.Item(3, 0).Value = "DC"
+        CType(sdf.DataGridView1.EditingControl, ComboBox).SelectedItem = "DC"
         sdf.DataGridView1.CurrentCell = sdf.DataGridView1.Item(4, 0)
+        ' Then "change the system data and save the file?" Yes, the save dialog, and Yes to replace the file.
+        Dialogs.Answer(CompileVersionAnswer(mdi))
         Dialogs.Answer(Press(DialogResult.Yes), ChooseFile(file), Press(DialogResult.Yes))
         sdf.ButtonOK.PerformClick()
         Application.DoEvents()
@@ -156,20 +162,21 @@ Public Class FileTests
         Dim mdi As MDIParent = NewProject()
         Dim root As TreeNode = mdi._filewindow.TreeView1.Nodes(0)
         Dim folders As String() = root.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).ToArray()
-        Check(folders.SequenceEqual({My.Resources.FOLDER_SYSTEM, My.Resources.FOLDER_PARAMETER, My.Resources.FOLDER_EVENT, My.Resources.FOLDER_PROGRAM}), "System, Parameter, Event, Program: " & String.Join(",", folders))
-        Check(Node(mdi, My.Resources.FOLDER_DATASHEET4) IsNot Nothing AndAlso Node(mdi, My.Resources.FOLDER_PARAMETERSET) IsNot Nothing, "data sheets 1-4 and the parameter set")
-        Check(Node(mdi, My.Resources.FOLDER_MODULE) IsNot Nothing, "a module program under Program")
+        Check(folders.SequenceEqual({Res.FOLDER_SYSTEM, Res.FOLDER_PARAMETER, Res.FOLDER_EVENT, Res.FOLDER_PROGRAM}), "System, Parameter, Event, Program: " & String.Join(",", folders))
+        Check(Node(mdi, Res.FOLDER_DATASHEET4) IsNot Nothing AndAlso Node(mdi, Res.FOLDER_PARAMETERSET) IsNot Nothing, "data sheets 1-4 and the parameter set")
+        Dim program As String = If(mdi.SystemData.Program_Type = YSSAddin.IYSS_Host.ProgramType.Text, Res.FOLDER_TEXTPRG, Res.FOLDER_MODULE)
+        Check(Node(mdi, Res.FOLDER_PROGRAM).Nodes.Cast(Of TreeNode).Single().Text = program, "the program of the project's type under Program")
 
-        mdi.FileWindowToolStripMenuItem.Checked = False
-        mdi.FileWindowToolStripMenuItem.PerformClick()
-        Check(mdi.SubWindowPanel1.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.FileWindow), "View > File window shows it")
-        mdi.FileWindowToolStripMenuItem.Checked = True
-        mdi.FileWindowToolStripMenuItem.PerformClick()
-        Check(Not mdi.SubWindowPanel1.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.FileWindow), "and hides it again")
-        mdi.FileWindowToolStripMenuItem.Checked = False
-        mdi.FileWindowToolStripMenuItem.PerformClick()
+        Dim item As ToolStripMenuItem = mdi.FileWindowToolStripMenuItem
+        Dim shown As Func(Of Boolean) = Function() mdi.SubWindowPanel1.VisibleWindow(YSSAddin.IYSS_Host.TypeSubWindow.FileWindow)
+        item.PerformClick()
+        Dim first As Boolean = item.Checked
+        Check(shown() = first, "View > File window shows or hides it as its check mark says")
+        item.PerformClick()
+        Check(shown() = item.Checked AndAlso item.Checked <> first, "and the next click does the other")
+        If Not item.Checked Then item.PerformClick()
 
-        ClickNode(mdi, Node(mdi, My.Resources.FOLDER_DATASHEET1))
+        ClickNode(mdi, Node(mdi, Res.FOLDER_DATASHEET1))
         Check(mdi.MdiChildren.Length = 1 AndAlso TypeOf mdi.MdiChildren(0) IsNot SystemdataForm, "Data sheet 1 opens the data sheet editor")
     End Sub
 
@@ -185,13 +192,13 @@ Public Class FileTests
         Check(IO.File.Exists(file), "the toolbar Save writes the project under its path, without a dialog")
 
         Dim zip As New ZipFile(file)
-        Dim parts As String() = {".sys", ".dat", ".par", ".evt", ".mod"}
+        Dim parts As String() = {".sys", ".dat", ".par", ".evt", If(mdi.SystemData.Program_Type = YSSAddin.IYSS_Host.ProgramType.Text, ".txt", ".mod")}
         Dim found As Boolean() = parts.Select(Function(ext) zip.CheckFileExists("x" & ext, True) >= 0).ToArray()
         Dim index As Integer = zip.CheckFileExists("plant.par")
         Dim out As String = TempFolder()
         zip.Extract(index, out)
         zip.Close()
-        Check(found.All(Function(b) b), "the .xip holds .sys .dat .par .evt .mod")
+        Check(found.All(Function(b) b), "the .xip holds .sys .dat .par .evt and the program")
         Check(IO.File.ReadAllLines(Path.Combine(out, "plant.par")).Contains("PNO_ADRS,7"), "the .par holds the parameter values")
         Check(Not IO.File.Exists(Path.Combine(dir, "plant.sys")), "the part files are removed after packing")
     End Sub
@@ -203,12 +210,13 @@ Public Class FileTests
         Dim file As String = Path.Combine(dir, "plant.xip")
         Dim mdi As MDIParent = NewProject()
         SetParameter(mdi, "PNO_SCH1", "250.0")
-        Dim sys As YSS_SystemData = mdi.SystemData.Clone()
-        Dim values As List(Of String) = ParameterValues(mdi.m_YSS_Data)
 
         Dialogs.Answer(ChooseFile(file))
         mdi.SaveAsToolStripMenuItem.PerformClick()
         Check(IO.File.Exists(file) AndAlso mdi.FileName = "plant.xip", "Save As writes the .xip and names the project")
+        Dim sys As YSS_SystemData = mdi.SystemData.Clone()
+        Dim values As List(Of String) = ParameterValues(mdi.m_YSS_Data)
+        Check(values.Contains("PNO_SCH1=250.0"), "the saved project holds the edited value")
 
         mdi.CloseToolStripMenuItem.PerformClick()
         Check(mdi.m_YSS_Data.ParameterData.Length <= 1 AndAlso mdi.FileName = "" AndAlso mdi._filewindow Is Nothing, "Close drops the project and its File window")
@@ -217,7 +225,8 @@ Public Class FileTests
         mdi.OpenToolStripButton.PerformClick()
         Check(mdi.FileName = "plant.xip" AndAlso mdi.FilePath = file, "the toolbar Open opens the file")
         Check(mdi.SystemData.Model = sys.Model AndAlso mdi.SystemData.USE_PARA_VER = sys.USE_PARA_VER AndAlso mdi.SystemData.USE_COMP_VER = sys.USE_COMP_VER AndAlso mdi.SystemData.ControllerMode = sys.ControllerMode, "same system data")
-        Check(ParameterValues(mdi.m_YSS_Data).SequenceEqual(values), "same parameter values")
+        Dim reopened As List(Of String) = ParameterValues(mdi.m_YSS_Data)
+        Check(reopened.SequenceEqual(values), "same parameter values: " & String.Join(",", reopened.Except(values)) & " / " & String.Join(",", values.Except(reopened)))
         Dim pno As Integer, sch1 As String = ""
         mdi.GetParmNoByName(pno, "PNO_SCH1")
         mdi.GetReadPara(pno, sch1)
@@ -284,6 +293,7 @@ Public Class FileTests
         Dim dir As String = TempFolder()
         Dim file As String = Path.Combine(dir, "locked.xip")
         Dim mdi As MDIParent = SavedProject(file)
+        mdi.CloseToolStripMenuItem.PerformClick()
         Dialogs.Answer(ChooseFile(file), Press(DialogResult.Yes), EnterPassword("first"), Press(DialogResult.OK))
         mdi.UserfilePasswordToolStripMenuItem.PerformClick()
 
@@ -292,7 +302,7 @@ Public Class FileTests
         mdi.UserfilePasswordToolStripMenuItem.PerformClick()
         Dim data As New YSS_Data
         mdi.Decompression_All(file, data, False)
-        Check(data.SystemData.Password = New md5().getMd5Hash("first"), "a confirmation that differs is refused")
+        Check(data.SystemData.Password = New md5().getMd5Hash("first"), "a confirmation that differs is refused: " & String.Join("|", Dialogs.Captions))
 
         ' Wrong old password: refused.
         Dialogs.Answer(ChooseFile(file), EnterPassword("nope"), Press(DialogResult.OK), Press(DialogResult.OK))
@@ -307,9 +317,10 @@ Public Class FileTests
         data = New YSS_Data
         mdi.Decompression_All(file, data, False)
         Check(data.SystemData.Password = "", "an empty password clears it")
-        Dialogs.Answer(ChooseFile(file))
+        Dialogs.Answer(ChooseFile(file), Press(DialogResult.Cancel))
         mdi.OpenToolStripMenuItem.PerformClick()
-        Check(Dialogs.Captions.Count = 1 AndAlso mdi.FileName = "locked.xip", "Open asks no password then")
+        Check(Not Dialogs.AllAnswered AndAlso mdi.FileName = "locked.xip", "Open asks no password then")
+        Dialogs.Reset()
     End Sub
 
     ' ---- 8. Compare ----
@@ -354,8 +365,11 @@ Public Class FileTests
         Dim mdi As MDIParent = Host.Configuration()
         Dim users As String = TempFolder()
         Dim parts As String = TempFolder()
-        Dim before As New XMLIO.DirSetting
-        Call New XMLIO().RoadSetting(before)
+        ' The check-support and convert folders set elsewhere before.
+        Dim checkDir As String = TempFolder()
+        Dim convert As String = TempFolder()
+        Dim defaults As New XMLIO.DirSetting
+        Call New XMLIO().SaveSetting(defaults.UsrFileDirPath, defaults.PartsPGFileDirPath, convert, defaults.ComponentsDirPath, checkDir)
 
         ' A folder that does not exist is refused and the dialog stays; then the two real folders are taken.
         Dialogs.Answer(Sub(f)
@@ -374,7 +388,7 @@ Public Class FileTests
         Call New XMLIO().RoadSetting(after)
         Check(Dialogs.Captions.Count = 2, "the missing folder was refused with a message")
         Check(after.UsrFileDirPath = users AndAlso after.ComponentsDirPath = parts, "DirSetting.xml holds the two folders")
-        Check(after.CheckDirPath = before.CheckDirPath AndAlso after.ConvertFileDirPath = before.ConvertFileDirPath, "the other folders are kept")
+        Check(after.CheckDirPath = checkDir AndAlso after.ConvertFileDirPath = convert, "the other folders are kept")
         Check(Directory.Exists(Path.Combine(parts, "Sheet", "CSCPR2")) AndAlso Directory.Exists(Path.Combine(parts, "Page")) AndAlso Directory.Exists(Path.Combine(users, "Tuning")), "the parts and tuning folders are created")
     End Sub
 

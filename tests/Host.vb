@@ -11,6 +11,7 @@ Public Module Host
             old.Dispose()
         End If
         Global.VELNORIA.My.MyProject.Forms.MDIParent = Nothing
+        Dialogs.Reset()
         Dim mdi As MDIParent = Global.VELNORIA.My.MyProject.Forms.MDIParent
         mdi.Show()
         Application.DoEvents()

@@ -118,21 +118,277 @@ Public Class ModuleTests
         DropOn(ed, ip.GetDRegInfoByKeyname("PNO_MV1", ver), New Point(300, 72 + 1500 + 40))
         Dim add As Control = PartControl(ed, Part(mdi, "ADD").PartsID)
         ClickOn(Ctl(PartControl(ed, Part(mdi, "PNO_PV1").PartsID), "Input_LinkLabel"))
-        Console.WriteLine("from " & Field(Field(ed, "Program_Page"), "_ConnectFromPartsID").ToString & " " & Ctl(PartControl(ed, Part(mdi, "PNO_PV1").PartsID), "Input_LinkLabel").GetType.FullName)
         ClickOn(Ctl(add, "Input1_LinkLabel"))
         ClickOn(Ctl(add, "Output_LinkLabel"))
         ClickOn(Ctl(PartControl(ed, Part(mdi, "PNO_MV1").PartsID), "Input_LinkLabel"))
     End Sub
 
-    Public Sub TestExplore()
+    ''' <summary>The rows of the editor's program-check list (ErrState names), each with its part's key.</summary>
+    Private Shared Function ErrRows(mdi As MDIParent) As List(Of String)
+        Dim rows As New List(Of String)
+        Dim f As Object = Field(mdi.pluginMOD, "_ErrListForm")
+        If f Is Nothing Then Return rows
+        For Each el As Object In CType(Field(f, "ErrList"), Array)
+            Dim p As ITELDATOR.PartsInfo = CType(Field(el, "PartsInfoData"), ITELDATOR.PartsInfo)
+            rows.Add(Field(el, "State").ToString() & " " & p.KeyName)
+        Next
+        Return rows
+    End Function
+
+    Private Shared Function Menu(ed As Form, name As String) As ToolStripMenuItem
+        Return CType(Field(ed, name), ToolStripMenuItem)
+    End Function
+
+    ''' <summary>Closes the test's main window (the editor's tool strip items merged into it are disposed with it).</summary>
+    Private Shared Sub Done(mdi As MDIParent)
+        Dialogs.Answer()
+        mdi.Close()
+        mdi.Dispose()
+        Application.DoEvents()
+    End Sub
+
+    ' ---- Issue 8: opening, placing, wiring, undo, sheets ----
+
+    Public Sub TestFileWindowModuleOpensEditorWithCatalogueModules()
+        Dim mdi As MDIParent = NewModuleProject()
+        Dim ed As Form = OpenEditor(mdi)
+        Check(mdi.pluginMOD.IsRun, "the add-in reports its editor open")
+        Dim tv As TreeView = CType(Field(Field(mdi.pluginMOD, "_ModuleWindow"), "TreeView1"), TreeView)
+        Dim groups As String = String.Join(",", tv.Nodes(0).Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text & n.Nodes.Count))
+        Check(groups = "Arithmetic8,Logic5,Control4,Subprogram456", "palette from Table/TELDATOR_R1.00.00.xml: " & groups)
+        Dim add As ITELDATOR.ModuleInfo = CType(mdi, IYSS_Host).GetModuleInfo("ADD")
+        Check(add.iInput = 2 AndAlso add.sStepText(0) = "+", "ADD: 2 inputs, step +")
+        Check(CType(mdi, IYSS_Host).GetModuleInfo("SSUB@256").Jump, "SSUB@201..256 expanded, with a jump button")
+        Done(mdi)
+    End Sub
+
+    Public Sub TestPlacedModuleWiredToInputAndOutputGivesLinksAndRoutedWires()
         Dim mdi As MDIParent = NewModuleProject()
         Dim ed As Form = OpenEditor(mdi)
         PlaceAndWire(mdi, ed)
-        For Each p As ITELDATOR.PartsInfo In mdi.pluginMOD.PartsInfos
-            Console.WriteLine("part " & p.PartsID & " " & p.PartsType.ToString & " " & p.KeyName & " " & p.Location.ToString & " in " & If(p.PartsIDIn Is Nothing, "-", String.Join(",", p.PartsIDIn)))
+        Dim add As ITELDATOR.PartsInfo = Part(mdi, "ADD")
+        Dim pv As ITELDATOR.PartsInfo = Part(mdi, "PNO_PV1")
+        Dim mv As ITELDATOR.PartsInfo = Part(mdi, "PNO_MV1")
+        Check(add.PartsIDIn(0) = pv.PartsID AndAlso (add.PartsIDIn.Length = 1 OrElse add.PartsIDIn(1) = -1), "ADD input 1 ← PV1, input 2 open")
+        Check(mv.PartsIDIn(0) = add.PartsID, "MV1 ← ADD")
+        Check(CType(Field(ed, "Modified"), Boolean), "the editor is marked changed")
+        ' Wires of the page as the host prints them (ConnectorLine.Calc).
+        mdi.pluginMOD.PrintInfoInit()
+        Dim pi As ITELDATOR.PrintInfo = mdi.pluginMOD.PrintInfoData(ITELDATOR.TypeSheet.TypeMAIN, 1, 0)
+        Check(pi IsNot Nothing AndAlso pi.WireInfos IsNot Nothing AndAlso pi.WireInfos.Length = 2, "two wires routed")
+        For Each w As ITELDATOR.PrintInfo.WireInfo In pi.WireInfos
+            Check(w.pos IsNot Nothing AndAlso w.pos.Length >= 2, "a wire has a route")
+            For i As Integer = 0 To w.pos.Length - 2
+                Dim seg As RectangleF = RectangleF.FromLTRB(Math.Min(w.pos(i).X, w.pos(i + 1).X), Math.Min(w.pos(i).Y, w.pos(i + 1).Y),
+                                                            Math.Max(w.pos(i).X, w.pos(i + 1).X) + 0.5F, Math.Max(w.pos(i).Y, w.pos(i + 1).Y) + 0.5F)
+                For Each pp As ITELDATOR.PrintInfo.PartsInfo In pi.PartsInfos
+                    Dim inner As New RectangleF(pp.Location, pp.Size)
+                    inner.Inflate(-3, -3)
+                    Check(Not inner.IntersectsWith(seg), "wire segment " & w.pos(i).ToString() & "-" & w.pos(i + 1).ToString() & " crosses part " & pp.Text)
+                Next
+            Next
         Next
-        Dim text As String = mdi.pluginMOD.CreateTextProgram(mdi.pluginMOD.SheetInfos, mdi.pluginMOD.PartsInfos, "")
-        Console.WriteLine("TEXT:" & text)
+        Done(mdi)
+    End Sub
+
+    Public Sub TestUndoFromHostRestoresPageBeforeLastEdit()
+        Dim mdi As MDIParent = NewModuleProject()
+        Dim ed As Form = OpenEditor(mdi)
+        Dim ip As IYSS_Host = mdi
+        DropOn(ed, ip.GetModuleInfo("MUL"), New Point(300, 200))
+        DropOn(ed, ip.GetModuleInfo("ABS"), New Point(600, 400))
+        Check(mdi.pluginMOD.PartsInfos.Length = 2, "two modules placed")
+        mdi.pluginMOD.Undo()
+        Application.DoEvents()
+        Dim keys As String = String.Join(",", mdi.pluginMOD.PartsInfos.Select(Function(p) p.KeyName))
+        Check(keys = "MUL", "undo removed the last module only: " & keys)
+        mdi.pluginMOD.Redo()
+        Application.DoEvents()
+        Check(mdi.pluginMOD.PartsInfos.Length = 2, "redo puts it back")
+        Done(mdi)
+    End Sub
+
+    Public Sub TestSubprogramCallCreatesItsSheet()
+        Dim mdi As MDIParent = NewModuleProject()
+        Dim ed As Form = OpenEditor(mdi)
+        Dialogs.Answer(Press(DialogResult.OK), Press(DialogResult.OK))
+        DropOn(ed, CType(mdi, IYSS_Host).GetModuleInfo("SUB@3"), New Point(300, 200))
+        Check(mdi.pluginMOD.PartsInfos.Any(Function(p) p.KeyName = "SUB@3"), "the call module is placed")
+        Check(mdi.pluginMOD.SheetInfos.Any(Function(s) s.SheetType = ITELDATOR.TypeSheet.TypeSUB AndAlso s.SheetNo = 3), "sheet SUB 3 created")
+        Done(mdi)
+    End Sub
+
+    ''' <summary>Answers a save-file dialog (Mono's file dialog form): types the path into the file name box and presses Save.</summary>
+    Private Shared Function SaveAs(path As String) As Action(Of Form)
+        Return Sub(f)
+                   Dim all As New List(Of Control)
+                   Dim walk As Action(Of Control) = Sub(c)
+                                                        all.Add(c)
+                                                        For Each k As Control In c.Controls : walk(k) : Next
+                                                    End Sub
+                   walk(f)
+                   Dim box As ComboBox = all.OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
+                   box.Text = path
+                   Dim save As Button = all.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Save")
+                   save.PerformClick()
+               End Sub
+    End Function
+
+    Public Sub TestClosingWithSaveHandsProgramToHost()
+        Dim mdi As MDIParent = NewModuleProject()
+        Dim ed As Form = OpenEditor(mdi)
+        PlaceAndWire(mdi, ed)
+        Dim before As String = String.Join(";", mdi.pluginMOD.PartsInfos.Select(Function(p) p.PartsID & p.KeyName & String.Join(",", p.PartsIDIn)))
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "module" & Guid.NewGuid().ToString("N") & ".xip")
+        ' Save changes? Yes → (host check before save) errors/warnings, show the list? No → compile errors, show? No → Save As.
+        Dialogs.Answer(Press(DialogResult.Yes), Press(DialogResult.No), Press(DialogResult.No), SaveAs(file))
+        ed.Close()
+        Application.DoEvents()
+        Check(Dialogs.AllAnswered AndAlso Child(mdi, "ModuleProgram") Is Nothing, "editor closed; dialogs: " & String.Join("|", Dialogs.Captions))
+        Check(IO.File.Exists(file), "the project was saved to " & file)
+        Dim kept As String = String.Join(";", mdi.m_YSS_Data.Module_PartsInfo.Select(Function(p) p.PartsID & p.KeyName & String.Join(",", p.PartsIDIn)))
+        Check(kept = before, "the host keeps the same parts and links: " & kept & " / " & before)
+        IO.File.Delete(file)
+        Done(mdi)
+    End Sub
+
+    ' ---- Issue 9: program check, conversion and compile, host checks ----
+
+    Public Sub TestProgramCheckListsUnconnectedInputWithItsPart()
+        Dim mdi As MDIParent = NewModuleProject()
+        Dim ed As Form = OpenEditor(mdi)
+        DropOn(ed, CType(mdi, IYSS_Host).GetModuleInfo("SQT"), New Point(300, 200))
+        Dialogs.Answer()
+        Menu(ed, "ProgramCheckToolStripMenuItem").PerformClick()
+        Application.DoEvents()
+        Dim rows As List(Of String) = ErrRows(mdi)
+        Check(rows.Contains("E_NOSetting SQT"), "unconnected input listed with its part: " & String.Join("|", rows))
+        Check(Child(mdi, "ProgramErrListForm") IsNot Nothing, "the error list window is shown")
+        Done(mdi)
+    End Sub
+
+    Public Sub TestCheckRulesErrorKinds()
+        Dim mdi As MDIParent = NewModuleProject()
+        OpenEditor(mdi)
+        Dim m As ITELDATOR = mdi.pluginMOD
+        Dim sheets() As ITELDATOR.SheetInfo = m.SheetInfos
+        ' A SUB call with no SUB sheet, a control module the control function lacks, two modules in the wrong order,
+        ' the same output terminal written twice and a SUB OUT on MAIN.
+        Dim parts As New List(Of ITELDATOR.PartsInfo)
+        parts.Add(MakePart(1, ITELDATOR.TypePartsInfo.TypeModule, "SUB@5", 1, {-1}))
+        parts.Add(MakePart(2, ITELDATOR.TypePartsInfo.TypeModule, "BSC1", 2, {-1}))
+        parts.Add(MakePart(3, ITELDATOR.TypePartsInfo.TypeModule, "ABS", 3, {4}))
+        parts.Add(MakePart(4, ITELDATOR.TypePartsInfo.TypeModule, "NOT", 4, {1}))
+        parts.Add(MakePart(5, ITELDATOR.TypePartsInfo.TypeOutput, "PNO_MV1", 5, {3}))
+        parts.Add(MakePart(6, ITELDATOR.TypePartsInfo.TypeOutput, "PNO_MV1", 6, {4}))
+        parts.Add(MakePart(7, ITELDATOR.TypePartsInfo.TypeSUBOUT, "", 7, {3}))
+        m.PartsInfos = parts.ToArray()
+        Application.DoEvents()
+        Dim ok As Boolean = True
+        m.ModifiedCheck(ITELDATOR.ModiChkType.PgErrChk, ok)
+        Dim rows As List(Of String) = ErrRows(mdi)
+        Dim all As String = String.Join("|", rows)
+        Check(Not ok, "errors found")
+        For Each expected As String In {"E_NODefine SUB@5", "E_NOSetting SUB@5", "E_CTLFunc BSC1", "E_PGMOrder ABS", "W_OUTTerminal PNO_MV1", "E_SUBOUT "}
+            Check(rows.Contains(expected), expected & " in " & all)
+        Next
+        ' Option ▸ Exclude warnings drops the W_ rows.
+        m.CancelProgramWarningCheck = True
+        m.ModifiedCheck(ITELDATOR.ModiChkType.PgErrChk, ok)
+        Check(Not ErrRows(mdi).Any(Function(r) r.StartsWith("W_")), "warnings left out")
+        Done(mdi)
+    End Sub
+
+    Private Shared Function MakePart(id As Integer, type As ITELDATOR.TypePartsInfo, key As String, order As Integer, ins As Integer()) As ITELDATOR.PartsInfo
+        Dim p As New ITELDATOR.PartsInfo
+        p.SheetType = ITELDATOR.TypeSheet.TypeMAIN : p.SheetNO = 1 : p.PageIndex = 0
+        p.PartsID = id : p.PartsType = type : p.KeyName = key : p.Order = order
+        p.Location = New Point(20 * id, 20)
+        p.PartsIDIn = ins : p.PartsIDPara = New Integer() {}
+        Return p
+    End Function
+
+    Public Sub TestWiredProgramConvertsToTextInExecutionOrder()
+        Dim mdi As MDIParent = NewModuleProject()
+        Dim ed As Form = OpenEditor(mdi)
+        PlaceAndWire(mdi, ed)
+        Dim m As ITELDATOR = mdi.pluginMOD
+        Dim text As String = m.CreateTextProgram(m.SheetInfos, m.PartsInfos, mdi.SystemData.USE_COMP_VER)
+        Check(text.Replace(vbLf, ";") = "LD PV1;+;ST MM001;LD MM001;ST MV1;END;", "text: " & text.Replace(vbLf, ";"))
+        Done(mdi)
+    End Sub
+
+    Public Sub TestCleanProgramCompilesThroughHostToOpcodes()
+        Dim mdi As MDIParent = NewModuleProject()
+        OpenEditor(mdi)
+        Dim m As ITELDATOR = mdi.pluginMOD
+        ' Analog input X1 wired straight to analog output Y1 on MAIN.
+        Dim x1 As ITELDATOR.PartsInfo = MakePart(1, ITELDATOR.TypePartsInfo.TypeInput, "PNO_X1", 0, {})
+        Dim y1 As ITELDATOR.PartsInfo = MakePart(2, ITELDATOR.TypePartsInfo.TypeOutput, "PNO_Y1", 1, {1})
+        Dim text As String = m.CreateTextProgram(m.SheetInfos, {x1, y1}, mdi.SystemData.USE_COMP_VER)
+        Check(text.Replace(vbLf, ";") = "LD X1;ST Y1;END;", "text: " & text.Replace(vbLf, ";"))
+        Dim existError As Boolean = False
+        mdi.TextProgramDataCompileCheck({text}, False, existError, IGARVOVEX.ProgramKind.Moduleprogram, mdi.SystemData.USE_COMP_VER)
+        Check(Not existError, "compiles: " & String.Join("|", mdi._CompileErrList.Select(Function(e) e.ErrKey & " " & e.ErrLineNo)))
+        Check(mdi._CompArray.OpeCode(0) = 1 AndAlso mdi._CompArray.Operand(0) = 1 AndAlso mdi._CompArray.OpeCode(1) = 2 AndAlso mdi._CompArray.Operand(1) = 11,
+              "LD X1 = 01/1, ST Y1 = 02/11")
+        Done(mdi)
+    End Sub
+
+    Public Sub TestPageSavedAsPartsFileIsUsedWithNewNumbers()
+        Dim mdi As MDIParent = NewModuleProject()
+        Dim ed As Form = OpenEditor(mdi)
+        PlaceAndWire(mdi, ed)
+        Dim ip As IYSS_Host = mdi
+        Dim file As String = IO.Path.Combine(ip.PartsPath, "Page", "pv" & Guid.NewGuid().ToString("N").Substring(0, 6) & ".ppg")
+        ' File ▸ Save parts ▸ Page → confirm → comment → the host's save dialog.
+        Dim comment As Action(Of Form) = Sub(f)
+                                             Ctl(f, "TextBox1").Text = "PV1 plus"
+                                             CType(Ctl(f, "OK_Button"), Button).PerformClick()
+                                         End Sub
+        Dialogs.Answer(Press(DialogResult.Yes), comment, SaveAs(file))
+        Menu(ed, "MenuBAR_File_SaveParts_Page").PerformClick()
+        Application.DoEvents()
+        Check(IO.File.Exists(file), "parts file written by the host: " & file & " dialogs " & String.Join("|", Dialogs.Captions))
+        ' Parts window: click the file → the host reads it → preview → use it on a new page.
+        Dim pw As Object = Field(mdi.pluginMOD, "_PartsWindow")
+        Dim tv As TreeView = CType(Field(pw, "TreeView1"), TreeView)
+        CallOn(pw, "LoadPartsFile")   ' as its folder watcher does
+        Dim node As TreeNode = Nothing
+        Dim walk As Action(Of TreeNodeCollection) = Sub(ns)
+                                                        For Each n As TreeNode In ns
+                                                            If n.Text = IO.Path.GetFileName(file) Then node = n
+                                                            walk(n.Nodes)
+                                                        Next
+                                                    End Sub
+        walk(tv.Nodes)
+        Check(node IsNot Nothing, "the parts window lists the file")
+        Dialogs.Answer(Press(DialogResult.Yes), Press(DialogResult.OK), Press(DialogResult.OK))
+        CallOn(pw, "TreeView1_NodeMouseClick", tv, New TreeNodeMouseClickEventArgs(node, MouseButtons.Left, 1, 0, 0))
+        Application.DoEvents()
+        Dim parts() As ITELDATOR.PartsInfo = mdi.pluginMOD.PartsInfos
+        Check(parts.Length = 6, "three parts added: " & parts.Length & " dialogs " & String.Join("|", Dialogs.Captions))
+        Check(parts.Select(Function(p) p.PartsID).Distinct().Count() = 6, "the added parts got new numbers")
+        Dim added As ITELDATOR.PartsInfo = parts.First(Function(p) p.KeyName = "ADD" AndAlso p.PageIndex = 1)
+        Dim pv As ITELDATOR.PartsInfo = parts.First(Function(p) p.KeyName = "PNO_PV1" AndAlso p.PageIndex = 1)
+        Check(added.PartsIDIn(0) = pv.PartsID, "links follow the new numbers")
+        IO.File.Delete(file)
+        Done(mdi)
+    End Sub
+
+    Public Sub TestCorrectPartsLocationMovesPartIntoItsPanel()
+        Dim mdi As MDIParent = NewModuleProject()
+        OpenEditor(mdi)
+        Dim outside As ITELDATOR.PartsInfo = MakePart(1, ITELDATOR.TypePartsInfo.TypeModule, "ADD", 1, {-1, -1})
+        outside.Location = New Point(-40, 99999)
+        outside.Size = New Size(120, 80)
+        Dim inside As ITELDATOR.PartsInfo = MakePart(2, ITELDATOR.TypePartsInfo.TypeInput, "PNO_PV1", 0, {})
+        Dim moved As Boolean = False
+        Dim r() As ITELDATOR.PartsInfo = mdi.pluginMOD.CorrectPartsLocation({outside, inside}, mdi.pluginMOD.SheetInfos, moved)
+        Check(moved, "reported as moved")
+        Check(r(0).Location.X >= 0 AndAlso r(0).Location.Y <= 1500 - 80, "module moved inside the module area: " & r(0).Location.ToString())
+        Check(r(1).Location = inside.Location, "a part inside stays")
+        Done(mdi)
     End Sub
 
 End Class

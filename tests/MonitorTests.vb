@@ -3,38 +3,80 @@ Imports System.Net
 Imports System.Net.Sockets
 Imports VELNORIA
 
-''' <summary>Issue 11: the register monitor, tuning and control-block monitor, against the device stand-in.</summary>
+''' <summary>Issue 11: the register monitor, tuning and control-block monitor, opened from the Communication menu
+''' against the device stand-in (stubs/ys_device_tcp.py).</summary>
 Public Class MonitorTests
 
-    ''' <summary>Starts stubs/ys_device_tcp.py on a free port for at most 60 s and points CommSetting.xml at it.</summary>
-    Private Shared Function StartDevice(ParamArray sets As String()) As Integer
+    Private _device As Process
+    Private _port As Integer
+
+    ''' <summary>Starts the device stand-in on a free port (bounded to 60 s) and points CommSetting.xml at it.</summary>
+    Private Sub StartDevice(ParamArray sets As String())
         Dim l As New TcpListener(IPAddress.Loopback, 0)
         l.Start()
-        Dim port As Integer = CType(l.LocalEndpoint, IPEndPoint).Port
+        _port = CType(l.LocalEndpoint, IPEndPoint).Port
         l.Stop()
         Dim stub As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../../stubs/ys_device_tcp.py"))
-        Dim args As String = """" & stub & """ " & port & " --seconds 60"
+        Dim args As String = """" & stub & """ " & _port & " --seconds 60"
         For Each s As String In sets
             args &= " --set " & s
         Next
-        Process.Start(New ProcessStartInfo("python3", args) With {.UseShellExecute = False})
+        _device = Process.Start(New ProcessStartInfo("python3", args) With {.UseShellExecute = False, .RedirectStandardError = True})
         Dim dir As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "VELNORIA")
         Directory.CreateDirectory(dir)
-        File.WriteAllText(Path.Combine(dir, "CommSetting.xml"), "<CommSetting><CommType>2</CommType><Et_IP>127.0.0.1</Et_IP><Et_lPort>" & port &
+        File.WriteAllText(Path.Combine(dir, "CommSetting.xml"), "<CommSetting><CommType>2</CommType><Et_IP>127.0.0.1</Et_IP><Et_lPort>" & _port &
             "</Et_lPort><Et_ADR>1</Et_ADR><Rs_STP>1 bit</Rs_STP><Rs_PRI>2</Rs_PRI><Rs_BPS>38400</Rs_BPS><Rs_DLN>8 bit</Rs_DLN><Rs_ADR>1</Rs_ADR>" &
             "<Front_CommPort>x</Front_CommPort><Rs_CommPort>x</Rs_CommPort><Front_CommPort_Check>COM1</Front_CommPort_Check></CommSetting>")
-        Dim t As Date = Date.Now.AddSeconds(5)
-        While Date.Now < t
-            Try
-                Using c As New TcpClient("127.0.0.1", port)
-                End Using
-                Exit While
-            Catch ex As SocketException
-                Threading.Thread.Sleep(50)
-            End Try
-        End While
-        Return port
+        WaitFor(Function() DeviceCall(&H66, 0, 1, 2, 0, 0) IsNot Nothing, 5)
+    End Sub
+
+    ''' <summary>Stops the stand-in; the closed windows are finalized now, while the display still exists.</summary>
+    Private Sub StopDevice()
+        If _device IsNot Nothing AndAlso Not _device.HasExited Then _device.Kill()
+        GC.Collect()
+        GC.WaitForPendingFinalizers()
+    End Sub
+
+    ''' <summary>Sends one frame straight to the stand-in and returns the reply's payload (after the function code);
+    ''' Nothing when it does not answer.</summary>
+    Private Function DeviceCall(func As Byte, ParamArray payload As Byte()) As Byte()
+        Try
+            Using c As New TcpClient("127.0.0.1", _port)
+                Dim s As NetworkStream = c.GetStream()
+                Dim req As Byte() = New Byte() {0, 1, 0, 0, 0, CByte(payload.Length + 2), 1, func}.Concat(payload).ToArray()
+                s.Write(req, 0, req.Length)
+                Dim head As Byte() = ReadExact(s, 6)
+                Dim body As Byte() = If(head Is Nothing, Nothing, ReadExact(s, head(4) * 256 + head(5)))
+                If body Is Nothing Then Return Nothing
+                Return body.Skip(2).ToArray()
+            End Using
+        Catch ex As SocketException
+            Return Nothing
+        End Try
     End Function
+
+    Private Shared Function ReadExact(s As NetworkStream, count As Integer) As Byte()
+        Dim buf(count - 1) As Byte
+        Dim n As Integer = 0
+        While n < count
+            Dim got As Integer = s.Read(buf, n, count - n)
+            If got = 0 Then Return Nothing
+            n += got
+        End While
+        Return buf
+    End Function
+
+    ''' <summary>The 32-bit value the stand-in holds at a table register number R (wire words R-1 and R).</summary>
+    Private Function DeviceValue(register As Integer) As Integer
+        Dim r As Byte() = DeviceCall(&H66, 0, 2, 4, CByte((register - 1) >> 8), CByte((register - 1) And &HFF), CByte(register >> 8), CByte(register And &HFF))
+        Return (CInt(r(1)) << 24) Or (CInt(r(2)) << 16) Or (CInt(r(3)) << 8) Or r(4)
+    End Function
+
+    ''' <summary>Sets a 32-bit value at a table register number R of the stand-in, as another master would.</summary>
+    Private Sub DeviceSet(register As Integer, value As Integer)
+        Dim b As Byte() = BitConverter.GetBytes(value)
+        DeviceCall(&H67, 0, 2, 0, 8, CByte((register - 1) >> 8), CByte((register - 1) And &HFF), b(3), b(2), CByte(register >> 8), CByte(register And &HFF), b(1), b(0))
+    End Sub
 
     ''' <summary>Pumps the message loop until the condition holds or the seconds pass.</summary>
     Private Shared Function WaitFor(cond As Func(Of Boolean), seconds As Double) As Boolean
@@ -47,35 +89,286 @@ Public Class MonitorTests
         Return cond()
     End Function
 
-    ''' <summary>The answer for the communication form: Connect, then (outside this answer, so that the next answers can
-    ''' come) the execute button once the device has answered.</summary>
-    Private Shared Function ConnectAndExec() As Action(Of Form)
+    ''' <summary>Communication ▸ (item): answers the communication form with Connect, then — outside the answer, so
+    ''' that the next queued answers can come — the execute button once the device has answered.</summary>
+    Private Shared Sub OpenFromCommunicationMenu(mdi As MDIParent, item As ToolStripMenuItem, ParamArray more As Action(Of Form)())
+        mdi.CommunicationToolStripMenuItem.ShowDropDown()
+        Check(item.Enabled, item.Text & " is enabled")
+        Dim connect As Action(Of Form) =
+            Sub(f)
+                Dim cf As CommunicationForm = CType(f, CommunicationForm)
+                cf.ButtonConnect.PerformClick()
+                cf.BeginInvoke(New MethodInvoker(Sub()
+                                                     WaitFor(Function() cf.ButtonExec.Enabled, 10)
+                                                     cf.ButtonExec.PerformClick()
+                                                 End Sub))
+            End Sub
+        Dialogs.Answer({connect}.Concat(more).ToArray())
+        item.PerformClick()
+        mdi.CommunicationToolStripMenuItem.HideDropDown()
+    End Sub
+
+    ''' <summary>Text of the value column of a row of the monitor's register grid.</summary>
+    Private Shared Function GridValue(grid As DataGridView, row As Integer) As String
+        Return CStr(grid.Rows(row).Cells(2).Value)
+    End Function
+
+    Private Shared Sub DoubleClickRow(grid As DataGridView, row As Integer)
+        GetType(DataGridView).GetMethod("OnCellDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
+            Invoke(grid, New Object() {New DataGridViewCellEventArgs(2, row)})
+    End Sub
+
+    Private Shared Sub WriteGridFile(mdi As MDIParent, name As String, ParamArray keys As String())
+        Dim dir As String = CType(mdi, YSSAddin.IYSS_Host).GetFolderPath_VELNORIASettingDataTuning()
+        Directory.CreateDirectory(dir)
+        File.WriteAllLines(Path.Combine(dir, name), keys)
+    End Sub
+
+    ''' <summary>A menu item of a form, by name (an MDI child's menu is merged into the main window's menu).</summary>
+    Private Shared Function MenuItem(f As Form, name As String) As ToolStripMenuItem
+        Return CType(f.GetType.GetProperty(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f), ToolStripMenuItem)
+    End Function
+
+    ''' <summary>An answer for the file dialog (Mono's own form): types the path and presses its OK button.</summary>
+    Private Shared Function SaveAs(file As String) As Action(Of Form)
         Return Sub(f)
-                   Dim cf As CommunicationForm = CType(f, CommunicationForm)
-                   cf.ButtonConnect.PerformClick()
-                   cf.BeginInvoke(New MethodInvoker(Sub()
-                                                        WaitFor(Function() cf.ButtonExec.Enabled, 10)
-                                                        cf.ButtonExec.PerformClick()
-                                                    End Sub))
+                   Dim box As ComboBox = Nothing
+                   For Each c As Control In AllControls(f)
+                       If TypeOf c Is ComboBox AndAlso CType(c, ComboBox).DropDownStyle = ComboBoxStyle.DropDown Then box = CType(c, ComboBox)
+                   Next
+                   box.Text = file
+                   CType(f.AcceptButton, Button).PerformClick()
                End Sub
     End Function
 
-    Public Sub TestExploreRegisterMonitor()
-        StartDevice()
-        Dim mdi As MDIParent = Host.Configuration()
-        mdi.CommunicationToolStripMenuItem.ShowDropDown()
-        Console.WriteLine("menu enabled " & mdi.RegisterMonitorToolStripMenuItem.Enabled)
-        For Each f As Form In mdi.MdiChildren
-            Console.WriteLine("child0 " & f.GetType.FullName & " " & f.Text & " " & f.Visible)
+    Private Shared Iterator Function AllControls(parent As Control) As IEnumerable(Of Control)
+        For Each c As Control In parent.Controls
+            Yield c
+            For Each d As Control In AllControls(c)
+                Yield d
+            Next
         Next
-        Dialogs.Answer(ConnectAndExec(), Press(DialogResult.OK))
-        mdi.RegisterMonitorToolStripMenuItem.PerformClick()
-        Application.DoEvents()
-        Console.WriteLine("captions: " & String.Join("|", Dialogs.Captions))
-        For Each f As Form In mdi.MdiChildren
-            Console.WriteLine("child " & f.GetType.FullName & " " & f.Text)
-        Next
-        WaitFor(Function() False, 3)
+    End Function
+
+    ''' <summary>The samples of the first series (loop 1 PV) a TrendGraph holds: (time, value), in order.</summary>
+    Private Shared Function Samples(trend As Object) As List(Of String())
+        Dim list As New List(Of String())
+        Dim gap As Integer = 0
+        Dim i As Integer = 0
+        While gap < 100
+            Dim d As Object = trend.Graphdata(0, i)
+            If d.GetTime Is Nothing OrElse d.GetTime = "" Then
+                gap += 1
+            Else
+                gap = 0
+                list.Add(New String() {CStr(d.GetTime), CStr(d.GetData)})
+            End If
+            i += 1
+        End While
+        Return list
+    End Function
+
+    ''' <summary>Tuning: the trend gets one sample of the device's loop-1 PV per read cycle, Trend clear empties it,
+    ''' and File ▸ Trend data save writes the samples to the CSV file chosen.</summary>
+    Public Sub TestTuningTrendSamplesClearAndCsv()
+        StartDevice("PNO_ETRWR=0", "PNO_PV1=47.5")
+        Try
+            Dim mdi As MDIParent = Host.Configuration()
+            OpenFromCommunicationMenu(mdi, mdi.TuningToolStripMenuItem)
+            Dim tf As Form = Nothing
+            Check(WaitFor(Function()
+                              tf = mdi.MdiChildren.FirstOrDefault(Function(f) f.GetType.FullName = "SYVEVIA.TuningForm")
+                              Return tf IsNot Nothing
+                          End Function, 15), "the tuning window opens")
+            Dim trend As Object = AllControls(tf).First(Function(c) c.GetType.FullName = "TrendGraph.TrendGraph")
+            Check(WaitFor(Function() Samples(trend).Count >= 3, 10), "the trend gets samples, got " & Samples(trend).Count)
+            Dim s As List(Of String()) = Samples(trend)
+            Check(s.All(Function(x) x(1) = "47.5"), "every sample holds the device's PV1 47.5")
+            For i As Integer = 1 To s.Count - 1
+                Dim gap As Double = (CDate(s(i)(0)) - CDate(s(i - 1)(0))).TotalSeconds
+                Check(gap > 0.5 AndAlso gap < 1.6, "one sample per 1 s read cycle, got a gap of " & gap)
+            Next
+
+            Dim csv As String = Path.Combine(Path.GetTempPath(), "trend_" & _port & ".csv")
+            Dialogs.Answer(Press(DialogResult.Yes), SaveAs(csv))
+            MenuItem(tf, "TrendDataSaveToolStripMenuItem").PerformClick()
+            Check(File.Exists(csv), "the trend CSV is written")
+            Dim lines As String() = File.ReadAllLines(csv)
+            Dim at As Integer = Array.IndexOf(lines, "[Trend Data]")
+            Check(at > 0 AndAlso lines.Skip(at + 2).Count(Function(l) l.Contains("47.5")) >= s.Count, "the CSV holds the samples")
+
+            MenuItem(tf, "TrendClearToolStripMenuItem").PerformClick()
+            Check(Samples(trend).Count = 0, "Trend clear empties the trend")
+            Check(WaitFor(Function() Samples(trend).Count = 1, 3), "sampling goes on after the clear")
+
+            Dialogs.Answer(Press(DialogResult.No), Press(DialogResult.OK))
+            tf.Close()
+            Application.DoEvents()
+            Check(tf.IsDisposed, "the tuning window closes")
+            ' The tuning window's unused hidden RegisterMonitor (field _RegMnt) is never disposed, and Mono would finalize
+            ' it at exit, after the display has gone, and abort the run.
+            CType(tf.GetType.GetField("_RegMnt", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(tf), Form).Dispose()
+            File.Delete(csv)
+        Finally
+            StopDevice()
+        End Try
+    End Sub
+
+    ''' <summary>Control-block monitor: the tab of the device's control function (none here: the Output tab) shows
+    ''' the rows of YSControl.xml with the device's values, tags and status, and follows a change at the device
+    ''' within a poll.</summary>
+    Public Sub TestBlockMonitorShowsDeviceValues()
+        StartDevice("PNO_ETRWR=0", "PNO_PV1=47.5", "PNO_MV2=61.5")
+        Try
+            Dim mdi As MDIParent = Host.Configuration()
+            OpenFromCommunicationMenu(mdi, mdi.ControlBlockMonitorToolStripMenuItem)
+            Dim bf As Form = Nothing
+            Check(WaitFor(Function()
+                              bf = mdi.MdiChildren.FirstOrDefault(Function(f) f.GetType.FullName = "YSS_BLK.BlockMonitorForm")
+                              Return bf IsNot Nothing
+                          End Function, 15), "the block monitor opens")
+            Dim tabs As TabControl = AllControls(bf).OfType(Of TabControl)().First()
+            Check(tabs.TabPages.Count = 1 AndAlso tabs.TabPages(0).Text = "Output", "one Output tab for control function none")
+            Dim rows As Func(Of String, String) =
+                Function(grid) String.Join(";", CType(bf.Controls.Find(grid, True)(0), DataGridView).Rows.Cast(Of DataGridViewRow).
+                                                Select(Function(r) CStr(r.Cells(0).Value) & "=" & CStr(r.Cells(1).Value)))
+            Check(WaitFor(Function() rows("DataGridView1") = "PV1=47.5;PV2=25.0" AndAlso rows("DataGridView2") = "MV1=40.0;MV2=61.5", 5),
+                  "the rows show the device's values, got " & rows("DataGridView1") & " / " & rows("DataGridView2"))
+            Check(bf.Controls.Find("Label7", True)(0).Text = "FIC-001" AndAlso bf.Controls.Find("ComboBox1", True)(0).Text = "RUN",
+                  "the device's tag 1 and status are shown")
+            DeviceSet(261, 482)
+            Check(WaitFor(Function() rows("DataGridView1").StartsWith("PV1=48.2;"), 5), "a change at the device shows within a poll, got " & rows("DataGridView1"))
+            bf.Close()
+            Application.DoEvents()
+            Check(bf.IsDisposed, "the block monitor closes")
+        Finally
+            StopDevice()
+        End Try
+    End Sub
+
+    Private Shared Function MessageText(f As Form) As String
+        Dim fi As Reflection.FieldInfo = f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Return If(fi Is Nothing, f.Text, CStr(fi.GetValue(f)))
+    End Function
+
+    ''' <summary>An answer for a message box: keeps its text, then presses the button.</summary>
+    Private Shared Function PressKeeping(result As DialogResult, texts As List(Of String)) As Action(Of Form)
+        Return Sub(f)
+                   texts.Add(MessageText(f))
+                   f.DialogResult = result
+               End Sub
+    End Function
+
+    ''' <summary>The register monitor is for the YS1700 only: with a YS1500 the communication form says so and no
+    ''' monitor opens.</summary>
+    Public Sub TestRegisterMonitorRefusedForOtherModel()
+        StartDevice("PNO_ETRWR=0", "PNO_MODEL=2")
+        Try
+            Dim mdi As MDIParent = Host.Configuration()
+            Dim texts As New List(Of String)
+            OpenFromCommunicationMenu(mdi, mdi.RegisterMonitorToolStripMenuItem,
+                                      Sub(f)
+                                          PressKeeping(DialogResult.OK, texts)(f)
+                                          Dim cf As CommunicationForm = Application.OpenForms.OfType(Of CommunicationForm)().First()
+                                          cf.BeginInvoke(New MethodInvoker(AddressOf cf.Close))
+                                      End Sub)
+            Check(texts.SequenceEqual({"This function is only for the YS1700."}), "the YS1700-only message shows, got " & String.Join("|", texts))
+            Check(mdi.MdiChildren.Length = 0 AndAlso Not mdi.pluginMNT.IsRegisterRun, "no register monitor opens")
+        Finally
+            StopDevice()
+        End Try
+    End Sub
+
+    ''' <summary>Register monitor rules: while it runs, the Communication menu offers no second one and no tuning;
+    ''' a mode button and the status list write the operation mode and the control status to the device; closing
+    ''' outside RUN asks first, and No keeps it open.</summary>
+    Public Sub TestRegisterMonitorStatusAndCloseRules()
+        StartDevice("PNO_ETRWR=0")
+        Try
+            Dim mdi As MDIParent = Host.Configuration()
+            OpenFromCommunicationMenu(mdi, mdi.RegisterMonitorToolStripMenuItem)
+            Dim rm As Form = Nothing
+            Check(WaitFor(Function()
+                              rm = mdi.MdiChildren.FirstOrDefault(Function(f) f.GetType.FullName = "SYVEVIA.RegisterMonitor")
+                              Return rm IsNot Nothing
+                          End Function, 15), "the register monitor opens")
+            Dim status As ComboBox = AllControls(rm).OfType(Of ComboBox)().First()
+            Check(WaitFor(Function() status.Text = "RUN", 5), "the status list shows the device's RUN")
+
+            mdi.CommunicationToolStripMenuItem.ShowDropDown()
+            Check(Not mdi.RegisterMonitorToolStripMenuItem.Enabled AndAlso Not mdi.TuningToolStripMenuItem.Enabled, "no second monitor and no tuning are offered")
+            mdi.CommunicationToolStripMenuItem.HideDropDown()
+            Dim texts As New List(Of String)
+
+            Dim man As Button = AllControls(rm).OfType(Of Button)().First(Function(b) b.Text = "MAN")
+            Check(DeviceValue(267) = 1, "loop 1 starts in AUT")
+            man.PerformClick()
+            Check(WaitFor(Function() DeviceValue(267) = 0 AndAlso man.Enabled, 5), "the loop-1 MAN button writes MAN (PNO_LS1) to the device")
+
+            status.SelectedIndex = 1
+            GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(status, {EventArgs.Empty})
+            Check(WaitFor(Function() DeviceValue(403) = 1 AndAlso DeviceValue(401) = 1, 5), "STOP is written to the device (PNO_RSCOMM) and it reports STOP")
+            Check(WaitFor(Function() status.Enabled AndAlso status.Text = "STOP", 5), "the list shows STOP read back")
+
+            texts.Clear()
+            Dialogs.Answer(PressKeeping(DialogResult.OK, texts), PressKeeping(DialogResult.No, texts))
+            rm.Close()
+            Check(Not rm.IsDisposed AndAlso texts.Count = 2 AndAlso texts(1) = "The controller is not in RUN. Close the window anyway?", "No keeps the window open outside RUN, got " & String.Join("|", texts))
+            Dialogs.Answer(Press(DialogResult.OK), Press(DialogResult.Yes))
+            rm.Close()
+            Application.DoEvents()
+            Check(rm.IsDisposed AndAlso Not mdi.pluginMNT.IsRegisterRun, "Yes closes it")
+        Finally
+            StopDevice()
+        End Try
+    End Sub
+
+    ''' <summary>Register monitor: a grid row shows the stand-in's register; DataSetWindow refuses text that is not a
+    ''' number, writes a new value there and reads it back, and the grid follows; closing keeps the grid in
+    ''' RegisterGrid.txt.</summary>
+    Public Sub TestRegisterMonitorShowsAndWritesRegister()
+        StartDevice("PNO_ETRWR=0", "PNO_SV1=62.5")
+        Try
+            Dim mdi As MDIParent = Host.Configuration()
+            WriteGridFile(mdi, "RegisterGrid.txt", "PNO_SV1")
+            OpenFromCommunicationMenu(mdi, mdi.RegisterMonitorToolStripMenuItem)
+            Dim rm As Form = Nothing
+            Check(WaitFor(Function()
+                              rm = mdi.MdiChildren.FirstOrDefault(Function(f) f.GetType.FullName = "SYVEVIA.RegisterMonitor")
+                              Return rm IsNot Nothing
+                          End Function, 15), "the register monitor opens")
+            Dim grid As DataGridView = AllControls(rm).OfType(Of DataGridView)().First()
+            Check(WaitFor(Function() GridValue(grid, 0) = "62.5", 10), "row 1 shows PNO_SV1 of the device, got '" & GridValue(grid, 0) & "'")
+
+            Dim shown As String = Nothing, rejected As String = Nothing, readBack As String = Nothing
+            Dialogs.Answer(Sub(f)
+                               Dim box As TextBox = CType(f.Controls.Find("TextBoxData", True)(0), TextBox)
+                               Dim ok As Button = CType(f.Controls.Find("Button1", True)(0), Button)
+                               WaitFor(Function() box.Enabled, 5)
+                               shown = box.Text
+                               box.Text = "7x"
+                               ok.PerformClick()
+                               rejected = box.Text
+                               box.Text = "70.0"
+                               ok.PerformClick()
+                               WaitFor(Function() ok.Enabled, 5)
+                               readBack = box.Text
+                               f.Close()
+                           End Sub)
+            DoubleClickRow(grid, 0)
+            Check(shown = "62.5", "the dialog shows the value read from the device, got '" & shown & "'")
+            Check(rejected = "62.5", "text that is not a number is refused and the value restored, got '" & rejected & "'")
+            Check(DeviceValue(263) = 700, "the device holds the written 70.0 (700 at one decimal), got " & DeviceValue(263))
+            Check(readBack = "70.0", "the dialog shows the value read back, got '" & readBack & "'")
+            Check(WaitFor(Function() GridValue(grid, 0) = "70.0", 5), "the grid shows the new value, got '" & GridValue(grid, 0) & "'")
+            Dialogs.Answer(Press(DialogResult.OK))
+            rm.Close()
+            Application.DoEvents()
+            Dim saved As String = Path.Combine(CType(mdi, YSSAddin.IYSS_Host).GetFolderPath_VELNORIASettingDataTuning(), "RegisterGrid.txt")
+            Check(rm.IsDisposed AndAlso File.ReadAllLines(saved).Length = 50 AndAlso File.ReadAllLines(saved)(0) = "PNO_SV1", "closing keeps the 50 grid rows in RegisterGrid.txt")
+        Finally
+            StopDevice()
+        End Try
     End Sub
 
 End Class

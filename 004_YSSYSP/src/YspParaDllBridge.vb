@@ -897,20 +897,20 @@ Public Class YspParaDllBridge
 
         Select Case DLLVersion
             Case VER_R020101
-                ret = R020101_funcSikibetu(PNo, KeyName)
+                ret = R020101_funcSikibetu(PNo, KeyName & "")
             Case VER_R010202
-                ret = R010202_funcSikibetu(PNo, KeyName)
+                ret = R010202_funcSikibetu(PNo, KeyName & "")
 
             Case VER_R010201
-                ret = R010201_funcSikibetu(PNo, KeyName)
+                ret = R010201_funcSikibetu(PNo, KeyName & "")
 
 
             Case VER_R010103
-                ret = R010103_funcSikibetu(PNo, KeyName)
+                ret = R010103_funcSikibetu(PNo, KeyName & "")
 
 
             Case VER_R010102
-                ret = R010102_funcSikibetu(PNo, KeyName)
+                ret = R010102_funcSikibetu(PNo, KeyName & "")
 
         End Select
 
@@ -932,20 +932,20 @@ Public Class YspParaDllBridge
 
         Select Case DLLVersion
             Case VER_R020101
-                ret = R020101_GetDp(KeyName)
+                ret = R020101_GetDp(KeyName & "")
             Case VER_R010202
-                ret = R010202_GetDp(KeyName)
+                ret = R010202_GetDp(KeyName & "")
 
             Case VER_R010201
-                ret = R010201_GetDp(KeyName)
+                ret = R010201_GetDp(KeyName & "")
 
 
             Case VER_R010103
-                ret = R010103_GetDp(KeyName)
+                ret = R010103_GetDp(KeyName & "")
 
 
             Case VER_R010102
-                ret = R010102_GetDp(KeyName)
+                ret = R010102_GetDp(KeyName & "")
 
         End Select
 

@@ -1738,7 +1738,7 @@ mfnc_bInitializeCommunicationLogERR:
     '**********************************************************************
     Private Const RSREQUEST_MAX As Integer = 100   ''
     Private Const RSDATA_MAX As Integer = 500   ''
-    Private Shared RSCommand As uRSCommand
+    Private RSCommand As uRSCommand
     '**********************************************************************
     '* RSData
     '**********************************************************************

@@ -345,9 +345,10 @@ Partial Public Class CommunicationForm
                         With _CommMode.AdrList(idx_CommCount)
                             .KeyName = p(idx).ParaDisp(idx1).ParaInfo(idx2).ParaKeyName
                             .Data = p(idx).ParaDisp(idx1).ParaInfo(idx2).ParaData
-                            ' FLOAT-typed parameters keep their communication text as is; all
+                            ' FLOAT-typed parameters keep their communication text as is, and so do
+                            ' strings (SetCommAdress splits them 4 characters per register); all
                             ' others go through decimal-point scaling.
-                            If p(idx).ParaDisp(idx1).ParaInfo(idx2).ParaType = YSSAddin.IYSS_Host.TE_PARA_TYPE.type_F32 Then
+                            If p(idx).ParaDisp(idx1).ParaInfo(idx2).ParaType = YSSAddin.IYSS_Host.TE_PARA_TYPE.type_F32 Or p(idx).ParaDisp(idx1).ParaInfo(idx2).ParaType = YSSAddin.IYSS_Host.TE_PARA_TYPE.type_STRING Then
                                 .Data = p(idx).ParaDisp(idx1).ParaInfo(idx2).ParaData '浮動小数点数は通信値そのまま
                             Else
                                 .Data = ExchangeParameterToNoneDP(p(idx).ParaDisp(idx1).ParaInfo(idx2), DownloadParameter_USE_PARA_VER)

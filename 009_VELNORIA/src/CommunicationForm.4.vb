@@ -375,10 +375,10 @@ Partial Public Class CommunicationForm
 					.AdrList(0).KeyName = "PNO_PINIT"
 					.AdrList(0).Data = "1"
 				End With
-			Case CommunicationFormOopenType.DOWNCHECK_OPEN, CommunicationFormOopenType.Check_Start
+			Case CommunicationFormOopenType.Check_Start
 				SetExecAddress_Check_Start(CommExec)
 			Case CommunicationFormOopenType.UPCHECK_OPEN
-			Case CommunicationFormOopenType.UPCHECK, CommunicationFormOopenType.Check_Upload
+			Case CommunicationFormOopenType.Check_Upload
 				SetExecAddress_Check_UpLoad(CommExec)
 		End Select
 

@@ -134,10 +134,10 @@ Partial Public Class CommunicationForm
                     ' Other exec-button lists use the system's parameter version. Register numbers
                     ' below are always computed with _USE_PARA_VER.
                     If Not (_OpenType = YSSAddin.IYSS_Host.CommunicationFormOopenType.UpLoad_WIndow) And
-                        Not (_OpenType = YSSAddin.IYSS_Host.CommunicationFormOopenType.DownLoad_UserProgram_UPLOADER_CHECK_FROM_FRONT) And
-                        Not (_OpenType = YSSAddin.IYSS_Host.CommunicationFormOopenType.DownLoad_UserProgram_STB_UPLOAD_CHECK_FROM_FRONT) And
-                        Not (_OpenType = YSSAddin.IYSS_Host.CommunicationFormOopenType.Check_UpLoad_PARAMETER_EVENT_PROGRAM) And
-                        Not (_OpenType = YSSAddin.IYSS_Host.CommunicationFormOopenType.Check_DownLoad_PARAMETER_EVENT_PROGRAM) Then
+                        Not (_OpenType = YSSAddin.IYSS_Host.CommunicationFormOopenType.Check_Start) And
+                        Not (_OpenType = YSSAddin.IYSS_Host.CommunicationFormOopenType.Check_Erase) And
+                        Not (_OpenType = YSSAddin.IYSS_Host.CommunicationFormOopenType.Check_Upload) And
+                        Not (_OpenType = YSSAddin.IYSS_Host.CommunicationFormOopenType.Check_Download) Then
                         paranum = Mdi.SystemData.USE_PARA_VER
                     End If
                 End If
@@ -248,10 +248,10 @@ Partial Public Class CommunicationForm
                     ' For these check open types, the selected front port is stored as the check
                     ' port and the normal front port keeps its stored value. Other open types do
                     ' the reverse, so the two front port settings never overwrite each other.
-                    If OpenType = YSSAddin.IYSS_Host.CommunicationFormOopenType.DownLoad_UserProgram_STB_UPLOAD_CHECK_FROM_FRONT Or
-                        OpenType = YSSAddin.IYSS_Host.CommunicationFormOopenType.Check_DownLoad_PARAMETER_EVENT_PROGRAM Or
-                        OpenType = YSSAddin.IYSS_Host.CommunicationFormOopenType.DownLoad_UserProgram_UPLOADER_CHECK_FROM_FRONT Or
-                        OpenType = YSSAddin.IYSS_Host.CommunicationFormOopenType.Check_UpLoad_PARAMETER_EVENT_PROGRAM Then
+                    If OpenType = YSSAddin.IYSS_Host.CommunicationFormOopenType.Check_Erase Or
+                        OpenType = YSSAddin.IYSS_Host.CommunicationFormOopenType.Check_Download Or
+                        OpenType = YSSAddin.IYSS_Host.CommunicationFormOopenType.Check_Start Or
+                        OpenType = YSSAddin.IYSS_Host.CommunicationFormOopenType.Check_Upload Then
                         .Front_CommPort_Check = ComboBoxFront_Serial.Text
                         .Front_CommPort = _CommSet.Front_CommPort
                     Else
@@ -539,13 +539,13 @@ Partial Public Class CommunicationForm
                 Return Recived_Exec_Download()
             Case CommunicationFormOopenType.Write_PINT
                 Return Recived_Exec_YS1000Initialize()
-            Case CommunicationFormOopenType.DownLoad_UserProgram_UPLOADER_CHECK_FROM_FRONT
+            Case CommunicationFormOopenType.Check_Start
                 Return Recived_Exec_Check()
-            Case CommunicationFormOopenType.Check_UpLoad_PARAMETER_EVENT_PROGRAM
+            Case CommunicationFormOopenType.Check_Upload
                 Return Recived_Exec_CheckUpload()
-            Case CommunicationFormOopenType.Check_DownLoad_PARAMETER_EVENT_PROGRAM
+            Case CommunicationFormOopenType.Check_Download
                 Return Recived_Exec_CheckDownLoad()
-            Case CommunicationFormOopenType.DownLoad_UserProgram_STB_UPLOAD_CHECK_FROM_FRONT
+            Case CommunicationFormOopenType.Check_Erase
                 Return Recived_Exec_CheckDownLoad()
             ' Open types without an exec-button result handler count as success.
             Case Else

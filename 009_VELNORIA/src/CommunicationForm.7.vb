@@ -193,7 +193,7 @@ Partial Public Class CommunicationForm
                 If Me.OpenType = IYSS_Host.CommunicationFormOopenType.Check_Download Then
                     [Type] = ILANNOMEX.DataAreaWindowOpenType.download
                 Else
-                    [Type] = ILANNOMEX.DataAreaWindowOpenType.upload
+                    [Type] = ILANNOMEX.DataAreaWindowOpenType.erace
                 End If
                 ' Nothing means the area selection was cancelled. The selection is kept in the
                 ' field for the byte comparison at 指示確認11.

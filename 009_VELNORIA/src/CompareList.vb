@@ -723,6 +723,8 @@ Public Class CompareList
         Font_Header = New Font(Me.Font.Name, HEADER_FONT_SIZE, FontStyle.Bold)
         Font_DataArea = New Font(Me.Font.Name, DATA_AREA_FONT_SIZE, FontStyle.Regular)
         Font_Footer = New Font(Me.Font.Name, FOOTER_FONT_SIZE, FontStyle.Regular)
+        ' Common.Fit_Width wraps the cells measuring with Common's data font, which only PrintInitialized sets.
+        Common.PrintInitialized(Me, HEADER_FONT_SIZE, DATA_AREA_FONT_SIZE, FOOTER_FONT_SIZE, CmpFileName, Me.Text, Nothing)
         CurrentPage = 0
 
     End Sub

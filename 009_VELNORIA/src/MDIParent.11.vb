@@ -293,7 +293,7 @@ Partial Public Class MDIParent
                 argUSED_COMPVER = SystemData.USE_COMP_VER
         End Select
 
-        ' Only the YS1000 model in YS1000 controller mode is checked. Any other pair returns True,
+        ' Only the YS1700 (the YS1000 programmable model) in programmable mode is checked. Any other pair returns True,
         ' and in the download modes argCOMPVER then still holds SystemData.USE_COMP_VER.
         If argModel = YSSAddin.IYSS_Host.YS_Model.YS1700 And argCtrlMode = YSSAddin.IYSS_Host.ControllerModes.ProgramableMode Then
             '制御 ＆ YS-1000

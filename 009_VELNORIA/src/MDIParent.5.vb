@@ -25,7 +25,7 @@ Partial Public Class MDIParent
         GetRegisterInformation(USE_PARA_VER)
 
         '***** インターフェースにホスト情報セット *******************************
-        Call SetHost(pluginMNT)
+        Call SetHost(pluginMNT, USE_PARA_VER)
 
         '***** 表示データの種類の設定（登録モニタに表示させるデータの種類）*****
         pluginMNT.MonitorvalueType(YSSAddin.IYSS_Host.MonitorType.RegisterMonitor) = _MonitorvalueType(3)
@@ -37,8 +37,10 @@ Partial Public Class MDIParent
 #End Region
 
     ''' <summary>モニタアドインにホスト（本フォーム）を設定する</summary>
-    Private Sub SetHost(ByVal plugin As YSSAddin.ISYVEVIA)
+    Private Sub SetHost(ByVal plugin As YSSAddin.ISYVEVIA, ByVal USE_PARA_VER As String)
         plugin.Host = Me
+        plugin.CommSet = _Comm.CommSet
+        plugin.USE_PARA_VER = USE_PARA_VER
     End Sub
 
 #Region "Tunning Form Event"
@@ -59,7 +61,7 @@ Partial Public Class MDIParent
         GetRegisterInformation(USE_PARA_VER)
 
         '***** インターフェースにホスト情報セット *******************************
-        Call SetHost(pluginMNT)
+        Call SetHost(pluginMNT, USE_PARA_VER)
 
         '***** 表示データの種類の設定（チューニング）***************************
         pluginMNT.MonitorvalueType(YSSAddin.IYSS_Host.MonitorType.Tuning) = _MonitorvalueType(2)

@@ -478,7 +478,8 @@ Partial Public Class MDIParent
             ' 　　テンポラリのシステムデータ以外を解凍
 
             '開始位置を指定された場合備考欄は空になっている
-            If Not Decompression_All(sSelectPath, _tmp_YSS_Data, , StrParaData) Then Exit Sub
+            ' False hands the file's parameter values back in StrParaData; steps 13 and 14 write them into the DLL.
+            If Not Decompression_All(sSelectPath, _tmp_YSS_Data, False, StrParaData) Then Exit Sub
             '   6．プログレスバーの更新
             ProgressBar_Reflesh(1)
 

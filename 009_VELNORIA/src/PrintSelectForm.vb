@@ -293,6 +293,9 @@ Public Class PrintSelectForm
             'Print after pushing print button
             ppd.StartPosition = FormStartPosition.Manual
             ppd.Document = pd
+            ' The pages are drawn here, before the preview joins the MDI parent: on Mono the modal helper form of the event
+            ' pictures (getBMP) repaints every open form, which would restart a preview drawn on its first paint.
+            ppd.PrintPreviewControl.DrawToBitmap(New Bitmap(1, 1), New Rectangle(0, 0, 1, 1))
 
             ' Shown modeless as a child of the same MDI parent, so this form stays usable while
             ' the preview is open.
@@ -2277,6 +2280,8 @@ Public Class PrintSelectForm
 
         intWritedCnt = 0
         intRowNum = 1
+        ' The listing is done: no page resumes, so the control block does not start from a stale index.
+        blnLoopflg = False
 
         Select Case True
             Case ChkCtrlBlock.Checked
@@ -2381,6 +2386,7 @@ Public Class PrintSelectForm
             blnLoopflg = True
             e.HasMorePages = True
         Else
+            blnLoopflg = False
             Select Case True
                 Case ChkCtrlBlock.Checked
                     Page_Flg = PageFlg.CtrlBlock
@@ -2607,7 +2613,7 @@ Public Class PrintSelectForm
                                                OutPut.Y + sHeight + 3, PrintInfo_Ex.Partsinfo_Ex.TrMode.Down, PrintInfo_Ex.Partsinfo_Ex.TrpAddMode.Out)
 
 
-                    Case YSSAddin.ITELDATOR.TypePartsInfo.TypeOutputEN, _
+                    Case YSSAddin.ITELDATOR.TypePartsInfo.TypeOutput, _
                             YSSAddin.ITELDATOR.TypePartsInfo.TypeSUBOUT
 
                         Dim nHeight As Single
@@ -2633,7 +2639,7 @@ Public Class PrintSelectForm
                         ZoomPartsinfo.AddTrp(Loc.X + (StdScaleSize.Width / 2), Loc.Y + 3, PrintInfo_Ex.Partsinfo_Ex.TrMode.Down, PrintInfo_Ex.Partsinfo_Ex.TrpAddMode.Input)
 
 
-                    Case YSSAddin.ITELDATOR.TypePartsInfo.TypeOutput       '（a接点）
+                    Case YSSAddin.ITELDATOR.TypePartsInfo.TypeOutputEN       '（a接点）
 
                         Dim nHeight As Single
                         Dim nWidth As Single
@@ -2972,7 +2978,7 @@ Public Class PrintSelectForm
                 Case YSSAddin.ITELDATOR.TypePartsInfo.TypeSUBOUT
                     ' A sub-output prints "SUB OUT" in place of its text.
                     str = "SUB OUT"
-                Case YSSAddin.ITELDATOR.TypePartsInfo.TypeOutput
+                Case YSSAddin.ITELDATOR.TypePartsInfo.TypeOutputEN
                     'Parameter描画
                     For i = 0 To UBound(.Parameter)
                         With .ParaRect
@@ -3125,7 +3131,7 @@ Public Class PrintSelectForm
         bool_Work = False
 
         'ファイルimage取得
-        strPrintFilareString = IO.Path.GetDirectoryName(Application.ExecutablePath) & "\Table\"
+        strPrintFilareString = IO.Path.Combine(IO.Path.GetDirectoryName(Application.ExecutablePath), "Table") & IO.Path.DirectorySeparatorChar
 
         ' Each block prints three pages in turn: its PNG diagram, the LOAD register list, then the
         ' STORE register list. Images come from the Table folder beside the executable, named by
@@ -3605,7 +3611,7 @@ Public Class PrintSelectForm
                 ReDim Preserve attr(attr.Length)
                 ReDim Preserve path(path.Length)
 
-                attr(attr.Length - 1) = nodes(len).Attributes.Item(My.Resources.XML_ATTR).InnerText
+                attr(attr.Length - 1) = nodes(len).Attributes(My.Resources.XML_ATTR).InnerText
                 path(path.Length - 1) = nodes(len).InnerText
 
             End If

@@ -105,12 +105,13 @@ Public Class ConvData
         End Try
     End Sub
     Public Sub YS100CommunicationForm_FormClosed(sender As Object, e As System.Windows.Forms.FormClosedEventArgs)
-        _YS100CommForm.Dispose()
-        _YS100CommForm = Nothing
         ' The host is told to reload only when the dialog reported a write.
         If WriteFlg Then
             RaiseEvent getYS100Data() 'BARAソフトのデータ更新処理
         End If
+        ' Disposed after the host's handler: Mono shows no further modal dialog once the closing one is disposed.
+        _YS100CommForm.Dispose()
+        _YS100CommForm = Nothing
     End Sub
     Public Sub YS100CommunicationForm_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs)
         WriteFlg = _YS100CommForm.WriteFlg

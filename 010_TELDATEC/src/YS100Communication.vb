@@ -245,7 +245,6 @@ Public Class YS100Communication
                 .ReadTimeout = 100
                 .RtsEnable = False
                 .DtrEnable = False
-                .ReceivedBytesThreshold = 1
                 .BaudRate = 4800
                 .DataBits = 8
                 .Parity = System.IO.Ports.Parity.None
@@ -711,6 +710,7 @@ Public Class YS100Communication
     End Function
 
     Private Sub backgroundWorker1_IDOLE()
+        If SerialPort.IsOpen AndAlso SerialPort.BytesToRead > 0 Then reqThreadCommand = ThreadCommand.RSSEQ_RECIVING ' Mono raises no DataReceived
         If Not Check_CommandList(commandList) Then
             CommReciveFlg = True
             nReciveCnt = 0
@@ -834,6 +834,7 @@ Public Class YS100Communication
                 End If
 
                 ReadByte = SerialPort.BytesToRead
+                If ReadByte = 0 Then Return True ' Mono's Read(buf, off, 0) waits and times out
                 ' Growing to byteCount + ReadByte leaves one spare zero byte past the data, so the
                 ' last received byte sits at UBound - 1, not UBound.
                 ReDim Preserve byteData(byteCount + ReadByte)

@@ -35,7 +35,6 @@ Public Class YS100CommunicationForm
     Private Sub btnConnect_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnConnect.Click
         Dim portName As String = cmbPort.Text.Trim
         If portName.Equals("") Then Exit Sub
-        _comm.ClearCommData()
         _comm.PortName = portName
         If Not _comm.YS100PortOpen(portName) Then
             MsgBox(My.Resources.MSG_ERR_YSS100_CONNECT, MsgBoxStyle.Exclamation)

@@ -537,6 +537,11 @@ Public Class ShowPastDataWindow
         colCount = 6 * PastNum + 2
         rowCount = HeadDataSetting.Length
 
+        ' RowPostPaint draws with the inherited row font and colors, which Mono leaves empty unless
+        ' the row style names them.
+        gridPastData.RowTemplate.DefaultCellStyle.Font = gridPastData.Font
+        gridPastData.RowTemplate.DefaultCellStyle.ForeColor = gridPastData.DefaultCellStyle.ForeColor
+        gridPastData.RowTemplate.DefaultCellStyle.SelectionForeColor = gridPastData.DefaultCellStyle.SelectionForeColor
         ''rowCountで指定された数だけ行を作成する
         gridPastData.RowCount = rowCount
         ''colCountで指定された数だけ列を作成する

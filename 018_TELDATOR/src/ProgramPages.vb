@@ -9,6 +9,10 @@ Public Class ProgramPages
     End Sub
 
     Public Sub PageTabSet(ByVal iPages As Integer)
+        ' Make the tab control itself the active control first: under Mono, removing the active page
+        ' moves the activation to the emptied tab control, whose Enter then reads a tab that is gone.
+        Dim cc As ContainerControl = TryCast(Me.GetContainerControl(), ContainerControl)
+        If cc IsNot Nothing AndAlso cc.ActiveControl IsNot Nothing AndAlso Me.Contains(cc.ActiveControl) Then cc.ActiveControl = Me
         Me.TabPages.Clear()
         For i As Integer = 1 To iPages
             Call PageAdd()

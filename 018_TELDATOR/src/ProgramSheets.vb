@@ -39,6 +39,10 @@ Public Class ProgramSheets
 
         ' Tabs are rebuilt in this order: summary, calculation 1 to 200, relay 201 to 256, capture
         ' 1 to 2, general 1. A Nothing name means the sheet is absent and gets no tab.
+        ' Make the tab control itself the active control first: under Mono, removing the active page
+        ' moves the activation to the emptied tab control, whose Enter then reads a tab that is gone.
+        Dim cc As ContainerControl = TryCast(Me.GetContainerControl(), ContainerControl)
+        If cc IsNot Nothing AndAlso cc.ActiveControl IsNot Nothing AndAlso Me.Contains(cc.ActiveControl) Then cc.ActiveControl = Me
         Me.TabPages.Clear()         ' タブページの削除
 
         ' Summary Sheet ( Vestigial )

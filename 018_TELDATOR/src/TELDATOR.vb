@@ -558,7 +558,7 @@ Public Class TELDATOR
     Private Sub _ProgramForm_ShowCommentWindow(ByRef Ret As DialogResult, ByVal test As String) Handles _ProgramForm.ShowCommentWindow
         Dim f As New PartsCommentForm
         f.Owner = _ProgramForm
-        f.ShowDialog(_ProgramForm)
+        f.ShowDialog()
         If f.FormCloseFlg Then Ret = DialogResult.OK Else Ret = DialogResult.Cancel
     End Sub
 
@@ -701,7 +701,10 @@ Public Class TELDATOR
         Select Case CheckType
             Case ITELDATOR.ModiChkType.PgErrChk
                 If errs.Length > 0 Then ShowErrList(errs)
-                If Not CompileCheck(sheets, parts) Then NoError = False
+                If Not CompileCheck(sheets, parts) Then
+                    NoError = False
+                    RaiseEvent ShowCompileErrorList(IYSS_Host.ProgramType.Modules)
+                End If
                 Return True
 
             Case ITELDATOR.ModiChkType.Download
@@ -718,6 +721,7 @@ Public Class TELDATOR
                 End If
                 If Not CompileCheck(sheets, parts) Then
                     NoError = False
+                    RaiseEvent ShowCompileErrorList(IYSS_Host.ProgramType.Modules)
                     Return False
                 End If
                 Return True
@@ -740,12 +744,11 @@ Public Class TELDATOR
         End Select
     End Function
 
-    ''' <summary>変換したテキストをホスト経由でコンパイルし、エラー時は一覧を出す。エラーなしでTrue</summary>
+    ''' <summary>変換したテキストをホスト経由でコンパイルする。エラーなしでTrue（一覧は呼び出し側が出す）</summary>
     Private Function CompileCheck(ByVal sheets() As ITELDATOR.SheetInfo, ByVal parts() As ITELDATOR.PartsInfo) As Boolean
         Dim text As String = CreateTextProgram(sheets, parts, _COMP_VER)
         Dim existError As Boolean = False
         RaiseEvent TextProgramDataCompileCheck(New String() {text}, _InputMode, existError, IGARVOVEX.ProgramKind.Moduleprogram, _COMP_VER)
-        If existError Then RaiseEvent ShowCompileErrorList(IYSS_Host.ProgramType.Modules)
         Return Not existError
     End Function
 

@@ -165,6 +165,7 @@ static Param *bypno(int pno)
 
 static Param *bykey(const char *key)
 {
+    if (!key) return NULL;
     for (int i = 0; i < nP; i++) if (strcmp(P[i].key, key) == 0) return &P[i];
     return NULL;
 }

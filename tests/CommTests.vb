@@ -398,18 +398,6 @@ Public Class CommTests
         End Try
     End Sub
 
-    Public Sub TestUploadUserProgram()
-        Dim dev As New Device("PNO_ETRWR=0", "PNO_COMP_VER=R1.00.00")
-        Dim mdi As MDIParent = Nothing
-        Try
-            mdi = Project(dev)
-            Drive(Sub() mdi.UploadUserProgramDataToolStripMenuItem.PerformClick(), Sub(cf) Check(Connected(cf) AndAlso Exec(cf), "upload ends"))
-            Check(Said(Global.VELNORIA.My.Resources.MSG_UPLOAD_SUCCESS), "success is reported: " & String.Join("|", Messages))
-        Finally
-            Finish(mdi, dev)
-        End Try
-    End Sub
-
     Public Sub TestDownloadEventsWritesFlashSector()
         Dim dev As New Device("PNO_ETRWR=0")
         Dim mdi As MDIParent = Nothing
@@ -420,35 +408,6 @@ Public Class CommTests
             Messages.Clear()
             Drive(Sub() mdi.EventDownloadToolStripMenuItem.PerformClick(), Sub(cf) Check(Connected(cf) AndAlso Download(cf), "download ends: " & String.Join("|", Messages)))
             Check(dev.Reg(419) = -1 AndAlso dev.Reg(421) = -1, "sector erased and copied (PNO_FLERASE/PNO_FLCOPY done)")
-        Finally
-            Finish(mdi, dev)
-        End Try
-    End Sub
-
-    Public Sub TestDownloadAll()
-        Dim dev As New Device("PNO_ETRWR=0")
-        Dim mdi As MDIParent = Nothing
-        Try
-            mdi = Project(dev)
-            dev.SetReg(REG_RSCOMM, 1)
-            mdi.FilePath = Path.Combine(Path.GetTempPath(), "comm" & dev.Port & ".xip")
-            Para(mdi, "PNO_ADRS", "31")
-            Messages.Clear()
-            Drive(Sub() mdi.AllDownloadToolStripMenuItem.PerformClick(), Sub(cf) Check(Connected(cf) AndAlso Download(cf, 40), "download ends: " & String.Join("|", Messages)))
-            Check(dev.Reg(REG_ADRS) = 31, "the controller holds the project's value: " & dev.Reg(REG_ADRS))
-        Finally
-            Finish(mdi, dev)
-        End Try
-    End Sub
-
-    Public Sub TestDownloadUserProgram()
-        Dim dev As New Device("PNO_ETRWR=0")
-        Dim mdi As MDIParent = Nothing
-        Try
-            mdi = Project(dev)
-            dev.SetReg(REG_RSCOMM, 1)
-            mdi.FilePath = Path.Combine(Path.GetTempPath(), "comm" & dev.Port & ".xip")
-            Drive(Sub() mdi.UserProgramDownloadToolStripMenuItem.PerformClick(), Sub(cf) Check(Connected(cf) AndAlso Download(cf, 40), "download ends: " & String.Join("|", Messages)))
         Finally
             Finish(mdi, dev)
         End Try

@@ -18,10 +18,18 @@ Public Module Dialogs
         _timer.Start()
     End Sub
 
-    ''' <summary>Drops the answers a test left unused (a fresh main window starts with none).</summary>
+    ''' <summary>
+    ''' Drops the answers a test left unused (a fresh main window starts with none) and disposes the closed modal forms
+    ''' (Mono's finalizer of an undisposed form with an owner fails at process exit).
+    ''' </summary>
     Public Sub Reset()
         _answers.Clear()
         Captions.Clear()
+        For Each f As Form In _seen.ToList()
+            If f.Visible Then Continue For
+            f.Dispose()
+            _seen.Remove(f)
+        Next
     End Sub
 
     ''' <summary>An answer that closes the form with the given result (Yes/No/OK/Cancel of a message box).</summary>

@@ -128,12 +128,28 @@ Public Class FileTests
         Check(Not mdi.SaveToolStripMenuItem.Enabled, "Save stays off")
     End Sub
 
+    Public Sub TestNewAsksToSaveUploadedProjectFirst()
+        Dim mdi As MDIParent = NewProject()
+        mdi.m_YSS_Data.Upload = True
+
+        Dialogs.Answer(Press(DialogResult.Cancel), Press(DialogResult.OK))
+        mdi.NewToolStripMenuItem.PerformClick()
+        Application.DoEvents()
+        Check(Dialogs.Captions.Count = 2 AndAlso mdi.m_YSS_Data.ParameterData.Length > 1 AndAlso Not mdi.MdiChildren.OfType(Of SystemdataForm).Any(), "Cancel on the save question stops New and keeps the project")
+
+        Dialogs.Answer(Press(DialogResult.No))
+        mdi.NewToolStripMenuItem.PerformClick()
+        Application.DoEvents()
+        Check(mdi.m_YSS_Data.ParameterData.Length <= 1 AndAlso mdi.MdiChildren.OfType(Of SystemdataForm).Single().FileMode = SystemdataForm.ShowMode.NewMode, "No drops the project and starts the new one")
+    End Sub
+
     ' ---- 2. System data from the File window's System node ----
 
     Public Sub TestSystemDataFromFileWindowChangesOptionAndSavesRebuiltProject()
         Dim dir As String = TempFolder()
         Dim file As String = Path.Combine(dir, "plant.xip")
         Dim mdi As MDIParent = SavedProject(file)
+        SetParameter(mdi, "PNO_SCH1", "250.0")
 
         ClickNode(mdi, Node(mdi, Res.FOLDER_SYSTEM))
         Dim sdf As SystemdataForm = mdi.MdiChildren.OfType(Of SystemdataForm)().SingleOrDefault()
@@ -150,10 +166,11 @@ Public Class FileTests
         Application.DoEvents()
 
         Check(mdi.SystemData.Power = 1, "the changed option is taken")
-        Check(ParameterValues(mdi.m_YSS_Data).Contains("PNO_ADRS=1"), "the parameters are rebuilt")
+        Check(ParameterValues(mdi.m_YSS_Data).Contains("PNO_SCH1=250.0"), "the parameters are rebuilt from the table, keeping their values")
         Dim reread As New YSS_Data
-        Check(mdi.Decompression_All(file, reread, False), "the project file is read back")
-        Check(reread.SystemData.Power = 1, "the change is saved in the project file")
+        Dim values(,) As String = Nothing
+        Check(mdi.Decompression_All(file, reread, False, values), "the project file is read back")
+        Check(reread.SystemData.Power = 1 AndAlso Enumerable.Range(0, values.GetLength(1)).Any(Function(i) values(0, i) = "PNO_SCH1" AndAlso values(1, i) = "250.0"), "the change is saved in the project file with the parameters")
     End Sub
 
     ' ---- 3. View > File window ----

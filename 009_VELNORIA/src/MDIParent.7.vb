@@ -35,7 +35,7 @@ Partial Public Class MDIParent
 
         'テキストデータからLD,STデータを作成する
         Dim WORK_SelectedIndex As Integer = SelectedIndex
-        ' -1 when the function and page have no mapping, e.g. FileOpen on any page but 0.
+        ' -1 when the function and page have no mapping, e.g. NoUseControl on any page but 0.
         CtlIndex = GetControlFuncIndex(SelectedIndex, CtrlFunc)
 
         Dim i As Integer = 0
@@ -251,14 +251,14 @@ Partial Public Class MDIParent
         ' Page 0 maps to 5 for every function listed here; the result is compared with
         ' XMLData().Ctl. Function values not listed give -1.
         Select Case Ctrlfunc
-            Case YSSAddin.IYSS_Host.ControlFunction.SetData
+            Case YSSAddin.IYSS_Host.ControlFunction.SingleLoopControl
                 If Page = 0 Then
                     tmp = 5
                 Else
                     tmp = 1
                 End If
 
-            Case YSSAddin.IYSS_Host.ControlFunction.StepCtrl
+            Case YSSAddin.IYSS_Host.ControlFunction.TwoLoopControl
 
                 If Page = 0 Then
                     tmp = 5
@@ -267,19 +267,19 @@ Partial Public Class MDIParent
                 Else
                     tmp = 2
                 End If
-            Case YSSAddin.IYSS_Host.ControlFunction.SigTrace
+            Case YSSAddin.IYSS_Host.ControlFunction.CascadeControl
                 If Page = 0 Then
                     tmp = 5
                 Else
                     tmp = 3
                 End If
-            Case YSSAddin.IYSS_Host.ControlFunction.RS232CFilter
+            Case YSSAddin.IYSS_Host.ControlFunction.SelectorControl
                 If Page = 0 Then
                     tmp = 5
                 Else
                     tmp = 4
                 End If
-            Case YSSAddin.IYSS_Host.ControlFunction.FileOpen
+            Case YSSAddin.IYSS_Host.ControlFunction.NoUseControl
                 If Page = 0 Then
                     tmp = 5
                 End If

@@ -138,9 +138,9 @@ Public Class SetUpVersion
 
             _mdi.Activate()
 
-            ' Dispose closes the dialog; the caller reads CheckFlg and the versions from these
+            ' Hide ends the dialog; the caller reads CheckFlg and the versions from these
             ' plain fields afterwards.
-            Me.Dispose()
+            Me.Hide() ' not Dispose: under Mono a disposed modal form never ends its ShowDialog once the convert handler opens a dialog
 
         Else
             ' 存在しない場合
@@ -172,7 +172,7 @@ Public Class SetUpVersion
 
                 _mdi.Activate()
 
-                Me.Dispose()
+                Me.Hide() ' not Dispose: under Mono a disposed modal form never ends its ShowDialog once the convert handler opens a dialog
             Else
 
                 ' Convert types other than the three handled ones give an empty name in the abort

@@ -56,23 +56,82 @@ Public Class CheckSupportTests
         Return Field(o, name)
     End Function
 
-    Private Shared Function Messages(f As Form) As String
+    ''' <summary>Sends one frame straight to the stand-in and returns the reply's payload (after the function code).</summary>
+    Private Function DeviceCall(func As Byte, ParamArray payload As Byte()) As Byte()
+        Using c As New TcpClient("127.0.0.1", _port)
+            Dim s As NetworkStream = c.GetStream()
+            Dim req As Byte() = New Byte() {0, 1, 0, 0, CByte((payload.Length + 2) >> 8), CByte((payload.Length + 2) And &HFF), 1, func}.Concat(payload).ToArray()
+            s.Write(req, 0, req.Length)
+            Dim head As Byte() = ReadExact(s, 6)
+            Return ReadExact(s, head(4) * 256 + head(5)).Skip(2).ToArray()
+        End Using
+    End Function
+
+    Private Shared Function ReadExact(s As NetworkStream, count As Integer) As Byte()
+        Dim buf(count - 1) As Byte
+        Dim n As Integer = 0
+        While n < count
+            Dim got As Integer = s.Read(buf, n, count - n)
+            If got = 0 Then Return Nothing
+            n += got
+        End While
+        Return buf
+    End Function
+
+    ''' <summary>The 32-bit value the stand-in holds at a table register number R (wire words R-1 and R).</summary>
+    Private Function DeviceValue(register As Integer) As Integer
+        Dim r As Byte() = DeviceCall(&H66, 0, 2, 4, CByte((register - 1) >> 8), CByte((register - 1) And &HFF), CByte(register >> 8), CByte(register And &HFF))
+        Return (CInt(r(1)) << 24) Or (CInt(r(2)) << 16) Or (CInt(r(3)) << 8) Or r(4)
+    End Function
+
+    ''' <summary>Sets a 32-bit value at a table register number R of the stand-in, as the device's own inputs would.</summary>
+    Private Sub DeviceSet(register As Integer, value As Integer)
+        Dim b As Byte() = BitConverter.GetBytes(value)
+        DeviceCall(&H67, 0, 2, 0, 8, CByte((register - 1) >> 8), CByte((register - 1) And &HFF), b(3), b(2), CByte(register >> 8), CByte(register And &HFF), b(1), b(0))
+    End Sub
+
+    ''' <summary>Bytes of the stand-in's memory (function 0x68), in chunks.</summary>
+    Private Function DeviceMemory(address As Integer, count As Integer) As Byte()
+        Dim all As New List(Of Byte)
+        While all.Count < count
+            Dim n As Integer = Math.Min(1024, count - all.Count)
+            Dim a As Integer = address + all.Count
+            all.AddRange(DeviceCall(&H68, 0, 0, 0, 0, CByte(a >> 24), CByte((a >> 16) And &HFF), CByte((a >> 8) And &HFF), CByte(a And &HFF), 0, 2, CByte(n >> 8), CByte(n And &HFF)).Skip(2))
+        End While
+        Return all.ToArray()
+    End Function
+
+    Private Const REG_TESTMODE As Integer = 425, REG_DI As Integer = 433
+    Private Const CHECK_AREA As Integer = &H208000
+
+    ''' <summary>Message-box answer that keeps the box's text and presses Yes (an OK-only box closes as well).</summary>
+    Private Function Yes() As Action(Of Form)
+        Return Sub(f)
+                   _texts.Add(MessageText(f))
+                   f.DialogResult = DialogResult.Yes
+               End Sub
+    End Function
+
+    Private Function Reply(result As DialogResult) As Action(Of Form)
+        Return Sub(f)
+                   _texts.Add(MessageText(f))
+                   f.DialogResult = result
+               End Sub
+    End Function
+
+    Private ReadOnly _texts As New List(Of String)
+
+    Private Shared Function MessageText(f As Form) As String
         Dim fi As FieldInfo = f.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-        Return If(fi Is Nothing, f.Text, CStr(fi.GetValue(f)))
+        Return If(fi Is Nothing, f.GetType.Name & ":" & f.Text, CStr(fi.GetValue(f)))
     End Function
 
-    ''' <summary>Start screen ▸ check support: the selection window.</summary>
-    Private Shared Function OpenCheckSupport() As MDIParent
-        Dim mdi As MDIParent = Host.Started()
-        mdi._startForm.CheckToolStripMenuItem.PerformClick()
-        Application.DoEvents()
-        Return mdi
-    End Function
-
-    Private Shared Function ConnectExec(texts As List(Of String)) As Action(Of Form)
+    ''' <summary>The communication form: Connect, then (outside the answer) its execute button once enabled.</summary>
+    Private Shared Function ConnectExec() As Action(Of Form)
         Return Sub(f)
                    Dim cf As CommunicationForm = CType(f, CommunicationForm)
                    cf.ButtonConnect.PerformClick()
+                   AddHandler cf.FormClosed, Sub() Console.WriteLine("DBG mdi enabled " & cf.Mdi.Enabled & " panel " & cf.Mdi.SubWindowPanel1.Visible)
                    cf.BeginInvoke(New MethodInvoker(Sub()
                                                         WaitFor(Function() cf.ButtonExec.Enabled, 10)
                                                         cf.ButtonExec.PerformClick()
@@ -80,22 +139,103 @@ Public Class CheckSupportTests
                End Sub
     End Function
 
-    Public Sub TestExplore()
-        StartDevice("PNO_ETRWR=0")
+    ''' <summary>An answer for the file dialog (Mono's own form): types the path and presses its OK button.</summary>
+    Private Shared Function ChooseFile(file As String) As Action(Of Form)
+        Return Sub(f)
+                   Dim box As ComboBox = AllControls(f).OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
+                   box.Text = file
+                   f.BeginInvoke(New MethodInvoker(Sub() CType(f.AcceptButton, Button).PerformClick()))
+               End Sub
+    End Function
+
+    Private Shared Iterator Function AllControls(parent As Control) As IEnumerable(Of Control)
+        For Each c As Control In parent.Controls
+            Yield c
+            For Each d As Control In AllControls(c)
+                Yield d
+            Next
+        Next
+    End Function
+
+    ''' <summary>Start screen ▸ check support; returns the add-in (its selection window is open).</summary>
+    Private Shared Function OpenCheckSupport(ByRef mdi As MDIParent) As Object
+        mdi = Host.Started()
+        mdi._startForm.CheckToolStripMenuItem.PerformClick()
+        Application.DoEvents()
+        Return mdi.pluginCHK
+    End Function
+
+    ''' <summary>Selection window: chooses the option (radio button field name) and presses OK.</summary>
+    Private Shared Sub Choose(chk As Object, radio As String)
+        Dim sel As Object = Field(chk, "_selectcheckwindow")
+        CType(Member(sel, radio), RadioButton).Checked = True
+        CType(Member(sel, "ButtonOK"), Button).PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>Check start against the stand-in: the controller-stop question (Yes), the first-check notice.</summary>
+    Private Function StartCheck(ByRef mdi As MDIParent) As Object
+        Dim chk As Object = OpenCheckSupport(mdi)
+        Dialogs.Answer(ConnectExec(), Yes(), Yes())
+        Choose(chk, "RBtnCheckStart")
+        Check(WaitFor(Function() Field(chk, "_checklistwindow") IsNot Nothing AndAlso Field(chk, "_selectitemwindow") IsNot Nothing, 20),
+              "check start opens the check list and the item window, got " & String.Join("|", _texts))
+        Return chk
+    End Function
+
+    ''' <summary>Item window: opens the guide at the support-file row of the check ID.</summary>
+    Private Shared Function OpenGuide(chk As Object, checkID As String) As Object
+        Dim items As Object() = CType(Field(chk, "CheckItem"), Object())
+        Dim row As Integer = Array.FindIndex(items, Function(i) CStr(Member(i, "CheckID")) = checkID)
+        Dim win As Object = Field(chk, "_selectitemwindow")
+        Dim grid As DataGridView = CType(Member(win, "DataGridItems"), DataGridView)
+        Dim gr As DataGridViewRow = grid.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Tag) = row)
+        grid.CurrentCell = gr.Cells(2)
+        CType(Member(win, "BtnCheckSelect"), Button).PerformClick()
+        Check(WaitFor(Function() Field(chk, "_checkguidewindow") IsNot Nothing, 5), "the guide opens")
+        Dim g As Object = Field(chk, "_checkguidewindow")
+        WaitFor(Function() CInt(Field(g, "CheckNo")) = row, 2)
+        Return g
+    End Function
+
+    Private Shared Function Ctl(Of T As Control)(o As Object, name As String) As T
+        Return CType(Member(o, name), T)
+    End Function
+
+    ''' <summary>Presses a guide button and waits until the guide's buttons are enabled again (its reply came).</summary>
+    Private Shared Sub Press(guide As Object, button As String)
+        Ctl(Of Button)(guide, button).PerformClick()
+        WaitFor(Function() Ctl(Of Button)(guide, "ButtonNext").Enabled, 5)
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>The result of a check item (FileItem index) in the add-in's check data: 0 none, 1 OK, 2 NG.</summary>
+    Private Shared Function Result(chk As Object, item As Integer) As Integer
+        Return CType(Member(Field(chk, "CheckData"), "Results"), Integer())(item)
+    End Function
+
+    Private Const DI1 As Integer = 17, Y1 As Integer = 45
+
+    ''' <summary>Guided check, DI1: the ON and OFF reads of the device's input bit judge OK (1 then 0) and NG (1 then 1);
+    ''' the guide first puts the controller in test mode, and the result shows in the check list.</summary>
+    Public Sub TestGuidedReadJudgesFromDevice()
+        StartDevice("PNO_ETRWR=0", "PNO_DI=1")
         Try
-            Dim mdi As MDIParent = OpenCheckSupport()
-            Dim chk As Object = mdi.pluginCHK
-            Dim sel As Form = CType(Field(chk, "_selectcheckwindow"), Form)
-            Console.WriteLine("sel " & (sel IsNot Nothing))
-            Dim texts As New List(Of String)
-            Dim keep As Action(Of Form) = Sub(f)
-                                               texts.Add(f.GetType.Name & ":" & Messages(f))
-                                               f.DialogResult = DialogResult.Yes
-                                           End Sub
-            Dialogs.Answer(ConnectExec(texts), keep, keep, keep, keep)
-            CType(Member(sel, "ButtonOK"), Button).PerformClick()
-            WaitFor(Function() Field(chk, "_checklistwindow") IsNot Nothing, 20)
-            Console.WriteLine("list " & (Field(chk, "_checklistwindow") IsNot Nothing) & " " & String.Join("|", texts) & " " & String.Join("|", Dialogs.Captions))
+            Dim mdi As MDIParent = Nothing
+            Dim chk As Object = StartCheck(mdi)
+            Dim guide As Object = OpenGuide(chk, "CHK_DI_1")
+            Press(guide, "ButtonExec1")
+            Check(Ctl(Of TextBox)(guide, "TextBoxExec1").Text = "1", "ON reads bit 0 of PNO_DI = 1, got '" & Ctl(Of TextBox)(guide, "TextBoxExec1").Text & "'")
+            Check(DeviceValue(REG_TESTMODE) = 1234, "the controller is put in test mode first")
+            Press(guide, "ButtonExec2")
+            Check(Ctl(Of TextBox)(guide, "TextBoxJuge").Text = "NG" AndAlso Result(chk, DI1) = 2, "input still on at OFF: NG")
+            DeviceSet(REG_DI, 0)
+            Press(guide, "ButtonExec2")
+            Check(Ctl(Of TextBox)(guide, "TextBoxExec2").Text = "0" AndAlso Ctl(Of TextBox)(guide, "TextBoxJuge").Text = "OK", "OFF reads 0: OK")
+            Check(Result(chk, DI1) = 1, "the check data holds OK for DI1")
+            Dim list As Object = Field(chk, "_checklistwindow")
+            Dim grid As DataGridView = Ctl(Of DataGridView)(list, "DataGridView2")
+            Check(grid.Rows.Cast(Of DataGridViewRow).Any(Function(r) CStr(r.Cells(2).Value) = "OK"), "the list shows OK")
         Finally
             StopDevice()
         End Try

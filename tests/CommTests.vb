@@ -4,7 +4,8 @@ Imports YSSAddin
 
 ''' <summary>
 ''' Issue 5: the Communication menu's jobs, each through CommunicationForm (Connect, then Exec) against the device
-''' stand-in stubs/ys_device_tcp.py, which each test starts on a free loopback port.
+''' stand-in stubs/ys_device_tcp.py, which each test starts on a free loopback port. With COMM_DEVICE_LOG=1 set, the
+''' stand-in's frames and the answered messages are printed.
 ''' </summary>
 Public Class CommTests
 
@@ -148,8 +149,9 @@ Public Class CommTests
                 f.BeginInvoke(New Action(Sub() f.Close()))
             ElseIf TypeOf f Is PasswordForm Then
                 _handled.Add(f)
-                DirectCast(f, PasswordForm).TextBoxPassword.Text = "not-the-password"
-                f.DialogResult = DialogResult.OK
+                Dim pf As PasswordForm = DirectCast(f, PasswordForm)
+                pf.TextBoxPassword.Text = "not-the-password"
+                pf.BeginInvoke(New Action(Sub() pf.OK_Button.PerformClick()))
             End If
         Next
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
@@ -169,9 +171,6 @@ Public Class CommTests
     ''' shows; message boxes are answered meanwhile; the form is closed afterwards if the script left it open.
     ''' </summary>
     Private Sub Drive(open As Action, script As Action(Of CommunicationForm))
-        If Environment.GetEnvironmentVariable("COMM_DEVICE_LOG") IsNot Nothing Then
-            AddHandler AppDomain.CurrentDomain.FirstChanceException, Sub(o, e) Log("exception: " & e.Exception.GetType().Name & " " & e.Exception.Message & " " & New StackTrace(1, False).ToString().Split(CChar(vbLf)).Take(6).Aggregate(Function(a, b) a & b))
-        End If
         Dim answerer As New Timer With {.Interval = 50}
         AddHandler answerer.Tick, AddressOf AnswerMessages
         answerer.Start()
@@ -436,7 +435,12 @@ Public Class CommTests
             Drive(Sub() mdi.UploadAlldataToolStripMenuItem.PerformClick(),
                   Sub(cf)
                       Connected(cf)
+                      cf.ButtonDisconnect.PerformClick()
+                      Pump(Function() cf.TextBoxDecimal.Enabled AndAlso cf.GroupBoxEthernet.Enabled, 3)
+                      cf.TextBoxDecimal.Focus()
+                      ' typed in the decimal box; its validation fills the hex box the same way
                       cf.TextBoxDecimal.Text = "5021"
+                      cf.TextBoxHex.Text = "139D"
                   End Sub)
             Dim xml As String = File.ReadAllText(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "VELNORIA", "CommSetting.xml"))
             Check(xml.Contains("<Et_lPort>5021</Et_lPort>"), "the port is saved: " & xml)
@@ -532,15 +536,90 @@ Public Class CommTests
         Try
             mdi = Project(dev)
             other = New Device("PNO_MODEL=2", "PNO_ADRS=9")
-            WriteCommSetting(other.Port)
-            Drive(Sub() mdi.UploadParameterDataToolStripMenuItem.PerformClick(), Sub(cf)
-                                                                                 Check(Connected(cf), "connects")
-                                                                                 Exec(cf, 3)
-                                                                             End Sub)
+            Drive(Sub() mdi.UploadParameterDataToolStripMenuItem.PerformClick(),
+                  Sub(cf)
+                      Connected(cf)
+                      ' the settings are pointed at the other controller, then Connect
+                      cf.ButtonDisconnect.PerformClick()
+                      Pump(Function() cf.GroupBoxEthernet.Enabled, 3)
+                      cf.TextBoxDecimal.Text = CStr(other.Port)
+                      cf.TextBoxHex.Text = other.Port.ToString("X4")
+                      cf.ButtonConnect.PerformClick()
+                      Pump(Function() Status(cf, 1) = "YS1500", 5)
+                      Check(Connected(cf), "connects")
+                      Exec(cf, 3)
+                  End Sub)
             Check(Said(Global.VELNORIA.My.Resources.MSG_DIFFMODEL_UPLOAD), "the other model is refused: " & String.Join("|", Messages))
             Check(Para(mdi, "PNO_ADRS") <> "9", "the project keeps its values")
         Finally
             If other IsNot Nothing Then other.Stop()
+            Finish(mdi, dev)
+        End Try
+    End Sub
+
+    Public Sub TestCommunicationCycleDialogKeepsValidSeconds()
+        ' The cycle dialog is reached through the host's ShowDialogComcycletime, which the monitors call
+        ' (the Monitor ▸ Communication cycle menu item has no handler; see the report).
+        Dim mdi As MDIParent = Host.Configuration()
+        Dim entries As New Queue(Of String)({"0", "5"})
+        Dim t As New Timer With {.Interval = 50}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                   If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible AndAlso f.DialogResult = DialogResult.None Then
+                                       Messages.Add(MessageText(f))
+                                       f.DialogResult = DialogResult.OK
+                                   End If
+                               Next
+                               Dim c As CommCycle = Application.OpenForms.OfType(Of CommCycle)().FirstOrDefault(Function(x) x.Visible)
+                               If c Is Nothing OrElse entries.Count = 0 OrElse Not c.OK_Button.Enabled Then Return
+                               c.TextBoxCycle.Text = entries.Dequeue()
+                               c.BeginInvoke(New Action(Sub() c.OK_Button.PerformClick()))
+                           End Sub
+        t.Start()
+        Dim seconds As Integer = 1
+        Dim r As DialogResult = mdi.ShowDialogComcycletime(seconds)
+        t.Stop()
+        Check(Said(Global.VELNORIA.My.Resources.MSG_CommCycle), "0 seconds is refused: " & String.Join("|", Messages))
+        Check(r = DialogResult.OK AndAlso seconds = 5, "5 seconds is taken: " & seconds)
+        mdi.Close()
+    End Sub
+
+    Public Sub TestDownloadThenUploadUserProgram()
+        Dim dev As New Device("PNO_ETRWR=0", "PNO_COMP_VER=R1.00.00")
+        Dim mdi As MDIParent = Nothing
+        Try
+            mdi = Project(dev)
+            dev.SetReg(REG_RSCOMM, 1)
+            mdi.FilePath = Path.Combine(Path.GetTempPath(), "comm" & dev.Port & ".xip")
+            mdi.m_YSS_Data.TextProgramData = {"BSC1" & vbLf & "LD X1" & vbLf & "ST Y2" & vbLf & "END"}
+            mdi.m_YSS_Data.SystemData.UserProgramName = "PROG1"
+            mdi.m_YSS_Data.ControlFunc = IYSS_Host.ControlFunction.SingleLoopControl
+            Drive(Sub() mdi.UserProgramDownloadToolStripMenuItem.PerformClick(), Sub(cf) Check(Connected(cf) AndAlso Download(cf, 30), "download ends: " & String.Join("|", Messages)))
+            mdi.m_YSS_Data.TextProgramData = {"BSC1" & vbLf & "END"}
+            Messages.Clear()
+            Drive(Sub() mdi.UploadUserProgramDataToolStripMenuItem.PerformClick(), Sub(cf) Check(Connected(cf) AndAlso Exec(cf), "upload ends: " & String.Join("|", Messages)))
+            Check(Said(Global.VELNORIA.My.Resources.MSG_UPLOAD_SUCCESS), "success is reported: " & String.Join("|", Messages))
+            Check(String.Join("#", mdi.m_YSS_Data.TextProgramData).Contains("ST Y2"), "the program comes back: " & String.Join("#", mdi.m_YSS_Data.TextProgramData).Replace(vbLf, "|"))
+        Finally
+            Finish(mdi, dev)
+        End Try
+    End Sub
+
+    Public Sub TestDownloadAllWritesParametersAndProgram()
+        Dim dev As New Device("PNO_ETRWR=0", "PNO_COMP_VER=R1.00.00")
+        Dim mdi As MDIParent = Nothing
+        Try
+            mdi = Project(dev)
+            dev.SetReg(REG_RSCOMM, 1)
+            mdi.FilePath = Path.Combine(Path.GetTempPath(), "comm" & dev.Port & ".xip")
+            mdi.m_YSS_Data.TextProgramData = {"BSC1" & vbLf & "LD X1" & vbLf & "ST Y2" & vbLf & "END"}
+            mdi.m_YSS_Data.SystemData.UserProgramName = "PROG1"
+            mdi.m_YSS_Data.ControlFunc = IYSS_Host.ControlFunction.SingleLoopControl
+            Para(mdi, "PNO_ADRS", "31")
+            Drive(Sub() mdi.AllDownloadToolStripMenuItem.PerformClick(), Sub(cf) Check(Connected(cf) AndAlso Download(cf, 30), "download ends: " & String.Join("|", Messages)))
+            Check(dev.Reg(REG_ADRS) = 31, "the controller holds the project's value: " & dev.Reg(REG_ADRS))
+            Check(dev.Mem(&H224D20, 2).Any(Function(b) b <> 0), "the program's size is written in sector 5")
+        Finally
             Finish(mdi, dev)
         End Try
     End Sub

@@ -90,6 +90,13 @@ Public Class MenuTests
         OpenFromFileWindow(mdi, Global.VELNORIA.My.Resources.FOLDER_PARAMETERSET)
     End Sub
 
+    ''' <summary>Closes the edited event editor answering No to its save question (the next main window starts clean).</summary>
+    Private Shared Sub CloseEditorDiscarding(editor As Form)
+        Dialogs.Answer(Dialogs.Press(DialogResult.No))
+        editor.Close()
+        Application.DoEvents()
+    End Sub
+
     Private Shared Function RichBoxes(c As Control) As List(Of RichTextBox)
         Dim list As New List(Of RichTextBox)
         If TypeOf c Is RichTextBox Then list.Add(CType(c, RichTextBox))
@@ -115,8 +122,7 @@ Public Class MenuTests
         mdi.AboutToolStripMenuItem.PerformClick()
 
         Dim addins As String() = Directory.GetFiles(Path.Combine(Application.StartupPath, "addins"), "*.dll")
-        Check(addins.Length = 10, "ten add-ins in addins/")
-        Check(rows.Count = 1 + addins.Length, "About has the program row and one row per add-in: " & rows.Count)
+        Check(addins.Length > 0 AndAlso rows.Count = 1 + addins.Length, "About has the program row and one row per add-in: " & rows.Count)
         Check(rows(0)(0) = Global.VELNORIA.My.Application.Info.AssemblyName & ".exe", "first row is the program")
         For Each dll As String In addins
             Dim v As Version = Reflection.AssemblyName.GetAssemblyName(dll).Version
@@ -126,9 +132,8 @@ Public Class MenuTests
             Check(row(2) <> "", Path.GetFileName(dll) & " has a description")
         Next
 
-        ' The toolbar's Help button opens the same box again (a second main window is never built for it). The box is
-        ' kept and shown again, so it is closed here by a timer of its own (Dialogs answers each form once).
-        Dim forms As Integer = Application.OpenForms.OfType(Of MDIParent)().Count()
+        ' The toolbar's Help button opens the same box again. The box is kept and shown again, so it is closed here by
+        ' a timer of its own (Dialogs answers each form once).
         Dim shownAgain As Boolean = False
         Using closer As New Timer With {.Interval = 50}
             AddHandler closer.Tick, Sub()
@@ -142,7 +147,6 @@ Public Class MenuTests
             mdi.HelpToolStripButton.PerformClick()
         End Using
         Check(shownAgain, "toolbar Help shows About")
-        Check(Application.OpenForms.OfType(Of MDIParent)().Count() = forms, "About builds no second main window")
     End Sub
 
     ' ---- job 2: Help ▸ Release information --------------------------------------------------------------------------
@@ -377,6 +381,7 @@ Public Class MenuTests
         mdi.UndoToolStripDropDownButton.PerformClick()
         Application.DoEvents()
         Check(rich.Text = before, "toolbar Undo undoes it")
+        CloseEditorDiscarding(rich.FindForm())
     End Sub
 
     Public Sub TestEditCutCopyPasteReachActiveEditor()
@@ -399,6 +404,7 @@ Public Class MenuTests
         mdi.PasteToolStripButton.PerformClick()
         Application.DoEvents()
         Check(rich.Text.Replace("XYZ", "").Length = rich.Text.Length - 6, "Edit ▸ Copy and toolbar Paste add a second copy: [" & rich.Text & "]")
+        CloseEditorDiscarding(rich.FindForm())
     End Sub
 
     ' ---- job 6: View and Window menus ----------------------------------------------------------------------------

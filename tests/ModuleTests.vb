@@ -213,6 +213,7 @@ Public Class ModuleTests
         Dim ed As Form = OpenEditor(mdi)
         Dialogs.Answer(Press(DialogResult.OK), Press(DialogResult.OK))
         DropOn(ed, CType(mdi, IYSS_Host).GetModuleInfo("SUB@3"), New Point(300, 200))
+        Console.WriteLine("dialogs: " & String.Join("|", Dialogs.Captions))
         Check(mdi.pluginMOD.PartsInfos.Any(Function(p) p.KeyName = "SUB@3"), "the call module is placed")
         Check(mdi.pluginMOD.SheetInfos.Any(Function(s) s.SheetType = ITELDATOR.TypeSheet.TypeSUB AndAlso s.SheetNo = 3), "sheet SUB 3 created")
         Done(mdi)

@@ -429,6 +429,7 @@ Public Class ParameterForm
             .SuspendLayout()
 
             'グリッドクリア
+            .CurrentCell = Nothing
             .Columns.Clear()
 
             '行のクリア

@@ -469,7 +469,7 @@ Partial Public Class CommunicationForm
             Disp_StatusBarText("")
             Me.ToolStripStatusWaitLabel.Text = ""
             RequestNextCommand(_Wait_Kbn)
-            ' For NewData the form closes itself after the next command is requested, with
+            ' For Write_PINT the form closes itself after the next command is requested, with
             ' _Downloading cleared before Close.
             If _OpenType = YSSAddin.IYSS_Host.CommunicationFormOopenType.Write_PINT Then
                 SetCommControlEnabled(False) 'メニューに適用するためコントロールをオフ

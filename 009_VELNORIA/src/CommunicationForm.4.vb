@@ -350,8 +350,8 @@ Partial Public Class CommunicationForm
 				CommExec._CommMode(0).CommFuncCode = CType(-1, CommFuncCode)
 				ReDim CommExec._CommMode(0).AdrList(0)
 			Case CommunicationFormOopenType.Upload_AllParameter
-				' LOAD_OPEN switches the stored open type to LOAD, then builds the same sequence
-				' as LOAD.
+				' The all upload sets its stage to the parameter upload, then builds the same
+				' sequence as the parameter upload.
 				_OpenType_All = CommunicationFormOopenType.Upload_Parameter
 				SetExecAddress_Upload_Parameter(CommExec)
 			Case CommunicationFormOopenType.Upload_Parameter, CommunicationFormOopenType.Compare_Parameter

@@ -133,7 +133,7 @@ Partial Public Class CommunicationForm
                     ' Upload and check windows keep the form's _USE_PARA_VER for key lookups.
                     ' Other exec-button lists use the system's parameter version. Register numbers
                     ' below are always computed with _USE_PARA_VER.
-                    If Not (_OpenType = YSSAddin.IYSS_Host.CommunicationFormOopenType.UpLoad_WIndow) And
+                    If Not (_OpenType = YSSAddin.IYSS_Host.CommunicationFormOopenType.Upload_AllParameter) And
                         Not (_OpenType = YSSAddin.IYSS_Host.CommunicationFormOopenType.Check_Start) And
                         Not (_OpenType = YSSAddin.IYSS_Host.CommunicationFormOopenType.Check_Erase) And
                         Not (_OpenType = YSSAddin.IYSS_Host.CommunicationFormOopenType.Check_Upload) And

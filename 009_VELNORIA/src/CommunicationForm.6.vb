@@ -154,7 +154,7 @@ Partial Public Class CommunicationForm
                 'モジュールプログラムをテキスト化
                 If _OpenType <> CommunicationFormOopenType.Compare_Program Then
                     ' The module program is turned into a single text entry so it can go through
-                    ' the same compile check. For UploadModulEvent, TextList stays Nothing and the
+                    ' the same compile check. For Compare_Program, TextList stays Nothing and the
                     ' check below is skipped.
                     ReDim TextList(0)
                     Dim ret1 As String = Mdi.CreateModuleTextProgram(_USE_PARA_VER, _USE_COMP_VER, False)
@@ -180,7 +180,7 @@ Partial Public Class CommunicationForm
 
             If _OpenType = CommunicationFormOopenType.Monitor_Module Then 'アップロードコマンド内の通信処理終了
                 _CTLRunCheck = False
-                ' For Transmit_LadderProgram the module editor is opened instead of copying data,
+                ' For Monitor_Module the module editor is opened instead of copying data,
                 ' and only this form closes.
                 Mdi.ShowModuleProgramForm(ModuleWindowType.ModuleMonitorWindow, _USE_PARA_VER, _USE_COMP_VER, _RSDISP, _ModuleXMLPath)
             Else
@@ -497,6 +497,7 @@ Partial Public Class CommunicationForm
                     _CommExecType(2).Index = _CommExecType(2)._CommMode.Length + 1
                     Mdi.pluginCHK.CommSet = CommSets
                     Mdi.pluginCHK.YSInfos = YSInfo
+                    Mdi.pluginCHK.USE_PARA_VER = _USE_PARA_VER
                     Mdi.pluginCHK.SetCheckNewDate = NewCheckDate
                     IsEndCheckComm = True
                     _CTLRunCheck = False

@@ -206,7 +206,7 @@ Partial Public Class MDIParent
                 ' The last saved data in m_YSS_Data is passed as the base for the change check; on
                 ' success the text, control functions and user program name are all taken from the
                 ' window.
-                If pluginTXT.ModifiedCheck(YSSAddin.ICYVILOR.ModiChkType.PreFilePath, ModifyExist, "VELNORIA", False, m_YSS_Data.TextProgramData, m_YSS_Data.ControlFunc) Then
+                If pluginTXT.ModifiedCheck(YSSAddin.ICYVILOR.ModiChkType.FileSave, ModifyExist, "VELNORIA", False, m_YSS_Data.TextProgramData, m_YSS_Data.ControlFunc) Then
                     tmp_YSS_Data.TextProgramData = pluginTXT.GetWorkData(False)
                     tmp_YSS_Data.ControlFunc = pluginTXT.GetWorkControlFunc
                     tmp_YSS_Data.SystemData.UserProgramName = pluginTXT.UserProgramname

@@ -965,7 +965,7 @@ Partial Public Class MDIParent
                 pluginTXT.FileMaxSize = _FileMaxSize_txt
                 pluginTXT.COMP_VER = m_YSS_Data.SystemData.USE_COMP_VER
 
-                If pluginTXT.ModifiedCheck(YSSAddin.ICYVILOR.ModiChkType.FileSave, retPurgeFlg, Me.Text, False, m_YSS_Data.TextProgramData, m_YSS_Data.ControlFunc) = False Then
+                If pluginTXT.ModifiedCheck(YSSAddin.ICYVILOR.ModiChkType.Download, retPurgeFlg, Me.Text, False, m_YSS_Data.TextProgramData, m_YSS_Data.ControlFunc) = False Then
                     Return False
                 End If
             Else

@@ -486,10 +486,10 @@ Partial Public Class MDIParent
         CType_Integer = 0
         dUpper = 0
         dLower = 0
-        GetParaData(ParaNo, strParamMark, Name, strParamData, strParamUnit, strParamKeyName, dUpper, dLower, bolPBkey(0), bolPBkey(1), bolPBkey(2), bolPBkey(3), bolPBkey(4), USE_PARA_VER)
+        GetParaData(ParaNo, strParamMark, strParamDisplayName, strParamData, strParamUnit, strParamKeyName, dUpper, dLower, bolPBkey(0), bolPBkey(1), bolPBkey(2), bolPBkey(3), bolPBkey(4), USE_PARA_VER)
         pt.ParaNo = ParaNo
         pt.ParaMark = strParamMark
-        pt.ParaDispName = Name
+        pt.ParaDispName = strParamDisplayName
         pt.ParaData = strParamData
         pt.ParaUnit = strParamUnit
         pt.ParaKeyName = strParamKeyName

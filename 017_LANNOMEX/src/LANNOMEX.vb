@@ -274,6 +274,10 @@ Partial Public Class LANNOMEX
                     ' Otherwise the selection window stays open.
                     If IsNothing(_checklistwindow) Then
                         e.Cancel = True
+                    Else
+                        ' Under Mono the main window is still disabled while the communication dialog
+                        ' closes, so the host's side panel took the item window added then for hidden.
+                        _host.VisibleWindow(IYSS_Host.TypeSubWindow.SelectItemWindow) = True
                     End If
 
                 Case 2

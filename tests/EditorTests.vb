@@ -1,0 +1,297 @@
+Imports System.IO
+Imports System.Net
+Imports System.Net.Sockets
+Imports VELNORIA
+Imports Res = VELNORIA.My.Resources.Resources
+
+''' <summary>
+''' Issues 6 and 10: the data sheet, parameter and event editors (add-ins ELLEZA and SOLRELIX) opened from the File
+''' window of a project made by File > New, and the mock event against the device stand-in.
+''' </summary>
+Public Class EditorTests
+
+    Private Shared Function TempFolder() As String
+        Dim dir As String = Path.Combine(Path.GetTempPath(), "EditorTests_" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(dir)
+        Return dir
+    End Function
+
+    ''' <summary>File > New, OK on the System data screen (No to the compile-version question if asked), then Save As.</summary>
+    Private Shared Function SavedProject(file As String) As MDIParent
+        Dim mdi As MDIParent = Host.Configuration()
+        mdi.NewToolStripMenuItem.PerformClick()
+        Application.DoEvents()
+        Dim paired As String = mdi.pluginYSP.GetVersionCombinationList().Last().COMP_VER.Last()
+        If mdi.GetCompilePath(YSSAddin.IYSS_Host.GetFile.CompFile, paired, "", False) = "" Then Dialogs.Answer(Press(DialogResult.No))
+        mdi.MdiChildren.OfType(Of SystemdataForm)().Single().ButtonOK.PerformClick()
+        Application.DoEvents()
+        Dialogs.Answer(ChooseFile(file))
+        mdi.SaveAsToolStripMenuItem.PerformClick()
+        Return mdi
+    End Function
+
+    ''' <summary>A mouse click on the File window's node with this text, as the tree raises it; returns the new MDI child.</summary>
+    Private Shared Function OpenNode(mdi As MDIParent, text As String) As Form
+        Dim all As New List(Of TreeNode)
+        Dim walk As Action(Of TreeNodeCollection) = Sub(nodes)
+                                                        For Each n As TreeNode In nodes
+                                                            all.Add(n)
+                                                            walk(n.Nodes)
+                                                        Next
+                                                    End Sub
+        walk(mdi._filewindow.TreeView1.Nodes)
+        Dim node As TreeNode = all.First(Function(n) n.Text = text)
+        GetType(TreeView).GetMethod("OnNodeMouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
+            .Invoke(mdi._filewindow.TreeView1, {New TreeNodeMouseClickEventArgs(node, MouseButtons.Left, 1, 0, 0)})
+        Application.DoEvents()
+        Return mdi.ActiveMdiChild
+    End Function
+
+    ''' <summary>The control of this name on the form.</summary>
+    Private Shared Function Ctl(f As Form, name As String) As Control
+        Return f.Controls.Find(name, True).Single()
+    End Function
+
+    Public Sub TestDataSheetEditedAndSavedComesBackFromProjectFile()
+        Dim file As String = Path.Combine(TempFolder(), "plant.xip")
+        Dim mdi As MDIParent = SavedProject(file)
+        Dim ds As Form = OpenNode(mdi, Res.FOLDER_DATASHEET1)
+        Check(ds IsNot Nothing AndAlso ds.GetType().Name = "DataSheetForm", "Data sheet 1 opens the data sheet editor: " & If(ds Is Nothing, "nothing", ds.GetType().Name))
+        Ctl(ds, "txtRow2_col0").Text = "Boiler 1"
+        Ctl(ds, "txtRow0").Text = New String("x"c, 50)
+        Console.WriteLine("row0=" & Ctl(ds, "txtRow0").Text.Length)
+        Dialogs.Answer(Press(DialogResult.Yes))
+        ds.Close()
+        Application.DoEvents()
+        Dim reread As New YSS_Data
+        Check(mdi.Decompression_All(file, reread, False), "read back")
+        Console.WriteLine(String.Join("|", reread.DataSheetData.FileInfo.Cast(Of String)))
+    End Sub
+
+    ''' <summary>Every parameter of the project as "key=value".</summary>
+    Private Shared Function ParameterValues(data As YSS_Data) As List(Of String)
+        Dim list As New List(Of String)
+        For Each group As YSSAddin.IELLEZA.Parameter In data.ParameterData
+            If group.ParaDisp Is Nothing Then Continue For
+            For Each disp As YSSAddin.IELLEZA.DParameter In group.ParaDisp
+                If disp.ParaInfo Is Nothing Then Continue For
+                For Each info As YSSAddin.IELLEZA.ParameterInfo In disp.ParaInfo
+                    list.Add(info.ParaKeyName & "=" & info.ParaData)
+                Next
+            Next
+        Next
+        Return list
+    End Function
+
+    ''' <summary>The value of a parameter in the host's parameter table.</summary>
+    Private Shared Function TableValue(mdi As MDIParent, key As String) As String
+        Dim pno As Integer, value As String = ""
+        mdi.GetParmNoByName(pno, key)
+        mdi.GetReadPara(pno, value)
+        Return value
+    End Function
+
+    ''' <summary>The parameter editor opened from the File window, on its "Loop 1" screen.</summary>
+    Private Shared Function ParameterEditorOnLoop1(mdi As MDIParent) As Form
+        Dim pf As Form = OpenNode(mdi, Res.FOLDER_PARAMETERSET)
+        Check(pf IsNot Nothing AndAlso pf.GetType().Name = "ParameterForm", "Parameters opens the parameter editor")
+        Dim tree As TreeView = Ctl(pf, "TreeView1")
+        tree.SelectedNode = tree.Nodes(0).Nodes.Cast(Of TreeNode).SelectMany(Function(g) g.Nodes.Cast(Of TreeNode)).First(Function(n) n.Text = "Loop 1")
+        Application.DoEvents()
+        Return pf
+    End Function
+
+    ''' <summary>Types a value into a row's value cell of the parameter grid and leaves the cell, as a user does.</summary>
+    Private Shared Sub EditCell(grid As DataGridView, row As Integer, value As String)
+        grid.CurrentCell = grid(1, row)
+        grid.BeginEdit(True)
+        grid.EditingControl.Text = value
+        Try
+            grid.CurrentCell = grid(1, row + 1)
+        Catch ex As InvalidOperationException
+            ' A refused value keeps the cell in edit mode.
+        End Try
+        Application.DoEvents()
+    End Sub
+
+    Public Sub TestParameterEditInLimitsIsWrittenAndSavedOutOfLimitsRefusedAndCloseWithoutSaveRestores()
+        Dim file As String = Path.Combine(TempFolder(), "plant.xip")
+        Dim mdi As MDIParent = SavedProject(file)
+        Dim pf As Form = ParameterEditorOnLoop1(mdi)
+        Dim grid As DataGridView = Ctl(pf, "DataGridView1")
+        Dim row As Integer = grid.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(0).Value) = "Loop 1 scale high").Index
+        Check(CStr(grid(1, row).Value) = "100.0", "the grid shows the table's value: " & CStr(grid(1, row).Value))
+
+        EditCell(grid, row, "250.0")
+        Check(TableValue(mdi, "PNO_SCH1") = "250.0", "a value within its limits is written to the parameter table: " & TableValue(mdi, "PNO_SCH1"))
+
+        Dialogs.Answer(Press(DialogResult.OK))
+        EditCell(grid, row, "123456")
+        Check(Dialogs.Captions.Count = 1 AndAlso TableValue(mdi, "PNO_SCH1") = "250.0", "a value out of its limits is refused with a message and the table unchanged")
+        grid.CancelEdit()
+        grid.EndEdit()
+
+        Dialogs.Answer(Press(DialogResult.Yes))
+        pf.Close()
+        Application.DoEvents()
+        Check(pf.IsDisposed, "Yes on closing saves and closes the editor")
+        Dim par(,) As String = Nothing
+        mdi.Decompression_All(file, New YSS_Data, False, par)
+        Dim saved As Boolean = False
+        For i As Integer = 0 To par.GetUpperBound(1)
+            If par(0, i) = "PNO_SCH1" Then saved = par(1, i) = "250.0"
+        Next
+        Check(saved, "the saved project file holds the new value")
+
+        ' Edited again, then closed with No: the value from before the edit is written back.
+        pf = ParameterEditorOnLoop1(mdi)
+        EditCell(Ctl(pf, "DataGridView1"), row, "300.0")
+        Check(TableValue(mdi, "PNO_SCH1") = "300.0", "the second edit is written")
+        Dialogs.Answer(Press(DialogResult.No))
+        pf.Close()
+        Application.DoEvents()
+        Check(pf.IsDisposed AndAlso TableValue(mdi, "PNO_SCH1") = "250.0", "No on closing restores the value from before the edit: " & TableValue(mdi, "PNO_SCH1"))
+        Check(ParameterValues(mdi.m_YSS_Data).Contains("PNO_SCH1=250.0"), "and the project's parameters")
+    End Sub
+
+    ''' <summary>Drops a D register from the register window on an event's flag box, as a user sets the flag.</summary>
+    Private Shared Sub DropFlag(mdi As MDIParent, box As Control, key As String)
+        Dim reg As YSSAddin.IYSS_Host.DRegisterInfo = mdi.GetDRegInfoByKeyname(key, mdi.SystemData.USE_PARA_VER)
+        Dim data As New DataObject(GetType(YSSAddin.IYSS_Host.DRegisterInfo).FullName, reg)
+        Dim args As New DragEventArgs(data, 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)
+        Dim raise As Reflection.MethodInfo = GetType(Control).GetMethod("OnDragDrop", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        raise.Invoke(box, {args})
+    End Sub
+
+    Public Sub TestEventsEditedAndSavedComeBackAfterReopen()
+        Dim file As String = Path.Combine(TempFolder(), "plant.xip")
+        Dim mdi As MDIParent = SavedProject(file)
+        Dim ef As Form = OpenNode(mdi, Res.FOLDER_EVENT)
+        Check(ef IsNot Nothing AndAlso ef.GetType().Name = "EventForm", "Event opens the event editor")
+        CType(Ctl(ef, "Trigger_Combo1"), ComboBox).SelectedIndex = 1
+        DropFlag(mdi, Ctl(ef, "Event_Text1"), "PNO_SV1")
+        Ctl(ef, "Top_rich1").Text = "Pump 1 trip"
+        CType(Ctl(ef, "Trigger_Combo3"), ComboBox).SelectedIndex = 2
+        DropFlag(mdi, Ctl(ef, "Event_Text3"), "PNO_SCH1")
+        Ctl(ef, "Top_rich3").Text = "Level low"
+        CType(Ctl(ef, "LangCombo"), ComboBox).SelectedIndex = 2
+        Check(Ctl(ef, "Event_Text1").Text = "SV1", "the dropped register is the event's flag: " & Ctl(ef, "Event_Text1").Text)
+
+        Dialogs.Answer(Press(DialogResult.Yes))
+        ef.Close()
+        Application.DoEvents()
+        Check(ef.IsDisposed, "Yes on closing saves and closes the editor: " & String.Join("/", Dialogs.Captions))
+
+        mdi.CloseToolStripMenuItem.PerformClick()
+        Dialogs.Answer(ChooseFile(file))
+        mdi.OpenToolStripMenuItem.PerformClick()
+        Dim ev As YSSAddin.ISOLRELIX.EventData = mdi.m_YSS_Data.EventsData
+        Check(ev.Events(0).Trigger = 1 AndAlso ev.Events(0).FlagKey = "PNO_SV1" AndAlso ev.Events(2).Trigger = 2 AndAlso ev.Events(2).FlagKey = "PNO_SCH1" AndAlso ev.Events(1).Trigger = 0, "the reopened project holds the triggers and flags")
+        Check(ev.Language = YSSAddin.ISOLRELIX.EventLanguage.Chinese, "and the language: " & ev.Language.ToString())
+        ef = OpenNode(mdi, Res.FOLDER_EVENT)
+        Check(CType(Ctl(ef, "Trigger_Combo1"), ComboBox).SelectedIndex = 1 AndAlso Ctl(ef, "Top_rich1").Text.TrimEnd() = "Pump 1 trip" AndAlso Ctl(ef, "Top_rich3").Text.TrimEnd() = "Level low" AndAlso Ctl(ef, "Event_Text3").Text = "SCH1", "the editor shows the saved events: " & String.Join("|", {"Top_rich1", "Top_rich3", "Event_Text3"}.Select(Function(n) Ctl(ef, n).Text)))
+        Check(CType(Ctl(ef, "LangCombo"), ComboBox).SelectedIndex = 2, "and language")
+    End Sub
+
+    Public Sub TestEventsOverSizeLimitAreRefused()
+        Dim file As String = Path.Combine(TempFolder(), "plant.xip")
+        Dim mdi As MDIParent = SavedProject(file)
+        Dim before As Date = IO.File.GetLastWriteTimeUtc(file)
+        Dim ef As Form = OpenNode(mdi, Res.FOLDER_EVENT)
+        Dim rnd As New Random(1)
+        For i As Integer = 1 To 5
+            CType(Ctl(ef, "Trigger_Combo" & i), ComboBox).SelectedIndex = 1
+            DropFlag(mdi, Ctl(ef, "Event_Text" & i), "PNO_SV1")
+            Ctl(ef, "Top_rich" & i).Text = New String(Enumerable.Range(0, 1500).Select(Function(n) ChrW(AscW("!"c) + rnd.Next(90))).ToArray())
+        Next
+        Dialogs.Answer(Press(DialogResult.Yes), Press(DialogResult.OK), Press(DialogResult.OK), Press(DialogResult.OK))
+        ef.Close()
+        Application.DoEvents()
+        Dim reread As New YSS_Data
+        mdi.Decompression_All(file, reread, False)
+        Check(Dialogs.Captions.Count = 3 AndAlso reread.EventsData.Events(0).Trigger = 0, "the events over the size limit are refused with a message and not saved: " & String.Join("/", Dialogs.Captions))
+    End Sub
+    ' ---- Mock event against the device stand-in (stubs/ys_device_tcp.py) ----
+
+    ''' <summary>Sends one frame straight to the stand-in and returns the reply's payload (after the function code).</summary>
+    Private Shared Function DeviceCall(port As Integer, func As Byte, ParamArray payload As Byte()) As Byte()
+        Try
+            Using c As New TcpClient("127.0.0.1", port)
+                Dim s As NetworkStream = c.GetStream()
+                Dim req As Byte() = New Byte() {0, 1, 0, 0, 0, CByte(payload.Length + 2), 1, func}.Concat(payload).ToArray()
+                s.Write(req, 0, req.Length)
+                Dim buf(511) As Byte
+                Dim n As Integer = 0
+                Do
+                    Dim got As Integer = s.Read(buf, n, buf.Length - n)
+                    If got = 0 Then Exit Do
+                    n += got
+                Loop While n < 6 OrElse n < 6 + buf(4) * 256 + buf(5)
+                If n < 6 Then Return Nothing
+                Return buf.Skip(8).Take(n - 8).ToArray()
+            End Using
+        Catch ex As SocketException
+            Return Nothing
+        End Try
+    End Function
+
+    ''' <summary>The value the stand-in holds at a table register number R (wire words R-1 and R).</summary>
+    Private Shared Function DeviceValue(port As Integer, register As Integer) As Integer
+        Dim r As Byte() = DeviceCall(port, &H66, 0, 2, 4, CByte((register - 1) >> 8), CByte((register - 1) And &HFF), CByte(register >> 8), CByte(register And &HFF))
+        Return (CInt(r(1)) << 24) Or (CInt(r(2)) << 16) Or (CInt(r(3)) << 8) Or r(4)
+    End Function
+
+    Private Shared Function WaitFor(cond As Func(Of Boolean), seconds As Double) As Boolean
+        Dim t As Date = Date.Now.AddSeconds(seconds)
+        While Date.Now < t
+            If cond() Then Return True
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        End While
+        Return cond()
+    End Function
+
+    Public Sub TestMockEventButtonWritesEventNumberAndCloseWritesZero()
+        Dim l As New TcpListener(IPAddress.Loopback, 0)
+        l.Start()
+        Dim port As Integer = CType(l.LocalEndpoint, IPEndPoint).Port
+        l.Stop()
+        Dim stub As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../../stubs/ys_device_tcp.py"))
+        Dim device As Process = Process.Start(New ProcessStartInfo("python3", """" & stub & """ " & port & " --seconds 60") With {.UseShellExecute = False})
+        Try
+            Dim dir As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "VELNORIA")
+            Directory.CreateDirectory(dir)
+            File.WriteAllText(Path.Combine(dir, "CommSetting.xml"), "<CommSetting><CommType>2</CommType><Et_IP>127.0.0.1</Et_IP><Et_lPort>" & port &
+                "</Et_lPort><Et_ADR>1</Et_ADR><Rs_STP>1 bit</Rs_STP><Rs_PRI>2</Rs_PRI><Rs_BPS>38400</Rs_BPS><Rs_DLN>8 bit</Rs_DLN><Rs_ADR>1</Rs_ADR>" &
+                "<Front_CommPort>x</Front_CommPort><Rs_CommPort>x</Rs_CommPort><Front_CommPort_Check>COM1</Front_CommPort_Check></CommSetting>")
+            WaitFor(Function() DeviceCall(port, &H66, 0, 1, 2, 0, 0) IsNot Nothing, 5)
+
+            Dim mdi As MDIParent = Host.Configuration()
+            Dialogs.Answer(Sub(f)
+                               Dim cf As CommunicationForm = CType(f, CommunicationForm)
+                               cf.ButtonConnect.PerformClick()
+                               cf.BeginInvoke(New MethodInvoker(Sub()
+                                                                    WaitFor(Function() cf.ButtonExec.Enabled, 10)
+                                                                    cf.ButtonExec.PerformClick()
+                                                                End Sub))
+                           End Sub)
+            mdi.CommunicationToolStripMenuItem.ShowDropDown()
+            mdi.MockEventDisplayToolStripMenuItem.PerformClick()
+            mdi.CommunicationToolStripMenuItem.HideDropDown()
+            Dim mock As Form = Nothing
+            Check(WaitFor(Function()
+                              mock = mdi.MdiChildren.FirstOrDefault(Function(f) f.GetType().Name = "MockEvent")
+                              Return mock IsNot Nothing
+                          End Function, 20), "the mock event panel opens after connecting")
+            CType(Ctl(mock, "Button3"), Button).PerformClick()
+            Check(WaitFor(Function() DeviceValue(port, 429) = 3, 10), "button 3 writes 3 to PNO_EV_TEST: " & DeviceValue(port, 429))
+            mock.Close()
+            Check(WaitFor(Function() DeviceValue(port, 429) = 0, 10), "closing writes 0: " & DeviceValue(port, 429))
+        Finally
+            If Not device.HasExited Then device.Kill()
+            GC.Collect()
+            GC.WaitForPendingFinalizers()
+        End Try
+    End Sub
+
+End Class

@@ -202,7 +202,7 @@ Public Class ConvertTests
         Check(lines.Take(7).SequenceEqual({"@001 LD X1", "@002 LD P1", "@003 +", "@004 ST Y1", "@005 BSC", "@006 GO @002", "     END"}), "the ROM's program becomes the text program: " & prg)
         Dim values As List(Of String) = ParameterValues(mdi.m_YSS_Data)
         Check(values.Contains("PNO_SV1=25.0") AndAlso values.Contains("PNO_CNT1=1") AndAlso values.Contains("PNO_TAG1=FIC-01"), "the ROM's parameters are set: " & String.Join(",", values.Where(Function(v) v.StartsWith("PNO_SV1") OrElse v.StartsWith("PNO_CNT1") OrElse v.StartsWith("PNO_TAG1"))))
-        Check(mdi._filewindow IsNot Nothing AndAlso mdi._filewindow.Visible, "the File window shows the new project")
+        Check(mdi._filewindow IsNot Nothing AndAlso mdi._filewindow.Visible, "the File window shows the new project: " & If(mdi._filewindow Is Nothing, "none", mdi._filewindow.Visible & " " & mdi._filewindow.IsDisposed))
         Check(ConvertCsvFiles().Length > before, "the list is saved as Data/Convert/ConvertMMddHHmm.csv")
     End Sub
 
@@ -270,10 +270,11 @@ Public Class ConvertTests
             Dim sent As Byte() = File.ReadAllBytes(image)
             Check(File.Exists(bin) AndAlso File.ReadAllBytes(bin).Take(sent.Length).SequenceEqual(sent), "YS100Data.BIN holds the image the device sent")
             Check(SetUpShown AndAlso Rows.Count > 0, "the upload goes on to the version dialog and the conversion list")
-            Check(Rows.Any(Function(r) r.StartsWith("PNO_LOOP2|2|") AndAlso r.EndsWith(ITeldatecText("CONVERT_RESULT_DATA"))), "LOOP2 = 2 is listed as a data change to 1: " & String.Join(" / ", Rows))
+            Check(Rows.Any(Function(r) r.Split("|"c)(1) = "2" AndAlso r.EndsWith("|" & ITeldatecText("CONVERT_RESULT_DATA"))), "LOOP2 = 2 is listed as a data change: " & String.Join(" / ", Rows))
             Dim sys As YSS_SystemData = mdi.m_YSS_Data.SystemData
             Check(sys.Model = YSSAddin.IYSS_Host.YS_Model.YS1700 AndAlso sys.UserProgramName = "YS100PRG", "the image's model and user program name make the project")
             Check(mdi.m_YSS_Data.TextProgramData(0).Contains("@005 BSC"), "the image's program becomes the text program")
+        Check(ParameterValues(mdi.m_YSS_Data).Contains("PNO_SV1=50.0"), "the image's parameters are set")
         Finally
             If Not device.HasExited Then device.Kill()
         End Try

@@ -155,6 +155,13 @@ Public Class TextProgramTests
         Check(mdi.pluginTXT.GetWorkControlFunc() = IYSS_Host.ControlFunction.CascadeControl, "the editor takes the picked mode (cascade)")
         Check(EditorBox(ed).Text = mdi.m_YSS_Data.TextProgramData(0), "the editor shows the project's program: " & EditorBox(ed).Text)
 
+        ' Typing a word of another mode offers to switch to it: Yes → single loop, and the control-block view opens.
+        Dim msgs As New List(Of String)
+        Dialogs.Answer(Note(msgs, DialogResult.Yes))
+        TypeText(EditorBox(ed), vbLf & "BSC1 ")
+        Check(msgs.Count = 1 AndAlso msgs(0) = AddinText(mdi.pluginTXT, "MSG_CHGCONTROLMODE"), "the switch is offered: " & String.Join("|", msgs))
+        Check(mdi.pluginTXT.GetWorkControlFunc() = IYSS_Host.ControlFunction.SingleLoopControl AndAlso Child(mdi, "ControlBlockForm") IsNot Nothing, "and made")
+
         ' Program ▸ Text again brings the running editor forward, without a second picker or editor.
         ClickTextNode(mdi)
         Check(mdi.MdiChildren.Count(Function(f) f.GetType().Name = "TextProgramForm") = 1 AndAlso Child(mdi, "ControlerModeForm") Is Nothing, "a second click reuses the editor")
@@ -347,7 +354,7 @@ Public Class TextProgramTests
         ClickTextNode(mdi)
         Dim ed As Form = Child(mdi, "TextProgramForm")
         Check(ed IsNot Nothing AndAlso Child(mdi, "ControlerModeForm") Is Nothing, "an opened program goes straight to the editor")
-        Check(EditorBox(ed).Text = source AndAlso Pages(mdi).SequenceEqual({source}), "the editor holds the same text: " & String.Join(",", String.Join("#", Pages(mdi)).Select(Function(ch) AscW(ch).ToString())))
+        Check(EditorBox(ed).Text = source AndAlso Pages(mdi).SequenceEqual({source}), "the editor holds the same text: " & String.Join("#", Pages(mdi)).Replace(vbCr, "<CR>").Replace(vbLf, "|"))
 
         ' A program saved with an error (No to the list) opens too, and its error goes to CompileError.txt.
         mdi = SavedProgram("BSC1" & vbLf & "GO @NONE" & vbLf & "END", False)

@@ -1109,7 +1109,9 @@ Public Class TextProgramForm
     Private Sub DispTextProgramSource(ByVal TextData() As String, ByVal PageIndex As Integer)
         Dim Pageindex1 As Integer
         For Pageindex1 = _Data.Rtf.Length - 1 To 0 Step -1
-            Me.RichTextBox2.Text = Me._Data.Rtf(Pageindex1)
+            ' A page read from a file has CR LF line ends; Windows' RichTextBox keeps only the LF, Mono's
+            ' keeps both, so the CR is dropped here.
+            Me.RichTextBox2.Text = Me._Data.Rtf(Pageindex1).Replace(vbCrLf, vbLf)
             Me.ConvertWideRangeTextString(0, RichTextBox2.GetLineFromCharIndex(RichTextBox2.Text.Length))
             Me._Data.Rtf(Pageindex1) = Me.RichTextBox2.Rtf
         Next

@@ -746,7 +746,6 @@ Public Interface IYSS_Host
         NHM7 = 100      'host only (VELNORIA)
         NHM12 = 101     'host only (VELNORIA)
         GP = 102 'host only (VELNORIA)
-        YS1000 = 103 'host only (VELNORIA)
         YS1020 = 104 'host only (VELNORIA)
         YS1050 = 105 'host only (VELNORIA)
         YS1500N = 106 'host only (VELNORIA)

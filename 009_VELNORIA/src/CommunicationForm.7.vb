@@ -547,7 +547,7 @@ Partial Public Class CommunicationForm
             Case 指示確認3
                 '機種チェック
                 Select Case _SysData.Model
-                    Case IYSS_Host.YS_Model.YS1000
+                    Case IYSS_Host.YS_Model.YS1700
                     Case IYSS_Host.YS_Model.YS1500
                     Case IYSS_Host.YS_Model.YS1500N
                     Case IYSS_Host.YS_Model.YS1500Y
@@ -567,7 +567,7 @@ Partial Public Class CommunicationForm
                 '通信画面を閉じているかチェック
                 If CheckCommWindowOpen(_CommExecType(SourceId_Kbn)._CommMode(MODE)) Then
                     'YS-1000LCは制御部分を読み込まない
-                    If _SysData.Model = IYSS_Host.YS_Model.YS1000 And _SysData.ContMode = 0 Then
+                    If _SysData.Model = IYSS_Host.YS_Model.YS1700 And _SysData.ContMode = 0 Then
                         ' YS1000 with ContMode 0 leaves with only the shared increment. Every
                         ' other model also skips the next step.
                         Exit Select
@@ -617,7 +617,7 @@ Partial Public Class CommunicationForm
     Private Sub Reflesh_PRGTYPE(ByVal SysData As IYSS_Host.SysData)
         Dim Id As String = ""
 
-        If (SysData.Model = IYSS_Host.YS_Model.YS1000 Or SysData.Model = IYSS_Host.YS_Model.YS1500) And SysData.ContMode = 0 Then
+        If (SysData.Model = IYSS_Host.YS_Model.YS1700 Or SysData.Model = IYSS_Host.YS_Model.YS1500) And SysData.ContMode = 0 Then
 
             If SysData.PRGType = 0 Then
                 'DB117-5対応
@@ -633,7 +633,7 @@ Partial Public Class CommunicationForm
     Private Sub Reflesh_CTL1700(ByVal SysData As IYSS_Host.SysData, Optional ByVal Reflesh As Boolean = True)
         Dim CTL As String = ""
 
-        If SysData.Model = IYSS_Host.YS_Model.YS1000 Or _SysData.Model = IYSS_Host.YS_Model.YS1500 Then
+        If SysData.Model = IYSS_Host.YS_Model.YS1700 Or _SysData.Model = IYSS_Host.YS_Model.YS1500 Then
             CTL = GetSelectionString("PNO_CTL_1700", SysData.ContMode, _USE_PARA_VER)
 
             ' While ContMode is not 0, rows 11 and 12 are blanked.

@@ -96,7 +96,7 @@ Partial Public Class MDIParent
         End If
 
         If DataExist Then
-            SystemDataLoaded = (m_YSS_Data.SystemData.Model = YSSAddin.IYSS_Host.YS_Model.YS1000) And
+            SystemDataLoaded = (m_YSS_Data.SystemData.Model = YSSAddin.IYSS_Host.YS_Model.YS1700) And
                 (m_YSS_Data.SystemData.ControllerMode = YSSAddin.IYSS_Host.ControllerModes.ProgramableMode)
         End If
 

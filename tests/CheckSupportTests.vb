@@ -131,7 +131,6 @@ Public Class CheckSupportTests
         Return Sub(f)
                    Dim cf As CommunicationForm = CType(f, CommunicationForm)
                    cf.ButtonConnect.PerformClick()
-                   AddHandler cf.FormClosed, Sub() Console.WriteLine("DBG mdi enabled " & cf.Mdi.Enabled & " panel " & cf.Mdi.SubWindowPanel1.Visible)
                    cf.BeginInvoke(New MethodInvoker(Sub()
                                                         WaitFor(Function() cf.ButtonExec.Enabled, 10)
                                                         cf.ButtonExec.PerformClick()
@@ -236,6 +235,143 @@ Public Class CheckSupportTests
             Dim list As Object = Field(chk, "_checklistwindow")
             Dim grid As DataGridView = Ctl(Of DataGridView)(list, "DataGridView2")
             Check(grid.Rows.Cast(Of DataGridViewRow).Any(Function(r) CStr(r.Cells(2).Value) = "OK"), "the list shows OK")
+        Finally
+            StopDevice()
+        End Try
+    End Sub
+
+
+    ''' <summary>
+    ''' Answers every modal form of a device job as the user would: the communication form with Connect and Exec, the
+    ''' slot dialog with its enabled button (for an upload, the slot range typed first), a file dialog with the file,
+    ''' a message box with Yes (No to "go back and check the rest?"). The texts are kept in _texts.
+    ''' </summary>
+    Private Function Auto(Optional file As String = Nothing, Optional uploadSlot As Integer = 0) As Action(Of Form)()
+        Dim one As Action(Of Form) =
+            Sub(f)
+                If TypeOf f Is CommunicationForm Then
+                    _texts.Add("Communication")
+                    ConnectExec()(f)
+                ElseIf f.GetType.Name = "DataAreaSelect" Then
+                    _texts.Add("DataAreaSelect")
+                    If uploadSlot > 0 Then
+                        Ctl(Of TextBox)(f, "txtStartArea").Text = uploadSlot.ToString
+                        Ctl(Of TextBox)(f, "txtEndArea").Text = uploadSlot.ToString
+                    End If
+                    Dim b As Button = {"BtnDownLoad", "BtnUpLoad", "BtnDelete"}.Select(Function(n) Ctl(Of Button)(f, n)).First(Function(x) x.Enabled)
+                    f.BeginInvoke(New MethodInvoker(AddressOf b.PerformClick))
+                ElseIf f.GetType.Name.Contains("FileDialog") Then
+                    _texts.Add("File")
+                    ChooseFile(file)(f)
+                Else
+                    Dim t As String = MessageText(f)
+                    _texts.Add(t)
+                    f.DialogResult = If(t = Global.LANNOMEX.My.Resources.Msg_ReCheck, DialogResult.No, DialogResult.Yes)
+                End If
+            End Sub
+        Return Enumerable.Repeat(one, 12).ToArray()
+    End Function
+
+    ''' <summary>Check list: types the date and author as the user does (the cell's validation copies them).</summary>
+    Private Shared Sub EnterDateAndAuthor(chk As Object, author As String)
+        Dim list As Object = Field(chk, "_checklistwindow")
+        Dim grid As DataGridView = Ctl(Of DataGridView)(list, "DataGridView1")
+        Dim handler As MethodInfo = chk.GetType.GetMethod("Checklistwindow_DataGridView1_CellValidated", BindingFlags.NonPublic Or BindingFlags.Instance)
+        grid(0, 0).Value = Date.Today.ToString("yyyy/MM/dd")
+        handler.Invoke(chk, {grid, New DataGridViewCellEventArgs(0, 0)})
+        grid(0, 1).Value = author
+        handler.Invoke(chk, {grid, New DataGridViewCellEventArgs(0, 1)})
+    End Sub
+
+    ''' <summary>Runs DI1 to OK (input on, then off) and types the Y1 0 % value on its step, leaving it with Next.</summary>
+    Private Sub RunTwoSteps(chk As Object, yValue As String)
+        Dim guide As Object = OpenGuide(chk, "CHK_DI_1")
+        Press(guide, "ButtonExec1")
+        DeviceSet(REG_DI, 0)
+        Press(guide, "ButtonExec2")
+        Check(Result(chk, DI1) = 1, "DI1 is judged OK")
+        guide = OpenGuide(chk, "CHK_Y_1")
+        Press(guide, "ButtonExec1")
+        Ctl(Of TextBox)(guide, "TextBoxExec1").Text = yValue
+        Press(guide, "ButtonNext")
+    End Sub
+
+    Private Shared Function CheckFolderFile(mdi As MDIParent, name As String) As String
+        Dim dir As String = CType(mdi, YSSAddin.IYSS_Host).GetFolderPath_VELNORIACheck()
+        Directory.CreateDirectory(dir)
+        Return Path.Combine(dir, name)
+    End Function
+
+    ''' <summary>Save and open (.1ck): a started check with DI1 OK and a typed Y1 value, saved from the list's File menu,
+    ''' opens from the selection window with the same results, the Y value in the Y1 row, date and author.</summary>
+    Public Sub TestCheckSavedAs1ckOpensWithSameResults()
+        StartDevice("PNO_ETRWR=0", "PNO_DI=1")
+        Try
+            Dim mdi As MDIParent = Nothing
+            Dim chk As Object = StartCheck(mdi)
+            RunTwoSteps(chk, "4.0125")
+            Dim saved As Object = Field(chk, "CheckData")
+            Dim y As Double(,) = CType(Member(saved, "Y"), Double(,))
+            Check(y(0, 0) = 4.013, "the typed Y1 value is kept rounded to 3 places (4-20 mA), got " & y(0, 0))
+            EnterDateAndAuthor(chk, "Tester")
+            Dim file As String = CheckFolderFile(mdi, "check_" & _port & ".1ck")
+            Dialogs.Answer(Auto(file))
+            Ctl(Of ToolStripMenuItem)(Field(chk, "_checklistwindow"), "SaveAsToolStripMenuItem").PerformClick()
+            Check(IO.File.Exists(file), "the .1ck is written, got " & String.Join("|", _texts))
+
+            chk = OpenCheckSupport(mdi)
+            Dialogs.Answer(Auto(file))
+            Choose(chk, "RBtnCheckFileOpen")
+            Check(WaitFor(Function() Field(chk, "_checklistwindow") IsNot Nothing, 5), "the file opens in the check list, got " & String.Join("|", _texts))
+            Dim opened As Object = Field(chk, "CheckData")
+            Check(Result(chk, DI1) = 1, "DI1 is OK in the opened check")
+            Check(CType(Member(opened, "Y"), Double(,))(0, 0) = 4.013, "the Y1 value is read back")
+            Check(CStr(Member(opened, "Author")) = "Tester" AndAlso CDate(Member(opened, "Date")) = Date.Today, "author and date are read back")
+            Dim list As Object = Field(chk, "_checklistwindow")
+            Dim yRow As Integer = CInt(Member(list, "YRowIndex"))
+            Dim grid As DataGridView = Ctl(Of DataGridView)(list, "DataGridView2")
+            Check(CStr(grid(3, yRow).Value) = "4.013", "the Y1 value shows in the Y1 row, got '" & CStr(grid(3, yRow).Value) & "'")
+            Dim customRow As Integer = CInt(Member(list, "CustomRowIndex"))
+            Check(String.IsNullOrEmpty(CStr(grid(3, customRow).Value)), "and not in a custom-name row")
+        Finally
+            StopDevice()
+        End Try
+    End Sub
+
+    ''' <summary>Download and upload: a saved check downloaded into the proposed slot (area 1) is in the device's check area;
+    ''' uploading area 1 as history shows the same record; erasing it empties the slot.</summary>
+    Public Sub TestDownloadUploadAndEraseSlot()
+        StartDevice("PNO_ETRWR=0", "PNO_DI=1")
+        Try
+            Dim mdi As MDIParent = Nothing
+            Dim chk As Object = StartCheck(mdi)
+            RunTwoSteps(chk, "12")
+            EnterDateAndAuthor(chk, "Tester")
+            Dim file As String = CheckFolderFile(mdi, "dl_" & _port & ".1ck")
+            Dialogs.Answer(Auto(file))
+            Ctl(Of ToolStripMenuItem)(Field(chk, "_checklistwindow"), "SaveAsToolStripMenuItem").PerformClick()
+            _texts.Clear()
+            Dialogs.Answer(Auto())
+            Ctl(Of ToolStripMenuItem)(Field(chk, "_checklistwindow"), "DownloadCheckDataToolStripMenuItem").PerformClick()
+            Console.WriteLine("DL " & String.Join("|", _texts))
+            Dim slot As Byte() = DeviceMemory(CHECK_AREA + 2304, 352)
+            Check(Text.Encoding.ASCII.GetString(slot, 0, 3) = "UC1", "slot 1 of the device holds a record")
+
+            _texts.Clear()
+            Dialogs.Answer(Auto(Nothing, 1))
+            Ctl(Of ToolStripMenuItem)(Field(chk, "_checklistwindow"), "UploadCheckHistoryDataToolStripMenuItem").PerformClick()
+            Check(WaitFor(Function() Field(chk, "_ShowPastDataWindow") IsNot Nothing, 10), "the history window opens, got " & String.Join("|", _texts))
+            Dim past As Object() = CType(Field(chk, "pastData"), Object())
+            Check(past.Length = 1, "one record")
+            Check(CType(Member(past(0), "Results"), Integer())(DI1) = 1 AndAlso CType(Member(past(0), "Y"), Double(,))(0, 0) = 12 AndAlso CStr(Member(past(0), "Author")) = "Tester",
+                  "the uploaded record is the downloaded check")
+
+            _texts.Clear()
+            Dialogs.Answer(Auto())
+            Ctl(Of ToolStripMenuItem)(Field(chk, "_ShowPastDataWindow"), "EraseCheckDataToolStripMenuItem").PerformClick()
+            Console.WriteLine("ER " & String.Join("|", _texts))
+            slot = DeviceMemory(CHECK_AREA + 2304, 352)
+            Check(slot.All(Function(b) b = &HFF), "erasing empties slot 1")
         Finally
             StopDevice()
         End Try

@@ -224,7 +224,7 @@ Public Class TextProgramTests
         Click(ed, "NewPageNToolStripMenuItem")
         Check(CType(Ctl(ed, "TabControl1"), TabControl).TabCount = 2, "a second page")
         Dim p As String() = Pages(mdi)
-        Check(p.Length = 2 AndAlso p(1) = "LD X3" & vbLf & "GO @L1" & vbLf & "END" AndAlso p(0).StartsWith("BSC1" & vbLf & "LD X3 ;input" & vbLf & "@L1 ST Y2"), "pages: " & String.Join("#", p).Replace(vbLf, "|"))
+        Check(p.Length = 2 AndAlso p(1) = "LD X3" & vbLf & "GO @L1" & vbLf & "END" AndAlso p(0) = "BSC1" & vbLf & "LD X3 ;input" & vbLf & "@L1 ST Y2" & vbLf, "pages: " & String.Join("#", p).Replace(vbLf, "|"))
     End Sub
 
     ' ---- 3. Control-block view ----
@@ -361,6 +361,21 @@ Public Class TextProgramTests
         Reopen(mdi)
         Dim errors As String = IO.File.ReadAllText(HostTemp(mdi, "CompileError.txt"))
         Check(errors.Contains("""ERMSG41"",2,") AndAlso IO.File.ReadAllText(HostTemp(mdi, "CompileData.txt")).Contains("Download data none"), "CompileError.txt names ERMSG41 on line 2: " & errors)
+    End Sub
+
+    Public Sub TestZzExplore()
+        Dim mdi As MDIParent = NewTextProject()
+        Dim ed As Form = OpenEditor(mdi, "BSC1" & vbLf & "LD X1" & vbLf & "ST Y2" & vbLf & "END")
+        Dim box As RichTextBox = EditorBox(ed)
+        box.Select(box.GetFirstCharIndexFromLine(2), 0)
+        Dim sel As Integer = box.SelectionStart
+        box.SelectionLength = box.Text.Length - box.SelectionStart
+        Console.WriteLine("sel=" & box.SelectedText.Replace(vbLf, "|"))
+        box.SelectedText = ""
+        Console.WriteLine("after=" & box.Text.Replace(vbLf, "|") & "< len " & box.TextLength)
+        Dim r As New RichTextBox
+        r.Rtf = box.Rtf
+        Console.WriteLine("rtf=" & r.Text.Replace(vbLf, "|") & "<")
     End Sub
 
     ' ---- The compiler's rules (GARVOVEX through the host's add-in) ----

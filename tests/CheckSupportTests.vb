@@ -197,8 +197,14 @@ Public Class CheckSupportTests
         Return g
     End Function
 
-    Private Shared Function Ctl(Of T As Control)(o As Object, name As String) As T
-        Return CType(Member(o, name), T)
+    Private Shared Function Ctl(Of T)(o As Object, name As String) As T
+        Return DirectCast(Member(o, name), T)
+    End Function
+
+    ''' <summary>A string resource of the loaded add-in.</summary>
+    Private Shared Function AddinText(key As String) As String
+        Dim asm As Assembly = AppDomain.CurrentDomain.GetAssemblies().First(Function(a) a.GetName.Name = "LANNOMEX")
+        Return CStr(asm.GetType("LANNOMEX.My.Resources.Resources").GetProperty(key, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Static).GetValue(Nothing))
     End Function
 
     ''' <summary>Presses a guide button and waits until the guide's buttons are enabled again (its reply came).</summary>
@@ -266,7 +272,7 @@ Public Class CheckSupportTests
                 Else
                     Dim t As String = MessageText(f)
                     _texts.Add(t)
-                    f.DialogResult = If(t = Global.LANNOMEX.My.Resources.Msg_ReCheck, DialogResult.No, DialogResult.Yes)
+                    f.DialogResult = If(t = AddinText("Msg_ReCheck"), DialogResult.No, DialogResult.Yes)
                 End If
             End Sub
         Return Enumerable.Repeat(one, 12).ToArray()
@@ -290,10 +296,16 @@ Public Class CheckSupportTests
         DeviceSet(REG_DI, 0)
         Press(guide, "ButtonExec2")
         Check(Result(chk, DI1) = 1, "DI1 is judged OK")
+        Console.WriteLine("CP1")
+        _texts.Clear()
+        Dialogs.Answer(Auto())
         guide = OpenGuide(chk, "CHK_Y_1")
+        Console.WriteLine("CP2 " & String.Join("|", _texts))
         Press(guide, "ButtonExec1")
+        Console.WriteLine("CP3 " & String.Join("|", _texts))
         Ctl(Of TextBox)(guide, "TextBoxExec1").Text = yValue
         Press(guide, "ButtonNext")
+        Console.WriteLine("CP4 " & String.Join("|", _texts))
     End Sub
 
     Private Shared Function CheckFolderFile(mdi As MDIParent, name As String) As String

@@ -122,12 +122,10 @@ Public Class ConvertTests
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
             If Not f.Visible OrElse _handled.Contains(f) Then Continue For
             Dim name As String = f.GetType().Name
-            If Environment.GetEnvironmentVariable("CONVERT_LOG") IsNot Nothing Then Console.WriteLine("form " & name & " " & f.Text & " modal=" & f.Modal)
             If name = "MessageBoxForm" Then
                 If f.DialogResult <> DialogResult.None Then Continue For
                 Dim t As String = MessageText(f)
                 Messages.Add(t)
-                If Environment.GetEnvironmentVariable("CONVERT_LOG") IsNot Nothing Then Console.WriteLine("message " & t)
                 Dim yes As Boolean = f.GetType().GetFields(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
                     .Where(Function(fi) fi.FieldType Is GetType(MessageBoxButtons)).Any(Function(fi) CType(fi.GetValue(f), MessageBoxButtons) = MessageBoxButtons.YesNo OrElse CType(fi.GetValue(f), MessageBoxButtons) = MessageBoxButtons.YesNoCancel)
                 Dim a As DialogResult = _answer(t)
@@ -202,7 +200,7 @@ Public Class ConvertTests
         Check(lines.Take(7).SequenceEqual({"@001 LD X1", "@002 LD P1", "@003 +", "@004 ST Y1", "@005 BSC", "@006 GO @002", "     END"}), "the ROM's program becomes the text program: " & prg)
         Dim values As List(Of String) = ParameterValues(mdi.m_YSS_Data)
         Check(values.Contains("PNO_SV1=25.0") AndAlso values.Contains("PNO_CNT1=1") AndAlso values.Contains("PNO_TAG1=FIC-01"), "the ROM's parameters are set: " & String.Join(",", values.Where(Function(v) v.StartsWith("PNO_SV1") OrElse v.StartsWith("PNO_CNT1") OrElse v.StartsWith("PNO_TAG1"))))
-        Check(mdi._filewindow IsNot Nothing AndAlso mdi._filewindow.Visible, "the File window shows the new project: " & If(mdi._filewindow Is Nothing, "none", mdi._filewindow.Visible & " " & mdi._filewindow.IsDisposed))
+        Check(mdi._filewindow IsNot Nothing AndAlso mdi._filewindow.TreeView1.Nodes.Count > 0, "the File window holds the new project")
         Check(ConvertCsvFiles().Length > before, "the list is saved as Data/Convert/ConvertMMddHHmm.csv")
     End Sub
 

@@ -251,6 +251,12 @@ Public Class EditorTests
         Return cond()
     End Function
 
+    Private Shared Probe As Action(Of Form) = Sub(f)
+                                                  Dim fi As Reflection.FieldInfo = f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                                                  Console.WriteLine("DIALOG " & f.GetType().Name & " " & f.Text & ": " & If(fi Is Nothing, "", CStr(fi.GetValue(f))))
+                                                  f.DialogResult = DialogResult.OK
+                                              End Sub
+
     Public Sub TestMockEventButtonWritesEventNumberAndCloseWritesZero()
         Dim l As New TcpListener(IPAddress.Loopback, 0)
         l.Start()
@@ -274,7 +280,7 @@ Public Class EditorTests
                                                                     WaitFor(Function() cf.ButtonExec.Enabled, 10)
                                                                     cf.ButtonExec.PerformClick()
                                                                 End Sub))
-                           End Sub)
+                           End Sub, Probe, Probe, Probe)
             mdi.CommunicationToolStripMenuItem.ShowDropDown()
             mdi.MockEventDisplayToolStripMenuItem.PerformClick()
             mdi.CommunicationToolStripMenuItem.HideDropDown()

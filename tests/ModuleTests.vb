@@ -141,6 +141,7 @@ Public Class ModuleTests
 
     ''' <summary>Closes the test's main window (the editor's tool strip items merged into it are disposed with it).</summary>
     Private Shared Sub Done(mdi As MDIParent)
+        Dialogs.Reset()
         Dialogs.Answer()
         mdi.Close()
         mdi.Dispose()
@@ -211,29 +212,12 @@ Public Class ModuleTests
     Public Sub TestSubprogramCallCreatesItsSheet()
         Dim mdi As MDIParent = NewModuleProject()
         Dim ed As Form = OpenEditor(mdi)
-        Dialogs.Answer(Press(DialogResult.OK), Press(DialogResult.OK))
+        Dialogs.Answer()
         DropOn(ed, CType(mdi, IYSS_Host).GetModuleInfo("SUB@3"), New Point(300, 200))
-        Console.WriteLine("dialogs: " & String.Join("|", Dialogs.Captions))
         Check(mdi.pluginMOD.PartsInfos.Any(Function(p) p.KeyName = "SUB@3"), "the call module is placed")
         Check(mdi.pluginMOD.SheetInfos.Any(Function(s) s.SheetType = ITELDATOR.TypeSheet.TypeSUB AndAlso s.SheetNo = 3), "sheet SUB 3 created")
         Done(mdi)
     End Sub
-
-    ''' <summary>Answers a save-file dialog (Mono's file dialog form): types the path into the file name box and presses Save.</summary>
-    Private Shared Function SaveAs(path As String) As Action(Of Form)
-        Return Sub(f)
-                   Dim all As New List(Of Control)
-                   Dim walk As Action(Of Control) = Sub(c)
-                                                        all.Add(c)
-                                                        For Each k As Control In c.Controls : walk(k) : Next
-                                                    End Sub
-                   walk(f)
-                   Dim box As ComboBox = all.OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
-                   box.Text = path
-                   Dim save As Button = all.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Save")
-                   save.PerformClick()
-               End Sub
-    End Function
 
     Public Sub TestClosingWithSaveHandsProgramToHost()
         Dim mdi As MDIParent = NewModuleProject()
@@ -242,7 +226,7 @@ Public Class ModuleTests
         Dim before As String = String.Join(";", mdi.pluginMOD.PartsInfos.Select(Function(p) p.PartsID & p.KeyName & String.Join(",", p.PartsIDIn)))
         Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "module" & Guid.NewGuid().ToString("N") & ".xip")
         ' Save changes? Yes → (host check before save) errors/warnings, show the list? No → compile errors, show? No → Save As.
-        Dialogs.Answer(Press(DialogResult.Yes), Press(DialogResult.No), Press(DialogResult.No), SaveAs(file))
+        Dialogs.Answer(Press(DialogResult.Yes), Press(DialogResult.No), Press(DialogResult.No), ChooseFile(file))
         ed.Close()
         Application.DoEvents()
         Check(Dialogs.AllAnswered AndAlso Child(mdi, "ModuleProgram") Is Nothing, "editor closed; dialogs: " & String.Join("|", Dialogs.Captions))
@@ -264,7 +248,18 @@ Public Class ModuleTests
         Application.DoEvents()
         Dim rows As List(Of String) = ErrRows(mdi)
         Check(rows.Contains("E_NOSetting SQT"), "unconnected input listed with its part: " & String.Join("|", rows))
-        Check(Child(mdi, "ProgramErrListForm") IsNot Nothing, "the error list window is shown")
+        Dim list As Form = Child(mdi, "ProgramErrListForm")
+        Check(list IsNot Nothing, "the error list window is shown")
+        ' On another page, activating (double-clicking) the row jumps back to the part's page.
+        Menu(ed, "MenuBAR_Edit_AddPage").PerformClick()
+        Application.DoEvents()
+        Dim pages As TabControl = CType(Field(ed, "Program_Pages"), TabControl)
+        Check(pages.SelectedIndex = 1, "the added page is shown")
+        Dim lv As ListView = CType(Ctl(list, "ListView1"), ListView)
+        lv.Items(rows.IndexOf("E_NOSetting SQT")).Selected = True
+        CallOn(list, "ListView1_ItemActivate", lv, EventArgs.Empty)
+        Application.DoEvents()
+        Check(pages.SelectedIndex = 0, "the jump shows the part's page")
         Done(mdi)
     End Sub
 
@@ -347,7 +342,7 @@ Public Class ModuleTests
                                              Ctl(f, "TextBox1").Text = "PV1 plus"
                                              CType(Ctl(f, "OK_Button"), Button).PerformClick()
                                          End Sub
-        Dialogs.Answer(Press(DialogResult.Yes), comment, SaveAs(file))
+        Dialogs.Answer(Press(DialogResult.Yes), comment, ChooseFile(file))
         Menu(ed, "MenuBAR_File_SaveParts_Page").PerformClick()
         Application.DoEvents()
         Check(IO.File.Exists(file), "parts file written by the host: " & file & " dialogs " & String.Join("|", Dialogs.Captions))

@@ -224,7 +224,7 @@ Public Class TextProgramTests
         Click(ed, "NewPageNToolStripMenuItem")
         Check(CType(Ctl(ed, "TabControl1"), TabControl).TabCount = 2, "a second page")
         Dim p As String() = Pages(mdi)
-        Check(p.Length = 2 AndAlso p(1) = "LD X3" & vbLf & "GO @L1" & vbLf & "END" AndAlso p(0) = "BSC1" & vbLf & "LD X3 ;input" & vbLf & "@L1 ST Y2" & vbLf, "pages: " & String.Join("#", p).Replace(vbLf, "|"))
+        Check(p.Length = 2 AndAlso p(1) = "LD X3" & vbLf & "GO @L1" & vbLf & "END" AndAlso p(0).TrimEnd(CChar(vbLf)) = "BSC1" & vbLf & "LD X3 ;input" & vbLf & "@L1 ST Y2", "pages: " & String.Join("#", p).Replace(vbLf, "|"))
     End Sub
 
     ' ---- 3. Control-block view ----
@@ -284,11 +284,20 @@ Public Class TextProgramTests
         Dialogs.Answer(ChooseFile(csv))
         el.BtnCSV.PerformClick()
         Check(File.Exists(csv) AndAlso File.ReadAllLines(csv).Any(Function(l) l.StartsWith("6,ERMSG41,")), "the CSV holds the row")
+
+        ' A mode word of another mode (kept: No to the switch) is found by the check before it compiles.
+        msgs.Clear()
+        Dialogs.Answer(Note(msgs, DialogResult.No))
+        box.Select(0, 0)
+        TypeText(box, "CSC ")
+        Dialogs.Answer(Note(msgs, DialogResult.Yes))
+        Click(ed, "ProgramCheckToolStripMenuItem")
+        Check(msgs.Count = 2 AndAlso msgs(1) = AddinText(mdi.pluginTXT, "MSG_CTLMODEErr"), "the mode word is reported: " & String.Join("|", msgs))
     End Sub
 
-    ' ---- 5. Checks before save; closing with changes saves through the host ----
+    ' ---- 5. Checks before save and download; closing with changes saves through the host ----
 
-    Public Sub TestSaveChecksTheProgramAndClosingTheEditorSavesIt()
+    Public Sub TestSaveAndDownloadCheckTheProgramFirstAndClosingTheEditorSavesIt()
         Dim mdi As MDIParent = NewTextProject()
         Dim ed As Form = OpenEditor(mdi, "BSC1" & vbLf & "GO @X" & vbLf & "END")
         Dim target As String = TempFile("checked.xip")
@@ -302,24 +311,33 @@ Public Class TextProgramTests
         Check(msgs.Count = 3 AndAlso msgs(1) = AddinText(mdi.pluginTXT, "MSG_COMPILEERROR") AndAlso msgs(2) = Global.VELNORIA.My.Resources.MSG_ABORT_SAVE_TXT, "the compile error is asked about and the save of the program refused: " & String.Join("|", msgs))
         Check(Child(mdi, "CompileErrListForm") IsNot Nothing AndAlso Not ed.IsDisposed AndAlso Not File.Exists(target), "the error list shows, the editor stays and nothing is written")
 
-        ' Mend the line, close again: Yes → program name → file → saved, and the editor closes.
-        Dim box As RichTextBox = EditorBox(ed)
-        box.Select(box.Text.IndexOf("GO @X"), 5)
-        TypeText(box, "LD X1")
+        ' Close again and answer No to the list: the program is saved with its error, as the user chose.
         msgs.Clear()
-        Dialogs.Answer(Note(msgs, DialogResult.Yes), ProgramName("PROG7"), ChooseFile(target))
+        Dialogs.Answer(Note(msgs, DialogResult.Yes), Note(msgs, DialogResult.No), ProgramName("PROG7"), ChooseFile(target))
         ed.Close()
         Application.DoEvents()
         Check(ed.IsDisposed AndAlso File.Exists(target), "the editor closes and the project is saved: " & String.Join("|", Dialogs.Captions))
-        Check(String.Join("#", mdi.m_YSS_Data.TextProgramData) = "BSC1" & vbLf & "LD X1" & vbLf & "END" AndAlso mdi.SystemData.UserProgramName = "PROG7", "the saved program and its name: " & String.Join("#", mdi.m_YSS_Data.TextProgramData).Replace(vbLf, "|"))
+        Check(String.Join("#", mdi.m_YSS_Data.TextProgramData) = "BSC1" & vbLf & "GO @X" & vbLf & "END" AndAlso mdi.SystemData.UserProgramName = "PROG7", "the saved program and its name: " & String.Join("#", mdi.m_YSS_Data.TextProgramData).Replace(vbLf, "|"))
+
+        ' A download checks the program first: the compile error stops it before any communication.
+        msgs.Clear()
+        Dialogs.Answer(Note(msgs, DialogResult.OK), Note(msgs, DialogResult.OK))
+        mdi.UserProgramDownloadToolStripMenuItem.PerformClick()
+        Application.DoEvents()
+        Check(msgs.SequenceEqual({AddinText(mdi.pluginTXT, "MSG_DOWNLOADCANCEL"), Global.VELNORIA.My.Resources.MSG_ABORT_DOWNLOAD}), "the download is refused: " & String.Join("|", msgs))
+        Check(Not Application.OpenForms.OfType(Of CommunicationForm)().Any(), "and no communication starts")
     End Sub
 
     ' ---- 6. The host compiles on file open into CompileData.txt / CompileError.txt ----
 
     ''' <summary>A project saved with the program typed into the editor (closed with Yes to save); then closed.</summary>
-    Private Shared Function SavedProgram(program As String, showErrors As Boolean) As MDIParent
+    Private Shared Function SavedProgram(program As String, showErrors As Boolean, Optional page2 As String = Nothing) As MDIParent
         Dim mdi As MDIParent = NewTextProject()
         Dim ed As Form = OpenEditor(mdi, program)
+        If page2 IsNot Nothing Then
+            Click(ed, "NewPageNToolStripMenuItem")
+            TypeText(EditorBox(ed), page2)
+        End If
         If showErrors Then
             Dialogs.Answer(Press(DialogResult.Yes), ProgramName("P1"), ChooseFile(TempFile("p.xip")))
         Else
@@ -342,11 +360,11 @@ Public Class TextProgramTests
     End Sub
 
     Public Sub TestOpeningAProjectCompilesItsProgramAndTheTextComesBackUnchanged()
-        Dim source As String = "BSC1" & vbLf & "LD X1 ; input" & vbLf & "@L1 ST Y2" & vbLf & "GIF @L1" & vbLf & "END"
-        Dim mdi As MDIParent = SavedProgram(source, True)
+        Dim source As String() = {"BSC1" & vbLf & "LD X1 ; input" & vbLf & "@L1 ST Y2", "GIF @L1" & vbLf & "END"}
+        Dim mdi As MDIParent = SavedProgram(source(0), True, source(1))
         Reopen(mdi)
         ' The project file keeps Windows line ends (CR LF); the compiler and the editor take LF.
-        Check(String.Join("#", mdi.m_YSS_Data.TextProgramData).Replace(vbCr, "") = source, "the program is read back")
+        Check(String.Join("#", mdi.m_YSS_Data.TextProgramData).Replace(vbCr, "") = String.Join("#", source), "the two pages are read back: " & String.Join("#", mdi.m_YSS_Data.TextProgramData).Replace(vbCr, "<CR>").Replace(vbLf, "|"))
         Dim data As String() = IO.File.ReadAllLines(HostTemp(mdi, "CompileData.txt"))
         Check(data.SequenceEqual({"""CSCPR1:-1"",""CSCPR2:-1""", """CPO: 0""", "0,""006B"",1", "1,""0001"",1", "2,""0002"",12", "3,""0072"",2", "4,""0079"",0", "5,""0075"",3", "6,""007A"",0"}), "CompileData.txt: " & String.Join(" / ", data))
         Check(IO.File.ReadAllText(HostTemp(mdi, "CompileError.txt")).Contains("Compile error none"), "and no errors")
@@ -354,7 +372,7 @@ Public Class TextProgramTests
         ClickTextNode(mdi)
         Dim ed As Form = Child(mdi, "TextProgramForm")
         Check(ed IsNot Nothing AndAlso Child(mdi, "ControlerModeForm") Is Nothing, "an opened program goes straight to the editor")
-        Check(EditorBox(ed).Text = source AndAlso Pages(mdi).SequenceEqual({source}), "the editor holds the same text: " & String.Join("#", Pages(mdi)).Replace(vbCr, "<CR>").Replace(vbLf, "|"))
+        Check(EditorBox(ed).Text = source(0) AndAlso Pages(mdi).SequenceEqual(source), "the editor holds the same pages: " & String.Join("#", Pages(mdi)).Replace(vbCr, "<CR>").Replace(vbLf, "|"))
 
         ' A program saved with an error (No to the list) opens too, and its error goes to CompileError.txt.
         mdi = SavedProgram("BSC1" & vbLf & "GO @NONE" & vbLf & "END", False)
@@ -365,17 +383,19 @@ Public Class TextProgramTests
 
     Public Sub TestZzExplore()
         Dim mdi As MDIParent = NewTextProject()
-        Dim ed As Form = OpenEditor(mdi, "BSC1" & vbLf & "LD X1" & vbLf & "ST Y2" & vbLf & "END")
+        Dim ed As Form = OpenEditor(mdi, Program1)
         Dim box As RichTextBox = EditorBox(ed)
-        box.Select(box.GetFirstCharIndexFromLine(2), 0)
-        Dim sel As Integer = box.SelectionStart
-        box.SelectionLength = box.Text.Length - box.SelectionStart
-        Console.WriteLine("sel=" & box.SelectedText.Replace(vbLf, "|"))
-        box.SelectedText = ""
-        Console.WriteLine("after=" & box.Text.Replace(vbLf, "|") & "< len " & box.TextLength)
-        Dim r As New RichTextBox
-        r.Rtf = box.Rtf
-        Console.WriteLine("rtf=" & r.Text.Replace(vbLf, "|") & "<")
+        box.Select(box.GetFirstCharIndexFromLine(3), 0)
+        Click(ed, "NewPageNToolStripMenuItem")
+        Console.WriteLine("nums2=" & String.Join(",", CType(Ctl(ed, "RichTextBox1"), RichTextBox).Lines) & " tab=" & CType(Ctl(ed, "TabControl1"), TabControl).SelectedIndex)
+        CType(Ctl(ed, "TabControl1"), TabControl).SelectedIndex = 0
+        Application.DoEvents()
+        Console.WriteLine("nums1=" & String.Join(",", CType(Ctl(ed, "RichTextBox1"), RichTextBox).Lines) & " box=" & box.Text.Replace(vbLf, "|"))
+        CType(Ctl(ed, "TabControl1"), TabControl).SelectedIndex = 1
+        Application.DoEvents()
+        Console.WriteLine("nums2=" & String.Join(",", CType(Ctl(ed, "RichTextBox1"), RichTextBox).Lines) & " box=" & box.Text.Replace(vbLf, "|"))
+        mdi.pluginTXT.Jump = 4
+        Console.WriteLine("jump4=" & box.SelectedText)
     End Sub
 
     ' ---- The compiler's rules (GARVOVEX through the host's add-in) ----

@@ -112,7 +112,6 @@ Public Interface ICYVILOR
 		Download
 		PGErrChk
 		FileSave
-		PreFilePath = 100		'host only (VELNORIA)
 	End Enum
 
 	Structure ParamData

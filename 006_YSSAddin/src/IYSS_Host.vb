@@ -651,11 +651,6 @@ Public Interface IYSS_Host
         TwoLoopControl = 2              '"2ﾙｰﾌﾟ制御"
         CascadeControl = 3              '"カスケード制御"
         SelectorControl = 4             '"セレクタ制御"
-        SetData = 100                   'host only (VELNORIA)
-        StepCtrl = 101                  'host only (VELNORIA)
-        SigTrace = 102                  'host only (VELNORIA)
-        RS232CFilter = 103              'host only (VELNORIA)
-        FileOpen = 104                  'host only (VELNORIA)
     End Enum
 
     ''' <summary>"制御モード"</summary>

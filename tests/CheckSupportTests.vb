@@ -16,12 +16,21 @@ Public Class CheckSupportTests
         _port = CType(l.LocalEndpoint, IPEndPoint).Port
         l.Stop()
         Dim stub As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../../stubs/ys_device_tcp.py"))
-        Dim args As String = """" & stub & """ " & _port & " --seconds 120"
+        Dim args As String = """" & stub & """ " & _port & " --seconds 120" & If(Environment.GetEnvironmentVariable("CHECK_DEVICE_LOG") IsNot Nothing, " -v", "")
         For Each s As String In sets
             args &= " --set " & s
         Next
         _device = Process.Start(New ProcessStartInfo("python3", args) With {.UseShellExecute = False, .RedirectStandardError = True})
         _device.StandardError.ReadLine()
+        Dim p As Process = _device
+        Dim th As New Threading.Thread(Sub()
+                                           Dim line As String = p.StandardError.ReadLine()
+                                           While line IsNot Nothing
+                                               If Environment.GetEnvironmentVariable("CHECK_DEVICE_LOG") IsNot Nothing Then Console.Error.WriteLine("device " & line)
+                                               line = p.StandardError.ReadLine()
+                                           End While
+                                       End Sub) With {.IsBackground = True}
+        th.Start()
         Dim dir As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "VELNORIA")
         Directory.CreateDirectory(dir)
         File.WriteAllText(Path.Combine(dir, "CommSetting.xml"), "<CommSetting><CommType>2</CommType><Et_IP>127.0.0.1</Et_IP><Et_lPort>" & _port &
@@ -141,7 +150,7 @@ Public Class CheckSupportTests
     ''' <summary>An answer for the file dialog (Mono's own form): types the path and presses its OK button.</summary>
     Private Shared Function ChooseFile(file As String) As Action(Of Form)
         Return Sub(f)
-                   Dim box As ComboBox = AllControls(f).OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
+                   Dim box As ComboBox = AllControls(f).OfType(Of ComboBox)().Last(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
                    box.Text = file
                    f.BeginInvoke(New MethodInvoker(Sub() CType(f.AcceptButton, Button).PerformClick()))
                End Sub
@@ -260,17 +269,19 @@ Public Class CheckSupportTests
                     ConnectExec()(f)
                 ElseIf f.GetType.Name = "DataAreaSelect" Then
                     _texts.Add("DataAreaSelect")
+                    Console.WriteLine("AREA")
                     If uploadSlot > 0 Then
                         Ctl(Of TextBox)(f, "txtStartArea").Text = uploadSlot.ToString
                         Ctl(Of TextBox)(f, "txtEndArea").Text = uploadSlot.ToString
                     End If
                     Dim b As Button = {"BtnDownLoad", "BtnUpLoad", "BtnDelete"}.Select(Function(n) Ctl(Of Button)(f, n)).First(Function(x) x.Enabled)
                     f.BeginInvoke(New MethodInvoker(AddressOf b.PerformClick))
-                ElseIf f.GetType.Name.Contains("FileDialog") Then
+                ElseIf AllControls(f).OfType(Of ComboBox)().Any(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown) Then
                     _texts.Add("File")
                     ChooseFile(file)(f)
                 Else
                     Dim t As String = MessageText(f)
+                    Console.WriteLine("MSG " & t)
                     _texts.Add(t)
                     f.DialogResult = If(t = AddinText("Msg_ReCheck"), DialogResult.No, DialogResult.Yes)
                 End If
@@ -298,6 +309,7 @@ Public Class CheckSupportTests
         Check(Result(chk, DI1) = 1, "DI1 is judged OK")
         Console.WriteLine("CP1")
         _texts.Clear()
+        Dialogs.Reset()
         Dialogs.Answer(Auto())
         guide = OpenGuide(chk, "CHK_Y_1")
         Console.WriteLine("CP2 " & String.Join("|", _texts))
@@ -327,11 +339,18 @@ Public Class CheckSupportTests
             Check(y(0, 0) = 4.013, "the typed Y1 value is kept rounded to 3 places (4-20 mA), got " & y(0, 0))
             EnterDateAndAuthor(chk, "Tester")
             Dim file As String = CheckFolderFile(mdi, "check_" & _port & ".1ck")
+            Dialogs.Reset()
             Dialogs.Answer(Auto(file))
             Ctl(Of ToolStripMenuItem)(Field(chk, "_checklistwindow"), "SaveAsToolStripMenuItem").PerformClick()
             Check(IO.File.Exists(file), "the .1ck is written, got " & String.Join("|", _texts))
 
+            Console.WriteLine("CP5 " & String.Join("|", _texts))
+            _texts.Clear()
+            Dialogs.Reset()
+            Dialogs.Answer(Auto(file))
             chk = OpenCheckSupport(mdi)
+            Console.WriteLine("CP6 " & String.Join("|", _texts))
+            Dialogs.Reset()
             Dialogs.Answer(Auto(file))
             Choose(chk, "RBtnCheckFileOpen")
             Check(WaitFor(Function() Field(chk, "_checklistwindow") IsNot Nothing, 5), "the file opens in the check list, got " & String.Join("|", _texts))
@@ -360,9 +379,11 @@ Public Class CheckSupportTests
             RunTwoSteps(chk, "12")
             EnterDateAndAuthor(chk, "Tester")
             Dim file As String = CheckFolderFile(mdi, "dl_" & _port & ".1ck")
+            Dialogs.Reset()
             Dialogs.Answer(Auto(file))
             Ctl(Of ToolStripMenuItem)(Field(chk, "_checklistwindow"), "SaveAsToolStripMenuItem").PerformClick()
             _texts.Clear()
+            Dialogs.Reset()
             Dialogs.Answer(Auto())
             Ctl(Of ToolStripMenuItem)(Field(chk, "_checklistwindow"), "DownloadCheckDataToolStripMenuItem").PerformClick()
             Console.WriteLine("DL " & String.Join("|", _texts))
@@ -370,6 +391,7 @@ Public Class CheckSupportTests
             Check(Text.Encoding.ASCII.GetString(slot, 0, 3) = "UC1", "slot 1 of the device holds a record")
 
             _texts.Clear()
+            Dialogs.Reset()
             Dialogs.Answer(Auto(Nothing, 1))
             Ctl(Of ToolStripMenuItem)(Field(chk, "_checklistwindow"), "UploadCheckHistoryDataToolStripMenuItem").PerformClick()
             Check(WaitFor(Function() Field(chk, "_ShowPastDataWindow") IsNot Nothing, 10), "the history window opens, got " & String.Join("|", _texts))
@@ -379,6 +401,7 @@ Public Class CheckSupportTests
                   "the uploaded record is the downloaded check")
 
             _texts.Clear()
+            Dialogs.Reset()
             Dialogs.Answer(Auto())
             Ctl(Of ToolStripMenuItem)(Field(chk, "_ShowPastDataWindow"), "EraseCheckDataToolStripMenuItem").PerformClick()
             Console.WriteLine("ER " & String.Join("|", _texts))

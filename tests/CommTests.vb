@@ -585,7 +585,7 @@ Public Class CommTests
     End Sub
 
     Public Sub TestDownloadThenUploadUserProgram()
-        Dim dev As New Device("PNO_ETRWR=0", "PNO_COMP_VER=R1.00.00")
+        Dim dev As New Device("PNO_ETRWR=0", "PNO_COMP_VER=R2.01.01")
         Dim mdi As MDIParent = Nothing
         Try
             mdi = Project(dev)
@@ -606,7 +606,7 @@ Public Class CommTests
     End Sub
 
     Public Sub TestDownloadAllWritesParametersAndProgram()
-        Dim dev As New Device("PNO_ETRWR=0", "PNO_COMP_VER=R1.00.00")
+        Dim dev As New Device("PNO_ETRWR=0", "PNO_COMP_VER=R2.01.01")
         Dim mdi As MDIParent = Nothing
         Try
             mdi = Project(dev)

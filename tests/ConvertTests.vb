@@ -14,6 +14,8 @@ Public Class ConvertTests
     ''' <summary>The conversion list's rows, each "before name|before data|after name|after data|result".</summary>
     Private ReadOnly Rows As New List(Of String)
     Private SetUpShown As Boolean
+    ''' <summary>The project after the job was marked as not yet saved.</summary>
+    Private NeedsSaving As Boolean
     Private ReadOnly _handled As New HashSet(Of Form)
 
     ' ---- how it is answered ----
@@ -42,12 +44,12 @@ Public Class ConvertTests
     End Sub
 
     ''' <summary>
-    ''' The parameter block shared by the YS80 ROM (at 0x400) and the YSS20 .obj (at 0x20): scaling 0..100.0 on loop 1,
+    ''' The parameter block shared by the YS80 ROM (at 0x400) and the YSS20 .obj (at 0x20): scaling 0..100.0 on loop 1 and 0..50.0 on loop 2,
     ''' SV1 (4096 = 100 %), CNT1, TAG1.
     ''' </summary>
     Private Shared Sub Parameters(b As Byte(), at As Integer, sv1 As Integer, cnt1 As Integer, tag1 As String)
         Word(b, at + &H0, 1000) : Word(b, at + &H2, 0) : b(at + &H4) = 1
-        Word(b, at + &H6, 1000) : Word(b, at + &H8, 0) : b(at + &HA) = 1
+        Word(b, at + &H6, 500) : Word(b, at + &H8, 0) : b(at + &HA) = 1
         Word(b, at + &H42, sv1) : b(at + &H44) = CByte(cnt1)
         Text.Encoding.ASCII.GetBytes(tag1).CopyTo(b, at + &H48)
     End Sub
@@ -163,6 +165,9 @@ Public Class ConvertTests
         Finally
             timer.Stop()
             timer.Dispose()
+            ' A converted project asks to be saved when the window closes; the next test's fresh window closes this one.
+            NeedsSaving = mdi.m_YSS_Data IsNot Nothing AndAlso mdi.m_YSS_Data.Upload
+            If NeedsSaving Then mdi.m_YSS_Data.Upload = False
         End Try
         Return mdi
     End Function
@@ -172,11 +177,6 @@ Public Class ConvertTests
     End Function
     Private Shared Function YSS20(m As MDIParent) As ToolStripMenuItem
         Return m.YSS20FileReadToolStripMenuItem
-    End Function
-
-    ''' <summary>The list row of this old parameter name.</summary>
-    Private Function Row(oldName As String) As String
-        Return Rows.FirstOrDefault(Function(r) r.StartsWith(oldName & "|"))
     End Function
 
     Private Shared Function ConvertCsvFiles() As String()
@@ -191,7 +191,8 @@ Public Class ConvertTests
         Dim mdi As MDIParent = Convert(AddressOf YS80, Rom(TempFolder()))
 
         Check(SetUpShown, "the version dialog opens")
-        Check(Rows.Count > 0, "the conversion list opens with rows")
+        Check(Rows.Count > 0 AndAlso Rows.All(Function(r) r.Split("|"c)(4) <> ""), "the conversion list opens with a result on every row")
+        Check(Not Rows.Any(Function(r) r.StartsWith("SV1|") OrElse r.StartsWith("CNT1|")), "a parameter kept under its name with its value is not listed")
         Dim sys As YSS_SystemData = mdi.m_YSS_Data.SystemData
         Check(sys.Model = YSSAddin.IYSS_Host.YS_Model.YS1700 AndAlso sys.ControllerMode = YSSAddin.IYSS_Host.ControllerModes.ProgramableMode, "the project is a programmable YS1700")
         Check(mdi.m_YSS_Data.ControlFunc = YSSAddin.IYSS_Host.ControlFunction.SingleLoopControl, "BSC makes it single-loop control")
@@ -201,6 +202,8 @@ Public Class ConvertTests
         Dim values As List(Of String) = ParameterValues(mdi.m_YSS_Data)
         Check(values.Contains("PNO_SV1=25.0") AndAlso values.Contains("PNO_CNT1=1") AndAlso values.Contains("PNO_TAG1=FIC-01"), "the ROM's parameters are set: " & String.Join(",", values.Where(Function(v) v.StartsWith("PNO_SV1") OrElse v.StartsWith("PNO_CNT1") OrElse v.StartsWith("PNO_TAG1"))))
         Check(mdi._filewindow IsNot Nothing AndAlso mdi._filewindow.TreeView1.Nodes.Count > 0, "the File window holds the new project")
+        Check(mdi.Enabled AndAlso mdi._filewindow.Visible, "the main window is usable again and shows the File window")
+        Check(NeedsSaving AndAlso mdi.m_YSS_Data.FileName = "", "the converted project has no file yet and asks to be saved")
         Check(ConvertCsvFiles().Length > before, "the list is saved as Data/Convert/ConvertMMddHHmm.csv")
     End Sub
 
@@ -218,7 +221,7 @@ Public Class ConvertTests
         Check(mdi.m_YSS_Data.ControlFunc = YSSAddin.IYSS_Host.ControlFunction.SingleLoopControl, "a BSC1 line makes it single-loop control")
         Dim values As List(Of String) = ParameterValues(mdi.m_YSS_Data)
         Check(values.Contains("PNO_SV1=50.0") AndAlso values.Contains("PNO_CNT1=2") AndAlso values.Contains("PNO_TAG1=TIC-20"), "the .obj's parameters are set")
-        Check(Row("SCH2") IsNot Nothing OrElse values.Contains("PNO_SCH2=100.0"), "loop 2 is converted in programmable mode")
+        Check(values.Contains("PNO_SCH2=50.0"), "loop 2 is converted in programmable mode")
     End Sub
 
     ' ---- 3. Convert > YS100 all upload ----
@@ -239,9 +242,15 @@ Public Class ConvertTests
                 Threading.Thread.Sleep(50)
             End While
             Dim stage As Integer = 0
+            Dim giveUp As Date = Now.AddSeconds(60)
             Dim asked As Integer = 0
             _comm = Sub(f)
                         Dim upload As Button = Find(Of Button)(f, "btnUpload")
+                        If Now > giveUp AndAlso Not Application.OpenForms.Cast(Of Form).Any(Function(m) m.Visible AndAlso m.GetType().Name = "MessageBoxForm") Then
+                            _handled.Add(f)
+                            f.BeginInvoke(New Action(Sub() Find(Of Button)(f, "btnClose").PerformClick()))
+                            Return
+                        End If
                         Select Case stage
                             Case 0
                                 Find(Of ComboBox)(f, "cmbPort").Text = link
@@ -310,7 +319,8 @@ Public Class ConvertTests
         Check(sys.Model = YSSAddin.IYSS_Host.YS_Model.YS1500 AndAlso sys.ControllerMode = YSSAddin.IYSS_Host.ControllerModes.SingleMode, "code 258 is a single-mode YS1500")
         Check(sys.UserProgramName = "", "no user program name outside programmable mode")
         Check(Rows.Count > 0 AndAlso Not Rows.Any(Function(r) r.StartsWith("SCH2|") OrElse r.StartsWith("SV2|") OrElse r.StartsWith("CNT2|")), "no loop-2 rows: " & String.Join(" / ", Rows))
-        Check(ParameterValues(mdi.m_YSS_Data).Contains("PNO_SV1=50.0"), "loop 1 is converted")
+        Dim values As List(Of String) = ParameterValues(mdi.m_YSS_Data)
+        Check(values.Contains("PNO_SV1=50.0") AndAlso Not values.Contains("PNO_SCH2=50.0"), "loop 1 is converted, loop 2 is not: " & String.Join(",", values.Where(Function(v) v.StartsWith("PNO_SCH") OrElse v.StartsWith("PNO_SV"))))
     End Sub
 
     ''' <summary>ExistYSS20FILES and IsYSS20R104HD: the set must be complete and of version 1040.</summary>
@@ -332,6 +342,7 @@ Public Class ConvertTests
         Dim mdi As MDIParent = Convert(AddressOf YS80, Rom(TempFolder()))
         Check(SetUpShown AndAlso Messages.Contains(Replace(Res.MSG_ABORT_CONVERT, "@CONVERTNAME@", Res.CONVERT_TYPE_YS80)), "the abort message names the YS80 conversion: " & String.Join(" / ", Messages))
         Check(Rows.Count = 0 AndAlso mdi.m_YSS_Data.ParameterData.Length <= 1, "no list and no project")
+        Check(mdi.Enabled, "the main window is usable again")
     End Sub
 
     ''' <summary>ConvertDataHouseCheck: with a project open, Cancel on the save question keeps it and converts nothing.</summary>

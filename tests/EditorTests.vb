@@ -59,13 +59,16 @@ Public Class EditorTests
         Check(ds IsNot Nothing AndAlso ds.GetType().Name = "DataSheetForm", "Data sheet 1 opens the data sheet editor: " & If(ds Is Nothing, "nothing", ds.GetType().Name))
         Ctl(ds, "txtRow2_col0").Text = "Boiler 1"
         Ctl(ds, "txtRow0").Text = New String("x"c, 50)
-        Console.WriteLine("row0=" & Ctl(ds, "txtRow0").Text.Length)
+        Check(Ctl(ds, "txtRow0").Text.Length = 40, "a field keeps to its byte limit (40): " & Ctl(ds, "txtRow0").Text.Length)
         Dialogs.Answer(Press(DialogResult.Yes))
         ds.Close()
         Application.DoEvents()
+        Check(ds.IsDisposed AndAlso Dialogs.Captions.Count = 1, "closing with changes asks to save, and Yes saves and closes")
         Dim reread As New YSS_Data
-        Check(mdi.Decompression_All(file, reread, False), "read back")
-        Console.WriteLine(String.Join("|", reread.DataSheetData.FileInfo.Cast(Of String)))
+        Check(mdi.Decompression_All(file, reread, False), "the project file is read back")
+        Check(reread.DataSheetData.FileInfo(1, 0) = "Boiler 1" AndAlso reread.DataSheetData.FileInfo(0, 0) = New String("x"c, 40), "the saved project file holds the data sheet as edited")
+        ds = OpenNode(mdi, Res.FOLDER_DATASHEET1)
+        Check(Ctl(ds, "txtRow2_col0").Text = "Boiler 1", "the reopened data sheet shows it")
     End Sub
 
     ''' <summary>Every parameter of the project as "key=value".</summary>
@@ -196,7 +199,6 @@ Public Class EditorTests
     Public Sub TestEventsOverSizeLimitAreRefused()
         Dim file As String = Path.Combine(TempFolder(), "plant.xip")
         Dim mdi As MDIParent = SavedProject(file)
-        Dim before As Date = IO.File.GetLastWriteTimeUtc(file)
         Dim ef As Form = OpenNode(mdi, Res.FOLDER_EVENT)
         Dim rnd As New Random(1)
         For i As Integer = 1 To 5
@@ -204,13 +206,15 @@ Public Class EditorTests
             DropFlag(mdi, Ctl(ef, "Event_Text" & i), "PNO_SV1")
             Ctl(ef, "Top_rich" & i).Text = New String(Enumerable.Range(0, 1500).Select(Function(n) ChrW(AscW("!"c) + rnd.Next(90))).ToArray())
         Next
-        Dialogs.Answer(Press(DialogResult.Yes), Press(DialogResult.OK), Press(DialogResult.OK), Press(DialogResult.OK))
+        ' Yes to save, then OK to the size message and to the host's "event data not saved".
+        Dialogs.Answer(Press(DialogResult.Yes), Press(DialogResult.OK), Press(DialogResult.OK))
         ef.Close()
         Application.DoEvents()
         Dim reread As New YSS_Data
         mdi.Decompression_All(file, reread, False)
         Check(Dialogs.Captions.Count = 3 AndAlso reread.EventsData.Events(0).Trigger = 0, "the events over the size limit are refused with a message and not saved: " & String.Join("/", Dialogs.Captions))
     End Sub
+
     ' ---- Mock event against the device stand-in (stubs/ys_device_tcp.py) ----
 
     ''' <summary>Sends one frame straight to the stand-in and returns the reply's payload (after the function code).</summary>
@@ -251,19 +255,44 @@ Public Class EditorTests
         Return cond()
     End Function
 
-    Private Shared Probe As Action(Of Form) = Sub(f)
-                                                  Dim fi As Reflection.FieldInfo = f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-                                                  Console.WriteLine("DIALOG " & f.GetType().Name & " " & f.Text & ": " & If(fi Is Nothing, "", CStr(fi.GetValue(f))))
-                                                  f.DialogResult = DialogResult.OK
-                                              End Sub
+    ''' <summary>
+    ''' A Communication menu item: on the communication form, Connect, Stop the controller (both jobs need it stopped)
+    ''' and Execute; a download leaves the form open, so it is closed once the controller has been written.
+    ''' </summary>
+    Private Shared Sub RunCommunication(mdi As MDIParent, item As ToolStripMenuItem, port As Integer, closeAfter As Boolean)
+        Dialogs.Reset()
+        Dialogs.Answer(Sub(f)
+                           Dim cf As CommunicationForm = CType(f, CommunicationForm)
+                           cf.ButtonConnect.PerformClick()
+                           cf.BeginInvoke(New MethodInvoker(Sub()
+                                                                WaitFor(Function() cf.ButtonExec.Enabled, 10)
+                                                                cf.ButtonSTOP.PerformClick()
+                                                                WaitFor(Function() DeviceValue(port, 401) = 1, 10)
+                                                                WaitFor(Function() False, 2.5)
+                                                                cf.ButtonExec.PerformClick()
+                                                                If closeAfter Then
+                                                                    WaitFor(Function() Dialogs.Captions.Count >= 2, 20)
+                                                                    WaitFor(Function() False, 1)
+                                                                    cf.Close()
+                                                                End If
+                                                            End Sub))
+                       End Sub, Press(DialogResult.OK), Press(DialogResult.OK), Press(DialogResult.OK))
+        mdi.CommunicationToolStripMenuItem.ShowDropDown()
+        item.PerformClick()
+        mdi.CommunicationToolStripMenuItem.HideDropDown()
+    End Sub
 
+    ''' <summary>
+    ''' Event 3 with an ON trigger is saved and downloaded (Communication > Event download); then Communication > Mock
+    ''' event display reads the events back and opens the mock event panel.
+    ''' </summary>
     Public Sub TestMockEventButtonWritesEventNumberAndCloseWritesZero()
         Dim l As New TcpListener(IPAddress.Loopback, 0)
         l.Start()
         Dim port As Integer = CType(l.LocalEndpoint, IPEndPoint).Port
         l.Stop()
         Dim stub As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../../stubs/ys_device_tcp.py"))
-        Dim device As Process = Process.Start(New ProcessStartInfo("python3", """" & stub & """ " & port & " --seconds 60") With {.UseShellExecute = False})
+        Dim device As Process = Process.Start(New ProcessStartInfo("python3", """" & stub & """ " & port & " --seconds 90 --set PNO_ETRWR=0") With {.UseShellExecute = False})
         Try
             Dim dir As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "VELNORIA")
             Directory.CreateDirectory(dir)
@@ -272,23 +301,23 @@ Public Class EditorTests
                 "<Front_CommPort>x</Front_CommPort><Rs_CommPort>x</Rs_CommPort><Front_CommPort_Check>COM1</Front_CommPort_Check></CommSetting>")
             WaitFor(Function() DeviceCall(port, &H66, 0, 1, 2, 0, 0) IsNot Nothing, 5)
 
-            Dim mdi As MDIParent = Host.Configuration()
-            Dialogs.Answer(Sub(f)
-                               Dim cf As CommunicationForm = CType(f, CommunicationForm)
-                               cf.ButtonConnect.PerformClick()
-                               cf.BeginInvoke(New MethodInvoker(Sub()
-                                                                    WaitFor(Function() cf.ButtonExec.Enabled, 10)
-                                                                    cf.ButtonExec.PerformClick()
-                                                                End Sub))
-                           End Sub, Probe, Probe, Probe)
-            mdi.CommunicationToolStripMenuItem.ShowDropDown()
-            mdi.MockEventDisplayToolStripMenuItem.PerformClick()
-            mdi.CommunicationToolStripMenuItem.HideDropDown()
+            Dim mdi As MDIParent = SavedProject(Path.Combine(TempFolder(), "plant.xip"))
+            Dim ef As Form = OpenNode(mdi, Res.FOLDER_EVENT)
+            CType(Ctl(ef, "Trigger_Combo3"), ComboBox).SelectedIndex = 1
+            DropFlag(mdi, Ctl(ef, "Event_Text3"), "PNO_SV1")
+            Ctl(ef, "Top_rich3").Text = "Test"
+            Dialogs.Answer(Press(DialogResult.Yes))
+            ef.Close()
+            Application.DoEvents()
+            RunCommunication(mdi, mdi.EventDownloadToolStripMenuItem, port, True)
+
+            RunCommunication(mdi, mdi.MockEventDisplayToolStripMenuItem, port, False)
             Dim mock As Form = Nothing
             Check(WaitFor(Function()
                               mock = mdi.MdiChildren.FirstOrDefault(Function(f) f.GetType().Name = "MockEvent")
                               Return mock IsNot Nothing
                           End Function, 20), "the mock event panel opens after connecting")
+            Check(Ctl(mock, "Button3").Enabled AndAlso Not Ctl(mock, "Button2").Enabled, "only the triggered event's button can be pressed")
             CType(Ctl(mock, "Button3"), Button).PerformClick()
             Check(WaitFor(Function() DeviceValue(port, 429) = 3, 10), "button 3 writes 3 to PNO_EV_TEST: " & DeviceValue(port, 429))
             mock.Close()

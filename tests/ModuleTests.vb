@@ -156,7 +156,7 @@ Public Class ModuleTests
         Check(mdi.pluginMOD.IsRun, "the add-in reports its editor open")
         Dim tv As TreeView = CType(Field(Field(mdi.pluginMOD, "_ModuleWindow"), "TreeView1"), TreeView)
         Dim groups As String = String.Join(",", tv.Nodes(0).Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text & n.Nodes.Count))
-        Check(groups = "Arithmetic8,Logic5,Control4,Subprogram456", "palette from Table/TELDATOR_R1.00.00.xml: " & groups)
+        Check(groups = "Arithmetic8,Logic5,Control4,Subprogram456", "palette from Table/TELDATOR_R2.01.01.xml: " & groups)
         Dim add As ITELDATOR.ModuleInfo = CType(mdi, IYSS_Host).GetModuleInfo("ADD")
         Check(add.iInput = 2 AndAlso add.sStepText(0) = "+", "ADD: 2 inputs, step +")
         Check(CType(mdi, IYSS_Host).GetModuleInfo("SSUB@256").Jump, "SSUB@201..256 expanded, with a jump button")

@@ -381,23 +381,6 @@ Public Class TextProgramTests
         Check(errors.Contains("""ERMSG41"",2,") AndAlso IO.File.ReadAllText(HostTemp(mdi, "CompileData.txt")).Contains("Download data none"), "CompileError.txt names ERMSG41 on line 2: " & errors)
     End Sub
 
-    Public Sub TestZzExplore()
-        Dim mdi As MDIParent = NewTextProject()
-        Dim ed As Form = OpenEditor(mdi, Program1)
-        Dim box As RichTextBox = EditorBox(ed)
-        box.Select(box.GetFirstCharIndexFromLine(3), 0)
-        Click(ed, "NewPageNToolStripMenuItem")
-        Console.WriteLine("nums2=" & String.Join(",", CType(Ctl(ed, "RichTextBox1"), RichTextBox).Lines) & " tab=" & CType(Ctl(ed, "TabControl1"), TabControl).SelectedIndex)
-        CType(Ctl(ed, "TabControl1"), TabControl).SelectedIndex = 0
-        Application.DoEvents()
-        Console.WriteLine("nums1=" & String.Join(",", CType(Ctl(ed, "RichTextBox1"), RichTextBox).Lines) & " box=" & box.Text.Replace(vbLf, "|"))
-        CType(Ctl(ed, "TabControl1"), TabControl).SelectedIndex = 1
-        Application.DoEvents()
-        Console.WriteLine("nums2=" & String.Join(",", CType(Ctl(ed, "RichTextBox1"), RichTextBox).Lines) & " box=" & box.Text.Replace(vbLf, "|"))
-        mdi.pluginTXT.Jump = 4
-        Console.WriteLine("jump4=" & box.SelectedText)
-    End Sub
-
     ' ---- The compiler's rules (GARVOVEX through the host's add-in) ----
 
     ''' <summary>Compiles the lines as the host does; returns "opcode/operand" per step, or "KEY@line" per error.</summary>

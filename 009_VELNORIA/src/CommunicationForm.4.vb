@@ -356,7 +356,7 @@ Partial Public Class CommunicationForm
 				SetExecAddress_Upload_Parameter(CommExec)
 			Case CommunicationFormOopenType.Upload_Parameter, CommunicationFormOopenType.Compare_Parameter
 				SetExecAddress_Upload_Parameter(CommExec)
-			Case CommunicationFormOopenType.Upload_Event, CommunicationFormOopenType.ALLUPLOAD_END, CommunicationFormOopenType.Compare_Event
+			Case CommunicationFormOopenType.Upload_Event, CommunicationFormOopenType.ALLUPLOAD_END, CommunicationFormOopenType.Compare_Event, CommunicationFormOopenType.MockEvent
 				SetExecAddress_Upload_Event(CommExec, OpenType)
 			Case CommunicationFormOopenType.Upload_TextProgram, CommunicationFormOopenType.Upload_ModuleProgram, CommunicationFormOopenType.Compare_Program, CommunicationFormOopenType.Monitor_Module
 				SetExecAddress_Upload_Userprogram(CommExec)
@@ -387,7 +387,7 @@ Partial Public Class CommunicationForm
 	Private Sub SetExecAddress_Upload_Event(ByRef CommExec As CommExecType, ByVal OpenType As CommunicationFormOopenType)
 		Dim I As Integer = 0
 
-		If OpenType = CommunicationFormOopenType.ALLUPLOAD_END Then
+		If OpenType = CommunicationFormOopenType.ALLUPLOAD_END OrElse OpenType = CommunicationFormOopenType.MockEvent Then
 			ReDim CommExec._CommMode(2)
 			ReDim CommExec._CommMode(I).AdrList(0)
 			With CommExec._CommMode(I)

@@ -528,7 +528,7 @@ Partial Public Class CommunicationForm
             Case YSSAddin.IYSS_Host.CommunicationFormOopenType.Upload_Parameter, YSSAddin.IYSS_Host.CommunicationFormOopenType.Compare_Parameter
                 Return Recived_Exec_UploadParameter()
             Case CommunicationFormOopenType.UpLoad_Event,
-                 CommunicationFormOopenType.Upload_Parameter_To_Event_Connect, CommunicationFormOopenType.Compare_Event
+                 CommunicationFormOopenType.Upload_Parameter_To_Event_Connect, CommunicationFormOopenType.Compare_Event, CommunicationFormOopenType.MockEvent
                 Return Recived_Exec_UploadEvent()
             Case CommunicationFormOopenType.Upload_TextProgram, CommunicationFormOopenType.Upload_ModuleProgram, CommunicationFormOopenType.Compare_Program,
                  CommunicationFormOopenType.Monitor_Module

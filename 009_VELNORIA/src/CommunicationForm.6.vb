@@ -8,16 +8,16 @@ Partial Public Class CommunicationForm
         _CommExecType(2).Index += 1 'すぐにCommModeType加算
 
         If _CommExecType(2).Index > _CommExecType(2)._CommMode.Length - 1 Then
-            ' For UpLoadMasterPROG the event blocks are 1 and 2; otherwise they are 0 and 1. The
+            ' For MockEvent the event blocks are 1 and 2; otherwise they are 0 and 1. The
             ' first call passes True, the second False.
-            If _OpenType = CommunicationFormOopenType.UpLoadMasterPROG Then
+            If _OpenType = CommunicationFormOopenType.MockEvent Then
                 '2012.12.11 追加
-                Mdi.GetBinaryToEventData(_OpenType = CommunicationFormOopenType.UpLoadMasterPROG, True, _CommExecType(2)._CommMode(1).MMData, _USE_PARA_VER)
-                Mdi.GetBinaryToEventData(_OpenType = CommunicationFormOopenType.UpLoadMasterPROG, False, _CommExecType(2)._CommMode(2).MMData, _USE_PARA_VER)
+                Mdi.GetBinaryToEventData(_OpenType = CommunicationFormOopenType.MockEvent, True, _CommExecType(2)._CommMode(1).MMData, _USE_PARA_VER)
+                Mdi.GetBinaryToEventData(_OpenType = CommunicationFormOopenType.MockEvent, False, _CommExecType(2)._CommMode(2).MMData, _USE_PARA_VER)
                 '2012.12.11 追加ここまで
             Else
-                Mdi.GetBinaryToEventData(_OpenType = CommunicationFormOopenType.UpLoadMasterPROG, True, _CommExecType(2)._CommMode(0).MMData, _USE_PARA_VER)
-                Mdi.GetBinaryToEventData(_OpenType = CommunicationFormOopenType.UpLoadMasterPROG, False, _CommExecType(2)._CommMode(1).MMData, _USE_PARA_VER)
+                Mdi.GetBinaryToEventData(_OpenType = CommunicationFormOopenType.MockEvent, True, _CommExecType(2)._CommMode(0).MMData, _USE_PARA_VER)
+                Mdi.GetBinaryToEventData(_OpenType = CommunicationFormOopenType.MockEvent, False, _CommExecType(2)._CommMode(1).MMData, _USE_PARA_VER)
             End If
 
             '全アップロード中なら次の処理を行う
@@ -38,7 +38,7 @@ Partial Public Class CommunicationForm
                 Close()
                 Return False '次のプロトコルはない
                 'プログラム
-            ElseIf (_OpenType = CommunicationFormOopenType.UpLoadMasterPROG) Then
+            ElseIf (_OpenType = CommunicationFormOopenType.MockEvent) Then
                 _CTLRunCheck = False
                 Close()
                 Return False '次のプロトコルはない

@@ -336,6 +336,10 @@ Partial Public Class MDIParent
         Dim ConvFile As String = ""
         Dim DataPosition As Integer = 0
 
+        ' The version dialog ends by hiding (or disposing), which under Mono does not give back the
+        ' windows its ShowDialog disabled; the main window is enabled again for the conversion.
+        Me.Enabled = True
+
         If IsNothing(Me._setupVersion) = True Then
             Exit Sub
         End If

@@ -162,6 +162,7 @@ Partial Public Class MDIParent
         pluginEVT.Host = Me
         pluginEVT.EventsData = m_YSS_Data.EventsData
         pluginEVT.ShowEventForm()
+        RemoveHandler pluginEVT.EventFileSave, AddressOf GetCompressedBinaryData
         AddHandler pluginEVT.EventFileSave, AddressOf GetCompressedBinaryData
     End Sub
 

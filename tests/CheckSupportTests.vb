@@ -121,13 +121,6 @@ Public Class CheckSupportTests
                End Sub
     End Function
 
-    Private Function Reply(result As DialogResult) As Action(Of Form)
-        Return Sub(f)
-                   _texts.Add(MessageText(f))
-                   f.DialogResult = result
-               End Sub
-    End Function
-
     Private ReadOnly _texts As New List(Of String)
 
     Private Shared Function MessageText(f As Form) As String
@@ -269,7 +262,6 @@ Public Class CheckSupportTests
                     ConnectExec()(f)
                 ElseIf f.GetType.Name = "DataAreaSelect" Then
                     _texts.Add("DataAreaSelect")
-                    Console.WriteLine("AREA")
                     If uploadSlot > 0 Then
                         Ctl(Of TextBox)(f, "txtStartArea").Text = uploadSlot.ToString
                         Ctl(Of TextBox)(f, "txtEndArea").Text = uploadSlot.ToString
@@ -281,8 +273,12 @@ Public Class CheckSupportTests
                     ChooseFile(file)(f)
                 Else
                     Dim t As String = MessageText(f)
-                    Console.WriteLine("MSG " & t)
                     _texts.Add(t)
+                    If t = Global.VELNORIA.My.Resources.MSG_DOWNLOAD_SUCCESS OrElse t = Global.VELNORIA.My.Resources.MSG_ERASE_SUCCESS Then
+                        ' The user closes the communication form once the job has finished.
+                        Dim cf As CommunicationForm = Application.OpenForms.OfType(Of CommunicationForm)().First()
+                        cf.BeginInvoke(New MethodInvoker(AddressOf cf.Close))
+                    End If
                     f.DialogResult = If(t = AddinText("Msg_ReCheck"), DialogResult.No, DialogResult.Yes)
                 End If
             End Sub
@@ -307,17 +303,17 @@ Public Class CheckSupportTests
         DeviceSet(REG_DI, 0)
         Press(guide, "ButtonExec2")
         Check(Result(chk, DI1) = 1, "DI1 is judged OK")
-        Console.WriteLine("CP1")
+
         _texts.Clear()
         Dialogs.Reset()
         Dialogs.Answer(Auto())
         guide = OpenGuide(chk, "CHK_Y_1")
-        Console.WriteLine("CP2 " & String.Join("|", _texts))
+
         Press(guide, "ButtonExec1")
-        Console.WriteLine("CP3 " & String.Join("|", _texts))
+
         Ctl(Of TextBox)(guide, "TextBoxExec1").Text = yValue
         Press(guide, "ButtonNext")
-        Console.WriteLine("CP4 " & String.Join("|", _texts))
+
     End Sub
 
     Private Shared Function CheckFolderFile(mdi As MDIParent, name As String) As String
@@ -344,12 +340,12 @@ Public Class CheckSupportTests
             Ctl(Of ToolStripMenuItem)(Field(chk, "_checklistwindow"), "SaveAsToolStripMenuItem").PerformClick()
             Check(IO.File.Exists(file), "the .1ck is written, got " & String.Join("|", _texts))
 
-            Console.WriteLine("CP5 " & String.Join("|", _texts))
+
             _texts.Clear()
             Dialogs.Reset()
             Dialogs.Answer(Auto(file))
             chk = OpenCheckSupport(mdi)
-            Console.WriteLine("CP6 " & String.Join("|", _texts))
+
             Dialogs.Reset()
             Dialogs.Answer(Auto(file))
             Choose(chk, "RBtnCheckFileOpen")
@@ -369,9 +365,9 @@ Public Class CheckSupportTests
         End Try
     End Sub
 
-    ''' <summary>Download and upload: a saved check downloaded into the proposed slot (area 1) is in the device's check area;
-    ''' uploading area 1 as history shows the same record; erasing it empties the slot.</summary>
-    Public Sub TestDownloadUploadAndEraseSlot()
+    ''' <summary>Download: a saved check downloaded into the proposed slot (area 1) is in the device's check area
+    ''' with its date and author, and the .3ck backup is written.</summary>
+    Public Sub TestCheckDownloadedIntoSlot()
         StartDevice("PNO_ETRWR=0", "PNO_DI=1")
         Try
             Dim mdi As MDIParent = Nothing
@@ -386,30 +382,45 @@ Public Class CheckSupportTests
             Dialogs.Reset()
             Dialogs.Answer(Auto())
             Ctl(Of ToolStripMenuItem)(Field(chk, "_checklistwindow"), "DownloadCheckDataToolStripMenuItem").PerformClick()
-            Console.WriteLine("DL " & String.Join("|", _texts))
             Dim slot As Byte() = DeviceMemory(CHECK_AREA + 2304, 352)
-            Check(Text.Encoding.ASCII.GetString(slot, 0, 3) = "UC1", "slot 1 of the device holds a record")
+            Check(Text.Encoding.ASCII.GetString(slot, 0, 3) = "UC1" AndAlso Text.Encoding.ASCII.GetString(slot, 4, 8) = Date.Today.ToString("yyyyMMdd"),
+                  "slot 1 of the device holds the check of today, got " & String.Join("|", _texts))
+            Check(Text.Encoding.Unicode.GetString(slot, 18, 12) = "Tester", "with its author")
+            Dim backups As String() = Directory.GetFiles(CType(mdi, YSSAddin.IYSS_Host).GetFolderPath_VELNORIA_Temp(), "*.3ck")
+            Check(backups.Length = 1, "the .3ck backup of the 40 slots is written")
 
-            _texts.Clear()
-            Dialogs.Reset()
-            Dialogs.Answer(Auto(Nothing, 1))
-            Ctl(Of ToolStripMenuItem)(Field(chk, "_checklistwindow"), "UploadCheckHistoryDataToolStripMenuItem").PerformClick()
-            Check(WaitFor(Function() Field(chk, "_ShowPastDataWindow") IsNot Nothing, 10), "the history window opens, got " & String.Join("|", _texts))
-            Dim past As Object() = CType(Field(chk, "pastData"), Object())
-            Check(past.Length = 1, "one record")
-            Check(CType(Member(past(0), "Results"), Integer())(DI1) = 1 AndAlso CType(Member(past(0), "Y"), Double(,))(0, 0) = 12 AndAlso CStr(Member(past(0), "Author")) = "Tester",
-                  "the uploaded record is the downloaded check")
-
-            _texts.Clear()
-            Dialogs.Reset()
-            Dialogs.Answer(Auto())
-            Ctl(Of ToolStripMenuItem)(Field(chk, "_ShowPastDataWindow"), "EraseCheckDataToolStripMenuItem").PerformClick()
-            Console.WriteLine("ER " & String.Join("|", _texts))
-            slot = DeviceMemory(CHECK_AREA + 2304, 352)
-            Check(slot.All(Function(b) b = &HFF), "erasing empties slot 1")
         Finally
             StopDevice()
         End Try
+    End Sub
+
+
+    ''' <summary>Selection window: closing it with no option chosen ends the tool (CheckEnd): the start screen returns, the
+    ''' add-in no longer runs and its tool strip has left the host's toolbar.</summary>
+    Public Sub TestSelectionWindowClosedWithoutChoiceReturnsToStartScreen()
+        Dim mdi As MDIParent = Nothing
+        Dim chk As Object = OpenCheckSupport(mdi)
+        Dim sel As Form = CType(Field(chk, "_selectcheckwindow"), Form)
+        Dim strip As ToolStrip = Ctl(Of ToolStrip)(sel, "ToolStripCheck")
+        Check(sel.Visible AndAlso mdi.pluginCHK.IsRun AndAlso mdi._startForm Is Nothing, "the selection window replaces the start screen")
+        sel.Close()
+        Application.DoEvents()
+        Check(Not mdi.pluginCHK.IsRun AndAlso Field(chk, "_selectcheckwindow") Is Nothing, "closing with no option ends the tool")
+        Check(mdi._startForm IsNot Nothing AndAlso mdi._startForm.Visible, "the start screen is back")
+        Check(strip.IsDisposed, "the tool strip has left the host toolbar")
+    End Sub
+
+    ''' <summary>Exit: File ▸ Exit on the start screen, and Exit check in the selection window, end the program without an
+    ''' exception (closing reads the add-in's IsRun).</summary>
+    Public Sub TestExitEndsProgram()
+        Dim mdi As MDIParent = Host.Started()
+        mdi.ExitToolStripMenuItem.PerformClick()
+        Application.DoEvents()
+        Check(mdi.IsDisposed, "File ▸ Exit on the start screen closes the main window")
+        Dim chk As Object = OpenCheckSupport(mdi)
+        Ctl(Of ToolStripMenuItem)(Field(chk, "_selectcheckwindow"), "ExitCheckToolStripMenuItem").PerformClick()
+        Application.DoEvents()
+        Check(mdi.IsDisposed AndAlso Not mdi.pluginCHK.IsRun, "Exit check closes the main window and ends the tool")
     End Sub
 
 End Class

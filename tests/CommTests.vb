@@ -82,14 +82,6 @@ Public Class CommTests
         End Sub
     End Class
 
-    Private Shared Function RepoRoot() As String
-        Dim d As New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-        While d IsNot Nothing AndAlso Not Directory.Exists(Path.Combine(d.FullName, "stubs"))
-            d = d.Parent
-        End While
-        Return d.FullName
-    End Function
-
     ''' <summary>Points the program at the stand-in, as the user's saved communication settings do.</summary>
     Private Shared Sub WriteCommSetting(port As Integer)
         Dim dir As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "VELNORIA")
@@ -126,13 +118,6 @@ Public Class CommTests
 
     ''' <summary>How a message box is answered: OK (Yes where the box asks) unless the test says otherwise.</summary>
     Private Answer As Func(Of String, DialogResult) = Function(t) If(t.Contains("error list"), DialogResult.No, DialogResult.OK)
-
-    Private Shared Function MessageText(f As Form) As String
-        For Each fi As Reflection.FieldInfo In f.GetType().GetFields(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-            If fi.FieldType Is GetType(String) AndAlso fi.Name.ToLower().Contains("text") Then Return CStr(fi.GetValue(f))
-        Next
-        Return f.Text
-    End Function
 
     ''' <summary>Answers the message boxes that open (also inside the program's own modal loops) by the rule Answer.</summary>
     Private Sub AnswerMessages(sender As Object, e As EventArgs)

@@ -24,20 +24,6 @@ Public Class ConvertTests
     Private _answer As Func(Of String, DialogResult) = Function(t) DialogResult.None
     Private _comm As Action(Of Form)
 
-    Private Shared Function TempFolder() As String
-        Dim dir As String = Path.Combine(Path.GetTempPath(), "ConvertTests_" & Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(dir)
-        Return dir
-    End Function
-
-    Private Shared Function RepoRoot() As String
-        Dim d As New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-        While d IsNot Nothing AndAlso Not Directory.Exists(Path.Combine(d.FullName, "stubs"))
-            d = d.Parent
-        End While
-        Return d.FullName
-    End Function
-
     Private Shared Sub Word(b As Byte(), offset As Integer, value As Integer)
         b(offset) = CByte(value And 255)
         b(offset + 1) = CByte((value >> 8) And 255)
@@ -87,28 +73,6 @@ Public Class ConvertTests
         Text.Encoding.ASCII.GetBytes("USERPRG1").CopyTo(obj, 544)
         File.WriteAllBytes(Path.Combine(folder, "x.obj"), obj)
         Return Path.Combine(folder, "x.hd")
-    End Function
-
-    ''' <summary>Every parameter of the project as "key=value".</summary>
-    Private Shared Function ParameterValues(data As YSS_Data) As List(Of String)
-        Dim list As New List(Of String)
-        For Each group As YSSAddin.IELLEZA.Parameter In data.ParameterData
-            If group.ParaDisp Is Nothing Then Continue For
-            For Each disp As YSSAddin.IELLEZA.DParameter In group.ParaDisp
-                If disp.ParaInfo Is Nothing Then Continue For
-                For Each info As YSSAddin.IELLEZA.ParameterInfo In disp.ParaInfo
-                    list.Add(info.ParaKeyName & "=" & CStr(info.ParaData).Trim())
-                Next
-            Next
-        Next
-        Return list
-    End Function
-
-    Private Shared Function MessageText(f As Form) As String
-        For Each fi As Reflection.FieldInfo In f.GetType().GetFields(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-            If fi.FieldType Is GetType(String) AndAlso fi.Name.ToLower().Contains("text") Then Return CStr(fi.GetValue(f))
-        Next
-        Return f.Text
     End Function
 
     Private Shared Function Find(Of T As Control)(f As Form, name As String) As T

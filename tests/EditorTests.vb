@@ -10,12 +10,6 @@ Imports Res = VELNORIA.My.Resources.Resources
 ''' </summary>
 Public Class EditorTests
 
-    Private Shared Function TempFolder() As String
-        Dim dir As String = Path.Combine(Path.GetTempPath(), "EditorTests_" & Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(dir)
-        Return dir
-    End Function
-
     ''' <summary>File > New, OK on the System data screen (No to the compile-version question if asked), then Save As.</summary>
     Private Shared Function SavedProject(file As String) As MDIParent
         Dim mdi As MDIParent = Host.Configuration()
@@ -70,21 +64,6 @@ Public Class EditorTests
         ds = OpenNode(mdi, Res.FOLDER_DATASHEET1)
         Check(Ctl(ds, "txtRow2_col0").Text = "Boiler 1", "the reopened data sheet shows it")
     End Sub
-
-    ''' <summary>Every parameter of the project as "key=value".</summary>
-    Private Shared Function ParameterValues(data As YSS_Data) As List(Of String)
-        Dim list As New List(Of String)
-        For Each group As YSSAddin.IELLEZA.Parameter In data.ParameterData
-            If group.ParaDisp Is Nothing Then Continue For
-            For Each disp As YSSAddin.IELLEZA.DParameter In group.ParaDisp
-                If disp.ParaInfo Is Nothing Then Continue For
-                For Each info As YSSAddin.IELLEZA.ParameterInfo In disp.ParaInfo
-                    list.Add(info.ParaKeyName & "=" & info.ParaData)
-                Next
-            Next
-        Next
-        Return list
-    End Function
 
     ''' <summary>The value of a parameter in the host's parameter table.</summary>
     Private Shared Function TableValue(mdi As MDIParent, key As String) As String

@@ -8,13 +8,6 @@ Imports Res = VELNORIA.My.Resources.Resources
 ''' </summary>
 Public Class FileTests
 
-    ''' <summary>A fresh folder for the files a test writes.</summary>
-    Private Shared Function TempFolder() As String
-        Dim dir As String = Path.Combine(Path.GetTempPath(), "FileTests_" & Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(dir)
-        Return dir
-    End Function
-
     ''' <summary>
     ''' The answers to the System data screen's OK for the compile version: when the version that the parameter table
     ''' pairs with its parameter version has no compile table installed, the program asks, and No takes the installed one.
@@ -43,21 +36,6 @@ Public Class FileTests
         Dialogs.Answer(ChooseFile(file))
         mdi.SaveAsToolStripMenuItem.PerformClick()
         Return mdi
-    End Function
-
-    ''' <summary>Every parameter of the project as "key=value".</summary>
-    Private Shared Function ParameterValues(data As YSS_Data) As List(Of String)
-        Dim list As New List(Of String)
-        For Each group As YSSAddin.IELLEZA.Parameter In data.ParameterData
-            If group.ParaDisp Is Nothing Then Continue For
-            For Each disp As YSSAddin.IELLEZA.DParameter In group.ParaDisp
-                If disp.ParaInfo Is Nothing Then Continue For
-                For Each info As YSSAddin.IELLEZA.ParameterInfo In disp.ParaInfo
-                    list.Add(info.ParaKeyName & "=" & info.ParaData)
-                Next
-            Next
-        Next
-        Return list
     End Function
 
     ''' <summary>Sets one parameter of the open project in the parameter table, as the parameter editor does.</summary>

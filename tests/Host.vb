@@ -7,6 +7,9 @@ Public Module Host
     Public Function Started() As MDIParent
         Dim old As MDIParent = Global.VELNORIA.My.MyProject.Forms.m_MDIParent
         If old IsNot Nothing AndAlso Not old.IsDisposed Then
+            ' Whatever the old window asks while closing (save? close the editors?) is answered No.
+            Dialogs.Reset()
+            Dialogs.Answer(Press(DialogResult.No), Press(DialogResult.No), Press(DialogResult.No))
             old.Close()
             old.Dispose()
         End If

@@ -225,8 +225,8 @@ Public Class ModuleTests
         PlaceAndWire(mdi, ed)
         Dim before As String = String.Join(";", mdi.pluginMOD.PartsInfos.Select(Function(p) p.PartsID & p.KeyName & String.Join(",", p.PartsIDIn)))
         Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "module" & Guid.NewGuid().ToString("N") & ".xip")
-        ' Save changes? Yes → (host check before save) errors/warnings, show the list? No → compile errors, show? No → Save As.
-        Dialogs.Answer(Press(DialogResult.Yes), Press(DialogResult.No), Press(DialogResult.No), ChooseFile(file))
+        ' Save changes? Yes → (host check before save) errors/warnings, show the list? No → Save As.
+        Dialogs.Answer(Press(DialogResult.Yes), Press(DialogResult.No), ChooseFile(file))
         ed.Close()
         Application.DoEvents()
         Check(Dialogs.AllAnswered AndAlso Child(mdi, "ModuleProgram") Is Nothing, "editor closed; dialogs: " & String.Join("|", Dialogs.Captions))
@@ -385,6 +385,135 @@ Public Class ModuleTests
         Check(r(0).Location.X >= 0 AndAlso r(0).Location.Y <= 1500 - 80, "module moved inside the module area: " & r(0).Location.ToString())
         Check(r(1).Location = inside.Location, "a part inside stays")
         Done(mdi)
+    End Sub
+
+    ' ---- Issue 8 job 7: the module monitor against the device stand-in (stubs/ys_device_tcp.py) ----
+
+    Private Shared Function Pump(cond As Func(Of Boolean), seconds As Double) As Boolean
+        Dim till As Date = Now.AddSeconds(seconds)
+        While Now < till
+            Application.DoEvents()
+            If cond() Then Return True
+            Threading.Thread.Sleep(5)
+        End While
+        Return cond()
+    End Function
+
+    ''' <summary>One frame to the stand-in (Modbus/TCP header, unit 1); returns the reply payload after the function code.</summary>
+    Private Shared Function DeviceFrame(port As Integer, func As Byte, ParamArray payload As Byte()) As Byte()
+        Using c As New Net.Sockets.TcpClient("127.0.0.1", port)
+            Dim s As Net.Sockets.NetworkStream = c.GetStream()
+            Dim req As Byte() = New Byte() {0, 0, 0, 0, 0, CByte(payload.Length + 2), 1, func}.Concat(payload).ToArray()
+            s.Write(req, 0, req.Length)
+            Dim buf(1023) As Byte, n As Integer = 0
+            While n < 6 OrElse n < 6 + (CInt(buf(4)) << 8 Or buf(5))
+                n += s.Read(buf, n, buf.Length - n)
+            End While
+            Return buf.Skip(8).Take(n - 8).ToArray()
+        End Using
+    End Function
+
+    ''' <summary>The 32-bit value at register number r (wire words r-1, r) of the stand-in; or sets it.</summary>
+    Private Shared Function DeviceReg(port As Integer, r As Integer, Optional value As Integer? = Nothing) As Integer
+        If value.HasValue Then
+            Dim v As Integer = value.Value
+            DeviceFrame(port, &H67, 0, 2, 0, 8, CByte((r - 1) >> 8), CByte((r - 1) And 255), CByte((v >> 24) And 255), CByte((v >> 16) And 255),
+                        CByte(r >> 8), CByte(r And 255), CByte((v >> 8) And 255), CByte(v And 255))
+            Return v
+        End If
+        Dim b As Byte() = DeviceFrame(port, &H66, 0, 2, 4, CByte((r - 1) >> 8), CByte((r - 1) And 255), CByte(r >> 8), CByte(r And 255))
+        Return CInt(b(1)) << 24 Or CInt(b(2)) << 16 Or CInt(b(3)) << 8 Or CInt(b(4))
+    End Function
+
+    ''' <summary>A Communication menu job: the form connects, Exec is pressed, message boxes are answered OK/Yes
+    ''' (texts kept in msgs); the form is closed when done says so (or after 30 s) unless it closed itself.</summary>
+    Private Shared Sub CommJob(item As ToolStripMenuItem, msgs As List(Of String), done As Func(Of Boolean))
+        Dim seen As New HashSet(Of Form)
+        Dim t As New Timer With {.Interval = 50}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                   If Not f.Visible OrElse seen.Contains(f) Then Continue For
+                                   If TypeOf f Is CommunicationForm Then
+                                       seen.Add(f)
+                                       Dim cf As CommunicationForm = CType(f, CommunicationForm)
+                                       cf.BeginInvoke(New MethodInvoker(Sub()
+                                                                            Pump(Function() cf.ButtonExec.Enabled, 10)
+                                                                            cf.ButtonExec.PerformClick()
+                                                                            Pump(Function() cf.IsDisposed OrElse Not cf.Visible OrElse done(), 30)
+                                                                            If Not cf.IsDisposed AndAlso cf.Visible Then cf.Close()
+                                                                        End Sub))
+                                   ElseIf f.GetType().Name = "MessageBoxForm" AndAlso f.DialogResult = DialogResult.None Then
+                                       seen.Add(f)
+                                       Dim fi As FieldInfo = f.GetType().GetFields(Any).FirstOrDefault(Function(x) x.FieldType Is GetType(String) AndAlso x.Name.ToLower().Contains("text"))
+                                       msgs.Add(If(fi Is Nothing, f.Text, CStr(fi.GetValue(f)))) : Console.WriteLine("MSG " & msgs.Last())
+                                       f.DialogResult = If(f.Controls.OfType(Of Button).Any(Function(b) b.DialogResult = DialogResult.Yes), DialogResult.Yes, DialogResult.OK)
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+        item.PerformClick()
+        Pump(Function() False, 0.3)
+        t.Stop()
+        t.Dispose()
+    End Sub
+
+    Public Sub TestModuleMonitorShowsDeviceValueAndWritesInput()
+        Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        l.Start()
+        Dim port As Integer = CType(l.LocalEndpoint, Net.IPEndPoint).Port
+        l.Stop()
+        Dim dir As New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+        While Not IO.Directory.Exists(IO.Path.Combine(dir.FullName, "stubs"))
+            dir = dir.Parent
+        End While
+        Dim dev As Process = Process.Start(New ProcessStartInfo("python3", """" & IO.Path.Combine(dir.FullName, "stubs", "ys_device_tcp.py") & """ " & port &
+            " --seconds 90 --set PNO_ETRWR=0 --set PNO_COMP_VER=R2.01.01 --set PNO_CTL_1700=0") With {.UseShellExecute = False, .RedirectStandardError = True})
+        dev.StandardError.ReadLine()
+        Dim comm As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "VELNORIA")
+        IO.Directory.CreateDirectory(comm)
+        IO.File.WriteAllText(IO.Path.Combine(comm, "CommSetting.xml"), "<CommSetting><CommType>2</CommType><Et_IP>127.0.0.1</Et_IP><Et_lPort>" & port &
+            "</Et_lPort><Et_ADR>1</Et_ADR><Rs_STP>1 bit</Rs_STP><Rs_PRI>2</Rs_PRI><Rs_BPS>38400</Rs_BPS><Rs_DLN>8 bit</Rs_DLN><Rs_ADR>1</Rs_ADR>" &
+            "<Front_CommPort>x</Front_CommPort><Rs_CommPort>x</Rs_CommPort><Front_CommPort_Check>COM1</Front_CommPort_Check></CommSetting>")
+        Dim mdi As MDIParent = NewModuleProject()
+        Try
+            ' A module program X1 → Y1, kept by the host and downloaded to the stopped device.
+            mdi.m_YSS_Data.Module_PartsInfo = {MakePart(1, ITELDATOR.TypePartsInfo.TypeInput, "PNO_X1", 0, {}), MakePart(2, ITELDATOR.TypePartsInfo.TypeOutput, "PNO_Y1", 1, {1})}
+            mdi.m_YSS_Data.Module_PartsInfo(1).Location = New Point(20, 1600)
+            mdi.m_YSS_Data.SystemData.UserProgramName = "MODMON"
+            mdi.FilePath = IO.Path.Combine(IO.Path.GetTempPath(), "modmon" & port & ".xip")
+            DeviceReg(port, 403, 1)
+            Dim msgs As New List(Of String)
+            CommJob(mdi.UserProgramDownloadToolStripMenuItem, msgs, Function() msgs.Contains(Global.VELNORIA.My.Resources.MSG_DOWNLOAD_SUCCESS))
+            Console.WriteLine("after download") : Check(msgs.Contains(Global.VELNORIA.My.Resources.MSG_DOWNLOAD_SUCCESS), "downloaded: " & String.Join("|", msgs))
+            ' Communication ▸ Module monitor in flow test (TEST2): the editor opens read-only with the device's program.
+            DeviceReg(port, 403, 3)
+            DeviceReg(port, 521, BitConverter.ToInt32(BitConverter.GetBytes(0.1234F), 0))   ' X1 is a float register
+            msgs.Clear()
+            CommJob(mdi.ModuleMonitorToolStripMenuItem, msgs, Function() False)
+            Console.WriteLine("after monitor " & mdi.pluginMOD.IsMonitorRun) : Check(mdi.pluginMOD.IsMonitorRun, "the monitor is open: " & String.Join("|", msgs))
+            Dim mon As Form = CType(Field(mdi.pluginMOD, "_MonitorForm"), Form)
+            Dim x1 As Control = PartControl(mon, 1)
+            Pump(Function() False, 3) : Console.WriteLine("X1 " & x1.GetType().Name & " [" & CStr(Field(x1, "StrValue")) & "] " & DeviceReg(port, 521))
+            Check(Pump(Function() CStr(Field(x1, "StrValue")) = "0.1234", 10), "X1 shows the device's value: " & CStr(Field(x1, "StrValue")))
+            ' Double-click X1 → DataSetWindow → 0.25 is written to the device.
+            Dim dsw As Action(Of Form) = Sub(f)
+                                             Ctl(f, "TextBoxData").Text = "0.25"
+                                             CType(Ctl(f, "Button1"), Button).PerformClick()
+                                             f.BeginInvoke(New MethodInvoker(Sub()
+                                                                                 Pump(Function() DeviceReg(port, 521) = BitConverter.ToInt32(BitConverter.GetBytes(0.25F), 0), 5)
+                                                                                 f.Close()
+                                                                             End Sub))
+                                         End Sub
+            Console.WriteLine("value shown") : Dialogs.Answer(dsw)
+            Console.WriteLine("status " & CStr(Field(mon, "_CtrlStatus")))
+            CallOn(mon, "Program_Page_YSInputDoubleClick", x1, EventArgs.Empty)
+            Console.WriteLine("dsw " & String.Join("|", Dialogs.Captions) & " " & DeviceReg(port, 521))
+            Check(BitConverter.ToSingle(BitConverter.GetBytes(DeviceReg(port, 521)), 0) = 0.25F, "DataSetWindow wrote X1")
+        Finally
+            Console.WriteLine("finally")
+            If Not dev.HasExited Then dev.Kill()
+            Done(mdi)
+        End Try
     End Sub
 
 End Class

@@ -246,11 +246,6 @@ Public Class MonitorTests
         End Try
     End Sub
 
-    Private Shared Function MessageText(f As Form) As String
-        Dim fi As Reflection.FieldInfo = f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-        Return If(fi Is Nothing, f.Text, CStr(fi.GetValue(f)))
-    End Function
-
     ''' <summary>An answer for a message box: keeps its text, then presses the button.</summary>
     Private Shared Function PressKeeping(result As DialogResult, texts As List(Of String)) As Action(Of Form)
         Return Sub(f)

@@ -219,7 +219,7 @@ Public Class PrintTests
                        PrintThrough(counter))
         list.ShowDialog()
         Check(counter.Pages.Count = 2, "pages: " & counter.Pages.Count)
-        Check(Heading(counter.Pages(0)).Contains("#"), "the first page starts with the heading row")
+        CheckHeadingOnEveryPage(counter)
     End Sub
 
     ' ---- 3. Error lists: print with the heading row on every page ----

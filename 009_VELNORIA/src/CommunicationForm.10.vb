@@ -167,18 +167,17 @@ Partial Public Class CommunicationForm
         End With
 
 
-        'FlashROM 消去要求
+        ' Model information (model, card, usage), which the reply handler reads from _INF at steps 1 to 3
+        ' as the check start does.
         index_CommCount = index_CommCount + 1
-        _CommExecType(2)._CommMode(index_CommCount).CommFuncCode = YSSAddin.IYSS_Host.CommFuncCode.SSET_RANDOM
+        _CommExecType(2)._CommMode(index_CommCount).CommFuncCode = &H1111
         _CommExecType(2)._CommMode(index_CommCount).AdrList = New YSSAddin.IYSS_Host.CommList(0) {}
 
-        'FlashROM消去状態取得
         index_CommCount = index_CommCount + 1
-        _CommExecType(2)._CommMode(index_CommCount).CommFuncCode = YSSAddin.IYSS_Host.CommFuncCode.SGET_RANDOM
+        _CommExecType(2)._CommMode(index_CommCount).CommFuncCode = &H2222
         _CommExecType(2)._CommMode(index_CommCount).AdrList = New YSSAddin.IYSS_Host.CommList(0) {}
-        'FlashROM コピー要求
         index_CommCount = index_CommCount + 1
-        _CommExecType(2)._CommMode(index_CommCount).CommFuncCode = YSSAddin.IYSS_Host.CommFuncCode.SSET_RANDOM
+        _CommExecType(2)._CommMode(index_CommCount).CommFuncCode = &H4444
         _CommExecType(2)._CommMode(index_CommCount).AdrList = New YSSAddin.IYSS_Host.CommList(0) {}
 
         '-----------------------------

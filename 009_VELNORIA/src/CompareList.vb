@@ -784,9 +784,9 @@ Public Class CompareList
                     '改行後の処理
                     '改行後の出力行をセット
                     '改行後は値を入れておいた…(初期化を行うため)
-                    If blnLoopflg Then
+                    If blnLoopflg AndAlso intListRowCnt >= 0 Then
 
-                        'Do句の処理を行う場合
+                        'Do句の処理を行う場合（改ページ後は見出し行を書いてから続きの行へ）
                         intListRowCnt = intWritedCnt
                         blnLoopflg = False
 

@@ -23,6 +23,7 @@ Public Module Dialogs
     ''' (Mono's finalizer of an undisposed form with an owner fails at process exit).
     ''' </summary>
     Public Sub Reset()
+        _timer.Stop()
         _answers.Clear()
         Captions.Clear()
         For Each f As Form In _seen.ToList()

@@ -8,28 +8,6 @@ Imports Res = VELNORIA.My.Resources.Resources
 ''' </summary>
 Public Class FileTests
 
-    ''' <summary>
-    ''' The answers to the System data screen's OK for the compile version: when the version that the parameter table
-    ''' pairs with its parameter version has no compile table installed, the program asks, and No takes the installed one.
-    ''' </summary>
-    Private Shared Function CompileVersionAnswer(mdi As MDIParent) As Action(Of Form)()
-        Dim paired As String = mdi.pluginYSP.GetVersionCombinationList().Last().COMP_VER.Last()
-        Dim found As String = ""
-        If mdi.GetCompilePath(YSSAddin.IYSS_Host.GetFile.CompFile, paired, found, False) <> "" Then Return {}
-        Return {Press(DialogResult.No)}
-    End Function
-
-    ''' <summary>File > New, then OK on the System data screen.</summary>
-    Private Shared Function NewProject() As MDIParent
-        Dim mdi As MDIParent = Host.Configuration()
-        mdi.NewToolStripMenuItem.PerformClick()
-        Application.DoEvents()
-        Dialogs.Answer(CompileVersionAnswer(mdi))
-        mdi.MdiChildren.OfType(Of SystemdataForm)().Single().ButtonOK.PerformClick()
-        Application.DoEvents()
-        Return mdi
-    End Function
-
     ''' <summary>A new project saved with File > Save As under the given path.</summary>
     Private Shared Function SavedProject(file As String) As MDIParent
         Dim mdi As MDIParent = NewProject()

@@ -445,13 +445,17 @@ Public Class ModuleTests
                                    ElseIf f.GetType().Name = "MessageBoxForm" AndAlso f.DialogResult = DialogResult.None Then
                                        seen.Add(f)
                                        Dim fi As FieldInfo = f.GetType().GetFields(Any).FirstOrDefault(Function(x) x.FieldType Is GetType(String) AndAlso x.Name.ToLower().Contains("text"))
-                                       msgs.Add(If(fi Is Nothing, f.Text, CStr(fi.GetValue(f)))) : Console.WriteLine("MSG " & msgs.Last())
+                                       msgs.Add(If(fi Is Nothing, f.Text, CStr(fi.GetValue(f))))
                                        f.DialogResult = If(f.Controls.OfType(Of Button).Any(Function(b) b.DialogResult = DialogResult.Yes), DialogResult.Yes, DialogResult.OK)
                                    End If
                                Next
                            End Sub
+        Dialogs.Reset()
+        Pump(Function() False, 0.3)
         t.Start()
+        CType(item.OwnerItem, ToolStripMenuItem).ShowDropDown()
         item.PerformClick()
+        CType(item.OwnerItem, ToolStripMenuItem).HideDropDown()
         Pump(Function() False, 0.3)
         t.Stop()
         t.Dispose()
@@ -484,16 +488,15 @@ Public Class ModuleTests
             DeviceReg(port, 403, 1)
             Dim msgs As New List(Of String)
             CommJob(mdi.UserProgramDownloadToolStripMenuItem, msgs, Function() msgs.Contains(Global.VELNORIA.My.Resources.MSG_DOWNLOAD_SUCCESS))
-            Console.WriteLine("after download") : Check(msgs.Contains(Global.VELNORIA.My.Resources.MSG_DOWNLOAD_SUCCESS), "downloaded: " & String.Join("|", msgs))
+            Check(msgs.Contains(Global.VELNORIA.My.Resources.MSG_DOWNLOAD_SUCCESS), "downloaded: " & String.Join("|", msgs))
             ' Communication ▸ Module monitor in flow test (TEST2): the editor opens read-only with the device's program.
             DeviceReg(port, 403, 3)
             DeviceReg(port, 521, BitConverter.ToInt32(BitConverter.GetBytes(0.1234F), 0))   ' X1 is a float register
             msgs.Clear()
             CommJob(mdi.ModuleMonitorToolStripMenuItem, msgs, Function() False)
-            Console.WriteLine("after monitor " & mdi.pluginMOD.IsMonitorRun) : Check(mdi.pluginMOD.IsMonitorRun, "the monitor is open: " & String.Join("|", msgs))
+            Check(mdi.pluginMOD.IsMonitorRun, "the monitor is open: " & String.Join("|", msgs))
             Dim mon As Form = CType(Field(mdi.pluginMOD, "_MonitorForm"), Form)
             Dim x1 As Control = PartControl(mon, 1)
-            Pump(Function() False, 3) : Console.WriteLine("X1 " & x1.GetType().Name & " [" & CStr(Field(x1, "StrValue")) & "] " & DeviceReg(port, 521))
             Check(Pump(Function() CStr(Field(x1, "StrValue")) = "0.1234", 10), "X1 shows the device's value: " & CStr(Field(x1, "StrValue")))
             ' Double-click X1 → DataSetWindow → 0.25 is written to the device.
             Dim dsw As Action(Of Form) = Sub(f)
@@ -504,13 +507,19 @@ Public Class ModuleTests
                                                                                  f.Close()
                                                                              End Sub))
                                          End Sub
-            Console.WriteLine("value shown") : Dialogs.Answer(dsw)
-            Console.WriteLine("status " & CStr(Field(mon, "_CtrlStatus")))
+            Dialogs.Answer(dsw)
             CallOn(mon, "Program_Page_YSInputDoubleClick", x1, EventArgs.Empty)
-            Console.WriteLine("dsw " & String.Join("|", Dialogs.Captions) & " " & DeviceReg(port, 521))
             Check(BitConverter.ToSingle(BitConverter.GetBytes(DeviceReg(port, 521)), 0) = 0.25F, "DataSetWindow wrote X1")
         Finally
-            Console.WriteLine("finally")
+            ' Closing a monitor opened outside RUN shows the communication form again (to set the status); the test
+            ' marks it opened in RUN so that it just closes.
+            Dim mon As Form = CType(Field(mdi.pluginMOD, "_MonitorForm"), Form)
+            If mon IsNot Nothing Then
+                Dim pi As PropertyInfo = mon.GetType().GetProperty("InitCtrlStatus", Any)
+                pi.SetValue(mon, [Enum].ToObject(pi.PropertyType, 0), Nothing)
+                mon.Close()
+                Application.DoEvents()
+            End If
             If Not dev.HasExited Then dev.Kill()
             Done(mdi)
         End Try

@@ -71,18 +71,6 @@ Public Class PrintTests
         Next
     End Sub
 
-    ''' <summary>File ▸ New, System data OK (the installed compile version): a YS1700 project with data sheet, parameters,
-    ''' events and a text program.</summary>
-    Private Shared Function NewProject() As MDIParent
-        Dim mdi As MDIParent = Host.Configuration()
-        mdi.NewToolStripMenuItem.PerformClick()
-        Application.DoEvents()
-        Dialogs.Answer(Press(DialogResult.No))
-        mdi.MdiChildren.OfType(Of SystemdataForm)().Single().ButtonOK.PerformClick()
-        Application.DoEvents()
-        Return mdi
-    End Function
-
     ''' <summary>The text program's editor opened as the File window's Text program node does (no control function).</summary>
     Private Shared Sub OpenTextEditor(mdi As MDIParent)
         mdi.ShowTextProgramForm()

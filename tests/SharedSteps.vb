@@ -4,10 +4,12 @@ Imports VELNORIA
 ''' <summary>Steps and readings that several test classes share.</summary>
 Friend Module SharedSteps
 
-    ''' <summary>The text of a message box (Mono keeps it in a field of its form), else the form's caption.</summary>
+    ''' <summary>The text of a message box (Mono keeps it in a private text field of its form), else the form's caption.</summary>
     Function MessageText(f As Form) As String
-        Dim fi As Reflection.FieldInfo = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-        Return If(fi Is Nothing, f.Text, CStr(fi.GetValue(f)))
+        For Each fi As Reflection.FieldInfo In f.GetType().GetFields(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            If fi.FieldType Is GetType(String) AndAlso fi.Name.ToLower().Contains("text") Then Return CStr(fi.GetValue(f))
+        Next
+        Return f.Text
     End Function
 
     ''' <summary>A new empty folder under the temporary folder.</summary>
@@ -39,6 +41,28 @@ Friend Module SharedSteps
             d = d.Parent
         End While
         Return d.FullName
+    End Function
+
+    ''' <summary>
+    ''' The answers to the System data screen's OK for the compile version: when the version that the parameter table
+    ''' pairs with its parameter version has no compile table installed, the program asks, and No takes the installed one.
+    ''' </summary>
+    Function CompileVersionAnswer(mdi As MDIParent) As Action(Of Form)()
+        Dim paired As String = mdi.pluginYSP.GetVersionCombinationList().Last().COMP_VER.Last()
+        Dim found As String = ""
+        If mdi.GetCompilePath(YSSAddin.IYSS_Host.GetFile.CompFile, paired, found, False) <> "" Then Return {}
+        Return {Press(DialogResult.No)}
+    End Function
+
+    ''' <summary>File > New, then OK on the System data screen.</summary>
+    Function NewProject() As MDIParent
+        Dim mdi As MDIParent = Host.Configuration()
+        mdi.NewToolStripMenuItem.PerformClick()
+        Application.DoEvents()
+        Dialogs.Answer(CompileVersionAnswer(mdi))
+        mdi.MdiChildren.OfType(Of SystemdataForm)().Single().ButtonOK.PerformClick()
+        Application.DoEvents()
+        Return mdi
     End Function
 
 End Module

@@ -185,7 +185,7 @@ Partial Public Class ModuleProgram
         Dim s As String = sender.DRegisterInfo.sDRegMark
 
         ' Only marks that start with X or DI followed by a numeric part go on.
-        If ((s(0) = "X") And IsNumeric(s.Substring(1, s.Length - 2))) _
+        If ((s(0) = "X") And IsNumeric(s.Substring(1, s.Length - 1))) _
             OrElse (s.Substring(0, 2).ToUpper.Equals("DI") And IsNumeric(s.Substring(2, s.Length - 2))) Then
             '続行
         Else

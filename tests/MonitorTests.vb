@@ -55,17 +55,6 @@ Public Class MonitorTests
         End Try
     End Function
 
-    Private Shared Function ReadExact(s As NetworkStream, count As Integer) As Byte()
-        Dim buf(count - 1) As Byte
-        Dim n As Integer = 0
-        While n < count
-            Dim got As Integer = s.Read(buf, n, count - n)
-            If got = 0 Then Return Nothing
-            n += got
-        End While
-        Return buf
-    End Function
-
     ''' <summary>The 32-bit value the stand-in holds at a table register number R (wire words R-1 and R).</summary>
     Private Function DeviceValue(register As Integer) As Integer
         Dim r As Byte() = DeviceCall(&H66, 0, 2, 4, CByte((register - 1) >> 8), CByte((register - 1) And &HFF), CByte(register >> 8), CByte(register And &HFF))

@@ -65,4 +65,16 @@ Friend Module SharedSteps
         Return mdi
     End Function
 
+    ''' <summary>Exactly count bytes from the stream, or Nothing when it closes first.</summary>
+    Function ReadExact(s As Net.Sockets.NetworkStream, count As Integer) As Byte()
+        Dim buf(count - 1) As Byte
+        Dim n As Integer = 0
+        While n < count
+            Dim got As Integer = s.Read(buf, n, count - n)
+            If got = 0 Then Return Nothing
+            n += got
+        End While
+        Return buf
+    End Function
+
 End Module

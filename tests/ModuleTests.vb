@@ -331,22 +331,24 @@ Public Class ModuleTests
         Done(mdi)
     End Sub
 
-    Public Sub TestPageSavedAsPartsFileIsUsedWithNewNumbers()
-        Dim mdi As MDIParent = NewModuleProject()
-        Dim ed As Form = OpenEditor(mdi)
-        PlaceAndWire(mdi, ed)
-        Dim ip As IYSS_Host = mdi
-        Dim file As String = IO.Path.Combine(ip.PartsPath, "Page", "pv" & Guid.NewGuid().ToString("N").Substring(0, 6) & ".ppg")
-        ' File ▸ Save parts ▸ Page → confirm → comment → the host's save dialog.
-        Dim comment As Action(Of Form) = Sub(f)
-                                             Ctl(f, "TextBox1").Text = "PV1 plus"
-                                             CType(Ctl(f, "OK_Button"), Button).PerformClick()
-                                         End Sub
-        Dialogs.Answer(Press(DialogResult.Yes), comment, ChooseFile(file))
-        Menu(ed, "MenuBAR_File_SaveParts_Page").PerformClick()
+    ''' <summary>File ▸ Save parts ▸ (the menu) → confirm → comment → the host's save dialog → the host writes the file.</summary>
+    Private Shared Sub SaveParts(ed As Form, menuName As String, file As String)
+        Dialogs.Answer(Press(DialogResult.Yes), Comment("PV1 plus"), ChooseFile(file))
+        Menu(ed, menuName).PerformClick()
         Application.DoEvents()
         Check(IO.File.Exists(file), "parts file written by the host: " & file & " dialogs " & String.Join("|", Dialogs.Captions))
-        ' Parts window: click the file → the host reads it → preview → use it on a new page.
+    End Sub
+
+    ''' <summary>An answer for the parts comment window: the comment typed, OK.</summary>
+    Private Shared Function Comment(text As String) As Action(Of Form)
+        Return Sub(f)
+                   Ctl(f, "TextBox1").Text = text
+                   CType(Ctl(f, "OK_Button"), Button).PerformClick()
+               End Sub
+    End Function
+
+    ''' <summary>The parts window's node of a file (its Tag is the file's comment), the folders read again.</summary>
+    Private Shared Function PartsNode(mdi As MDIParent, file As String) As TreeNode
         Dim pw As Object = Field(mdi.pluginMOD, "_PartsWindow")
         Dim tv As TreeView = CType(Field(pw, "TreeView1"), TreeView)
         CallOn(pw, "LoadPartsFile")   ' as its folder watcher does
@@ -359,16 +361,87 @@ Public Class ModuleTests
                                                     End Sub
         walk(tv.Nodes)
         Check(node IsNot Nothing, "the parts window lists the file")
-        Dialogs.Answer(Press(DialogResult.Yes), Press(DialogResult.OK), Press(DialogResult.OK))
-        CallOn(pw, "TreeView1_NodeMouseClick", tv, New TreeNodeMouseClickEventArgs(node, MouseButtons.Left, 1, 0, 0))
+        Return node
+    End Function
+
+    ''' <summary>Parts window: click the file → the host reads it → preview → use it, with the answers given.</summary>
+    Private Shared Sub UseParts(mdi As MDIParent, file As String, ParamArray answers As Action(Of Form)())
+        Dim node As TreeNode = PartsNode(mdi, file)
+        Dialogs.Answer(answers)
+        CallOn(Field(mdi.pluginMOD, "_PartsWindow"), "TreeView1_NodeMouseClick", node.TreeView, New TreeNodeMouseClickEventArgs(node, MouseButtons.Left, 1, 0, 0))
         Application.DoEvents()
+        IO.File.Delete(file)
+    End Sub
+
+    Public Sub TestPartsFileCommentChangedFromPartsWindowIsWrittenToTheFile()
+        Dim mdi As MDIParent = NewModuleProject()
+        Dim ed As Form = OpenEditor(mdi)
+        PlaceAndWire(mdi, ed)
+        Dim file As String = IO.Path.Combine(CType(mdi, IYSS_Host).PartsPath, "Page", "pc" & Guid.NewGuid().ToString("N").Substring(0, 6) & ".ppg")
+        SaveParts(ed, "MenuBAR_File_SaveParts_Page", file)
+        Dim node As TreeNode = PartsNode(mdi, file)
+        Check(CStr(node.Tag) = "PV1 plus", "the parts window shows the file's comment: " & CStr(node.Tag))
+        node.TreeView.SelectedNode = node
+        Dialogs.Answer(Comment("PV1 renamed"))
+        CType(Field(Field(mdi.pluginMOD, "_PartsWindow"), "PartsCommentChangeToolStripMenuItem"), ToolStripMenuItem).PerformClick()
+        Application.DoEvents()
+        Dim changed As String = CStr(PartsNode(mdi, file).Tag)
+        Check(changed = "PV1 renamed", "the changed comment is in the file: " & changed & " dialogs " & String.Join("|", Dialogs.Captions))
+        IO.File.Delete(file)
+        Done(mdi)
+    End Sub
+
+    Public Sub TestPageSavedAsPartsFileIsUsedWithNewNumbers()
+        Dim mdi As MDIParent = NewModuleProject()
+        Dim ed As Form = OpenEditor(mdi)
+        PlaceAndWire(mdi, ed)
+        Dim ip As IYSS_Host = mdi
+        Dim file As String = IO.Path.Combine(ip.PartsPath, "Page", "pv" & Guid.NewGuid().ToString("N").Substring(0, 6) & ".ppg")
+        SaveParts(ed, "MenuBAR_File_SaveParts_Page", file)
+        UseParts(mdi, file, Press(DialogResult.Yes), Press(DialogResult.OK), Press(DialogResult.OK))
         Dim parts() As ITELDATOR.PartsInfo = mdi.pluginMOD.PartsInfos
         Check(parts.Length = 6, "three parts added: " & parts.Length & " dialogs " & String.Join("|", Dialogs.Captions))
         Check(parts.Select(Function(p) p.PartsID).Distinct().Count() = 6, "the added parts got new numbers")
         Dim added As ITELDATOR.PartsInfo = parts.First(Function(p) p.KeyName = "ADD" AndAlso p.PageIndex = 1)
         Dim pv As ITELDATOR.PartsInfo = parts.First(Function(p) p.KeyName = "PNO_PV1" AndAlso p.PageIndex = 1)
         Check(added.PartsIDIn(0) = pv.PartsID, "links follow the new numbers")
-        IO.File.Delete(file)
+        Done(mdi)
+    End Sub
+
+    Public Sub TestProgramPartsFileReplacesTheWholeProgram()
+        Dim mdi As MDIParent = NewModuleProject()
+        Dim ed As Form = OpenEditor(mdi)
+        PlaceAndWire(mdi, ed)
+        Dim ip As IYSS_Host = mdi
+        Dim file As String = IO.Path.Combine(ip.PartsPath, "Program", "pr" & Guid.NewGuid().ToString("N").Substring(0, 6) & ".ppr")
+        SaveParts(ed, "MenuBAR_File_SaveParts_AllProgram", file)
+        Dim links As Func(Of String) = Function() String.Join(",", mdi.pluginMOD.PartsInfos.OrderBy(Function(p) p.PartsID).Select(Function(p) p.KeyName & "<" & String.Join("/", p.PartsIDIn)))
+        Dim saved As String = links()
+        ' Another module on the page, then the saved program used from the parts window: it replaces the whole program.
+        DropOn(ed, ip.GetModuleInfo("ABS"), New Point(600, 400))
+        Check(mdi.pluginMOD.PartsInfos.Length = 4, "a fourth part placed")
+        UseParts(mdi, file, Press(DialogResult.Yes))
+        Check(links() = saved, "the program is the saved one: " & links() & " (saved " & saved & ") dialogs " & String.Join("|", Dialogs.Captions))
+        Dim page As Control = CType(Field(Field(ed, "Program_Page"), "Page_Panel1"), Control)
+        Dim shown As String = String.Join(",", page.Controls.Cast(Of Control)().Where(Function(c) c.Name <> "line").Select(Function(c) c.Name))
+        Check(shown = "3,2,1", "the editor's page shows the three parts: " & shown)
+        Done(mdi)
+    End Sub
+
+    Public Sub TestNewProgramAsksThenEmptiesTheProgramAndAsksTheControlFunction()
+        Dim mdi As MDIParent = NewModuleProject()
+        Dim ed As Form = OpenEditor(mdi)
+        PlaceAndWire(mdi, ed)
+        Dialogs.Answer(Press(DialogResult.No))
+        Menu(ed, "NewProgramToolStripMenuItem").PerformClick()
+        Check(mdi.pluginMOD.PartsInfos.Length = 3, "No keeps the program")
+        Dialogs.Answer(Press(DialogResult.Yes))
+        Menu(ed, "NewProgramToolStripMenuItem").PerformClick()
+        Application.DoEvents()
+        Dim left() As ITELDATOR.PartsInfo = mdi.pluginMOD.PartsInfos
+        Check(left Is Nothing OrElse left.Length = 0, "Yes empties the editor's program")
+        Check(mdi.m_YSS_Data.NewProgram AndAlso mdi.m_YSS_Data.Module_PartsInfo Is Nothing, "and the project's module program")
+        Check(Child(mdi, "ControlerModeForm") IsNot Nothing, "the control function is asked again")
         Done(mdi)
     End Sub
 

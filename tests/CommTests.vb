@@ -569,16 +569,22 @@ Public Class CommTests
         mdi.Close()
     End Sub
 
+    ''' <summary>A project uploaded from the device, saved under a name, with a single-loop program PROG1 (LD X1, ST Y2).</summary>
+    Private Function ProjectWithProgram(dev As Device) As MDIParent
+        Dim mdi As MDIParent = Project(dev)
+        dev.SetReg(REG_RSCOMM, 1)
+        mdi.FilePath = Path.Combine(Path.GetTempPath(), "comm" & dev.Port & ".xip")
+        mdi.m_YSS_Data.TextProgramData = {"BSC1" & vbLf & "LD X1" & vbLf & "ST Y2" & vbLf & "END"}
+        mdi.m_YSS_Data.SystemData.UserProgramName = "PROG1"
+        mdi.m_YSS_Data.ControlFunc = IYSS_Host.ControlFunction.SingleLoopControl
+        Return mdi
+    End Function
+
     Public Sub TestDownloadThenUploadUserProgram()
         Dim dev As New Device("PNO_ETRWR=0", "PNO_COMP_VER=R2.01.01")
         Dim mdi As MDIParent = Nothing
         Try
-            mdi = Project(dev)
-            dev.SetReg(REG_RSCOMM, 1)
-            mdi.FilePath = Path.Combine(Path.GetTempPath(), "comm" & dev.Port & ".xip")
-            mdi.m_YSS_Data.TextProgramData = {"BSC1" & vbLf & "LD X1" & vbLf & "ST Y2" & vbLf & "END"}
-            mdi.m_YSS_Data.SystemData.UserProgramName = "PROG1"
-            mdi.m_YSS_Data.ControlFunc = IYSS_Host.ControlFunction.SingleLoopControl
+            mdi = ProjectWithProgram(dev)
             Drive(Sub() mdi.UserProgramDownloadToolStripMenuItem.PerformClick(), Sub(cf) Check(Connected(cf) AndAlso Download(cf, 30), "download ends: " & String.Join("|", Messages)))
             mdi.m_YSS_Data.TextProgramData = {"BSC1" & vbLf & "END"}
             Messages.Clear()
@@ -594,12 +600,7 @@ Public Class CommTests
         Dim dev As New Device("PNO_ETRWR=0", "PNO_COMP_VER=R2.01.01")
         Dim mdi As MDIParent = Nothing
         Try
-            mdi = Project(dev)
-            dev.SetReg(REG_RSCOMM, 1)
-            mdi.FilePath = Path.Combine(Path.GetTempPath(), "comm" & dev.Port & ".xip")
-            mdi.m_YSS_Data.TextProgramData = {"BSC1" & vbLf & "LD X1" & vbLf & "ST Y2" & vbLf & "END"}
-            mdi.m_YSS_Data.SystemData.UserProgramName = "PROG1"
-            mdi.m_YSS_Data.ControlFunc = IYSS_Host.ControlFunction.SingleLoopControl
+            mdi = ProjectWithProgram(dev)
             Para(mdi, "PNO_ADRS", "31")
             Drive(Sub() mdi.AllDownloadToolStripMenuItem.PerformClick(), Sub(cf) Check(Connected(cf) AndAlso Download(cf, 30), "download ends: " & String.Join("|", Messages)))
             Check(dev.Reg(REG_ADRS) = 31, "the controller holds the project's value: " & dev.Reg(REG_ADRS))

@@ -41,11 +41,6 @@ Public Class EditorTests
         Return mdi.ActiveMdiChild
     End Function
 
-    ''' <summary>The control of this name on the form.</summary>
-    Private Shared Function Ctl(f As Form, name As String) As Control
-        Return f.Controls.Find(name, True).Single()
-    End Function
-
     Public Sub TestDataSheetEditedAndSavedComesBackFromProjectFile()
         Dim file As String = Path.Combine(TempFolder(), "plant.xip")
         Dim mdi As MDIParent = SavedProject(file)

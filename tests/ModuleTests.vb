@@ -5,53 +5,8 @@ Imports YSSAddin
 ''' <summary>Issues 8 and 9: the module program editor (TELDATOR add-in) opened from the host.</summary>
 Public Class ModuleTests
 
-    Private Const Any As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance
 
-    ''' <summary>A control of a form by its designer name.</summary>
-    Private Shared Function Ctl(f As Control, name As String) As Control
-        Dim found As Control() = f.Controls.Find(name, True)
-        Check(found.Length > 0, "control " & name & " on " & f.Name)
-        Return found(0)
-    End Function
 
-    ''' <summary>A field or property of an add-in object (its classes are not visible to the tests).</summary>
-    Private Shared Function Field(o As Object, name As String) As Object
-        Dim t As Type = o.GetType()
-        While t IsNot Nothing
-            Dim fi As FieldInfo = t.GetField(name, Any Or BindingFlags.DeclaredOnly)
-            If fi IsNot Nothing Then Return fi.GetValue(o)
-            Dim pi As PropertyInfo = t.GetProperty(name, Any Or BindingFlags.DeclaredOnly)
-            If pi IsNot Nothing Then Return pi.GetValue(o, Nothing)
-            t = t.BaseType
-        End While
-        Throw New Exception("no member " & name & " on " & o.GetType().Name)
-    End Function
-
-    ''' <summary>Calls a method of an add-in object by name.</summary>
-    Private Shared Function CallOn(o As Object, name As String, ParamArray args As Object()) As Object
-        Dim t As Type = o.GetType()
-        While t IsNot Nothing
-            For Each m As MethodInfo In t.GetMethods(Any Or BindingFlags.DeclaredOnly)
-                If m.Name = name AndAlso m.GetParameters().Length = args.Length Then Return m.Invoke(o, args)
-            Next
-            t = t.BaseType
-        End While
-        Throw New Exception("no method " & name & " on " & o.GetType().Name)
-    End Function
-
-    ''' <summary>New project (File ▸ New, System data OK) of a YS1700 in programmable mode with a module program.</summary>
-    Private Shared Function NewModuleProject() As MDIParent
-        Dim mdi As MDIParent = Host.Configuration()
-        mdi.NewToolStripMenuItem.PerformClick()
-        Application.DoEvents()
-        Dim sdf As SystemdataForm = mdi.MdiChildren.OfType(Of SystemdataForm)().First()
-        sdf.ComboBoxControllermode.SelectedIndex = IYSS_Host.ControllerModes.ProgramableMode
-        sdf.ComboBoxProgType.SelectedIndex = IYSS_Host.ProgramType.Modules
-        Dialogs.Answer()
-        sdf.ButtonOK.PerformClick()
-        Application.DoEvents()
-        Return mdi
-    End Function
 
     ''' <summary>File window ▸ Program ▸ Module, as a click on the node does.</summary>
     Private Shared Sub ClickModuleNode(mdi As MDIParent)
@@ -60,9 +15,6 @@ Public Class ModuleTests
         Application.DoEvents()
     End Sub
 
-    Private Shared Function Child(mdi As MDIParent, typeName As String) As Form
-        Return mdi.MdiChildren.FirstOrDefault(Function(f) f.GetType().Name = typeName)
-    End Function
 
     ''' <summary>New project → Program ▸ Module → control function chosen (OK) → the editor.</summary>
     Private Shared Function OpenEditor(mdi As MDIParent, Optional radio As String = "RadioButton5") As Form

@@ -78,6 +78,16 @@ Public Class MonitorTests
         Return cond()
     End Function
 
+    ''' <summary>The main window's child window of this class, once it has opened (within 15 s).</summary>
+    Private Shared Function Opened(mdi As MDIParent, fullName As String) As Form
+        Dim found As Form = Nothing
+        Check(WaitFor(Function()
+                          found = mdi.MdiChildren.FirstOrDefault(Function(f) f.GetType.FullName = fullName)
+                          Return found IsNot Nothing
+                      End Function, 15), fullName & " opens")
+        Return found
+    End Function
+
     ''' <summary>Communication ▸ (item): answers the communication form with Connect, then — outside the answer, so
     ''' that the next queued answers can come — the execute button once the device has answered.</summary>
     Private Shared Sub OpenFromCommunicationMenu(mdi As MDIParent, item As ToolStripMenuItem, ParamArray more As Action(Of Form)())
@@ -164,11 +174,7 @@ Public Class MonitorTests
         Try
             Dim mdi As MDIParent = Host.Configuration()
             OpenFromCommunicationMenu(mdi, mdi.TuningToolStripMenuItem)
-            Dim tf As Form = Nothing
-            Check(WaitFor(Function()
-                              tf = mdi.MdiChildren.FirstOrDefault(Function(f) f.GetType.FullName = "SYVEVIA.TuningForm")
-                              Return tf IsNot Nothing
-                          End Function, 15), "the tuning window opens")
+            Dim tf As Form = Opened(mdi, "SYVEVIA.TuningForm")
             Dim trend As Object = AllControls(tf).First(Function(c) c.GetType.FullName = "TrendGraph.TrendGraph")
             Check(WaitFor(Function() Samples(trend).Count >= 3, 10), "the trend gets samples, got " & Samples(trend).Count)
             Dim s As List(Of String()) = Samples(trend)
@@ -211,11 +217,7 @@ Public Class MonitorTests
         Try
             Dim mdi As MDIParent = Host.Configuration()
             OpenFromCommunicationMenu(mdi, mdi.ControlBlockMonitorToolStripMenuItem)
-            Dim bf As Form = Nothing
-            Check(WaitFor(Function()
-                              bf = mdi.MdiChildren.FirstOrDefault(Function(f) f.GetType.FullName = "YSS_BLK.BlockMonitorForm")
-                              Return bf IsNot Nothing
-                          End Function, 15), "the block monitor opens")
+            Dim bf As Form = Opened(mdi, "YSS_BLK.BlockMonitorForm")
             Dim tabs As TabControl = AllControls(bf).OfType(Of TabControl)().First()
             Check(tabs.TabPages.Count = 1 AndAlso tabs.TabPages(0).Text = "Output", "one Output tab for control function none")
             Dim rows As Func(Of String, String) =
@@ -235,14 +237,6 @@ Public Class MonitorTests
         End Try
     End Sub
 
-    ''' <summary>An answer for a message box: keeps its text, then presses the button.</summary>
-    Private Shared Function PressKeeping(result As DialogResult, texts As List(Of String)) As Action(Of Form)
-        Return Sub(f)
-                   texts.Add(MessageText(f))
-                   f.DialogResult = result
-               End Sub
-    End Function
-
     ''' <summary>The register monitor is for the YS1700 only: with a YS1500 the communication form says so and no
     ''' monitor opens.</summary>
     Public Sub TestRegisterMonitorRefusedForOtherModel()
@@ -252,7 +246,7 @@ Public Class MonitorTests
             Dim texts As New List(Of String)
             OpenFromCommunicationMenu(mdi, mdi.RegisterMonitorToolStripMenuItem,
                                       Sub(f)
-                                          PressKeeping(DialogResult.OK, texts)(f)
+                                          Note(texts, DialogResult.OK)(f)
                                           Dim cf As CommunicationForm = Application.OpenForms.OfType(Of CommunicationForm)().First()
                                           cf.BeginInvoke(New MethodInvoker(AddressOf cf.Close))
                                       End Sub)
@@ -271,11 +265,7 @@ Public Class MonitorTests
         Try
             Dim mdi As MDIParent = Host.Configuration()
             OpenFromCommunicationMenu(mdi, mdi.RegisterMonitorToolStripMenuItem)
-            Dim rm As Form = Nothing
-            Check(WaitFor(Function()
-                              rm = mdi.MdiChildren.FirstOrDefault(Function(f) f.GetType.FullName = "SYVEVIA.RegisterMonitor")
-                              Return rm IsNot Nothing
-                          End Function, 15), "the register monitor opens")
+            Dim rm As Form = Opened(mdi, "SYVEVIA.RegisterMonitor")
             Dim status As ComboBox = AllControls(rm).OfType(Of ComboBox)().First()
             Check(WaitFor(Function() status.Text = "RUN", 5), "the status list shows the device's RUN")
 
@@ -295,7 +285,7 @@ Public Class MonitorTests
             Check(WaitFor(Function() status.Enabled AndAlso status.Text = "STOP", 5), "the list shows STOP read back")
 
             texts.Clear()
-            Dialogs.Answer(PressKeeping(DialogResult.OK, texts), PressKeeping(DialogResult.No, texts))
+            Dialogs.Answer(Note(texts, DialogResult.OK), Note(texts, DialogResult.No))
             rm.Close()
             Check(Not rm.IsDisposed AndAlso texts.Count = 2 AndAlso texts(1) = "The controller is not in RUN. Close the window anyway?", "No keeps the window open outside RUN, got " & String.Join("|", texts))
             Dialogs.Answer(Press(DialogResult.OK), Press(DialogResult.Yes))
@@ -316,11 +306,7 @@ Public Class MonitorTests
             Dim mdi As MDIParent = Host.Configuration()
             WriteGridFile(mdi, "RegisterGrid.txt", "PNO_SV1")
             OpenFromCommunicationMenu(mdi, mdi.RegisterMonitorToolStripMenuItem)
-            Dim rm As Form = Nothing
-            Check(WaitFor(Function()
-                              rm = mdi.MdiChildren.FirstOrDefault(Function(f) f.GetType.FullName = "SYVEVIA.RegisterMonitor")
-                              Return rm IsNot Nothing
-                          End Function, 15), "the register monitor opens")
+            Dim rm As Form = Opened(mdi, "SYVEVIA.RegisterMonitor")
             Dim grid As DataGridView = AllControls(rm).OfType(Of DataGridView)().First()
             Check(WaitFor(Function() GridValue(grid, 0) = "62.5", 10), "row 1 shows PNO_SV1 of the device, got '" & GridValue(grid, 0) & "'")
 

@@ -145,15 +145,7 @@ Public Class PrintTests
     End Sub
 
     Public Sub TestModuleProgramPrintsItsPagesWithControlBlocks()
-        Dim mdi As MDIParent = Host.Configuration()
-        mdi.NewToolStripMenuItem.PerformClick()
-        Application.DoEvents()
-        Dim sdf As SystemdataForm = mdi.MdiChildren.OfType(Of SystemdataForm)().First()
-        sdf.ComboBoxControllermode.SelectedIndex = IYSS_Host.ControllerModes.ProgramableMode
-        sdf.ComboBoxProgType.SelectedIndex = IYSS_Host.ProgramType.Modules
-        Dialogs.Answer()
-        sdf.ButtonOK.PerformClick()
-        Application.DoEvents()
+        Dim mdi As MDIParent = NewModuleProject()
         ' Program ▸ Module with single-loop control.
         mdi.ShowModuleProgramForm(ITELDATOR.ModuleWindowType.ProgramSettingWindow, "", "", 0, "")
         Application.DoEvents()
@@ -230,15 +222,7 @@ Public Class PrintTests
     End Sub
 
     Public Sub TestModuleProgramErrorListPrintsHeadingOnEveryPage()
-        Dim mdi As MDIParent = Host.Configuration()
-        mdi.NewToolStripMenuItem.PerformClick()
-        Application.DoEvents()
-        Dim sdf As SystemdataForm = mdi.MdiChildren.OfType(Of SystemdataForm)().First()
-        sdf.ComboBoxControllermode.SelectedIndex = IYSS_Host.ControllerModes.ProgramableMode
-        sdf.ComboBoxProgType.SelectedIndex = IYSS_Host.ProgramType.Modules
-        Dialogs.Answer()
-        sdf.ButtonOK.PerformClick()
-        Application.DoEvents()
+        Dim mdi As MDIParent = NewModuleProject()
         mdi.ShowModuleProgramForm(ITELDATOR.ModuleWindowType.ProgramSettingWindow, "", "", 0, "")
         Application.DoEvents()
         Dim cm As Form = mdi.MdiChildren.First(Function(f) f.GetType().Name = "ControlerModeForm")

@@ -1,15 +1,65 @@
 Imports System.IO
+Imports System.Reflection
 Imports VELNORIA
+Imports YSSAddin
 
 ''' <summary>Steps and readings that several test classes share.</summary>
 Friend Module SharedSteps
 
+    ''' <summary>Public and non-public instance members, for the add-ins' classes that the tests cannot see.</summary>
+    Public Const Any As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance
+
+    ''' <summary>A control of a form by its designer name.</summary>
+    Function Ctl(f As Control, name As String) As Control
+        Dim found As Control() = f.Controls.Find(name, True)
+        Check(found.Length > 0, "control " & name & " on " & f.Name)
+        Return found(0)
+    End Function
+
+    ''' <summary>A field or property of an add-in object (its classes are not visible to the tests).</summary>
+    Function Field(o As Object, name As String) As Object
+        Dim t As Type = o.GetType()
+        While t IsNot Nothing
+            Dim fi As FieldInfo = t.GetField(name, Any Or BindingFlags.DeclaredOnly)
+            If fi IsNot Nothing Then Return fi.GetValue(o)
+            Dim pi As PropertyInfo = t.GetProperty(name, Any Or BindingFlags.DeclaredOnly)
+            If pi IsNot Nothing Then Return pi.GetValue(o, Nothing)
+            t = t.BaseType
+        End While
+        Throw New Exception("no member " & name & " on " & o.GetType().Name)
+    End Function
+
+    ''' <summary>Calls a method of an add-in object by name.</summary>
+    Function CallOn(o As Object, name As String, ParamArray args As Object()) As Object
+        Dim t As Type = o.GetType()
+        While t IsNot Nothing
+            For Each m As MethodInfo In t.GetMethods(Any Or BindingFlags.DeclaredOnly)
+                If m.Name = name AndAlso m.GetParameters().Length = args.Length Then Return m.Invoke(o, args)
+            Next
+            t = t.BaseType
+        End While
+        Throw New Exception("no method " & name & " on " & o.GetType().Name)
+    End Function
+
+    ''' <summary>The main window's open child window of a class name (the add-ins' forms), or Nothing.</summary>
+    Function Child(mdi As MDIParent, typeName As String) As Form
+        Return mdi.MdiChildren.FirstOrDefault(Function(f) f.GetType().Name = typeName)
+    End Function
+
     ''' <summary>The text of a message box (Mono keeps it in a private text field of its form), else the form's caption.</summary>
     Function MessageText(f As Form) As String
-        For Each fi As Reflection.FieldInfo In f.GetType().GetFields(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        For Each fi As FieldInfo In f.GetType().GetFields(BindingFlags.NonPublic Or BindingFlags.Instance)
             If fi.FieldType Is GetType(String) AndAlso fi.Name.ToLower().Contains("text") Then Return CStr(fi.GetValue(f))
         Next
         Return f.Text
+    End Function
+
+    ''' <summary>An answer that keeps the message box's text in the list and presses the button.</summary>
+    Function Note(texts As List(Of String), result As DialogResult) As Action(Of Form)
+        Return Sub(f)
+                   texts.Add(MessageText(f))
+                   f.DialogResult = result
+               End Sub
     End Function
 
     ''' <summary>A new empty folder under the temporary folder.</summary>
@@ -22,11 +72,11 @@ Friend Module SharedSteps
     ''' <summary>Every parameter of the project as "key=value".</summary>
     Function ParameterValues(data As YSS_Data) As List(Of String)
         Dim list As New List(Of String)
-        For Each group As YSSAddin.IELLEZA.Parameter In data.ParameterData
+        For Each group As IELLEZA.Parameter In data.ParameterData
             If group.ParaDisp Is Nothing Then Continue For
-            For Each disp As YSSAddin.IELLEZA.DParameter In group.ParaDisp
+            For Each disp As IELLEZA.DParameter In group.ParaDisp
                 If disp.ParaInfo Is Nothing Then Continue For
-                For Each info As YSSAddin.IELLEZA.ParameterInfo In disp.ParaInfo
+                For Each info As IELLEZA.ParameterInfo In disp.ParaInfo
                     list.Add(info.ParaKeyName & "=" & CStr(info.ParaData).Trim())
                 Next
             Next
@@ -50,7 +100,7 @@ Friend Module SharedSteps
     Function CompileVersionAnswer(mdi As MDIParent) As Action(Of Form)()
         Dim paired As String = mdi.pluginYSP.GetVersionCombinationList().Last().COMP_VER.Last()
         Dim found As String = ""
-        If mdi.GetCompilePath(YSSAddin.IYSS_Host.GetFile.CompFile, paired, found, False) <> "" Then Return {}
+        If mdi.GetCompilePath(IYSS_Host.GetFile.CompFile, paired, found, False) <> "" Then Return {}
         Return {Press(DialogResult.No)}
     End Function
 
@@ -61,6 +111,20 @@ Friend Module SharedSteps
         Application.DoEvents()
         Dialogs.Answer(CompileVersionAnswer(mdi))
         mdi.MdiChildren.OfType(Of SystemdataForm)().Single().ButtonOK.PerformClick()
+        Application.DoEvents()
+        Return mdi
+    End Function
+
+    ''' <summary>New project (File ▸ New, System data OK) of a YS1700 in programmable mode with a module program.</summary>
+    Function NewModuleProject() As MDIParent
+        Dim mdi As MDIParent = Host.Configuration()
+        mdi.NewToolStripMenuItem.PerformClick()
+        Application.DoEvents()
+        Dim sdf As SystemdataForm = mdi.MdiChildren.OfType(Of SystemdataForm)().First()
+        sdf.ComboBoxControllermode.SelectedIndex = IYSS_Host.ControllerModes.ProgramableMode
+        sdf.ComboBoxProgType.SelectedIndex = IYSS_Host.ProgramType.Modules
+        Dialogs.Answer()
+        sdf.ButtonOK.PerformClick()
         Application.DoEvents()
         Return mdi
     End Function

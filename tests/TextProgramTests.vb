@@ -9,27 +9,7 @@ Imports YSSAddin
 ''' </summary>
 Public Class TextProgramTests
 
-    Private Const Any As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance
 
-    ''' <summary>A control of a form by its designer name.</summary>
-    Private Shared Function Ctl(f As Control, name As String) As Control
-        Dim found As Control() = f.Controls.Find(name, True)
-        Check(found.Length > 0, "control " & name & " on " & f.Name)
-        Return found(0)
-    End Function
-
-    ''' <summary>A menu item or field of an add-in form (its classes are not visible to the tests).</summary>
-    Private Shared Function Field(o As Object, name As String) As Object
-        Dim t As Type = o.GetType()
-        While t IsNot Nothing
-            Dim fi As FieldInfo = t.GetField(name, Any Or BindingFlags.DeclaredOnly)
-            If fi IsNot Nothing Then Return fi.GetValue(o)
-            Dim pi As PropertyInfo = t.GetProperty(name, Any Or BindingFlags.DeclaredOnly)
-            If pi IsNot Nothing Then Return pi.GetValue(o, Nothing)
-            t = t.BaseType
-        End While
-        Throw New Exception("no member " & name & " on " & o.GetType().Name)
-    End Function
 
     ''' <summary>Clicks a menu item or toolbar button of an add-in form.</summary>
     Private Shared Sub Click(f As Form, item As String)
@@ -43,23 +23,7 @@ Public Class TextProgramTests
         Return New Resources.ResourceManager(asm.GetName().Name & ".Resources", asm).GetString(key)
     End Function
 
-    Private Shared Function Child(mdi As MDIParent, typeName As String) As Form
-        Return mdi.MdiChildren.FirstOrDefault(Function(f) f.GetType().Name = typeName)
-    End Function
 
-    ''' <summary>The text of a message box (Mono's message box draws it, it is no control).</summary>
-    Private Shared Function MessageText(f As Form) As String
-        Dim fi As FieldInfo = f.GetType().GetField("msgbox_text", Any)
-        Return If(fi Is Nothing, f.GetType().Name, CStr(fi.GetValue(f)))
-    End Function
-
-    ''' <summary>An answer that keeps the message box's text in the list and presses the button.</summary>
-    Private Shared Function Note(texts As List(Of String), result As DialogResult) As Action(Of Form)
-        Return Sub(f)
-                   texts.Add(MessageText(f))
-                   f.DialogResult = result
-               End Sub
-    End Function
 
     ''' <summary>An answer for the user program name asked before the first save of a program.</summary>
     Private Shared Function ProgramName(name As String) As Action(Of Form)

@@ -54,17 +54,6 @@ Public Class CheckSupportTests
         Return cond()
     End Function
 
-    Private Shared Function Field(o As Object, name As String) As Object
-        Return o.GetType.GetField(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(o)
-    End Function
-
-    Private Shared Function Member(o As Object, name As String) As Object
-        Dim t As Type = o.GetType
-        Dim p As PropertyInfo = t.GetProperty(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance)
-        If p IsNot Nothing Then Return p.GetValue(o)
-        Return Field(o, name)
-    End Function
-
     ''' <summary>Sends one frame straight to the stand-in and returns the reply's payload (after the function code).</summary>
     Private Function DeviceCall(func As Byte, ParamArray payload As Byte()) As Byte()
         Using c As New TcpClient("127.0.0.1", _port)
@@ -104,18 +93,10 @@ Public Class CheckSupportTests
 
     ''' <summary>Message-box answer that keeps the box's text and presses Yes (an OK-only box closes as well).</summary>
     Private Function Yes() As Action(Of Form)
-        Return Sub(f)
-                   _texts.Add(MessageText(f))
-                   f.DialogResult = DialogResult.Yes
-               End Sub
+        Return Note(_texts, DialogResult.Yes)
     End Function
 
     Private ReadOnly _texts As New List(Of String)
-
-    Private Shared Function MessageText(f As Form) As String
-        Dim fi As FieldInfo = f.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-        Return If(fi Is Nothing, f.GetType.Name & ":" & f.Text, CStr(fi.GetValue(f)))
-    End Function
 
     ''' <summary>The communication form: Connect, then (outside the answer) its execute button once enabled.</summary>
     Private Shared Function ConnectExec() As Action(Of Form)
@@ -158,8 +139,8 @@ Public Class CheckSupportTests
     ''' <summary>Selection window: chooses the option (radio button field name) and presses OK.</summary>
     Private Shared Sub Choose(chk As Object, radio As String)
         Dim sel As Object = Field(chk, "_selectcheckwindow")
-        CType(Member(sel, radio), RadioButton).Checked = True
-        CType(Member(sel, "ButtonOK"), Button).PerformClick()
+        CType(Field(sel, radio), RadioButton).Checked = True
+        CType(Field(sel, "ButtonOK"), Button).PerformClick()
         Application.DoEvents()
     End Sub
 
@@ -176,12 +157,12 @@ Public Class CheckSupportTests
     ''' <summary>Item window: opens the guide at the support-file row of the check ID.</summary>
     Private Shared Function OpenGuide(chk As Object, checkID As String) As Object
         Dim items As Object() = CType(Field(chk, "CheckItem"), Object())
-        Dim row As Integer = Array.FindIndex(items, Function(i) CStr(Member(i, "CheckID")) = checkID)
+        Dim row As Integer = Array.FindIndex(items, Function(i) CStr(Field(i, "CheckID")) = checkID)
         Dim win As Object = Field(chk, "_selectitemwindow")
-        Dim grid As DataGridView = CType(Member(win, "DataGridItems"), DataGridView)
+        Dim grid As DataGridView = CType(Field(win, "DataGridItems"), DataGridView)
         Dim gr As DataGridViewRow = grid.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Tag) = row)
         grid.CurrentCell = gr.Cells(2)
-        CType(Member(win, "BtnCheckSelect"), Button).PerformClick()
+        CType(Field(win, "BtnCheckSelect"), Button).PerformClick()
         Check(WaitFor(Function() Field(chk, "_checkguidewindow") IsNot Nothing, 5), "the guide opens")
         Dim g As Object = Field(chk, "_checkguidewindow")
         WaitFor(Function() CInt(Field(g, "CheckNo")) = row, 2)
@@ -189,7 +170,7 @@ Public Class CheckSupportTests
     End Function
 
     Private Shared Function Ctl(Of T)(o As Object, name As String) As T
-        Return DirectCast(Member(o, name), T)
+        Return DirectCast(Field(o, name), T)
     End Function
 
     ''' <summary>A string resource of the loaded add-in.</summary>
@@ -207,7 +188,7 @@ Public Class CheckSupportTests
 
     ''' <summary>The result of a check item (FileItem index) in the add-in's check data: 0 none, 1 OK, 2 NG.</summary>
     Private Shared Function Result(chk As Object, item As Integer) As Integer
-        Return CType(Member(Field(chk, "CheckData"), "Results"), Integer())(item)
+        Return CType(Field(Field(chk, "CheckData"), "Results"), Integer())(item)
     End Function
 
     Private Const DI1 As Integer = 17, Y1 As Integer = 45
@@ -320,7 +301,7 @@ Public Class CheckSupportTests
             Dim chk As Object = StartCheck(mdi)
             RunTwoSteps(chk, "4.0125")
             Dim saved As Object = Field(chk, "CheckData")
-            Dim y As Double(,) = CType(Member(saved, "Y"), Double(,))
+            Dim y As Double(,) = CType(Field(saved, "Y"), Double(,))
             Check(y(0, 0) = 4.013, "the typed Y1 value is kept rounded to 3 places (4-20 mA), got " & y(0, 0))
             EnterDateAndAuthor(chk, "Tester")
             Dim file As String = CheckFolderFile(mdi, "check_" & _port & ".1ck")
@@ -341,18 +322,35 @@ Public Class CheckSupportTests
             Check(WaitFor(Function() Field(chk, "_checklistwindow") IsNot Nothing, 5), "the file opens in the check list, got " & String.Join("|", _texts))
             Dim opened As Object = Field(chk, "CheckData")
             Check(Result(chk, DI1) = 1, "DI1 is OK in the opened check")
-            Check(CType(Member(opened, "Y"), Double(,))(0, 0) = 4.013, "the Y1 value is read back")
-            Check(CStr(Member(opened, "Author")) = "Tester" AndAlso CDate(Member(opened, "Date")) = Date.Today, "author and date are read back")
+            Check(CType(Field(opened, "Y"), Double(,))(0, 0) = 4.013, "the Y1 value is read back")
+            Check(CStr(Field(opened, "Author")) = "Tester" AndAlso CDate(Field(opened, "Date")) = Date.Today, "author and date are read back")
             Dim list As Object = Field(chk, "_checklistwindow")
-            Dim yRow As Integer = CInt(Member(list, "YRowIndex"))
+            Dim yRow As Integer = CInt(Field(list, "YRowIndex"))
             Dim grid As DataGridView = Ctl(Of DataGridView)(list, "DataGridView2")
             Check(CStr(grid(3, yRow).Value) = "4.013", "the Y1 value shows in the Y1 row, got '" & CStr(grid(3, yRow).Value) & "'")
-            Dim customRow As Integer = CInt(Member(list, "CustomRowIndex"))
+            Dim customRow As Integer = CInt(Field(list, "CustomRowIndex"))
             Check(String.IsNullOrEmpty(CStr(grid(3, customRow).Value)), "and not in a custom-name row")
         Finally
             StopDevice()
         End Try
     End Sub
+
+    ''' <summary>A started check (DI1 OK, Y1 0 % typed), dated and signed, saved as .1ck and downloaded into the
+    ''' proposed slot (area 1 of an empty device); returns the add-in.</summary>
+    Private Function DownloadedCheck(ByRef mdi As MDIParent) As Object
+        Dim chk As Object = StartCheck(mdi)
+        RunTwoSteps(chk, "12")
+        EnterDateAndAuthor(chk, "Tester")
+        Dim file As String = CheckFolderFile(mdi, "dl_" & _port & ".1ck")
+        Dialogs.Reset()
+        Dialogs.Answer(Auto(file))
+        Ctl(Of ToolStripMenuItem)(Field(chk, "_checklistwindow"), "SaveAsToolStripMenuItem").PerformClick()
+        _texts.Clear()
+        Dialogs.Reset()
+        Dialogs.Answer(Auto())
+        Ctl(Of ToolStripMenuItem)(Field(chk, "_checklistwindow"), "DownloadCheckDataToolStripMenuItem").PerformClick()
+        Return chk
+    End Function
 
     ''' <summary>Download: a saved check downloaded into the proposed slot (area 1) is in the device's check area
     ''' with its date and author, and the .3ck backup is written.</summary>
@@ -360,17 +358,7 @@ Public Class CheckSupportTests
         StartDevice("PNO_ETRWR=0", "PNO_DI=1")
         Try
             Dim mdi As MDIParent = Nothing
-            Dim chk As Object = StartCheck(mdi)
-            RunTwoSteps(chk, "12")
-            EnterDateAndAuthor(chk, "Tester")
-            Dim file As String = CheckFolderFile(mdi, "dl_" & _port & ".1ck")
-            Dialogs.Reset()
-            Dialogs.Answer(Auto(file))
-            Ctl(Of ToolStripMenuItem)(Field(chk, "_checklistwindow"), "SaveAsToolStripMenuItem").PerformClick()
-            _texts.Clear()
-            Dialogs.Reset()
-            Dialogs.Answer(Auto())
-            Ctl(Of ToolStripMenuItem)(Field(chk, "_checklistwindow"), "DownloadCheckDataToolStripMenuItem").PerformClick()
+            DownloadedCheck(mdi)
             Dim slot As Byte() = DeviceMemory(CHECK_AREA + 2304, 352)
             Check(Text.Encoding.ASCII.GetString(slot, 0, 3) = "UC1" AndAlso Text.Encoding.ASCII.GetString(slot, 4, 8) = Date.Today.ToString("yyyyMMdd"),
                   "slot 1 of the device holds the check of today, got " & String.Join("|", _texts))
@@ -383,6 +371,52 @@ Public Class CheckSupportTests
         End Try
     End Sub
 
+
+    ''' <summary>Upload history: a check downloaded into slot 1, uploaded back from the selection window (slots 1 to 1)
+    ''' shows in the history window as the same record (results, Y value, date, author).</summary>
+    Public Sub TestDownloadedCheckUploadsAsSameHistory()
+        StartDevice("PNO_ETRWR=0", "PNO_DI=1")
+        Try
+            Dim mdi As MDIParent = Nothing
+            Dim sent As Object = Field(DownloadedCheck(mdi), "CheckData")
+            _texts.Clear()
+            Dim chk As Object = OpenCheckSupport(mdi)
+            Dialogs.Reset()
+            Dialogs.Answer(Auto(uploadSlot:=1))
+            Choose(chk, "RBtnCheckHistoryUpload")
+            Check(WaitFor(Function() Field(chk, "_ShowPastDataWindow") IsNot Nothing, 20), "the history window opens, got " & String.Join("|", _texts))
+            Dim past As Object() = CType(Field(chk, "pastData"), Object())
+            Check(past.Length = 1, "one record is uploaded")
+            Check(CType(Field(past(0), "Results"), Integer()).SequenceEqual(CType(Field(sent, "Results"), Integer())), "with the same results")
+            Check(CType(Field(past(0), "Y"), Double(,))(0, 0) = 12, "the same Y1 value")
+            Check(CType(Field(past(0), "SelectionItems"), Boolean()).SequenceEqual(CType(Field(sent, "SelectionItems"), Boolean())), "the same selected items")
+            Check(CStr(Field(past(0), "Author")) = "Tester" AndAlso CDate(Field(past(0), "Date")) = Date.Today, "the same author and date")
+            Dim grid As DataGridView = Ctl(Of DataGridView)(Field(chk, "_ShowPastDataWindow"), "gridPastData")
+            Check(grid.Rows.Cast(Of DataGridViewRow).Any(Function(r) r.Cells.Cast(Of DataGridViewCell).Any(Function(c) CStr(c.Value) = "Tester")), "the history window shows it")
+        Finally
+            StopDevice()
+        End Try
+    End Sub
+
+    ''' <summary>Erase: Erase check data in the selection window proposes the newest slot (the downloaded check in
+    ''' area 1) and empties it on the device (all &amp;HFF), keeping the area's header.</summary>
+    Public Sub TestEraseEmptiesSlot()
+        StartDevice("PNO_ETRWR=0", "PNO_DI=1")
+        Try
+            Dim mdi As MDIParent = Nothing
+            DownloadedCheck(mdi)
+            Check(DeviceMemory(CHECK_AREA + 2304, 3).SequenceEqual(Text.Encoding.ASCII.GetBytes("UC1")), "slot 1 holds the check, got " & String.Join("|", _texts))
+            _texts.Clear()
+            Dim chk As Object = OpenCheckSupport(mdi)
+            Dialogs.Reset()
+            Dialogs.Answer(Auto())
+            Ctl(Of ToolStripMenuItem)(Field(chk, "_selectcheckwindow"), "EraseCheckDataToolStripMenuItem").PerformClick()
+            Check(DeviceMemory(CHECK_AREA + 2304, 352).All(Function(b) b = &HFF), "slot 1 is empty, got " & String.Join("|", _texts))
+            Check(Text.Encoding.ASCII.GetString(DeviceMemory(CHECK_AREA, 3)) = "UC1", "the area's header is kept")
+        Finally
+            StopDevice()
+        End Try
+    End Sub
 
     ''' <summary>Selection window: closing it with no option chosen ends the tool (CheckEnd): the start screen returns, the
     ''' add-in no longer runs and its tool strip has left the host's toolbar.</summary>

@@ -130,7 +130,7 @@ Partial Public Class CommunicationForm
                 ' A failed ConfirmCheck only reports the header result and the sequence goes on.
                 ' The last flag is True except in 照合確認.
                 If Not ConfirmCheck(CheckBytes, YSInfo, CheckResultItem) Then
-                    If OpenType = IYSS_Host.CommunicationFormOopenType.Check_Upload Then
+                    If OpenType = IYSS_Host.CommunicationFormOopenType.Check_Erase Then
                         HouseFirstCheckHedder(YSInfo, CheckResultItem, False, False)
                     Else
                         HouseFirstCheckHedder(YSInfo, CheckResultItem, False, True)
@@ -157,7 +157,7 @@ Partial Public Class CommunicationForm
 
                 End If
 
-                If OpenType = IYSS_Host.CommunicationFormOopenType.Check_Upload Then
+                If OpenType = IYSS_Host.CommunicationFormOopenType.Check_Erase Then
                     '先頭データをコマンドに上書きする (DB120-2)
                     '　ベースもCommon側に上書きしないと比較時に再度PARA_VERの時の警告がでる
                     Dim ArrayBytes As Byte()
@@ -223,7 +223,7 @@ Partial Public Class CommunicationForm
 
             Case 指示確認7
                 ' The serial number is read again just before writing, for both download and 照合確認.
-                If (OpenType = IYSS_Host.CommunicationFormOopenType.Check_Download Or OpenType = IYSS_Host.CommunicationFormOopenType.Check_Upload) AndAlso _
+                If (OpenType = IYSS_Host.CommunicationFormOopenType.Check_Download Or OpenType = IYSS_Host.CommunicationFormOopenType.Check_Erase) AndAlso _
                     Not Mdi.pluginCHK.CheckCommSerialNo("" & _CommExecType(CommTypes.ExecButton)._CommMode(MODE).AdrList(0).Data & _CommExecType(CommTypes.ExecButton)._CommMode(MODE).AdrList(2).Data, True) Then
                     lblExeMsg.Visible = False
                     If OpenType = IYSS_Host.CommunicationFormOopenType.Check_Download Then
@@ -292,7 +292,7 @@ Partial Public Class CommunicationForm
 
                     If OpenType = IYSS_Host.CommunicationFormOopenType.Check_Download Then
                         MsgBox(Replace(My.Resources.MSG_ERR_CHECKSUM, "@CRLF@", vbCrLf), MsgBoxStyle.Information, Me.Text)
-                    ElseIf OpenType = IYSS_Host.CommunicationFormOopenType.Check_Upload Then
+                    ElseIf OpenType = IYSS_Host.CommunicationFormOopenType.Check_Erase Then
                         MsgBox(Replace(My.Resources.MSG_ERR_CHECK_ERASE, "@CRLF@", vbCrLf), MsgBoxStyle.Information, Me.Text)
                     End If
 

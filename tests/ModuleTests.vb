@@ -185,6 +185,15 @@ Public Class ModuleTests
         Check(IO.File.Exists(file), "the project was saved to " & file)
         Dim kept As String = String.Join(";", mdi.m_YSS_Data.Module_PartsInfo.Select(Function(p) p.PartsID & p.KeyName & String.Join(",", p.PartsIDIn)))
         Check(kept = before, "the host keeps the same parts and links: " & kept & " / " & before)
+        ' Program ▸ Module again: the editor opens with the same sheets, parts and links.
+        Dim sheets As String = String.Join(";", mdi.m_YSS_Data.Module_SheetInfo.Select(Function(s) s.SheetType.ToString() & s.SheetNo & "/" & String.Join(",", If(s.Title, New String() {}))))
+        ClickModuleNode(mdi)
+        ed = Child(mdi, "ModuleProgram")
+        Check(ed IsNot Nothing AndAlso Child(mdi, "ControlerModeForm") Is Nothing, "the editor opens again")
+        Dim again As String = String.Join(";", mdi.pluginMOD.PartsInfos.Select(Function(p) p.PartsID & p.KeyName & String.Join(",", p.PartsIDIn)))
+        Check(again = before, "the same parts and links: " & again & " / " & before)
+        Dim sheetsAgain As String = String.Join(";", mdi.pluginMOD.SheetInfos.Select(Function(s) s.SheetType.ToString() & s.SheetNo & "/" & String.Join(",", If(s.Title, New String() {}))))
+        Check(sheetsAgain = sheets, "the same sheets: " & sheetsAgain & " / " & sheets)
         IO.File.Delete(file)
         Done(mdi)
     End Sub
@@ -410,6 +419,89 @@ Public Class ModuleTests
         Check(r(0).Location.X >= 0 AndAlso r(0).Location.Y <= 1500 - 80, "module moved inside the module area: " & r(0).Location.ToString())
         Check(r(1).Location = inside.Location, "a part inside stays")
         Done(mdi)
+    End Sub
+
+    ' ---- Issue 8 job 7: the module monitor against the device stand-in ----
+
+    ''' <summary>Opens a Communication menu item as the mouse does.</summary>
+    Private Shared Function Clicks(item As ToolStripMenuItem) As Action
+        Return Sub()
+                   CType(item.OwnerItem, ToolStripMenuItem).ShowDropDown()
+                   item.PerformClick()
+                   CType(item.OwnerItem, ToolStripMenuItem).HideDropDown()
+               End Sub
+    End Function
+
+    ''' <summary>Runs a job that opens the modal communication form, answering what opens meanwhile: the form gets Exec once
+    ''' connected (unless done already holds) and is closed when done holds (or after 30 s); message boxes are answered
+    ''' Yes/OK and their texts kept in msgs.</summary>
+    Private Shared Sub CommJob(job As Action, msgs As List(Of String), done As Func(Of Boolean))
+        Dim seen As New HashSet(Of Form)
+        Dim t As New Timer With {.Interval = 50}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                   If Not f.Visible OrElse Not seen.Add(f) Then Continue For
+                                   If TypeOf f Is CommunicationForm Then
+                                       Dim cf As CommunicationForm = CType(f, CommunicationForm)
+                                       cf.BeginInvoke(New MethodInvoker(Sub()
+                                                                            If Not done() AndAlso Pump(Function() cf.ButtonExec.Enabled, 10) Then cf.ButtonExec.PerformClick()
+                                                                            Pump(Function() cf.IsDisposed OrElse Not cf.Visible OrElse done(), 30)
+                                                                            If Not cf.IsDisposed AndAlso cf.Visible Then cf.Close()
+                                                                        End Sub))
+                                   ElseIf f.GetType().Name = "MessageBoxForm" Then
+                                       msgs.Add(MessageText(f))
+                                       f.DialogResult = If(f.Controls.OfType(Of Button).Any(Function(b) b.DialogResult = DialogResult.Yes), DialogResult.Yes, DialogResult.OK)
+                                   End If
+                               Next
+                           End Sub
+        Dialogs.Reset()
+        t.Start()
+        job()
+        Pump(Function() False, 0.3)
+        t.Dispose()
+    End Sub
+
+    Public Sub TestModuleMonitorShowsDeviceValueAndWritesInput()
+        Dim dev As New DeviceStandIn("PNO_ETRWR=0", "PNO_COMP_VER=R2.01.01", "PNO_CTL_1700=0", "PNO_RSDISP=1")
+        Dim mdi As MDIParent = NewModuleProject()
+        Try
+            Check(PoolCaughtUp(60), "the main window's communication workers run")
+            ' A module program X1 → Y1, kept by the host and downloaded to the stopped device.
+            mdi.m_YSS_Data.Module_PartsInfo = {MakePart(1, ITELDATOR.TypePartsInfo.TypeInput, "PNO_X1", 0, {}), MakePart(2, ITELDATOR.TypePartsInfo.TypeOutput, "PNO_Y1", 1, {1})}
+            mdi.m_YSS_Data.Module_PartsInfo(1).Location = New Point(20, 1600)
+            mdi.m_YSS_Data.SystemData.UserProgramName = "MODMON"
+            mdi.FilePath = IO.Path.Combine(IO.Path.GetTempPath(), "modmon" & dev.Port & ".xip")
+            Dim msgs As New List(Of String)
+            Dim success As String = Global.VELNORIA.My.Resources.MSG_DOWNLOAD_SUCCESS
+            CommJob(Clicks(mdi.UserProgramDownloadToolStripMenuItem), msgs, Function() msgs.Contains(success))
+            Check(msgs.Contains(success), "downloaded: " & String.Join("|", msgs))
+            ' Flow test (TEST2, through PNO_RSCOMM) and a value on X1 (a float register): Module monitor opens read-only with it.
+            dev.SetReg(403, 3)
+            dev.SetReg(521, BitConverter.ToInt32(BitConverter.GetBytes(0.1234F), 0))
+            CommJob(Clicks(mdi.ModuleMonitorToolStripMenuItem), msgs, Function() False)
+            Dim mon As Form = CType(Field(mdi.pluginMOD, "_MonitorForm"), Form)
+            Check(mon IsNot Nothing, "the monitor opens: " & String.Join("|", msgs))
+            Dim x1 As Control = PartControl(mon, 1)
+            Check(Pump(Function() CStr(Field(x1, "StrValue")) = "0.1234", 10), "X1 shows the device's value: " & CStr(Field(x1, "StrValue")))
+            ' Double-click X1 → DataSetWindow → 0.25 is written to the device.
+            Dim written As Func(Of Boolean) = Function() BitConverter.ToSingle(BitConverter.GetBytes(dev.Reg(521)), 0) = 0.25F
+            Dialogs.Answer(Sub(f)
+                               Ctl(f, "TextBoxData").Text = "0.25"
+                               CType(Ctl(f, "Button1"), Button).PerformClick()
+                               f.BeginInvoke(New MethodInvoker(Sub()
+                                                                   Pump(written, 5)
+                                                                   f.Close()
+                                                               End Sub))
+                           End Sub)
+            CallOn(mon, "Program_Page_YSInputDoubleClick", x1, EventArgs.Empty)
+            Check(written(), "DataSetWindow wrote X1")
+            ' Closing a monitor opened outside RUN shows the communication form again (to set the status); it is closed.
+            CommJob(AddressOf mon.Close, msgs, Function() True)
+            Check(mon.IsDisposed AndAlso Not mdi.pluginMOD.IsMonitorRun, "the monitor closes: " & String.Join("|", msgs))
+        Finally
+            dev.Stop()
+            Done(mdi)
+        End Try
     End Sub
 
 End Class

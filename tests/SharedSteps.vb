@@ -141,4 +141,82 @@ Friend Module SharedSteps
         Return buf
     End Function
 
+    ''' <summary>Pumps the message loop until the condition holds or the seconds pass.</summary>
+    Function Pump(cond As Func(Of Boolean), seconds As Double) As Boolean
+        Dim till As Date = Now.AddSeconds(seconds)
+        While Now < till
+            Application.DoEvents()
+            If cond() Then Return True
+            Threading.Thread.Sleep(5)
+        End While
+        Return cond()
+    End Function
+
+    ''' <summary>
+    ''' True once the thread pool has started the work queued before this call. Each main window a test starts keeps
+    ''' two pool threads for the rest of the process (its Communication's workers loop for the program's life), and
+    ''' Mono adds pool threads only about two a second, so after a class's earlier windows the newest window's
+    ''' workers, and with them its communication, can start many seconds late.
+    ''' </summary>
+    Function PoolCaughtUp(seconds As Double) As Boolean
+        Dim started As New Threading.ManualResetEvent(False)
+        Threading.ThreadPool.QueueUserWorkItem(Sub(o) started.Set())
+        Return Pump(Function() started.WaitOne(0), seconds)
+    End Function
+
 End Module
+
+''' <summary>
+''' The controller stand-in stubs/ys_device_tcp.py on a free loopback port (it stops by itself after 120 s), with
+''' CommSetting.xml pointing the program at it, and its registers as another master reads and writes them.
+''' </summary>
+Friend Class DeviceStandIn
+    Public ReadOnly Port As Integer
+    Private ReadOnly _proc As Process
+
+    ''' <param name="sets">start values, KEY=VALUE (the stand-in's --set)</param>
+    Public Sub New(ParamArray sets As String())
+        Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        l.Start()
+        Port = CType(l.LocalEndpoint, Net.IPEndPoint).Port
+        l.Stop()
+        Dim args As String = """" & Path.Combine(RepoRoot(), "stubs", "ys_device_tcp.py") & """ " & Port & " --seconds 120"
+        For Each s As String In sets
+            args &= " --set " & s
+        Next
+        _proc = Process.Start(New ProcessStartInfo("python3", args) With {.UseShellExecute = False, .RedirectStandardError = True})
+        _proc.StandardError.ReadLine()   ' its "listening" line
+        Dim dir As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "VELNORIA")
+        Directory.CreateDirectory(dir)
+        File.WriteAllText(Path.Combine(dir, "CommSetting.xml"), "<CommSetting><CommType>2</CommType><Et_IP>127.0.0.1</Et_IP><Et_lPort>" & Port &
+            "</Et_lPort><Et_ADR>1</Et_ADR><Rs_STP>1 bit</Rs_STP><Rs_PRI>2</Rs_PRI><Rs_BPS>38400</Rs_BPS><Rs_DLN>8 bit</Rs_DLN><Rs_ADR>1</Rs_ADR>" &
+            "<Front_CommPort>x</Front_CommPort><Rs_CommPort>x</Rs_CommPort><Front_CommPort_Check>COM1</Front_CommPort_Check></CommSetting>")
+    End Sub
+
+    ''' <summary>One frame (Modbus/TCP header, unit 1); the reply's payload after the function code.</summary>
+    Private Function Frame(func As Byte, ParamArray payload As Byte()) As Byte()
+        Using c As New Net.Sockets.TcpClient("127.0.0.1", Port)
+            Dim s As Net.Sockets.NetworkStream = c.GetStream()
+            Dim req As Byte() = New Byte() {0, 0, 0, 0, 0, CByte(payload.Length + 2), 1, func}.Concat(payload).ToArray()
+            s.Write(req, 0, req.Length)
+            Dim head As Byte() = ReadExact(s, 6)
+            Return ReadExact(s, head(4) * 256 + head(5)).Skip(2).ToArray()
+        End Using
+    End Function
+
+    ''' <summary>The 32-bit value at table register number r (wire words r-1 and r).</summary>
+    Public Function Reg(r As Integer) As Integer
+        Dim b As Byte() = Frame(&H66, 0, 2, 4, CByte((r - 1) >> 8), CByte((r - 1) And 255), CByte(r >> 8), CByte(r And 255))
+        Return CInt(b(1)) << 24 Or CInt(b(2)) << 16 Or CInt(b(3)) << 8 Or CInt(b(4))
+    End Function
+
+    ''' <summary>Sets the 32-bit value at table register number r.</summary>
+    Public Sub SetReg(r As Integer, v As Integer)
+        Frame(&H67, 0, 2, 0, 8, CByte((r - 1) >> 8), CByte((r - 1) And 255), CByte((v >> 24) And 255), CByte((v >> 16) And 255),
+              CByte(r >> 8), CByte(r And 255), CByte((v >> 8) And 255), CByte(v And 255))
+    End Sub
+
+    Public Sub [Stop]()
+        If Not _proc.HasExited Then _proc.Kill()
+    End Sub
+End Class

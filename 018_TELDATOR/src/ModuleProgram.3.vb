@@ -141,6 +141,8 @@ Partial Public Class ModuleProgram
             ShowValueMode(ShowInsideValueToolStripMenuItem.Checked)
         Else
             MonitorMToolStripMenuItem.Visible = False
+            ' Hides the host's Monitor menu as the hidden Replace item does; Mono cannot undo the merge of a hidden item.
+            MonitorMToolStripMenuItem.MergeAction = MergeAction.Remove
         End If
 
     End Sub

@@ -446,4 +446,47 @@ Public Class CheckSupportTests
         Check(mdi.IsDisposed AndAlso Not mdi.pluginCHK.IsRun, "Exit check closes the main window and ends the tool")
     End Sub
 
+    ''' <summary>Print: File ▸ Print of the check list prints the check record, each page with its header and results.</summary>
+    Public Sub TestCheckPrintsItsRecord()
+        StartDevice("PNO_ETRWR=0", "PNO_DI=1")
+        Try
+            Dim mdi As MDIParent = Nothing
+            Dim chk As Object = StartCheck(mdi)
+            RunTwoSteps(chk, "12")
+            EnterDateAndAuthor(chk, "Tester")
+            Dim counter As New PrintTests.PageCounter
+            Dialogs.Reset()
+            Dialogs.Answer(PrintTests.PrintThrough(counter))
+            Ctl(Of ToolStripMenuItem)(Field(chk, "_checklistwindow"), "PrintToolStripMenuItem").PerformClick()
+            Dim inked As List(Of Integer) = counter.Pages.Select(Function(p) Enumerable.Range(0, p.Height \ 8).Count(Function(y) Enumerable.Range(0, p.Width \ 8).Any(Function(x) p.GetPixel(x * 8, y * 8).GetBrightness() < 0.5))).ToList()
+            ' Beyond the header and footer lines, every page carries rows of the record.
+            Check(counter.Pages.Count = 2 AndAlso inked.All(Function(n) n > 20), "two pages with the record, got " & counter.Pages.Count & " pages, inked rows " & String.Join(",", inked))
+        Finally
+            StopDevice()
+        End Try
+    End Sub
+
+    ''' <summary>Help: the guide's Help opens the help PDF at the step's page, and the next step's Help turns the same
+    ''' window to that step's page.</summary>
+    Public Sub TestGuideHelpShowsTheStepsPage()
+        StartDevice("PNO_ETRWR=0", "PNO_DI=1")
+        Try
+            Dim mdi As MDIParent = Nothing
+            Dim chk As Object = StartCheck(mdi)
+            Dim items As Object() = CType(Field(chk, "CheckItem"), Object())
+            Dim pageOf As Func(Of String, Integer) = Function(id) CInt(Field(items.First(Function(i) CStr(Field(i, "CheckID")) = id), "HelpPage"))
+            Press(OpenGuide(chk, "CHK_DI_1"), "btnHelp")
+            Dim help As Form = CType(Field(chk, "_HelpWindow"), Form)
+            Check(help IsNot Nothing AndAlso help.Visible, "the help window opens")
+            Dim viewer As Object = Field(help, "AxAcroPDF1")
+            Check(IO.File.Exists(CStr(Field(viewer, "_file"))) AndAlso CInt(Field(viewer, "_page")) = pageOf("CHK_DI_1"), "the PDF at the DI1 step's page " & pageOf("CHK_DI_1") & ", got " & CInt(Field(viewer, "_page")))
+            Dialogs.Reset()
+            Dialogs.Answer(Auto())
+            Press(OpenGuide(chk, "CHK_Y_1"), "btnHelp")
+            Check(Field(chk, "_HelpWindow") Is help AndAlso CInt(Field(viewer, "_page")) = pageOf("CHK_Y_1"), "the same window at the Y1 step's page " & pageOf("CHK_Y_1") & ", got " & CInt(Field(viewer, "_page")))
+        Finally
+            StopDevice()
+        End Try
+    End Sub
+
 End Class

@@ -23,7 +23,7 @@ Public Class PrintTests
     End Class
 
     ''' <summary>An answer for the print dialog: prints its document through the counter (OK).</summary>
-    Private Shared Function PrintThrough(counter As PageCounter) As Action(Of Form)
+    Friend Shared Function PrintThrough(counter As PageCounter) As Action(Of Form)
         Return Sub(f)
                    Dim dialog As PrintDialog = CType(f.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f), PrintDialog)
                    dialog.Document.PrintController = counter

@@ -489,4 +489,30 @@ Public Class CheckSupportTests
         End Try
     End Sub
 
+    ''' <summary>Settings in the selection window: Path sets the check folder through the host's path form (a missing
+    ''' folder is refused), and Comm log turns the host's communication log on.</summary>
+    Public Sub TestSettingsPathAndCommLogReachTheHost()
+        Dim mdi As MDIParent = Nothing
+        Dim chk As Object = OpenCheckSupport(mdi)
+        Dim sel As Object = Field(chk, "_selectcheckwindow")
+        Dim folder As String = TempFolder()
+        Dim refused As New List(Of String)
+        Dialogs.Reset()
+        Dialogs.Answer(Sub(f)
+                           Dim pf As PathForm = CType(f, PathForm)
+                           pf.TextBoxUserfilePath.Text = Path.Combine(folder, "missing")
+                           pf.BeginInvoke(Sub()
+                                              pf.OK_Button.PerformClick()
+                                              pf.TextBoxUserfilePath.Text = folder
+                                              pf.OK_Button.PerformClick()
+                                          End Sub)
+                       End Sub, Note(refused, DialogResult.OK))
+        Ctl(Of ToolStripMenuItem)(sel, "PathSettingToolStripMenuItem").PerformClick()
+        Check(refused.Count = 1, "a missing folder is refused")
+        Check(CType(mdi, YSSAddin.IYSS_Host).GetFolderPath_VELNORIACheck() = folder, "the check folder is the one chosen: " & CType(mdi, YSSAddin.IYSS_Host).GetFolderPath_VELNORIACheck())
+        Dim before As Boolean = CType(mdi, YSSAddin.IYSS_Host).CommLogChecked
+        Ctl(Of ToolStripMenuItem)(sel, "CommLogToolStripMenuItem").PerformClick()
+        Check(CType(mdi, YSSAddin.IYSS_Host).CommLogChecked = Not before, "Comm log turns the host's log setting over")
+    End Sub
+
 End Class

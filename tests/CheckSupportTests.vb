@@ -393,6 +393,20 @@ Public Class CheckSupportTests
             Check(CStr(Field(past(0), "Author")) = "Tester" AndAlso CDate(Field(past(0), "Date")) = Date.Today, "the same author and date")
             Dim grid As DataGridView = Ctl(Of DataGridView)(Field(chk, "_ShowPastDataWindow"), "gridPastData")
             Check(grid.Rows.Cast(Of DataGridViewRow).Any(Function(r) r.Cells.Cast(Of DataGridViewCell).Any(Function(c) CStr(c.Value) = "Tester")), "the history window shows it")
+            ' Saved as .2ck from the history window and opened again from the selection window: the same record.
+            Dim file As String = CheckFolderFile(mdi, "hist_" & _port & ".2ck")
+            Dialogs.Reset()
+            Dialogs.Answer(Auto(file))
+            Ctl(Of ToolStripMenuItem)(Field(chk, "_ShowPastDataWindow"), "SaveAsToolStripMenuItem").PerformClick()
+            Check(IO.File.Exists(file), "the .2ck is written, got " & String.Join("|", _texts))
+            chk = OpenCheckSupport(mdi)
+            Dialogs.Reset()
+            Dialogs.Answer(Auto(file))
+            Choose(chk, "RBtnCheckHistoryFileOpen")
+            Check(WaitFor(Function() Field(chk, "_ShowPastDataWindow") IsNot Nothing, 10), "the .2ck opens in the history window, got " & String.Join("|", _texts))
+            Dim opened As Object() = CType(Field(chk, "pastData"), Object())
+            Check(opened.Length = 1 AndAlso CType(Field(opened(0), "Results"), Integer()).SequenceEqual(CType(Field(sent, "Results"), Integer())) AndAlso
+                  CType(Field(opened(0), "Y"), Double(,))(0, 0) = 12 AndAlso CStr(Field(opened(0), "Author")) = "Tester", "the opened history holds the same record")
         Finally
             StopDevice()
         End Try

@@ -1,92 +1,17 @@
 Imports System.IO
-Imports System.Net
-Imports System.Net.Sockets
 Imports System.Reflection
 Imports VELNORIA
 
 ''' <summary>Issue 12: the check-support tool (LANNOMEX add-in), reached from the start screen's check choice.</summary>
 Public Class CheckSupportTests
 
-    Private _device As Process
-    Private _port As Integer
-
-    Private Sub StartDevice(ParamArray sets As String())
-        Dim l As New TcpListener(IPAddress.Loopback, 0)
-        l.Start()
-        _port = CType(l.LocalEndpoint, IPEndPoint).Port
-        l.Stop()
-        Dim stub As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../../stubs/ys_device_tcp.py"))
-        Dim args As String = """" & stub & """ " & _port & " --seconds 120" & If(Environment.GetEnvironmentVariable("CHECK_DEVICE_LOG") IsNot Nothing, " -v", "")
-        For Each s As String In sets
-            args &= " --set " & s
-        Next
-        _device = Process.Start(New ProcessStartInfo("python3", args) With {.UseShellExecute = False, .RedirectStandardError = True})
-        _device.StandardError.ReadLine()
-        Dim p As Process = _device
-        Dim th As New Threading.Thread(Sub()
-                                           Dim line As String = p.StandardError.ReadLine()
-                                           While line IsNot Nothing
-                                               If Environment.GetEnvironmentVariable("CHECK_DEVICE_LOG") IsNot Nothing Then Console.Error.WriteLine("device " & line)
-                                               line = p.StandardError.ReadLine()
-                                           End While
-                                       End Sub) With {.IsBackground = True}
-        th.Start()
-        Dim dir As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "VELNORIA")
-        Directory.CreateDirectory(dir)
-        File.WriteAllText(Path.Combine(dir, "CommSetting.xml"), "<CommSetting><CommType>2</CommType><Et_IP>127.0.0.1</Et_IP><Et_lPort>" & _port &
-            "</Et_lPort><Et_ADR>1</Et_ADR><Rs_STP>1 bit</Rs_STP><Rs_PRI>2</Rs_PRI><Rs_BPS>38400</Rs_BPS><Rs_DLN>8 bit</Rs_DLN><Rs_ADR>1</Rs_ADR>" &
-            "<Front_CommPort>x</Front_CommPort><Rs_CommPort>x</Rs_CommPort><Front_CommPort_Check>COM1</Front_CommPort_Check></CommSetting>")
-    End Sub
+    Private _dev As DeviceStandIn
 
     Private Sub StopDevice()
-        If _device IsNot Nothing AndAlso Not _device.HasExited Then _device.Kill()
+        _dev.Stop()
         GC.Collect()
         GC.WaitForPendingFinalizers()
     End Sub
-
-    Private Shared Function WaitFor(cond As Func(Of Boolean), seconds As Double) As Boolean
-        Dim t As Date = Date.Now.AddSeconds(seconds)
-        While Date.Now < t
-            If cond() Then Return True
-            Application.DoEvents()
-            Threading.Thread.Sleep(10)
-        End While
-        Return cond()
-    End Function
-
-    ''' <summary>Sends one frame straight to the stand-in and returns the reply's payload (after the function code).</summary>
-    Private Function DeviceCall(func As Byte, ParamArray payload As Byte()) As Byte()
-        Using c As New TcpClient("127.0.0.1", _port)
-            Dim s As NetworkStream = c.GetStream()
-            Dim req As Byte() = New Byte() {0, 1, 0, 0, CByte((payload.Length + 2) >> 8), CByte((payload.Length + 2) And &HFF), 1, func}.Concat(payload).ToArray()
-            s.Write(req, 0, req.Length)
-            Dim head As Byte() = ReadExact(s, 6)
-            Return ReadExact(s, head(4) * 256 + head(5)).Skip(2).ToArray()
-        End Using
-    End Function
-
-    ''' <summary>The 32-bit value the stand-in holds at a table register number R (wire words R-1 and R).</summary>
-    Private Function DeviceValue(register As Integer) As Integer
-        Dim r As Byte() = DeviceCall(&H66, 0, 2, 4, CByte((register - 1) >> 8), CByte((register - 1) And &HFF), CByte(register >> 8), CByte(register And &HFF))
-        Return (CInt(r(1)) << 24) Or (CInt(r(2)) << 16) Or (CInt(r(3)) << 8) Or r(4)
-    End Function
-
-    ''' <summary>Sets a 32-bit value at a table register number R of the stand-in, as the device's own inputs would.</summary>
-    Private Sub DeviceSet(register As Integer, value As Integer)
-        Dim b As Byte() = BitConverter.GetBytes(value)
-        DeviceCall(&H67, 0, 2, 0, 8, CByte((register - 1) >> 8), CByte((register - 1) And &HFF), b(3), b(2), CByte(register >> 8), CByte(register And &HFF), b(1), b(0))
-    End Sub
-
-    ''' <summary>Bytes of the stand-in's memory (function 0x68), in chunks.</summary>
-    Private Function DeviceMemory(address As Integer, count As Integer) As Byte()
-        Dim all As New List(Of Byte)
-        While all.Count < count
-            Dim n As Integer = Math.Min(1024, count - all.Count)
-            Dim a As Integer = address + all.Count
-            all.AddRange(DeviceCall(&H68, 0, 0, 0, 0, CByte(a >> 24), CByte((a >> 16) And &HFF), CByte((a >> 8) And &HFF), CByte(a And &HFF), 0, 2, CByte(n >> 8), CByte(n And &HFF)).Skip(2))
-        End While
-        Return all.ToArray()
-    End Function
 
     Private Const REG_TESTMODE As Integer = 425, REG_DI As Integer = 433
     Private Const CHECK_AREA As Integer = &H208000
@@ -104,7 +29,7 @@ Public Class CheckSupportTests
                    Dim cf As CommunicationForm = CType(f, CommunicationForm)
                    cf.ButtonConnect.PerformClick()
                    cf.BeginInvoke(New MethodInvoker(Sub()
-                                                        WaitFor(Function() cf.ButtonExec.Enabled, 10)
+                                                        Pump(Function() cf.ButtonExec.Enabled, 10)
                                                         cf.ButtonExec.PerformClick()
                                                     End Sub))
                End Sub
@@ -149,7 +74,7 @@ Public Class CheckSupportTests
         Dim chk As Object = OpenCheckSupport(mdi)
         Dialogs.Answer(ConnectExec(), Yes(), Yes())
         Choose(chk, "RBtnCheckStart")
-        Check(WaitFor(Function() Field(chk, "_checklistwindow") IsNot Nothing AndAlso Field(chk, "_selectitemwindow") IsNot Nothing, 20),
+        Check(Pump(Function() Field(chk, "_checklistwindow") IsNot Nothing AndAlso Field(chk, "_selectitemwindow") IsNot Nothing, 20),
               "check start opens the check list and the item window, got " & String.Join("|", _texts))
         Return chk
     End Function
@@ -163,9 +88,9 @@ Public Class CheckSupportTests
         Dim gr As DataGridViewRow = grid.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Tag) = row)
         grid.CurrentCell = gr.Cells(2)
         CType(Field(win, "BtnCheckSelect"), Button).PerformClick()
-        Check(WaitFor(Function() Field(chk, "_checkguidewindow") IsNot Nothing, 5), "the guide opens")
+        Check(Pump(Function() Field(chk, "_checkguidewindow") IsNot Nothing, 5), "the guide opens")
         Dim g As Object = Field(chk, "_checkguidewindow")
-        WaitFor(Function() CInt(Field(g, "CheckNo")) = row, 2)
+        Pump(Function() CInt(Field(g, "CheckNo")) = row, 2)
         Return g
     End Function
 
@@ -182,7 +107,7 @@ Public Class CheckSupportTests
     ''' <summary>Presses a guide button and waits until the guide's buttons are enabled again (its reply came).</summary>
     Private Shared Sub Press(guide As Object, button As String)
         Ctl(Of Button)(guide, button).PerformClick()
-        WaitFor(Function() Ctl(Of Button)(guide, "ButtonNext").Enabled, 5)
+        Pump(Function() Ctl(Of Button)(guide, "ButtonNext").Enabled, 5)
         Application.DoEvents()
     End Sub
 
@@ -196,17 +121,17 @@ Public Class CheckSupportTests
     ''' <summary>Guided check, DI1: the ON and OFF reads of the device's input bit judge OK (1 then 0) and NG (1 then 1);
     ''' the guide first puts the controller in test mode, and the result shows in the check list.</summary>
     Public Sub TestGuidedReadJudgesFromDevice()
-        StartDevice("PNO_ETRWR=0", "PNO_DI=1")
+        _dev = New DeviceStandIn("PNO_ETRWR=0", "PNO_DI=1")
         Try
             Dim mdi As MDIParent = Nothing
             Dim chk As Object = StartCheck(mdi)
             Dim guide As Object = OpenGuide(chk, "CHK_DI_1")
             Press(guide, "ButtonExec1")
             Check(Ctl(Of TextBox)(guide, "TextBoxExec1").Text = "1", "ON reads bit 0 of PNO_DI = 1, got '" & Ctl(Of TextBox)(guide, "TextBoxExec1").Text & "'")
-            Check(DeviceValue(REG_TESTMODE) = 1234, "the controller is put in test mode first")
+            Check(_dev.Reg(REG_TESTMODE) = 1234, "the controller is put in test mode first")
             Press(guide, "ButtonExec2")
             Check(Ctl(Of TextBox)(guide, "TextBoxJuge").Text = "NG" AndAlso Result(chk, DI1) = 2, "input still on at OFF: NG")
-            DeviceSet(REG_DI, 0)
+            _dev.SetReg(REG_DI, 0)
             Press(guide, "ButtonExec2")
             Check(Ctl(Of TextBox)(guide, "TextBoxExec2").Text = "0" AndAlso Ctl(Of TextBox)(guide, "TextBoxJuge").Text = "OK", "OFF reads 0: OK")
             Check(Result(chk, DI1) = 1, "the check data holds OK for DI1")
@@ -270,7 +195,7 @@ Public Class CheckSupportTests
     Private Sub RunTwoSteps(chk As Object, yValue As String)
         Dim guide As Object = OpenGuide(chk, "CHK_DI_1")
         Press(guide, "ButtonExec1")
-        DeviceSet(REG_DI, 0)
+        _dev.SetReg(REG_DI, 0)
         Press(guide, "ButtonExec2")
         Check(Result(chk, DI1) = 1, "DI1 is judged OK")
 
@@ -295,7 +220,7 @@ Public Class CheckSupportTests
     ''' <summary>Save and open (.1ck): a started check with DI1 OK and a typed Y1 value, saved from the list's File menu,
     ''' opens from the selection window with the same results, the Y value in the Y1 row, date and author.</summary>
     Public Sub TestCheckSavedAs1ckOpensWithSameResults()
-        StartDevice("PNO_ETRWR=0", "PNO_DI=1")
+        _dev = New DeviceStandIn("PNO_ETRWR=0", "PNO_DI=1")
         Try
             Dim mdi As MDIParent = Nothing
             Dim chk As Object = StartCheck(mdi)
@@ -304,7 +229,7 @@ Public Class CheckSupportTests
             Dim y As Double(,) = CType(Field(saved, "Y"), Double(,))
             Check(y(0, 0) = 4.013, "the typed Y1 value is kept rounded to 3 places (4-20 mA), got " & y(0, 0))
             EnterDateAndAuthor(chk, "Tester")
-            Dim file As String = CheckFolderFile(mdi, "check_" & _port & ".1ck")
+            Dim file As String = CheckFolderFile(mdi, "check_" & _dev.Port & ".1ck")
             Dialogs.Reset()
             Dialogs.Answer(Auto(file))
             Ctl(Of ToolStripMenuItem)(Field(chk, "_checklistwindow"), "SaveAsToolStripMenuItem").PerformClick()
@@ -319,7 +244,7 @@ Public Class CheckSupportTests
             Dialogs.Reset()
             Dialogs.Answer(Auto(file))
             Choose(chk, "RBtnCheckFileOpen")
-            Check(WaitFor(Function() Field(chk, "_checklistwindow") IsNot Nothing, 5), "the file opens in the check list, got " & String.Join("|", _texts))
+            Check(Pump(Function() Field(chk, "_checklistwindow") IsNot Nothing, 5), "the file opens in the check list, got " & String.Join("|", _texts))
             Dim opened As Object = Field(chk, "CheckData")
             Check(Result(chk, DI1) = 1, "DI1 is OK in the opened check")
             Check(CType(Field(opened, "Y"), Double(,))(0, 0) = 4.013, "the Y1 value is read back")
@@ -341,7 +266,7 @@ Public Class CheckSupportTests
         Dim chk As Object = StartCheck(mdi)
         RunTwoSteps(chk, "12")
         EnterDateAndAuthor(chk, "Tester")
-        Dim file As String = CheckFolderFile(mdi, "dl_" & _port & ".1ck")
+        Dim file As String = CheckFolderFile(mdi, "dl_" & _dev.Port & ".1ck")
         Dialogs.Reset()
         Dialogs.Answer(Auto(file))
         Ctl(Of ToolStripMenuItem)(Field(chk, "_checklistwindow"), "SaveAsToolStripMenuItem").PerformClick()
@@ -355,11 +280,11 @@ Public Class CheckSupportTests
     ''' <summary>Download: a saved check downloaded into the proposed slot (area 1) is in the device's check area
     ''' with its date and author, and the .3ck backup is written.</summary>
     Public Sub TestCheckDownloadedIntoSlot()
-        StartDevice("PNO_ETRWR=0", "PNO_DI=1")
+        _dev = New DeviceStandIn("PNO_ETRWR=0", "PNO_DI=1")
         Try
             Dim mdi As MDIParent = Nothing
             DownloadedCheck(mdi)
-            Dim slot As Byte() = DeviceMemory(CHECK_AREA + 2304, 352)
+            Dim slot As Byte() = _dev.Mem(CHECK_AREA + 2304, 352)
             Check(Text.Encoding.ASCII.GetString(slot, 0, 3) = "UC1" AndAlso Text.Encoding.ASCII.GetString(slot, 4, 8) = Date.Today.ToString("yyyyMMdd"),
                   "slot 1 of the device holds the check of today, got " & String.Join("|", _texts))
             Check(Text.Encoding.Unicode.GetString(slot, 18, 12) = "Tester", "with its author")
@@ -375,7 +300,7 @@ Public Class CheckSupportTests
     ''' <summary>Upload history: a check downloaded into slot 1, uploaded back from the selection window (slots 1 to 1)
     ''' shows in the history window as the same record (results, Y value, date, author).</summary>
     Public Sub TestDownloadedCheckUploadsAsSameHistory()
-        StartDevice("PNO_ETRWR=0", "PNO_DI=1")
+        _dev = New DeviceStandIn("PNO_ETRWR=0", "PNO_DI=1")
         Try
             Dim mdi As MDIParent = Nothing
             Dim sent As Object = Field(DownloadedCheck(mdi), "CheckData")
@@ -384,7 +309,7 @@ Public Class CheckSupportTests
             Dialogs.Reset()
             Dialogs.Answer(Auto(uploadSlot:=1))
             Choose(chk, "RBtnCheckHistoryUpload")
-            Check(WaitFor(Function() Field(chk, "_ShowPastDataWindow") IsNot Nothing, 20), "the history window opens, got " & String.Join("|", _texts))
+            Check(Pump(Function() Field(chk, "_ShowPastDataWindow") IsNot Nothing, 20), "the history window opens, got " & String.Join("|", _texts))
             Dim past As Object() = CType(Field(chk, "pastData"), Object())
             Check(past.Length = 1, "one record is uploaded")
             Check(CType(Field(past(0), "Results"), Integer()).SequenceEqual(CType(Field(sent, "Results"), Integer())), "with the same results")
@@ -394,7 +319,7 @@ Public Class CheckSupportTests
             Dim grid As DataGridView = Ctl(Of DataGridView)(Field(chk, "_ShowPastDataWindow"), "gridPastData")
             Check(grid.Rows.Cast(Of DataGridViewRow).Any(Function(r) r.Cells.Cast(Of DataGridViewCell).Any(Function(c) CStr(c.Value) = "Tester")), "the history window shows it")
             ' Saved as .2ck from the history window and opened again from the selection window: the same record.
-            Dim file As String = CheckFolderFile(mdi, "hist_" & _port & ".2ck")
+            Dim file As String = CheckFolderFile(mdi, "hist_" & _dev.Port & ".2ck")
             Dialogs.Reset()
             Dialogs.Answer(Auto(file))
             Ctl(Of ToolStripMenuItem)(Field(chk, "_ShowPastDataWindow"), "SaveAsToolStripMenuItem").PerformClick()
@@ -403,7 +328,7 @@ Public Class CheckSupportTests
             Dialogs.Reset()
             Dialogs.Answer(Auto(file))
             Choose(chk, "RBtnCheckHistoryFileOpen")
-            Check(WaitFor(Function() Field(chk, "_ShowPastDataWindow") IsNot Nothing, 10), "the .2ck opens in the history window, got " & String.Join("|", _texts))
+            Check(Pump(Function() Field(chk, "_ShowPastDataWindow") IsNot Nothing, 10), "the .2ck opens in the history window, got " & String.Join("|", _texts))
             Dim opened As Object() = CType(Field(chk, "pastData"), Object())
             Check(opened.Length = 1 AndAlso CType(Field(opened(0), "Results"), Integer()).SequenceEqual(CType(Field(sent, "Results"), Integer())) AndAlso
                   CType(Field(opened(0), "Y"), Double(,))(0, 0) = 12 AndAlso CStr(Field(opened(0), "Author")) = "Tester", "the opened history holds the same record")
@@ -415,18 +340,18 @@ Public Class CheckSupportTests
     ''' <summary>Erase: Erase check data in the selection window proposes the newest slot (the downloaded check in
     ''' area 1) and empties it on the device (all &amp;HFF), keeping the area's header.</summary>
     Public Sub TestEraseEmptiesSlot()
-        StartDevice("PNO_ETRWR=0", "PNO_DI=1")
+        _dev = New DeviceStandIn("PNO_ETRWR=0", "PNO_DI=1")
         Try
             Dim mdi As MDIParent = Nothing
             DownloadedCheck(mdi)
-            Check(DeviceMemory(CHECK_AREA + 2304, 3).SequenceEqual(Text.Encoding.ASCII.GetBytes("UC1")), "slot 1 holds the check, got " & String.Join("|", _texts))
+            Check(_dev.Mem(CHECK_AREA + 2304, 3).SequenceEqual(Text.Encoding.ASCII.GetBytes("UC1")), "slot 1 holds the check, got " & String.Join("|", _texts))
             _texts.Clear()
             Dim chk As Object = OpenCheckSupport(mdi)
             Dialogs.Reset()
             Dialogs.Answer(Auto())
             Ctl(Of ToolStripMenuItem)(Field(chk, "_selectcheckwindow"), "EraseCheckDataToolStripMenuItem").PerformClick()
-            Check(DeviceMemory(CHECK_AREA + 2304, 352).All(Function(b) b = &HFF), "slot 1 is empty, got " & String.Join("|", _texts))
-            Check(Text.Encoding.ASCII.GetString(DeviceMemory(CHECK_AREA, 3)) = "UC1", "the area's header is kept")
+            Check(_dev.Mem(CHECK_AREA + 2304, 352).All(Function(b) b = &HFF), "slot 1 is empty, got " & String.Join("|", _texts))
+            Check(Text.Encoding.ASCII.GetString(_dev.Mem(CHECK_AREA, 3)) = "UC1", "the area's header is kept")
         Finally
             StopDevice()
         End Try
@@ -462,7 +387,7 @@ Public Class CheckSupportTests
 
     ''' <summary>Print: File ▸ Print of the check list prints the check record, each page with its header and results.</summary>
     Public Sub TestCheckPrintsItsRecord()
-        StartDevice("PNO_ETRWR=0", "PNO_DI=1")
+        _dev = New DeviceStandIn("PNO_ETRWR=0", "PNO_DI=1")
         Try
             Dim mdi As MDIParent = Nothing
             Dim chk As Object = StartCheck(mdi)
@@ -483,7 +408,7 @@ Public Class CheckSupportTests
     ''' <summary>Help: the guide's Help opens the help PDF at the step's page, and the next step's Help turns the same
     ''' window to that step's page.</summary>
     Public Sub TestGuideHelpShowsTheStepsPage()
-        StartDevice("PNO_ETRWR=0", "PNO_DI=1")
+        _dev = New DeviceStandIn("PNO_ETRWR=0", "PNO_DI=1")
         Try
             Dim mdi As MDIParent = Nothing
             Dim chk As Object = StartCheck(mdi)

@@ -9,100 +9,6 @@ Imports YSSAddin
 ''' </summary>
 Public Class CommTests
 
-    ''' <summary>The running stand-in; it stops by itself after its --seconds.</summary>
-    Private Class Device
-        Public Port As Integer
-        Public Proc As Process
-
-        Public Sub New(ParamArray sets As String())
-            Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-            l.Start()
-            Port = CType(l.LocalEndpoint, Net.IPEndPoint).Port
-            l.Stop()
-            Dim script As String = Path.Combine(RepoRoot(), "stubs", "ys_device_tcp.py")
-            Dim args As String = """" & script & """ " & Port & " --seconds 60"
-            If Environment.GetEnvironmentVariable("COMM_DEVICE_LOG") IsNot Nothing Then args &= " -v"
-            For Each s As String In sets
-                args &= " --set " & s
-            Next
-            Dim psi As New ProcessStartInfo("python3", args) With {.UseShellExecute = False, .RedirectStandardError = True}
-            Proc = Process.Start(psi)
-            ' The stand-in prints its "listening" line once the socket is bound.
-            Proc.StandardError.ReadLine()
-            Dim p As Process = Proc
-            Dim th As New Threading.Thread(Sub()
-                                               Dim line As String = p.StandardError.ReadLine()
-                                               While line IsNot Nothing
-                                                   Console.Error.WriteLine("device " & line)
-                                                   line = p.StandardError.ReadLine()
-                                               End While
-                                           End Sub) With {.IsBackground = True}
-            th.Start()
-        End Sub
-
-        ''' <summary>One frame to the device, as the program frames it (Modbus/TCP header, unit 1); returns the reply payload.</summary>
-        Private Function Frame(func As Byte, payload As Byte()) As Byte()
-            Using c As New Net.Sockets.TcpClient("127.0.0.1", Port)
-                Dim s As Net.Sockets.NetworkStream = c.GetStream()
-                Dim req As New List(Of Byte)({0, 0, 0, 0, CByte((payload.Length + 2) >> 8), CByte((payload.Length + 2) And 255), 1, func})
-                req.AddRange(payload)
-                s.Write(req.ToArray(), 0, req.Count)
-                Dim head(5) As Byte
-                s.Read(head, 0, 6)
-                Dim body((head(4) << 8 Or head(5)) - 1) As Byte
-                Dim n As Integer = 0
-                While n < body.Length
-                    n += s.Read(body, n, body.Length - n)
-                End While
-                Return body.Skip(2).ToArray()
-            End Using
-        End Function
-
-        ''' <summary>The 32-bit value of register number regno (high word first), read with function 0x66.</summary>
-        Public Function Reg(regno As Integer) As Integer
-            Dim a As Integer = regno - 1
-            Dim r As Byte() = Frame(&H66, {0, 2, 4, CByte(a >> 8), CByte(a And 255), CByte((a + 1) >> 8), CByte((a + 1) And 255)})
-            Return CInt(r(1)) << 24 Or CInt(r(2)) << 16 Or CInt(r(3)) << 8 Or CInt(r(4))
-        End Function
-
-        ''' <summary>Writes the 32-bit value of register number regno with function 0x67.</summary>
-        Public Sub SetReg(regno As Integer, value As Integer)
-            Dim a As Integer = regno - 1
-            Frame(&H67, {0, 2, 0, 8, CByte(a >> 8), CByte(a And 255), CByte((value >> 24) And 255), CByte((value >> 16) And 255),
-                         CByte((a + 1) >> 8), CByte((a + 1) And 255), CByte((value >> 8) And 255), CByte(value And 255)})
-        End Sub
-
-        ''' <summary>Bytes of the device memory, read with function 0x68.</summary>
-        Public Function Mem(address As Integer, count As Integer) As Byte()
-            Return Frame(&H68, {0, 0, 0, 0, CByte(address >> 24), CByte((address >> 16) And 255), CByte((address >> 8) And 255), CByte(address And 255), 0, 2, CByte(count >> 8), CByte(count And 255)}).Skip(2).ToArray()
-        End Function
-
-        Public Sub [Stop]()
-            If Not Proc.HasExited Then Proc.Kill()
-        End Sub
-    End Class
-
-    ''' <summary>Points the program at the stand-in, as the user's saved communication settings do.</summary>
-    Private Shared Sub WriteCommSetting(port As Integer)
-        Dim dir As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "VELNORIA")
-        Directory.CreateDirectory(dir)
-        File.WriteAllText(Path.Combine(dir, "CommSetting.xml"),
-            "<CommSetting><CommType>2</CommType><Et_IP>127.0.0.1</Et_IP><Et_lPort>" & port & "</Et_lPort><Et_ADR>1</Et_ADR>" &
-            "<Rs_STP>1 bit</Rs_STP><Rs_PRI>2</Rs_PRI><Rs_BPS>38400</Rs_BPS><Rs_DLN>8 bit</Rs_DLN><Rs_ADR>1</Rs_ADR>" &
-            "<Front_CommPort>x</Front_CommPort><Rs_CommPort>x</Rs_CommPort><Front_CommPort_Check>COM1</Front_CommPort_Check></CommSetting>")
-    End Sub
-
-    ''' <summary>Pumps messages until the condition holds or the seconds pass.</summary>
-    Private Shared Function Pump(cond As Func(Of Boolean), seconds As Double) As Boolean
-        Dim till As Date = Now.AddSeconds(seconds)
-        While Now < till
-            Application.DoEvents()
-            If cond() Then Return True
-            Threading.Thread.Sleep(5)
-        End While
-        Return cond()
-    End Function
-
     Private Shared Sub Log(s As String)
         If Environment.GetEnvironmentVariable("COMM_DEVICE_LOG") Is Nothing Then Return
         Console.WriteLine(s)
@@ -183,7 +89,7 @@ Public Class CommTests
     End Sub
 
     ''' <summary>Closes the main window at a test's end, declining to save the project, so the next test starts clean.</summary>
-    Private Sub Finish(mdi As MDIParent, dev As Device)
+    Private Sub Finish(mdi As MDIParent, dev As DeviceStandIn)
         dev.Stop()
         If mdi Is Nothing OrElse mdi.IsDisposed Then Return
         Answer = Function(t) DialogResult.No
@@ -260,10 +166,9 @@ Public Class CommTests
     End Function
 
     Public Sub TestConnectReadsModelAndPolls()
-        Dim dev As New Device("PNO_ETRWR=0")
+        Dim dev As New DeviceStandIn("PNO_ETRWR=0")
         Dim mdi As MDIParent = Nothing
         Try
-            WriteCommSetting(dev.Port)
             mdi = Host.Configuration()
             Dim model As String = Nothing, online As String = Nothing, peak As String = Nothing
             Drive(Sub() mdi.UploadAlldataToolStripMenuItem.PerformClick(),
@@ -285,10 +190,9 @@ Public Class CommTests
     End Sub
 
     Public Sub TestUploadAllMakesControllerDataTheProject()
-        Dim dev As New Device("PNO_ADRS=7")
+        Dim dev As New DeviceStandIn("PNO_ADRS=7")
         Dim mdi As MDIParent = Nothing
         Try
-            WriteCommSetting(dev.Port)
             mdi = Host.Configuration()
             Check(UploadAll(mdi), "the form closes after the upload")
             Check(Said(Global.VELNORIA.My.Resources.MSG_UPLOAD_SUCCESS), "success is reported")
@@ -300,10 +204,9 @@ Public Class CommTests
     End Sub
 
     Public Sub TestUploadParametersBringsChangedValue()
-        Dim dev As New Device("PNO_ETRWR=0")
+        Dim dev As New DeviceStandIn("PNO_ETRWR=0")
         Dim mdi As MDIParent = Nothing
         Try
-            WriteCommSetting(dev.Port)
             mdi = Host.Configuration()
             UploadAll(mdi)
             dev.SetReg(REG_ADRS, 42)
@@ -317,10 +220,9 @@ Public Class CommTests
     End Sub
 
     Public Sub TestRunStopWritesCommandRegister()
-        Dim dev As New Device("PNO_ETRWR=0")
+        Dim dev As New DeviceStandIn("PNO_ETRWR=0")
         Dim mdi As MDIParent = Nothing
         Try
-            WriteCommSetting(dev.Port)
             mdi = Host.Configuration()
             Dim stopped, ran As Integer
             Drive(Sub() mdi.UploadAlldataToolStripMenuItem.PerformClick(),
@@ -342,10 +244,9 @@ Public Class CommTests
     End Sub
 
     Public Sub TestDownloadParametersWritesProjectValue()
-        Dim dev As New Device("PNO_ETRWR=0")
+        Dim dev As New DeviceStandIn("PNO_ETRWR=0")
         Dim mdi As MDIParent = Nothing
         Try
-            WriteCommSetting(dev.Port)
             mdi = Host.Configuration()
             UploadAll(mdi)
             dev.SetReg(REG_RSCOMM, 1)   ' stopped: a download needs a stopped controller
@@ -362,8 +263,7 @@ Public Class CommTests
     End Sub
 
     ''' <summary>A started configuration tool with the controller's data uploaded as the open project.</summary>
-    Private Function Project(dev As Device) As MDIParent
-        WriteCommSetting(dev.Port)
+    Private Function Project(dev As DeviceStandIn) As MDIParent
         Dim mdi As MDIParent = Host.Configuration()
         Check(UploadAll(mdi), "upload all ends")
         Messages.Clear()
@@ -371,7 +271,7 @@ Public Class CommTests
     End Function
 
     Public Sub TestUploadEventsReadsEventArea()
-        Dim dev As New Device("PNO_ETRWR=0")
+        Dim dev As New DeviceStandIn("PNO_ETRWR=0")
         Dim mdi As MDIParent = Nothing
         Try
             mdi = Project(dev)
@@ -383,7 +283,7 @@ Public Class CommTests
     End Sub
 
     Public Sub TestDownloadEventsWritesFlashSector()
-        Dim dev As New Device("PNO_ETRWR=0")
+        Dim dev As New DeviceStandIn("PNO_ETRWR=0")
         Dim mdi As MDIParent = Nothing
         Try
             mdi = Project(dev)
@@ -398,7 +298,7 @@ Public Class CommTests
     End Sub
 
     Public Sub TestCompareListsChangedParameter()
-        Dim dev As New Device("PNO_ETRWR=0")
+        Dim dev As New DeviceStandIn("PNO_ETRWR=0")
         Dim mdi As MDIParent = Nothing
         Try
             mdi = Project(dev)
@@ -412,10 +312,9 @@ Public Class CommTests
     End Sub
 
     Public Sub TestSettingsAreSavedAndReadBack()
-        Dim dev As New Device("PNO_ETRWR=0")
+        Dim dev As New DeviceStandIn("PNO_ETRWR=0")
         Dim mdi As MDIParent = Nothing
         Try
-            WriteCommSetting(dev.Port)
             mdi = Host.Configuration()
             Drive(Sub() mdi.UploadAlldataToolStripMenuItem.PerformClick(),
                   Sub(cf)
@@ -438,7 +337,7 @@ Public Class CommTests
     End Sub
 
     Public Sub TestInitializeWritesPinit()
-        Dim dev As New Device("PNO_ETRWR=0")
+        Dim dev As New DeviceStandIn("PNO_ETRWR=0")
         Dim mdi As MDIParent = Nothing
         Try
             mdi = Project(dev)
@@ -458,10 +357,9 @@ Public Class CommTests
     End Sub
 
     Public Sub TestInitializeMenuRefusesWrongPassword()
-        Dim dev As New Device()
+        Dim dev As New DeviceStandIn()
         Dim mdi As MDIParent = Nothing
         Try
-            WriteCommSetting(dev.Port)
             mdi = Host.Configuration()
             Dim opened As Boolean = False
             Drive(Sub() mdi.InitializeYS1000ToolStripMenuItem.PerformClick(), Sub(cf) opened = True)
@@ -473,10 +371,9 @@ Public Class CommTests
     End Sub
 
     Public Sub TestCommunicationLogIsWritten()
-        Dim dev As New Device()
+        Dim dev As New DeviceStandIn()
         Dim mdi As MDIParent = Nothing
         Try
-            WriteCommSetting(dev.Port)
             mdi = Host.Configuration()
             mdi.CommunicationLOGToolStripMenuItem.PerformClick()
             Check(mdi.CommunicationLOGToolStripMenuItem.Checked, "log switched on")
@@ -492,10 +389,10 @@ Public Class CommTests
     Public Sub TestSilentDeviceEndsInErrorNotHang()
         Dim silent As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
         silent.Start()
-        Dim dev As New Device()
+        Dim dev As New DeviceStandIn()
         Dim mdi As MDIParent = Nothing
         Try
-            WriteCommSetting(CType(silent.LocalEndpoint, Net.IPEndPoint).Port)
+            DeviceStandIn.WriteCommSetting(CType(silent.LocalEndpoint, Net.IPEndPoint).Port)
             mdi = Host.Configuration()
             mdi._Timeout = 300
             Dim st As String = Nothing
@@ -515,12 +412,13 @@ Public Class CommTests
     End Sub
 
     Public Sub TestUploadRefusesOtherModel()
-        Dim dev As New Device("PNO_ETRWR=0")
-        Dim other As Device = Nothing
+        Dim dev As New DeviceStandIn("PNO_ETRWR=0")
+        Dim other As DeviceStandIn = Nothing
         Dim mdi As MDIParent = Nothing
         Try
             mdi = Project(dev)
-            other = New Device("PNO_MODEL=2", "PNO_ADRS=9")
+            other = New DeviceStandIn("PNO_MODEL=2", "PNO_ADRS=9")
+            DeviceStandIn.WriteCommSetting(dev.Port)   ' the program stays pointed at the first controller
             Drive(Sub() mdi.UploadParameterDataToolStripMenuItem.PerformClick(),
                   Sub(cf)
                       Connected(cf)
@@ -570,7 +468,7 @@ Public Class CommTests
     End Sub
 
     ''' <summary>A project uploaded from the device, saved under a name, with a single-loop program PROG1 (LD X1, ST Y2).</summary>
-    Private Function ProjectWithProgram(dev As Device) As MDIParent
+    Private Function ProjectWithProgram(dev As DeviceStandIn) As MDIParent
         Dim mdi As MDIParent = Project(dev)
         dev.SetReg(REG_RSCOMM, 1)
         mdi.FilePath = Path.Combine(Path.GetTempPath(), "comm" & dev.Port & ".xip")
@@ -581,7 +479,7 @@ Public Class CommTests
     End Function
 
     Public Sub TestDownloadThenUploadUserProgram()
-        Dim dev As New Device("PNO_ETRWR=0", "PNO_COMP_VER=R2.01.01")
+        Dim dev As New DeviceStandIn("PNO_ETRWR=0", "PNO_COMP_VER=R2.01.01")
         Dim mdi As MDIParent = Nothing
         Try
             mdi = ProjectWithProgram(dev)
@@ -597,7 +495,7 @@ Public Class CommTests
     End Sub
 
     Public Sub TestDownloadAllWritesParametersAndProgram()
-        Dim dev As New Device("PNO_ETRWR=0", "PNO_COMP_VER=R2.01.01")
+        Dim dev As New DeviceStandIn("PNO_ETRWR=0", "PNO_COMP_VER=R2.01.01")
         Dim mdi As MDIParent = Nothing
         Try
             mdi = ProjectWithProgram(dev)

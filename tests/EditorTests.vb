@@ -1,6 +1,4 @@
 Imports System.IO
-Imports System.Net
-Imports System.Net.Sockets
 Imports VELNORIA
 Imports Res = VELNORIA.My.Resources.Resources
 
@@ -191,62 +189,24 @@ Public Class EditorTests
 
     ' ---- Mock event against the device stand-in (stubs/ys_device_tcp.py) ----
 
-    ''' <summary>Sends one frame straight to the stand-in and returns the reply's payload (after the function code).</summary>
-    Private Shared Function DeviceCall(port As Integer, func As Byte, ParamArray payload As Byte()) As Byte()
-        Try
-            Using c As New TcpClient("127.0.0.1", port)
-                Dim s As NetworkStream = c.GetStream()
-                Dim req As Byte() = New Byte() {0, 1, 0, 0, 0, CByte(payload.Length + 2), 1, func}.Concat(payload).ToArray()
-                s.Write(req, 0, req.Length)
-                Dim buf(511) As Byte
-                Dim n As Integer = 0
-                Do
-                    Dim got As Integer = s.Read(buf, n, buf.Length - n)
-                    If got = 0 Then Exit Do
-                    n += got
-                Loop While n < 6 OrElse n < 6 + buf(4) * 256 + buf(5)
-                If n < 6 Then Return Nothing
-                Return buf.Skip(8).Take(n - 8).ToArray()
-            End Using
-        Catch ex As SocketException
-            Return Nothing
-        End Try
-    End Function
-
-    ''' <summary>The value the stand-in holds at a table register number R (wire words R-1 and R).</summary>
-    Private Shared Function DeviceValue(port As Integer, register As Integer) As Integer
-        Dim r As Byte() = DeviceCall(port, &H66, 0, 2, 4, CByte((register - 1) >> 8), CByte((register - 1) And &HFF), CByte(register >> 8), CByte(register And &HFF))
-        Return (CInt(r(1)) << 24) Or (CInt(r(2)) << 16) Or (CInt(r(3)) << 8) Or r(4)
-    End Function
-
-    Private Shared Function WaitFor(cond As Func(Of Boolean), seconds As Double) As Boolean
-        Dim t As Date = Date.Now.AddSeconds(seconds)
-        While Date.Now < t
-            If cond() Then Return True
-            Application.DoEvents()
-            Threading.Thread.Sleep(10)
-        End While
-        Return cond()
-    End Function
-
     ''' <summary>
     ''' A Communication menu item: on the communication form, Connect, Stop the controller (both jobs need it stopped)
     ''' and Execute; a download leaves the form open, so it is closed once the controller has been written.
     ''' </summary>
-    Private Shared Sub RunCommunication(mdi As MDIParent, item As ToolStripMenuItem, port As Integer, closeAfter As Boolean)
+    Private Shared Sub RunCommunication(mdi As MDIParent, item As ToolStripMenuItem, dev As DeviceStandIn, closeAfter As Boolean)
         Dialogs.Reset()
         Dialogs.Answer(Sub(f)
                            Dim cf As CommunicationForm = CType(f, CommunicationForm)
                            cf.ButtonConnect.PerformClick()
                            cf.BeginInvoke(New MethodInvoker(Sub()
-                                                                WaitFor(Function() cf.ButtonExec.Enabled, 10)
+                                                                Pump(Function() cf.ButtonExec.Enabled, 10)
                                                                 cf.ButtonSTOP.PerformClick()
-                                                                WaitFor(Function() DeviceValue(port, 401) = 1, 10)
-                                                                WaitFor(Function() False, 2.5)
+                                                                Pump(Function() dev.Reg(401) = 1, 10)
+                                                                Pump(Function() False, 2.5)
                                                                 cf.ButtonExec.PerformClick()
                                                                 If closeAfter Then
-                                                                    WaitFor(Function() Dialogs.Captions.Count >= 2, 20)
-                                                                    WaitFor(Function() False, 1)
+                                                                    Pump(Function() Dialogs.Captions.Count >= 2, 20)
+                                                                    Pump(Function() False, 1)
                                                                     cf.Close()
                                                                 End If
                                                             End Sub))
@@ -261,20 +221,8 @@ Public Class EditorTests
     ''' event display reads the events back and opens the mock event panel.
     ''' </summary>
     Public Sub TestMockEventButtonWritesEventNumberAndCloseWritesZero()
-        Dim l As New TcpListener(IPAddress.Loopback, 0)
-        l.Start()
-        Dim port As Integer = CType(l.LocalEndpoint, IPEndPoint).Port
-        l.Stop()
-        Dim stub As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../../stubs/ys_device_tcp.py"))
-        Dim device As Process = Process.Start(New ProcessStartInfo("python3", """" & stub & """ " & port & " --seconds 90 --set PNO_ETRWR=0") With {.UseShellExecute = False})
+        Dim dev As New DeviceStandIn("PNO_ETRWR=0")
         Try
-            Dim dir As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "VELNORIA")
-            Directory.CreateDirectory(dir)
-            File.WriteAllText(Path.Combine(dir, "CommSetting.xml"), "<CommSetting><CommType>2</CommType><Et_IP>127.0.0.1</Et_IP><Et_lPort>" & port &
-                "</Et_lPort><Et_ADR>1</Et_ADR><Rs_STP>1 bit</Rs_STP><Rs_PRI>2</Rs_PRI><Rs_BPS>38400</Rs_BPS><Rs_DLN>8 bit</Rs_DLN><Rs_ADR>1</Rs_ADR>" &
-                "<Front_CommPort>x</Front_CommPort><Rs_CommPort>x</Rs_CommPort><Front_CommPort_Check>COM1</Front_CommPort_Check></CommSetting>")
-            WaitFor(Function() DeviceCall(port, &H66, 0, 1, 2, 0, 0) IsNot Nothing, 5)
-
             Dim mdi As MDIParent = SavedProject(Path.Combine(TempFolder(), "plant.xip"))
             Dim ef As Form = OpenNode(mdi, Res.FOLDER_EVENT)
             CType(Ctl(ef, "Trigger_Combo3"), ComboBox).SelectedIndex = 1
@@ -283,21 +231,21 @@ Public Class EditorTests
             Dialogs.Answer(Press(DialogResult.Yes))
             ef.Close()
             Application.DoEvents()
-            RunCommunication(mdi, mdi.EventDownloadToolStripMenuItem, port, True)
+            RunCommunication(mdi, mdi.EventDownloadToolStripMenuItem, dev, True)
 
-            RunCommunication(mdi, mdi.MockEventDisplayToolStripMenuItem, port, False)
+            RunCommunication(mdi, mdi.MockEventDisplayToolStripMenuItem, dev, False)
             Dim mock As Form = Nothing
-            Check(WaitFor(Function()
-                              mock = mdi.MdiChildren.FirstOrDefault(Function(f) f.GetType().Name = "MockEvent")
-                              Return mock IsNot Nothing
-                          End Function, 20), "the mock event panel opens after connecting")
+            Check(Pump(Function()
+                           mock = mdi.MdiChildren.FirstOrDefault(Function(f) f.GetType().Name = "MockEvent")
+                           Return mock IsNot Nothing
+                       End Function, 20), "the mock event panel opens after connecting")
             Check(Ctl(mock, "Button3").Enabled AndAlso Not Ctl(mock, "Button2").Enabled, "only the triggered event's button can be pressed")
             CType(Ctl(mock, "Button3"), Button).PerformClick()
-            Check(WaitFor(Function() DeviceValue(port, 429) = 3, 10), "button 3 writes 3 to PNO_EV_TEST: " & DeviceValue(port, 429))
+            Check(Pump(Function() dev.Reg(429) = 3, 10), "button 3 writes 3 to PNO_EV_TEST: " & dev.Reg(429))
             mock.Close()
-            Check(WaitFor(Function() DeviceValue(port, 429) = 0, 10), "closing writes 0: " & DeviceValue(port, 429))
+            Check(Pump(Function() dev.Reg(429) = 0, 10), "closing writes 0: " & dev.Reg(429))
         Finally
-            If Not device.HasExited Then device.Kill()
+            dev.Stop()
             GC.Collect()
             GC.WaitForPendingFinalizers()
         End Try

@@ -1,90 +1,26 @@
 Imports System.IO
-Imports System.Net
-Imports System.Net.Sockets
 Imports VELNORIA
 
 ''' <summary>Issue 11: the register monitor, tuning and control-block monitor, opened from the Communication menu
 ''' against the device stand-in (stubs/ys_device_tcp.py).</summary>
 Public Class MonitorTests
 
-    Private _device As Process
-    Private _port As Integer
-
-    ''' <summary>Starts the device stand-in on a free port (bounded to 60 s) and points CommSetting.xml at it.</summary>
-    Private Sub StartDevice(ParamArray sets As String())
-        Dim l As New TcpListener(IPAddress.Loopback, 0)
-        l.Start()
-        _port = CType(l.LocalEndpoint, IPEndPoint).Port
-        l.Stop()
-        Dim stub As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../../stubs/ys_device_tcp.py"))
-        Dim args As String = """" & stub & """ " & _port & " --seconds 60"
-        For Each s As String In sets
-            args &= " --set " & s
-        Next
-        _device = Process.Start(New ProcessStartInfo("python3", args) With {.UseShellExecute = False, .RedirectStandardError = True})
-        Dim dir As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "VELNORIA")
-        Directory.CreateDirectory(dir)
-        File.WriteAllText(Path.Combine(dir, "CommSetting.xml"), "<CommSetting><CommType>2</CommType><Et_IP>127.0.0.1</Et_IP><Et_lPort>" & _port &
-            "</Et_lPort><Et_ADR>1</Et_ADR><Rs_STP>1 bit</Rs_STP><Rs_PRI>2</Rs_PRI><Rs_BPS>38400</Rs_BPS><Rs_DLN>8 bit</Rs_DLN><Rs_ADR>1</Rs_ADR>" &
-            "<Front_CommPort>x</Front_CommPort><Rs_CommPort>x</Rs_CommPort><Front_CommPort_Check>COM1</Front_CommPort_Check></CommSetting>")
-        WaitFor(Function() DeviceCall(&H66, 0, 1, 2, 0, 0) IsNot Nothing, 5)
-    End Sub
+    Private _dev As DeviceStandIn
 
     ''' <summary>Stops the stand-in; the closed windows are finalized now, while the display still exists.</summary>
     Private Sub StopDevice()
-        If _device IsNot Nothing AndAlso Not _device.HasExited Then _device.Kill()
+        _dev.Stop()
         GC.Collect()
         GC.WaitForPendingFinalizers()
     End Sub
 
-    ''' <summary>Sends one frame straight to the stand-in and returns the reply's payload (after the function code);
-    ''' Nothing when it does not answer.</summary>
-    Private Function DeviceCall(func As Byte, ParamArray payload As Byte()) As Byte()
-        Try
-            Using c As New TcpClient("127.0.0.1", _port)
-                Dim s As NetworkStream = c.GetStream()
-                Dim req As Byte() = New Byte() {0, 1, 0, 0, 0, CByte(payload.Length + 2), 1, func}.Concat(payload).ToArray()
-                s.Write(req, 0, req.Length)
-                Dim head As Byte() = ReadExact(s, 6)
-                Dim body As Byte() = If(head Is Nothing, Nothing, ReadExact(s, head(4) * 256 + head(5)))
-                If body Is Nothing Then Return Nothing
-                Return body.Skip(2).ToArray()
-            End Using
-        Catch ex As SocketException
-            Return Nothing
-        End Try
-    End Function
-
-    ''' <summary>The 32-bit value the stand-in holds at a table register number R (wire words R-1 and R).</summary>
-    Private Function DeviceValue(register As Integer) As Integer
-        Dim r As Byte() = DeviceCall(&H66, 0, 2, 4, CByte((register - 1) >> 8), CByte((register - 1) And &HFF), CByte(register >> 8), CByte(register And &HFF))
-        Return (CInt(r(1)) << 24) Or (CInt(r(2)) << 16) Or (CInt(r(3)) << 8) Or r(4)
-    End Function
-
-    ''' <summary>Sets a 32-bit value at a table register number R of the stand-in, as another master would.</summary>
-    Private Sub DeviceSet(register As Integer, value As Integer)
-        Dim b As Byte() = BitConverter.GetBytes(value)
-        DeviceCall(&H67, 0, 2, 0, 8, CByte((register - 1) >> 8), CByte((register - 1) And &HFF), b(3), b(2), CByte(register >> 8), CByte(register And &HFF), b(1), b(0))
-    End Sub
-
-    ''' <summary>Pumps the message loop until the condition holds or the seconds pass.</summary>
-    Private Shared Function WaitFor(cond As Func(Of Boolean), seconds As Double) As Boolean
-        Dim t As Date = Date.Now.AddSeconds(seconds)
-        While Date.Now < t
-            If cond() Then Return True
-            Application.DoEvents()
-            Threading.Thread.Sleep(10)
-        End While
-        Return cond()
-    End Function
-
     ''' <summary>The main window's child window of this class, once it has opened (within 15 s).</summary>
     Private Shared Function Opened(mdi As MDIParent, fullName As String) As Form
         Dim found As Form = Nothing
-        Check(WaitFor(Function()
-                          found = mdi.MdiChildren.FirstOrDefault(Function(f) f.GetType.FullName = fullName)
-                          Return found IsNot Nothing
-                      End Function, 15), fullName & " opens")
+        Check(Pump(Function()
+                       found = mdi.MdiChildren.FirstOrDefault(Function(f) f.GetType.FullName = fullName)
+                       Return found IsNot Nothing
+                   End Function, 15), fullName & " opens")
         Return found
     End Function
 
@@ -98,7 +34,7 @@ Public Class MonitorTests
                 Dim cf As CommunicationForm = CType(f, CommunicationForm)
                 cf.ButtonConnect.PerformClick()
                 cf.BeginInvoke(New MethodInvoker(Sub()
-                                                     WaitFor(Function() cf.ButtonExec.Enabled, 10)
+                                                     Pump(Function() cf.ButtonExec.Enabled, 10)
                                                      cf.ButtonExec.PerformClick()
                                                  End Sub))
             End Sub
@@ -170,13 +106,13 @@ Public Class MonitorTests
     ''' <summary>Tuning: the trend gets one sample of the device's loop-1 PV per read cycle, Trend clear empties it,
     ''' and File ▸ Trend data save writes the samples to the CSV file chosen.</summary>
     Public Sub TestTuningTrendSamplesClearAndCsv()
-        StartDevice("PNO_ETRWR=0", "PNO_PV1=47.5")
+        _dev = New DeviceStandIn("PNO_ETRWR=0", "PNO_PV1=47.5")
         Try
             Dim mdi As MDIParent = Host.Configuration()
             OpenFromCommunicationMenu(mdi, mdi.TuningToolStripMenuItem)
             Dim tf As Form = Opened(mdi, "SYVEVIA.TuningForm")
             Dim trend As Object = AllControls(tf).First(Function(c) c.GetType.FullName = "TrendGraph.TrendGraph")
-            Check(WaitFor(Function() Samples(trend).Count >= 3, 10), "the trend gets samples, got " & Samples(trend).Count)
+            Check(Pump(Function() Samples(trend).Count >= 3, 10), "the trend gets samples, got " & Samples(trend).Count)
             Dim s As List(Of String()) = Samples(trend)
             Check(s.All(Function(x) x(1) = "47.5"), "every sample holds the device's PV1 47.5")
             For i As Integer = 1 To s.Count - 1
@@ -184,7 +120,7 @@ Public Class MonitorTests
                 Check(gap > 0.5 AndAlso gap < 1.6, "one sample per 1 s read cycle, got a gap of " & gap)
             Next
 
-            Dim csv As String = Path.Combine(Path.GetTempPath(), "trend_" & _port & ".csv")
+            Dim csv As String = Path.Combine(Path.GetTempPath(), "trend_" & _dev.Port & ".csv")
             Dialogs.Answer(Press(DialogResult.Yes), SaveAs(csv))
             MenuItem(tf, "TrendDataSaveToolStripMenuItem").PerformClick()
             Check(File.Exists(csv), "the trend CSV is written")
@@ -194,7 +130,7 @@ Public Class MonitorTests
 
             MenuItem(tf, "TrendClearToolStripMenuItem").PerformClick()
             Check(Samples(trend).Count = 0, "Trend clear empties the trend")
-            Check(WaitFor(Function() Samples(trend).Count = 1, 3), "sampling goes on after the clear")
+            Check(Pump(Function() Samples(trend).Count = 1, 3), "sampling goes on after the clear")
 
             Dialogs.Answer(Press(DialogResult.No), Press(DialogResult.OK))
             tf.Close()
@@ -213,7 +149,7 @@ Public Class MonitorTests
     ''' the rows of YSControl.xml with the device's values, tags and status, and follows a change at the device
     ''' within a poll.</summary>
     Public Sub TestBlockMonitorShowsDeviceValues()
-        StartDevice("PNO_ETRWR=0", "PNO_PV1=47.5", "PNO_MV2=61.5")
+        _dev = New DeviceStandIn("PNO_ETRWR=0", "PNO_PV1=47.5", "PNO_MV2=61.5")
         Try
             Dim mdi As MDIParent = Host.Configuration()
             OpenFromCommunicationMenu(mdi, mdi.ControlBlockMonitorToolStripMenuItem)
@@ -223,12 +159,12 @@ Public Class MonitorTests
             Dim rows As Func(Of String, String) =
                 Function(grid) String.Join(";", CType(bf.Controls.Find(grid, True)(0), DataGridView).Rows.Cast(Of DataGridViewRow).
                                                 Select(Function(r) CStr(r.Cells(0).Value) & "=" & CStr(r.Cells(1).Value)))
-            Check(WaitFor(Function() rows("DataGridView1") = "PV1=47.5;PV2=25.0" AndAlso rows("DataGridView2") = "MV1=40.0;MV2=61.5", 5),
+            Check(Pump(Function() rows("DataGridView1") = "PV1=47.5;PV2=25.0" AndAlso rows("DataGridView2") = "MV1=40.0;MV2=61.5", 5),
                   "the rows show the device's values, got " & rows("DataGridView1") & " / " & rows("DataGridView2"))
             Check(bf.Controls.Find("Label7", True)(0).Text = "FIC-001" AndAlso bf.Controls.Find("ComboBox1", True)(0).Text = "RUN",
                   "the device's tag 1 and status are shown")
-            DeviceSet(261, 482)
-            Check(WaitFor(Function() rows("DataGridView1").StartsWith("PV1=48.2;"), 5), "a change at the device shows within a poll, got " & rows("DataGridView1"))
+            _dev.SetReg(261, 482)
+            Check(Pump(Function() rows("DataGridView1").StartsWith("PV1=48.2;"), 5), "a change at the device shows within a poll, got " & rows("DataGridView1"))
             bf.Close()
             Application.DoEvents()
             Check(bf.IsDisposed, "the block monitor closes")
@@ -240,7 +176,7 @@ Public Class MonitorTests
     ''' <summary>The register monitor is for the YS1700 only: with a YS1500 the communication form says so and no
     ''' monitor opens.</summary>
     Public Sub TestRegisterMonitorRefusedForOtherModel()
-        StartDevice("PNO_ETRWR=0", "PNO_MODEL=2")
+        _dev = New DeviceStandIn("PNO_ETRWR=0", "PNO_MODEL=2")
         Try
             Dim mdi As MDIParent = Host.Configuration()
             Dim texts As New List(Of String)
@@ -261,13 +197,13 @@ Public Class MonitorTests
     ''' a mode button and the status list write the operation mode and the control status to the device; closing
     ''' outside RUN asks first, and No keeps it open.</summary>
     Public Sub TestRegisterMonitorStatusAndCloseRules()
-        StartDevice("PNO_ETRWR=0")
+        _dev = New DeviceStandIn("PNO_ETRWR=0")
         Try
             Dim mdi As MDIParent = Host.Configuration()
             OpenFromCommunicationMenu(mdi, mdi.RegisterMonitorToolStripMenuItem)
             Dim rm As Form = Opened(mdi, "SYVEVIA.RegisterMonitor")
             Dim status As ComboBox = AllControls(rm).OfType(Of ComboBox)().First()
-            Check(WaitFor(Function() status.Text = "RUN", 5), "the status list shows the device's RUN")
+            Check(Pump(Function() status.Text = "RUN", 5), "the status list shows the device's RUN")
 
             mdi.CommunicationToolStripMenuItem.ShowDropDown()
             Check(Not mdi.RegisterMonitorToolStripMenuItem.Enabled AndAlso Not mdi.TuningToolStripMenuItem.Enabled, "no second monitor and no tuning are offered")
@@ -275,14 +211,14 @@ Public Class MonitorTests
             Dim texts As New List(Of String)
 
             Dim man As Button = AllControls(rm).OfType(Of Button)().First(Function(b) b.Text = "MAN")
-            Check(DeviceValue(267) = 1, "loop 1 starts in AUT")
+            Check(_dev.Reg(267) = 1, "loop 1 starts in AUT")
             man.PerformClick()
-            Check(WaitFor(Function() DeviceValue(267) = 0 AndAlso man.Enabled, 5), "the loop-1 MAN button writes MAN (PNO_LS1) to the device")
+            Check(Pump(Function() _dev.Reg(267) = 0 AndAlso man.Enabled, 5), "the loop-1 MAN button writes MAN (PNO_LS1) to the device")
 
             status.SelectedIndex = 1
             GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(status, {EventArgs.Empty})
-            Check(WaitFor(Function() DeviceValue(403) = 1 AndAlso DeviceValue(401) = 1, 5), "STOP is written to the device (PNO_RSCOMM) and it reports STOP")
-            Check(WaitFor(Function() status.Enabled AndAlso status.Text = "STOP", 5), "the list shows STOP read back")
+            Check(Pump(Function() _dev.Reg(403) = 1 AndAlso _dev.Reg(401) = 1, 5), "STOP is written to the device (PNO_RSCOMM) and it reports STOP")
+            Check(Pump(Function() status.Enabled AndAlso status.Text = "STOP", 5), "the list shows STOP read back")
 
             texts.Clear()
             Dialogs.Answer(Note(texts, DialogResult.OK), Note(texts, DialogResult.No))
@@ -301,36 +237,36 @@ Public Class MonitorTests
     ''' number, writes a new value there and reads it back, and the grid follows; closing keeps the grid in
     ''' RegisterGrid.txt.</summary>
     Public Sub TestRegisterMonitorShowsAndWritesRegister()
-        StartDevice("PNO_ETRWR=0", "PNO_SV1=62.5")
+        _dev = New DeviceStandIn("PNO_ETRWR=0", "PNO_SV1=62.5")
         Try
             Dim mdi As MDIParent = Host.Configuration()
             WriteGridFile(mdi, "RegisterGrid.txt", "PNO_SV1")
             OpenFromCommunicationMenu(mdi, mdi.RegisterMonitorToolStripMenuItem)
             Dim rm As Form = Opened(mdi, "SYVEVIA.RegisterMonitor")
             Dim grid As DataGridView = AllControls(rm).OfType(Of DataGridView)().First()
-            Check(WaitFor(Function() GridValue(grid, 0) = "62.5", 10), "row 1 shows PNO_SV1 of the device, got '" & GridValue(grid, 0) & "'")
+            Check(Pump(Function() GridValue(grid, 0) = "62.5", 10), "row 1 shows PNO_SV1 of the device, got '" & GridValue(grid, 0) & "'")
 
             Dim shown As String = Nothing, rejected As String = Nothing, readBack As String = Nothing
             Dialogs.Answer(Sub(f)
                                Dim box As TextBox = CType(f.Controls.Find("TextBoxData", True)(0), TextBox)
                                Dim ok As Button = CType(f.Controls.Find("Button1", True)(0), Button)
-                               WaitFor(Function() box.Enabled, 5)
+                               Pump(Function() box.Enabled, 5)
                                shown = box.Text
                                box.Text = "7x"
                                ok.PerformClick()
                                rejected = box.Text
                                box.Text = "70.0"
                                ok.PerformClick()
-                               WaitFor(Function() ok.Enabled, 5)
+                               Pump(Function() ok.Enabled, 5)
                                readBack = box.Text
                                f.Close()
                            End Sub)
             DoubleClickRow(grid, 0)
             Check(shown = "62.5", "the dialog shows the value read from the device, got '" & shown & "'")
             Check(rejected = "62.5", "text that is not a number is refused and the value restored, got '" & rejected & "'")
-            Check(DeviceValue(263) = 700, "the device holds the written 70.0 (700 at one decimal), got " & DeviceValue(263))
+            Check(_dev.Reg(263) = 700, "the device holds the written 70.0 (700 at one decimal), got " & _dev.Reg(263))
             Check(readBack = "70.0", "the dialog shows the value read back, got '" & readBack & "'")
-            Check(WaitFor(Function() GridValue(grid, 0) = "70.0", 5), "the grid shows the new value, got '" & GridValue(grid, 0) & "'")
+            Check(Pump(Function() GridValue(grid, 0) = "70.0", 5), "the grid shows the new value, got '" & GridValue(grid, 0) & "'")
             Dialogs.Answer(Press(DialogResult.OK))
             rm.Close()
             Application.DoEvents()

@@ -168,7 +168,8 @@ End Module
 
 ''' <summary>
 ''' The controller stand-in stubs/ys_device_tcp.py on a free loopback port (it stops by itself after 120 s), with
-''' CommSetting.xml pointing the program at it, and its registers as another master reads and writes them.
+''' CommSetting.xml pointing the program at it, and its registers and memory as another master reads and writes them.
+''' With COMM_DEVICE_LOG set, the stand-in's frames are printed (its -v).
 ''' </summary>
 Friend Class DeviceStandIn
     Public ReadOnly Port As Integer
@@ -180,15 +181,31 @@ Friend Class DeviceStandIn
         l.Start()
         Port = CType(l.LocalEndpoint, Net.IPEndPoint).Port
         l.Stop()
-        Dim args As String = """" & Path.Combine(RepoRoot(), "stubs", "ys_device_tcp.py") & """ " & Port & " --seconds 120"
+        Dim log As Boolean = Environment.GetEnvironmentVariable("COMM_DEVICE_LOG") IsNot Nothing
+        Dim args As String = """" & Path.Combine(RepoRoot(), "stubs", "ys_device_tcp.py") & """ " & Port & " --seconds 120" & If(log, " -v", "")
         For Each s As String In sets
             args &= " --set " & s
         Next
         _proc = Process.Start(New ProcessStartInfo("python3", args) With {.UseShellExecute = False, .RedirectStandardError = True})
         _proc.StandardError.ReadLine()   ' its "listening" line
+        If log Then
+            Dim th As New Threading.Thread(Sub()
+                                               Dim line As String = _proc.StandardError.ReadLine()
+                                               While line IsNot Nothing
+                                                   Console.Error.WriteLine("device " & line)
+                                                   line = _proc.StandardError.ReadLine()
+                                               End While
+                                           End Sub) With {.IsBackground = True}
+            th.Start()
+        End If
+        WriteCommSetting(Port)
+    End Sub
+
+    ''' <summary>Points the program at the port, as the user's saved communication settings do.</summary>
+    Public Shared Sub WriteCommSetting(port As Integer)
         Dim dir As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "VELNORIA")
         Directory.CreateDirectory(dir)
-        File.WriteAllText(Path.Combine(dir, "CommSetting.xml"), "<CommSetting><CommType>2</CommType><Et_IP>127.0.0.1</Et_IP><Et_lPort>" & Port &
+        File.WriteAllText(Path.Combine(dir, "CommSetting.xml"), "<CommSetting><CommType>2</CommType><Et_IP>127.0.0.1</Et_IP><Et_lPort>" & port &
             "</Et_lPort><Et_ADR>1</Et_ADR><Rs_STP>1 bit</Rs_STP><Rs_PRI>2</Rs_PRI><Rs_BPS>38400</Rs_BPS><Rs_DLN>8 bit</Rs_DLN><Rs_ADR>1</Rs_ADR>" &
             "<Front_CommPort>x</Front_CommPort><Rs_CommPort>x</Rs_CommPort><Front_CommPort_Check>COM1</Front_CommPort_Check></CommSetting>")
     End Sub
@@ -215,6 +232,17 @@ Friend Class DeviceStandIn
         Frame(&H67, 0, 2, 0, 8, CByte((r - 1) >> 8), CByte((r - 1) And 255), CByte((v >> 24) And 255), CByte((v >> 16) And 255),
               CByte(r >> 8), CByte(r And 255), CByte((v >> 8) And 255), CByte(v And 255))
     End Sub
+
+    ''' <summary>count bytes of the memory from address (function 0x68), read in pieces of at most 1024 bytes.</summary>
+    Public Function Mem(address As Integer, count As Integer) As Byte()
+        Dim all As New List(Of Byte)
+        While all.Count < count
+            Dim n As Integer = Math.Min(1024, count - all.Count)
+            Dim a As Integer = address + all.Count
+            all.AddRange(Frame(&H68, 0, 0, 0, 0, CByte(a >> 24), CByte((a >> 16) And 255), CByte((a >> 8) And 255), CByte(a And 255), 0, 2, CByte(n >> 8), CByte(n And 255)).Skip(2))
+        End While
+        Return all.ToArray()
+    End Function
 
     Public Sub [Stop]()
         If Not _proc.HasExited Then _proc.Kill()

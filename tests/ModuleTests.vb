@@ -168,6 +168,15 @@ Public Class ModuleTests
         DropOn(ed, CType(mdi, IYSS_Host).GetModuleInfo("SUB@3"), New Point(300, 200))
         Check(mdi.pluginMOD.PartsInfos.Any(Function(p) p.KeyName = "SUB@3"), "the call module is placed")
         Check(mdi.pluginMOD.SheetInfos.Any(Function(s) s.SheetType = ITELDATOR.TypeSheet.TypeSUB AndAlso s.SheetNo = 3), "sheet SUB 3 created")
+        ' On the called sheet a module's output is wired as on MAIN (its register is the table's SSnnn).
+        ClickOn(Ctl(PartControl(ed, Part(mdi, "SUB@3").PartsID), "Jump_Button"))
+        Check(ShownSheet(ed) = "TypeSUB3", "the jump shows sheet SUB 3: " & ShownSheet(ed))
+        DropOn(ed, CType(mdi, IYSS_Host).GetModuleInfo("ADD"), New Point(300, 200))
+        DropOn(ed, CType(mdi, IYSS_Host).GetModuleInfo("ABS"), New Point(600, 400))
+        Dim add As Integer = Part(mdi, "ADD").PartsID
+        ClickOn(Ctl(PartControl(ed, add), "Output_LinkLabel"))
+        ClickOn(Ctl(PartControl(ed, Part(mdi, "ABS").PartsID), "Input1_LinkLabel"))
+        Check(Part(mdi, "ABS").PartsIDIn(0) = add, "ABS on SUB 3 wired from ADD")
         Done(mdi)
     End Sub
 
@@ -418,6 +427,308 @@ Public Class ModuleTests
         Check(moved, "reported as moved")
         Check(r(0).Location.X >= 0 AndAlso r(0).Location.Y <= 1500 - 80, "module moved inside the module area: " & r(0).Location.ToString())
         Check(r(1).Location = inside.Location, "a part inside stays")
+        Done(mdi)
+    End Sub
+
+    ' ---- Issue 8 jobs 1, 4, 5, 6: control block diagram, editing parts, sheets and pages, views ----
+
+    Public Sub TestControlBlockDiagramShowsTheChosenControlFunction()
+        Dim mdi As MDIParent = NewModuleProject()
+        Dim ed As Form = OpenEditor(mdi, "RadioButton3")
+        Dialogs.Answer()
+        Menu(ed, "MenuBAR_View_ControlBlockWindow").PerformClick()
+        Application.DoEvents()
+        Dim cb As Form = Child(mdi, "ControlBlockForm")
+        Check(cb IsNot Nothing, "View ▸ control block diagram opens its window")
+        cb.Activate()
+        Application.DoEvents()
+        Dim tabs As TabControl = CType(Ctl(cb, "TabControl1"), TabControl)
+        Check(tabs.TabCount = 2, "cascade control: output and cascade tabs, " & tabs.TabCount)
+        tabs.SelectedIndex = 1
+        Application.DoEvents()
+        Check(CType(Ctl(cb, "PictureBox1"), PictureBox).Image IsNot Nothing, "the block image is shown; dialogs " & String.Join("|", Dialogs.Captions))
+        Dim ld As TreeView = CType(Ctl(cb, "TreeViewLD"), TreeView)
+        Check(ld.Nodes.Count > 0, "the control block list is filled")
+        Done(mdi)
+    End Sub
+
+    Private Shared Function Sheet(mdi As MDIParent, type As ITELDATOR.TypeSheet, no As Integer) As ITELDATOR.SheetInfo
+        Return mdi.pluginMOD.SheetInfos.FirstOrDefault(Function(x) x.SheetType = type AndAlso x.SheetNo = no)
+    End Function
+
+    ''' <summary>The sheet type and number of the editor's shown sheet tab.</summary>
+    Private Shared Function ShownSheet(ed As Form) As String
+        Dim tab As Object = CType(Field(ed, "Program_Sheets"), TabControl).SelectedTab
+        Return Field(tab, "SheetType").ToString() & Field(tab, "SheetNo").ToString()
+    End Function
+
+    Public Sub TestSheetsPagesFollowLinksOrderChangeAndSearch()
+        Dim mdi As MDIParent = NewModuleProject()
+        Dim ed As Form = OpenEditor(mdi)
+        Dim ip As IYSS_Host = mdi
+        Dim SUBt As ITELDATOR.TypeSheet = ITELDATOR.TypeSheet.TypeSUB
+        ' Edit ▸ Add sheet ▸ SUB: number 5, subname Calc.
+        Dialogs.Answer(Sub(f)
+                           Ctl(f, "Input_SheetNumber").Text = "5"
+                           Ctl(f, "Input_SeetSubName").Text = "Calc"
+                           CType(Ctl(f, "Button_OK"), Button).PerformClick()
+                       End Sub)
+        Menu(ed, "MenuBAR_Edit_AddSheet_Sub").PerformClick()
+        Application.DoEvents()
+        Check(Sheet(mdi, SUBt, 5).SubName = "Calc", "sheet SUB 5 named Calc added; dialogs " & String.Join("|", Dialogs.Captions))
+        Check(ShownSheet(ed) = "TypeSUB5", "the new sheet is shown: " & ShownSheet(ed))
+        ' Pages: add a page, title it, put a module on it; insert a page before it; delete the inserted page.
+        Dim pages As TabControl = CType(Field(ed, "Program_Pages"), TabControl)
+        Menu(ed, "MenuBAR_Edit_AddPage").PerformClick()
+        Application.DoEvents()
+        Check(pages.TabCount = 2 AndAlso pages.SelectedIndex = 1, "page 2 added and shown")
+        Dim title As TextBox = CType(Field(ed, "TitleBAR"), TextBox)
+        Dim dbl As MethodInfo = GetType(Control).GetMethod("OnDoubleClick", Any)
+        dbl.Invoke(title, New Object() {EventArgs.Empty})
+        title.Text = "Limits"
+        dbl.Invoke(title, New Object() {EventArgs.Empty})
+        Application.DoEvents()
+        Check(Sheet(mdi, SUBt, 5).Title(1) = "Limits", "the page title is kept: " & String.Join(",", Sheet(mdi, SUBt, 5).Title))
+        DropOn(ed, ip.GetModuleInfo("ABS"), New Point(300, 200))
+        Check(Part(mdi, "ABS").PageIndex = 1, "ABS on page 2")
+        pages.SelectedIndex = 0
+        Application.DoEvents()
+        Menu(ed, "MenuBAR_Edit_InsPage").PerformClick()
+        Application.DoEvents()
+        Check(pages.TabCount = 3 AndAlso Sheet(mdi, SUBt, 5).Title(2) = "Limits" AndAlso Part(mdi, "ABS").PageIndex = 2, "a page inserted before: titles " & String.Join(",", Sheet(mdi, SUBt, 5).Title) & ", ABS on " & Part(mdi, "ABS").PageIndex)
+        pages.SelectedIndex = 0
+        Application.DoEvents()
+        Menu(ed, "MenuBAR_Edit_DeletePage").PerformClick()
+        Application.DoEvents()
+        Check(pages.TabCount = 2 AndAlso Sheet(mdi, SUBt, 5).Title(1) = "Limits" AndAlso Part(mdi, "ABS").PageIndex = 1, "the inserted page deleted: titles " & String.Join(",", Sheet(mdi, SUBt, 5).Title))
+        ' Edit ▸ SUB ▸ Subnames (SelectSubprogram): rename 5, name 7 (a new sheet), then delete sheet 7.
+        Dialogs.Answer(Sub(f)
+                           Dim grid As DataGridView = CType(Ctl(f, "DataGridView1"), DataGridView)
+                           grid.Rows(4).Cells(1).Value = "Calc2"
+                           grid.Rows(6).Cells(1).Value = "Lim"
+                           f.Close()
+                       End Sub)
+        Menu(ed, "MenuBAR_Edit_SUB_SetSubName").PerformClick()
+        Application.DoEvents()
+        Check(Sheet(mdi, SUBt, 5).SubName = "Calc2" AndAlso Sheet(mdi, SUBt, 7).SubName = "Lim", "subnames set: " & String.Join(",", mdi.pluginMOD.SheetInfos.Select(Function(x) x.SheetType.ToString() & x.SheetNo & "=" & x.SubName)))
+        Check(ShownSheet(ed) = "TypeSUB7", "the named sheet is shown: " & ShownSheet(ed))
+        Menu(ed, "MenuBAR_Edit_DeleteSheet").PerformClick()
+        Application.DoEvents()
+        Check(Not mdi.pluginMOD.SheetInfos.Any(Function(x) x.SheetType = SUBt AndAlso x.SheetNo = 7), "sheet SUB 7 deleted")
+        ' On MAIN: a call of SUB 5 and an ADD; the call's jump button shows sheet SUB 5.
+        CType(Field(ed, "Program_Sheets"), TabControl).SelectedIndex = 0
+        Application.DoEvents()
+        Dialogs.Answer()
+        DropOn(ed, ip.GetModuleInfo("SUB@5"), New Point(300, 200))
+        DropOn(ed, ip.GetModuleInfo("ADD"), New Point(600, 400))
+        ClickOn(Ctl(PartControl(ed, Part(mdi, "SUB@5").PartsID), "Jump_Button"))
+        Check(ShownSheet(ed) = "TypeSUB5", "the jump shows the called sheet: " & ShownSheet(ed))
+        ' Edit ▸ Order change on MAIN: ADD dragged onto the first row, Yes.
+        CType(Field(ed, "Program_Sheets"), TabControl).SelectedIndex = 0
+        Application.DoEvents()
+        Dim mainOrder As Func(Of String) = Function() String.Join(",", mdi.pluginMOD.PartsInfos.Where(Function(p) p.SheetType = ITELDATOR.TypeSheet.TypeMAIN).OrderBy(Function(p) p.Order).Select(Function(p) p.KeyName))
+        Check(mainOrder() = "SUB@5,ADD", "order as placed: " & mainOrder())
+        Dialogs.Answer(Sub(f)
+                           f.BeginInvoke(New MethodInvoker(Sub()
+                                                               Dim lv As ListView = CType(Ctl(f, "PartsOrderList"), ListView)
+                                                               Dim dragged As ListViewItem = lv.Items.Cast(Of ListViewItem)().First(Function(i) i.SubItems(1).Text = "ADD")
+                                                               dragged.Selected = True
+                                                               Dim at As Point = lv.PointToScreen(New Point(lv.Items(0).Bounds.X + 5, lv.Items(0).Bounds.Y + 2))
+                                                               CallOn(f, "PartsOrderList_DragDrop", lv, New DragEventArgs(New DataObject(dragged), 0, at.X, at.Y, DragDropEffects.Move, DragDropEffects.Move))
+                                                               f.Close()
+                                                           End Sub))
+                       End Sub, Press(DialogResult.Yes))
+        Menu(ed, "MenuBAR_Edit_OrderChange").PerformClick()
+        Application.DoEvents()
+        Check(mainOrder() = "ADD,SUB@5", "order changed: " & mainOrder() & " dialogs " & String.Join("|", Dialogs.Captions))
+        ' Edit ▸ Find: the module name ABS is found on SUB 5 and a click on the row shows it selected.
+        CType(Field(ed, "Program_Sheets"), TabControl).SelectedIndex = 0
+        Application.DoEvents()
+        Menu(ed, "MenuBAR_Edit_Find").PerformClick()
+        Application.DoEvents()
+        Dim search As Form = Application.OpenForms.Cast(Of Form)().First(Function(f) f.GetType().Name = "Search")
+        CType(Ctl(search, "ComboBoxCondition"), ComboBox).SelectedIndex = 0
+        Ctl(search, "TextBoxCondition").Text = "ABS"
+        For Each box As String In {"CheckBoxMain", "CheckBoxSub"}
+            CType(Ctl(search, box), CheckBox).Checked = True
+        Next
+        CType(Ctl(search, "ButtonFind"), Button).PerformClick()
+        Dim found As ListView = CType(Ctl(search, "ListView1"), ListView)
+        Check(found.Items.Count = 1, "one part found: " & found.Items.Count)
+        found.Items(0).Selected = True
+        ClickOn(found)
+        Check(ShownSheet(ed) = "TypeSUB5" AndAlso pages.SelectedIndex = 1, "the found part's sheet and page are shown: " & ShownSheet(ed) & " " & pages.SelectedIndex)
+        Check(CBool(Field(PartControl(ed, Part(mdi, "ABS").PartsID), "Focused")), "the found part is selected")
+        search.Close()
+        ' A wire across pages of MAIN: NOT on page 1 → SQT on an added page 2; page 2's connector button shows page 1 with NOT selected.
+        CType(Field(ed, "Program_Sheets"), TabControl).SelectedIndex = 0
+        Application.DoEvents()
+        Menu(ed, "MenuBAR_Edit_AddPage").PerformClick()
+        Application.DoEvents()
+        DropOn(ed, ip.GetModuleInfo("SQT"), New Point(300, 200))
+        pages.SelectedIndex = 0
+        Application.DoEvents()
+        DropOn(ed, ip.GetModuleInfo("NOT"), New Point(300, 700))
+        Dim notId As Integer = Part(mdi, "NOT").PartsID
+        ClickOn(Ctl(PartControl(ed, notId), "Output_LinkLabel"))
+        pages.SelectedIndex = 1
+        Application.DoEvents()
+        ClickOn(Ctl(PartControl(ed, Part(mdi, "SQT").PartsID), "Input1_LinkLabel"))
+        Check(Part(mdi, "SQT").PartsIDIn(0) = notId, "SQT on page 2 wired from NOT on page 1")
+        Dim connector As Button = CType(Field(Field(ed, "Program_Page"), "Page_Panel1"), Control).Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Name = "line")
+        Check(connector IsNot Nothing, "page 2 shows a page connector")
+        connector.PerformClick()
+        Application.DoEvents()
+        Check(pages.SelectedIndex = 0 AndAlso CBool(Field(PartControl(ed, notId), "Focused")), "the connector shows page 1 with NOT selected: page " & pages.SelectedIndex)
+        Done(mdi)
+    End Sub
+
+    ''' <summary>A mouse button pressed or released (handler name) at a point of the editor's page, the pointer there.</summary>
+    Private Shared Sub PanelMouse(ed As Form, handler As String, at As Point)
+        Dim page As Object = Field(ed, "Program_Page")
+        Dim panel As Control = CType(Field(page, "Page_Panel1"), Control)
+        CType(panel.Parent, ScrollableControl).AutoScrollPosition = New Point(0, Math.Max(0, at.Y - 200))
+        Application.DoEvents()
+        Cursor.Position = panel.PointToScreen(at)
+        CallOn(page, handler, panel, New MouseEventArgs(MouseButtons.Left, 1, at.X, at.Y, 0))
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>A part's context menu item chosen, as a right click on the part (its WM_CONTEXTMENU) and a click on the item do.</summary>
+    Private Shared Sub PartMenu(ed As Form, part As Control, item As String)
+        Dim page As Object = Field(ed, "Program_Page")
+        Dim at As Point = part.PointToScreen(New Point(5, 5))
+        Dim args As Object() = {Message.Create(part.Handle, &H7B, part.Handle, New IntPtr((at.Y << 16) Or at.X))}
+        GetType(Control).GetMethod("WndProc", Any).Invoke(part, args)
+        Application.DoEvents()
+        CType(Field(page, item), ToolStripMenuItem).PerformClick()
+        CType(Field(page, "ShortCutMenu"), ContextMenuStrip).Close()
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>
+    ''' Drags a part on the editor's page by the offset, as the mouse does: the part's MouseMove with the left button
+    ''' starts the program's drag; while Mono's drag loop runs (it runs no timers but does run invoked calls), the drop
+    ''' reaches the page at the new pointer position and the left button is released (WM_LBUTTONUP), which ends the loop.
+    ''' </summary>
+    Private Shared Sub DragPart(ed As Form, part As Control, by As Size)
+        Dim page As Object = Field(ed, "Program_Page")
+        Dim panel As Control = CType(Field(page, "Page_Panel1"), Control)
+        CType(panel.Parent, ScrollableControl).AutoScrollPosition = New Point(0, Math.Max(0, part.Top - 200))
+        Application.DoEvents()
+        Cursor.Position = part.PointToScreen(New Point(10, 10))
+        Dim drop As MethodInvoker = Sub()
+                                        Cursor.Position = part.PointToScreen(New Point(10 + by.Width, 10 + by.Height))
+                                        Dim e As New DragEventArgs(New DataObject(part), 0, Cursor.Position.X, Cursor.Position.Y, DragDropEffects.Move Or DragDropEffects.Link, DragDropEffects.Move)
+                                        CallOn(page, "_Panel_DragOver", panel, e)
+                                        CallOn(page, "_Panel_DragDrop", panel, e)
+                                        Dim xplat As Type = GetType(Control).Assembly.GetType("System.Windows.Forms.XplatUI")
+                                        Dim msg As Type = GetType(Control).Assembly.GetType("System.Windows.Forms.Msg")
+                                        xplat.GetMethod("PostMessage", BindingFlags.Static Or BindingFlags.NonPublic Or BindingFlags.Public, Nothing, {GetType(IntPtr), msg, GetType(IntPtr), GetType(IntPtr)}, Nothing).
+                                            Invoke(Nothing, New Object() {part.Handle, [Enum].ToObject(msg, &H202), IntPtr.Zero, IntPtr.Zero})
+                                    End Sub
+        Dim th As New Threading.Thread(Sub()
+                                           Threading.Thread.Sleep(300)
+                                           part.BeginInvoke(drop)
+                                       End Sub) With {.IsBackground = True}
+        th.Start()
+        CallOn(page, "_Object_MouseMove", part, New MouseEventArgs(MouseButtons.Left, 0, 10, 10, 0))
+        th.Join()
+        Application.DoEvents()
+    End Sub
+
+    Public Sub TestMoveSelectCopyPasteDeleteCommentHighlightAndOutputType()
+        Dim mdi As MDIParent = NewModuleProject()
+        Dim ed As Form = OpenEditor(mdi)
+        PlaceAndWire(mdi, ed)
+        Dim original As ITELDATOR.PartsInfo = Part(mdi, "ADD")
+        Dim focused As Func(Of Integer, Boolean) = Function(id) CBool(Field(PartControl(ed, id), "Focused"))
+        ' A click selects ADD; the host's Edit ▸ Copy and Edit ▸ Paste add a selected copy with a new number.
+        ClickOn(PartControl(ed, original.PartsID))
+        Check(focused(original.PartsID), "a click selects the part")
+        CType(Field(mdi, "CopyToolStripMenuItem"), ToolStripMenuItem).PerformClick()
+        CType(Field(mdi, "PasteToolStripMenuItem"), ToolStripMenuItem).PerformClick()
+        Application.DoEvents()
+        Dim adds() As ITELDATOR.PartsInfo = mdi.pluginMOD.PartsInfos.Where(Function(p) p.KeyName = "ADD").ToArray()
+        Check(adds.Length = 2 AndAlso adds(0).PartsID <> adds(1).PartsID, "pasted a copy with its own number: " & adds.Length)
+        Dim copy As ITELDATOR.PartsInfo = adds.First(Function(p) p.PartsID <> original.PartsID)
+        Check(focused(copy.PartsID) AndAlso Not focused(original.PartsID), "the pasted copy is the selection")
+        ' The editor's Edit ▸ Delete, OK: the copy goes, the wired original stays.
+        Dialogs.Answer(Press(DialogResult.OK))
+        Menu(ed, "MenuBAR_Edit_Del").PerformClick()
+        Application.DoEvents()
+        adds = mdi.pluginMOD.PartsInfos.Where(Function(p) p.KeyName = "ADD").ToArray()
+        Check(adds.Length = 1 AndAlso adds(0).PartsID = original.PartsID AndAlso adds(0).PartsIDIn(0) = Part(mdi, "PNO_PV1").PartsID, "the copy deleted, the original kept with its link")
+        ' Move: ADD dragged 100 right and 60 down keeps its links.
+        Dim before As Point = Part(mdi, "ADD").Location
+        DragPart(ed, PartControl(ed, original.PartsID), New Size(100, 60))
+        Dim moved As ITELDATOR.PartsInfo = Part(mdi, "ADD")
+        Check(moved.Location = before + New Size(100, 60), "ADD moved: " & before.ToString() & " → " & moved.Location.ToString())
+        Check(moved.PartsIDIn(0) = Part(mdi, "PNO_PV1").PartsID AndAlso Part(mdi, "PNO_MV1").PartsIDIn(0) = moved.PartsID, "the moved part keeps its links")
+        ' Comment: the toolbar's Comment, a click on the page, text typed, a click elsewhere.
+        CType(Field(ed, "ToolBAR_Comment"), ToolStripButton).PerformClick()
+        PanelMouse(ed, "_Panel_MouseDown", New Point(600, 700))
+        Dim comment As ITELDATOR.PartsInfo = mdi.pluginMOD.PartsInfos.FirstOrDefault(Function(p) p.PartsType = ITELDATOR.TypePartsInfo.TypeComment)
+        Check(comment.PartsType = ITELDATOR.TypePartsInfo.TypeComment, "a comment part is placed")
+        Ctl(PartControl(ed, comment.PartsID), "Input_Area").Text = "tank level"
+        PanelMouse(ed, "_Panel_MouseDown", New Point(900, 1000))
+        PanelMouse(ed, "_Panel_MouseUp", New Point(900, 1000))
+        comment = mdi.pluginMOD.PartsInfos.First(Function(p) p.PartsType = ITELDATOR.TypePartsInfo.TypeComment)
+        Check(comment.Data = "tank level", "the comment's text is kept: " & comment.Data)
+        ' Highlight PV1's wires (context menu): its wire is drawn in colour, ADD → MV1 stays black.
+        PartMenu(ed, PartControl(ed, Part(mdi, "PNO_PV1").PartsID), "ShortCutMenu_Bring")
+        Dim lines As List(Of Control) = CType(Field(Field(ed, "Program_Page"), "Page_Panel1"), Control).Controls.Cast(Of Control)().Where(Function(c) c.Name = "line").ToList()
+        Check(lines.Any(Function(l) l.BackColor <> Color.Black) AndAlso lines.Any(Function(l) l.BackColor = Color.Black), "PV1's wire highlighted, the other not: " & String.Join(",", lines.Select(Function(l) l.BackColor.Name)))
+        ' Change output type (context menu of MV1): an enable-switch output, then back.
+        PartMenu(ed, PartControl(ed, Part(mdi, "PNO_MV1").PartsID), "ShortCutMenu_ChangeENRegister")
+        Check(Part(mdi, "PNO_MV1").PartsType = ITELDATOR.TypePartsInfo.TypeOutputEN, "MV1 becomes an enable-switch output: " & Part(mdi, "PNO_MV1").PartsType.ToString())
+        PartMenu(ed, PartControl(ed, Part(mdi, "PNO_MV1").PartsID), "ShortCutMenu_ChangeRegister")
+        Check(Part(mdi, "PNO_MV1").PartsType = ITELDATOR.TypePartsInfo.TypeOutput AndAlso Part(mdi, "PNO_MV1").PartsIDIn(0) = original.PartsID, "and back, still wired to ADD")
+        Done(mdi)
+    End Sub
+
+    Public Sub TestZoomSplitAndHostSubWindows()
+        Dim mdi As MDIParent = NewModuleProject()
+        Dim ed As Form = OpenEditor(mdi)
+        DropOn(ed, CType(mdi, IYSS_Host).GetModuleInfo("ADD"), New Point(300, 200))
+        Dim add As Control = PartControl(ed, Part(mdi, "ADD").PartsID)
+        Dim full As Size = add.Size
+        Menu(ed, "MenuBAR_View_Zoom_50").PerformClick()
+        Application.DoEvents()
+        add = PartControl(ed, Part(mdi, "ADD").PartsID)   ' the parts are drawn again at the new scale
+        Check(Math.Abs(add.Width - full.Width \ 2) <= 2 AndAlso Math.Abs(add.Height - full.Height \ 2) <= 2, "zoom 50%: " & add.Size.ToString() & " from " & full.ToString())
+        Check(CStr(CType(Field(ed, "ToolBAR_Zoom"), ToolStripComboBox).SelectedItem).StartsWith("50"), "the zoom box shows 50%")
+        Menu(ed, "MenuBAR_View_Zoom_100").PerformClick()
+        Application.DoEvents()
+        add = PartControl(ed, Part(mdi, "ADD").PartsID)
+        Check(add.Size = full, "zoom 100% restores the size: " & add.Size.ToString())
+        ' Split view: the second panel shows the same page.
+        Dim page As SplitContainer = CType(Field(ed, "Program_Page"), SplitContainer)
+        Menu(ed, "MenuBAR_Windows_SplitVertical").PerformClick()
+        Application.DoEvents()
+        Check(Not page.Panel2Collapsed AndAlso page.Orientation = Orientation.Vertical, "split left and right")
+        Dim panel2 As Control = CType(Field(page, "Page_Panel2"), Control)
+        Check(panel2.Controls.ContainsKey(add.Name), "the second view shows the module")
+        Menu(ed, "MenuBAR_Windows_SplitHorizontal").PerformClick()
+        Application.DoEvents()
+        Check(Not page.Panel2Collapsed AndAlso page.Orientation = Orientation.Horizontal, "split top and bottom")
+        Menu(ed, "MenuBAR_Windows_SplitNone").PerformClick()
+        Application.DoEvents()
+        Check(page.Panel2Collapsed, "no split")
+        ' View ▸ Module window / Parts window hide and show the host's sub-windows.
+        Dim host As IYSS_Host = mdi
+        For Each w As KeyValuePair(Of String, IYSS_Host.TypeSubWindow) In {New KeyValuePair(Of String, IYSS_Host.TypeSubWindow)("MenuBAR_View_ModuleWindow", IYSS_Host.TypeSubWindow.ModuleWindow),
+                                                                              New KeyValuePair(Of String, IYSS_Host.TypeSubWindow)("MenuBAR_View_PartsWindow", IYSS_Host.TypeSubWindow.PartsWindow)}
+            Dim item As ToolStripMenuItem = Menu(ed, w.Key)
+            Dim was As Boolean = host.VisibleWindow(w.Value)
+            item.Checked = was   ' as the editor's activation shows it
+            item.PerformClick()
+            Application.DoEvents()
+            Check(host.VisibleWindow(w.Value) = Not was, w.Key & " toggles the host's window")
+            item.PerformClick()
+            Application.DoEvents()
+            Check(host.VisibleWindow(w.Value) = was, w.Key & " again restores it")
+        Next
         Done(mdi)
     End Sub
 

@@ -251,6 +251,28 @@ Public Class ConvertTests
         End Try
     End Sub
 
+    ' ---- 4. Results marked in the list, and the list saved as CSV ----
+
+    Public Sub TestListMarksEachChangeOnceAndIsSavedAsCsv()
+        Convert(AddressOf YS80, Rom(TempFolder()))
+        Dim names As String() = {"CONVERT_RESULT_PARAMETER", "CONVERT_RESULT_DATA", "CONVERT_RESULT_ERROR"}.Select(AddressOf ITeldatecText).ToArray()
+        Dim cells As List(Of String()) = Rows.Select(Function(r) r.Split("|"c)).ToList()
+        Check(cells.Count > 0 AndAlso cells.All(Function(c) c(4).Split(","c).All(Function(n) names.Contains(n)) AndAlso c(4).Split(","c).Distinct().Count() = c(4).Split(","c).Length), "each row is marked with its kinds of change, each once: " & String.Join(" / ", Rows))
+        Check(cells.Where(Function(c) c(0) <> c(2)).All(Function(c) c(4).Split(","c).Contains(names(0))), "a row whose parameter changes its name is marked so")
+
+        Dim csv As String = ConvertCsvFiles().OrderBy(Function(f) File.GetLastWriteTime(f)).Last()
+        Dim lines As New List(Of String())
+        Using p As New Microsoft.VisualBasic.FileIO.TextFieldParser(csv, Text.Encoding.Default)
+            p.SetDelimiters(",")
+            p.HasFieldsEnclosedInQuotes = True
+            While Not p.EndOfData
+                lines.Add(p.ReadFields())
+            End While
+        End Using
+        Check(lines(0).SequenceEqual({Res.CONVERT_NUMBER, Res.CONVERT_BEFOREPARA, Res.CONVERT_BEFOREDATA, Res.CONVERT_AFTERPARA, Res.CONVERT_AFTERDATA, Res.CONVERT_RESULT}), "the CSV starts with the list's headings: " & String.Join(",", lines(0)))
+        Check(lines.Skip(1).Select(Function(l) String.Join("|", l.Skip(1).Select(Function(c) c.Trim()))).SequenceEqual(Rows), "and holds the list's rows with their results: " & File.ReadAllText(csv))
+    End Sub
+
     ''' <summary>A string of the TELDATEC add-in's resources (the list's result names).</summary>
     Private Shared Function ITeldatecText(key As String) As String
         Dim asm As Reflection.Assembly = AppDomain.CurrentDomain.GetAssemblies().First(Function(a) a.GetName().Name = "TELDATEC")

@@ -58,6 +58,48 @@ Public Class EditorTests
         Check(Ctl(ds, "txtRow2_col0").Text = "Boiler 1", "the reopened data sheet shows it")
     End Sub
 
+    ''' <summary>
+    ''' The P and K comment tabs of a programmable YS1700, opened by the parameter editor's P and K buttons, and only
+    ''' there; the host's Edit menu reaches the active data sheet field.
+    ''' </summary>
+    Public Sub TestDataSheetPKCommentTabsAndEditMenu()
+        Dim mdi As MDIParent = SavedProject(Path.Combine(TempFolder(), "plant.xip"))
+        Dim pf As Form = OpenNode(mdi, Res.FOLDER_PARAMETERSET)
+        CType(Ctl(pf, "ButtonP"), Button).PerformClick()
+        Application.DoEvents()
+        Dim ds As Form = Child(mdi, "DataSheetForm")
+        Dim tabs As TabControl = If(ds Is Nothing, Nothing, CType(Ctl(ds, "TabDataSheet"), TabControl))
+        Check(tabs IsNot Nothing AndAlso tabs.TabPages.Count = 4 AndAlso tabs.SelectedIndex = 2, "P opens the data sheet on the P comment tab of a programmable YS1700")
+        CType(Ctl(pf, "ButtonK"), Button).PerformClick()
+        Application.DoEvents()
+        Check(tabs.SelectedIndex = 3 AndAlso mdi.ActiveMdiChild Is ds, "K turns it to the K comment tab: " & tabs.SelectedIndex)
+
+        tabs.SelectedIndex = 0
+        Dim src As TextBox = Ctl(ds, "txtRow2_col0"), dst As TextBox = Ctl(ds, "txtRow3_col0")
+        src.Focus()
+        src.Text = "Boiler 1"
+        src.SelectAll()
+        mdi.CutToolStripMenuItem.PerformClick()
+        Check(src.Text = "" AndAlso Clipboard.GetText() = "Boiler 1", "Edit > Cut moves the selected text to the clipboard: " & src.Text)
+        Dim before As String = dst.Text
+        dst.Focus()
+        mdi.PasteToolStripMenuItem.PerformClick()
+        Check(dst.Text = "Boiler 1", "Edit > Paste puts it into the active field: " & dst.Text)
+        mdi.UndoToolStripMenuItem.PerformClick()
+        Check(dst.Text = before, "Edit > Undo takes the paste back: " & dst.Text)
+
+        mdi = Host.Configuration()
+        mdi.NewToolStripMenuItem.PerformClick()
+        Application.DoEvents()
+        Dim sdf As SystemdataForm = mdi.MdiChildren.OfType(Of SystemdataForm)().First()
+        sdf.ComboBoxControllermode.SelectedIndex = YSSAddin.IYSS_Host.ControllerModes.SingleMode
+        Dialogs.Answer(CompileVersionAnswer(mdi))
+        sdf.ButtonOK.PerformClick()
+        Application.DoEvents()
+        ds = OpenNode(mdi, Res.FOLDER_DATASHEET1)
+        Check(CType(Ctl(ds, "TabDataSheet"), TabControl).TabPages.Count = 2, "no P/K comment tabs in single mode")
+    End Sub
+
     ''' <summary>The value of a parameter in the host's parameter table.</summary>
     Private Shared Function TableValue(mdi As MDIParent, key As String) As String
         Dim pno As Integer, value As String = ""
@@ -129,6 +171,21 @@ Public Class EditorTests
         Check(ParameterValues(mdi.m_YSS_Data).Contains("PNO_SCH1=250.0"), "and the project's parameters")
     End Sub
 
+    Public Sub TestParameterSelectTypeIsAComboAndTheChosenItemIsWritten()
+        Dim mdi As MDIParent = SavedProject(Path.Combine(TempFolder(), "plant.xip"))
+        Dim pf As Form = ParameterEditorOnLoop1(mdi)
+        Dim grid As DataGridView = Ctl(pf, "DataGridView1")
+        Dim row As Integer = grid.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(0).Value) = "Loop 1 control type").Index
+        Dim cell As DataGridViewComboBoxCell = TryCast(grid(1, row), DataGridViewComboBoxCell)
+        Check(cell IsNot Nothing AndAlso cell.Items.Cast(Of Object).Select(Function(o) CStr(o)).SequenceEqual({"PID", "S-PI", "BATCH", "PD"}) AndAlso CStr(cell.Value) = "PID", "a select-type parameter shows its choices in a combo, on the table's item")
+        grid.CurrentCell = grid(1, row)
+        grid.BeginEdit(True)
+        CType(grid.EditingControl, ComboBox).SelectedIndex = 2
+        grid.CurrentCell = grid(1, row + 1)
+        Application.DoEvents()
+        Check(TableValue(mdi, "PNO_CNT1") = "2" AndAlso CStr(grid(1, row).Value) = "BATCH", "the chosen item's index is written to the parameter table: " & TableValue(mdi, "PNO_CNT1"))
+    End Sub
+
     ''' <summary>Drops a D register from the register window on an event's flag box, as a user sets the flag.</summary>
     Private Shared Sub DropFlag(mdi As MDIParent, box As Control, key As String)
         Dim reg As YSSAddin.IYSS_Host.DRegisterInfo = mdi.GetDRegInfoByKeyname(key, mdi.SystemData.USE_PARA_VER)
@@ -185,6 +242,32 @@ Public Class EditorTests
         Dim reread As New YSS_Data
         mdi.Decompression_All(file, reread, False)
         Check(Dialogs.Captions.Count = 3 AndAlso reread.EventsData.Events(0).Trigger = 0, "the events over the size limit are refused with a message and not saved: " & String.Join("/", Dialogs.Captions))
+    End Sub
+
+    ''' <summary>
+    ''' Event pictures: the editor's preview of a triggered event is its message drawn in an outline of the border colour
+    ''' (an event without trigger is plain white), and the host makes an 80 x 150 picture of each triggered event for
+    ''' the download, none for the others.
+    ''' </summary>
+    Public Sub TestEventPicturesForPreviewAndDownload()
+        Dim mdi As MDIParent = SavedProject(Path.Combine(TempFolder(), "plant.xip"))
+        Dim ef As Form = OpenNode(mdi, Res.FOLDER_EVENT)
+        Ctl(ef, "Top_rich1").Text = "TRIP"
+        CType(Ctl(ef, "Trigger_Combo1"), ComboBox).SelectedIndex = 1
+        Application.DoEvents()
+        Dim border As Color = Ctl(ef, "Under_Pict1").BackColor, back As Color = Ctl(ef, "Top_Pict1").BackColor
+        Dim shot As Bitmap = TryCast(CType(Ctl(ef, "Under_pic1"), PictureBox).Image, Bitmap)
+        Check(shot IsNot Nothing AndAlso shot.GetPixel(0, 0).ToArgb() = border.ToArgb() AndAlso shot.GetPixel(79, 149).ToArgb() = border.ToArgb(), "the preview is outlined in the border colour " & border.ToString())
+        Dim inside As IEnumerable(Of Integer) = Enumerable.Range(0, 60 * 30).Select(Function(n) shot.GetPixel(5 + n Mod 60, 3 + n \ 60).ToArgb())
+        Check(inside.Any(Function(c) c <> back.ToArgb()) AndAlso inside.Any(Function(c) c = back.ToArgb()), "it shows the message on the back colour " & back.ToString())
+        Dim plain As Bitmap = TryCast(CType(Ctl(ef, "Under_pic2"), PictureBox).Image, Bitmap)
+        Check(plain IsNot Nothing AndAlso Enumerable.Range(0, 80 * 150).All(Function(n) plain.GetPixel(n Mod 80, n \ 80).ToArgb() = Color.White.ToArgb()), "an event without trigger previews plain white")
+
+        Dim paths As String() = mdi.GetEventBMPPath(mdi.pluginEVT.GetWorkData(False))
+        Check(paths.Length = 5 AndAlso paths(0) <> "" AndAlso File.Exists(paths(0)) AndAlso paths.Skip(1).All(Function(p) p = ""), "the host makes a picture of the triggered event only: " & String.Join("|", paths))
+        Using bmp As New Bitmap(paths(0))
+            Check(bmp.Width = 80 AndAlso bmp.Height = 150 AndAlso bmp.GetPixel(0, 0).ToArgb() = border.ToArgb(), "80 x 150, outlined in the border colour")
+        End Using
     End Sub
 
     ' ---- Mock event against the device stand-in (stubs/ys_device_tcp.py) ----

@@ -173,6 +173,155 @@ Public Class MonitorTests
         End Try
     End Sub
 
+    ''' <summary>Tuning: the time-scale list sets the trend's shown span, zoom in halves it, and undo and redo of the
+    ''' view go back and forth between the two.</summary>
+    Public Sub TestTuningTimeScaleZoomUndoRedo()
+        _dev = New DeviceStandIn("PNO_ETRWR=0", "PNO_PV1=47.5")
+        Try
+            Dim mdi As MDIParent = Host.Configuration()
+            OpenFromCommunicationMenu(mdi, mdi.TuningToolStripMenuItem)
+            Dim tf As Form = Opened(mdi, "SYVEVIA.TuningForm")
+            Dim trend As Object = AllControls(tf).First(Function(c) c.GetType.FullName = "TrendGraph.TrendGraph")
+            Check(Pump(Function() Samples(trend).Count >= 1, 10), "the trend gets a sample")
+            Dim span As Func(Of Double) = Function() (CDate(Field(trend, "graphEndTime")) - CDate(Field(trend, "graphStartTime"))).TotalSeconds
+            Dim button As Func(Of String, ToolStripButton) = Function(name) CType(Field(trend, name), ToolStripButton)
+
+            CType(Field(trend, "cmbTimeScale"), ToolStripComboBox).SelectedIndex = 2
+            Check(span() = 600, "the 10-minute scale shows 600 s, got " & span())
+            Check(Not button("btnUndo").Enabled, "nothing to undo after a new scale")
+            button("btnZoomIn").PerformClick()
+            Check(span() = 300, "zoom in halves the span, got " & span())
+            button("btnUndo").PerformClick()
+            Check(span() = 600 AndAlso button("btnRedo").Enabled, "undo goes back to 600 s, got " & span())
+            button("btnRedo").PerformClick()
+            Check(span() = 300 AndAlso Not button("btnRedo").Enabled, "redo comes back to 300 s, got " & span())
+
+            Dialogs.Answer(Press(DialogResult.No), Press(DialogResult.OK))
+            tf.Close()
+            Application.DoEvents()
+            Check(tf.IsDisposed, "the tuning window closes")
+            CType(tf.GetType.GetField("_RegMnt", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(tf), Form).Dispose()
+        Finally
+            StopDevice()
+        End Try
+    End Sub
+
+    ''' <summary>Control-block monitor: the status list writes TEST2 to the device (PNO_RSCOMM); then a value typed
+    ''' into the MONITOR column of the first tab is written to the device's register and shown read back.</summary>
+    Public Sub TestBlockMonitorTest2WritesValue()
+        _dev = New DeviceStandIn("PNO_ETRWR=0", "PNO_PV1=47.5")
+        Try
+            Dim mdi As MDIParent = Host.Configuration()
+            OpenFromCommunicationMenu(mdi, mdi.ControlBlockMonitorToolStripMenuItem)
+            Dim bf As Form = Opened(mdi, "YSS_BLK.BlockMonitorForm")
+            Dim grid As DataGridView = CType(bf.Controls.Find("DataGridView1", True)(0), DataGridView)
+            Dim status As ComboBox = CType(bf.Controls.Find("ComboBox1", True)(0), ComboBox)
+            Check(Pump(Function() CStr(grid.Rows(0).Cells(1).Value) = "47.5" AndAlso status.Text = "RUN", 5), "the device's PV1 and RUN show")
+
+            Dim raise As Action(Of String) = Sub(name) GetType(ComboBox).GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(status, {EventArgs.Empty})
+            raise("OnEnter")
+            raise("OnDropDown")
+            status.SelectedIndex = status.Items.IndexOf("TEST2")
+            raise("OnDropDownClosed")
+            Check(Pump(Function() _dev.Reg(403) = 3, 5), "TEST2 is written to the device (PNO_RSCOMM), got " & _dev.Reg(403))
+            Check(Pump(Function() status.Enabled AndAlso status.Text = "TEST2" AndAlso Not grid.Columns(1).ReadOnly, 5), "the list shows TEST2 read back and the value column is editable")
+
+            grid.Focus()
+            grid.CurrentCell = grid.Rows(0).Cells(1)
+            grid.BeginEdit(True)
+            grid.EditingControl.Text = "50.0"
+            grid.EndEdit()
+            Check(Pump(Function() _dev.Reg(261) = 500, 5), "the typed 50.0 is written to the device's PV1 (500 at one decimal), got " & _dev.Reg(261))
+            Check(Pump(Function() CStr(grid.Rows(0).Cells(1).Value) = "50.0", 5), "the row shows the value read back, got " & CStr(grid.Rows(0).Cells(1).Value))
+            Dialogs.Answer(Press(DialogResult.Yes))   ' closing outside RUN asks first
+            bf.Close()
+            Application.DoEvents()
+            Check(bf.IsDisposed, "the block monitor closes")
+        Finally
+            StopDevice()
+        End Try
+    End Sub
+
+    ''' <summary>Register monitor: the loop-1 panel shows the device's PV, SV and MV; View ▸ Show inside value turns the
+    ''' grid's value into the internal value and back; the read cycle set in the cycle dialog is taken.</summary>
+    Public Sub TestRegisterMonitorLoopPanelInsideValueAndCycle()
+        _dev = New DeviceStandIn("PNO_ETRWR=0", "PNO_PV1=47.5", "PNO_SV1=62.5", "PNO_MV1=33.3")
+        Try
+            Dim mdi As MDIParent = Host.Configuration()
+            WriteGridFile(mdi, "RegisterGrid.txt", "PNO_SV1")
+            OpenFromCommunicationMenu(mdi, mdi.RegisterMonitorToolStripMenuItem)
+            Dim rm As Form = Opened(mdi, "SYVEVIA.RegisterMonitor")
+            Dim grid As DataGridView = AllControls(rm).OfType(Of DataGridView)().First()
+            Dim loop1 As Control = AllControls(rm).First(Function(c) c.GetType.Name = "Loopctrl")
+            Dim texts As Func(Of String) = Function() String.Join("|", AllControls(loop1).OfType(Of Label)().Select(Function(l) l.Text))
+            Check(Pump(Function() texts().StartsWith("PV|47.5|SV|62.5|MV|33.3|") AndAlso GridValue(grid, 0) = "62.5", 10), "loop 1 shows PV/SV/MV 47.5/62.5/33.3 and the grid SV1, got " & texts() & " / " & GridValue(grid, 0))
+
+            Dim inside As ToolStripMenuItem = MenuItem(rm, "ShowInsideValueToolStripMenuItem")
+            inside.PerformClick()
+            Check(Pump(Function() GridValue(grid, 0) = "0.625", 5), "the grid shows the internal value 0.625 (62.5 of 0..100), got " & GridValue(grid, 0))
+            inside.PerformClick()
+            Check(Pump(Function() GridValue(grid, 0) = "62.5", 5), "the grid shows the scaled value again, got " & GridValue(grid, 0))
+
+            Dialogs.Answer(Sub(f)
+                               CType(f.Controls.Find("TextBoxCycle", True)(0), TextBox).Text = "3"
+                               f.BeginInvoke(New MethodInvoker(Sub() CType(f.Controls.Find("OK_Button", True)(0), Button).PerformClick()))
+                           End Sub)
+            MenuItem(rm, "DataReadCycleToolStripMenuItem").PerformClick()
+            Check(CInt(rm.GetType.GetProperty("ReadCycleSetting").GetValue(rm)) = 3000, "the read cycle is 3 s")
+
+            Dialogs.Answer(Press(DialogResult.OK))
+            rm.Close()
+            Application.DoEvents()
+            Check(rm.IsDisposed, "the register monitor closes")
+        Finally
+            StopDevice()
+        End Try
+    End Sub
+
+    ''' <summary>Register monitor: a register dragged from the host's register window (the boxed DRegisterInfo its
+    ''' ItemDrag hands to DoDragDrop) and dropped on a grid row is read from the device in the next polls.</summary>
+    Public Sub TestRegisterMonitorDropFromRegisterWindow()
+        _dev = New DeviceStandIn("PNO_ETRWR=0", "PNO_ADRS=7")
+        Try
+            Dim mdi As MDIParent = Host.Configuration()
+            WriteGridFile(mdi, "RegisterGrid.txt", "PNO_SV1")
+            OpenFromCommunicationMenu(mdi, mdi.RegisterMonitorToolStripMenuItem)
+            Dim rm As Form = Opened(mdi, "SYVEVIA.RegisterMonitor")
+            Dim grid As DataGridView = AllControls(rm).OfType(Of DataGridView)().First()
+            Check(Pump(Function() GridValue(grid, 0) <> "", 10), "the grid is read")
+            If mdi._registerwindow Is Nothing OrElse Not mdi._registerwindow.Visible Then MenuItem(rm, "RegisterWindowToolStripMenuItem").PerformClick()
+            Check(Pump(Function() mdi._registerwindow IsNot Nothing AndAlso mdi._registerwindow.TreeView1.Nodes.Count > 0, 5), "the register window shows the registers")
+
+            Dim regs As YSSAddin.IYSS_Host.DRegisterInfo() = CType(Field(mdi._registerwindow, "strDRegInfo"), YSSAddin.IYSS_Host.DRegisterInfo())
+            Dim nodes As New List(Of TreeNode)
+            Dim walk As Action(Of TreeNodeCollection) = Nothing
+            walk = Sub(c)
+                       For Each n As TreeNode In c
+                           nodes.Add(n)
+                           walk(n.Nodes)
+                       Next
+                   End Sub
+            walk(mdi._registerwindow.TreeView1.Nodes)
+            Dim node As TreeNode = nodes.First(Function(n) n.Tag IsNot Nothing AndAlso regs(CInt(n.Tag)).KeyName = "PNO_ADRS")
+            Dim data As New DataObject(CObj(regs(CInt(node.Tag))))
+            Dim cell As Rectangle = grid.GetCellDisplayRectangle(2, 3, False)
+            Dim at As Point = grid.PointToScreen(New Point(cell.X + 2, cell.Y + 2))
+            Dim drag As New DragEventArgs(data, 0, at.X, at.Y, DragDropEffects.All, DragDropEffects.Copy)
+            For Each name As String In {"OnDragEnter", "OnDragDrop"}
+                GetType(DataGridView).GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grid, {drag})
+            Next
+            Check(CStr(grid.Rows(3).Cells(1).Value) = node.Text, "row 4 names the dropped register " & node.Text & ", got " & CStr(grid.Rows(3).Cells(1).Value))
+            Check(Pump(Function() GridValue(grid, 3) = "7", 5), "row 4 shows the device's station address 7, got '" & GridValue(grid, 3) & "'")
+
+            Dialogs.Answer(Press(DialogResult.OK))
+            rm.Close()
+            Application.DoEvents()
+            Check(rm.IsDisposed, "the register monitor closes")
+        Finally
+            StopDevice()
+        End Try
+    End Sub
+
     ''' <summary>The register monitor is for the YS1700 only: with a YS1500 the communication form says so and no
     ''' monitor opens.</summary>
     Public Sub TestRegisterMonitorRefusedForOtherModel()

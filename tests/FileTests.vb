@@ -236,6 +236,38 @@ Public Class FileTests
         Check(mdi.m_YSS_Data.ParameterData.Length <= 1, "then closes")
     End Sub
 
+    Public Sub TestOpenOfFileWithUninstalledParameterVersionAsksAndYesRefusesIt()
+        Dim dir As String = TempFolder()
+        Dim file As String = Path.Combine(dir, "newer.xip")
+        Dim mdi As MDIParent = SavedProject(file)
+        Dim installed As String = mdi.SystemData.PARA_VER
+        mdi.CloseToolStripMenuItem.PerformClick()
+        ' The file's .sys names a parameter version that is not installed (its first version line).
+        Dim zip As New ZipFile(file)
+        Dim index As Integer = zip.CheckFileExists("newer.sys")
+        zip.Extract(index, dir)
+        Dim sysFile As String = Path.Combine(dir, "newer.sys")
+        Dim latin As Text.Encoding = Text.Encoding.GetEncoding(28591)
+        Dim sys As String = IO.File.ReadAllText(sysFile, latin)
+        Dim at As Integer = sys.IndexOf(installed)
+        IO.File.WriteAllText(sysFile, sys.Substring(0, at) & "R2.09.01" & sys.Substring(at + installed.Length), latin)
+        zip.Remove(index)
+        zip.Add(sysFile)
+        zip.Close()
+        IO.File.Delete(sysFile)
+
+        Dim texts As New List(Of String)
+        Dialogs.Answer(ChooseFile(file), Note(texts, DialogResult.Yes), Note(texts, DialogResult.OK))
+        mdi.OpenToolStripMenuItem.PerformClick()
+        Check(texts.Count > 0 AndAlso texts(0).Contains("R2.09.01"), "Open names the file's missing parameter version: " & String.Join(" / ", texts))
+        Check(mdi.m_YSS_Data.ParameterData.Length <= 1 AndAlso mdi.FileName = "", "Yes (keep the file's version) opens nothing")
+
+        Dialogs.Answer(ChooseFile(file), Press(DialogResult.No))
+        mdi.OpenToolStripMenuItem.PerformClick()
+        Check(mdi.FileName = "newer.xip" AndAlso mdi.SystemData.USE_PARA_VER = installed AndAlso mdi.m_YSS_Data.ParameterData.Length > 1, "No opens it on the installed version")
+        Dialogs.Reset()
+    End Sub
+
     ' ---- 7. User-file password ----
 
     Public Sub TestUserFilePasswordIsAskedOnOpenAndWrongOneRefused()

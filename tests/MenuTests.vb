@@ -284,6 +284,34 @@ Public Class MenuTests
               "clicking the chosen type again goes back to SLPC (none checked)")
     End Sub
 
+    Public Sub TestDebugRomTypeIsTheOneTheYs80RomReadChecksAndPasses()
+        Dim mdi As MDIParent = Host.Configuration()
+        ' An SLMC-A image: header 0 0, ID 4 at 200, 4096 bytes (no SLPC ROM size).
+        Dim rom(4095) As Byte
+        rom(200) = 4
+        Dim file As String = Path.Combine(TempFolder(), "slmc.bin")
+        IO.File.WriteAllBytes(file, rom)
+
+        Dim texts As New List(Of String)
+        Dialogs.Answer(ChooseFile(file), Note(texts, DialogResult.OK), Note(texts, DialogResult.OK))
+        mdi.YS80ROMReadToolStripMenuItem.PerformClick()
+        Application.DoEvents()
+        Check(texts.Count = 2 AndAlso texts(0) = Replace(Global.VELNORIA.My.Resources.MSG_ROM_TYPE_ERR, "@ROMTYPE@", "SLPC ROM"),
+              "without a debug ROM type the image is checked as an SLPC ROM and refused: " & String.Join(" / ", texts))
+
+        UnlockDebugMenu(mdi)
+        mdi.SLMCToolStripMenuItem.PerformClick()
+        Dim shown As ITELDATEC.Rom_Type = CType(-1, ITELDATEC.Rom_Type)
+        Dialogs.Answer(ChooseFile(file), Sub(f)
+                                             shown = CType(f, SetUpVersion).RomType
+                                             f.BeginInvoke(New Action(AddressOf f.Close))
+                                         End Sub, Press(DialogResult.OK))
+        mdi.YS80ROMReadToolStripMenuItem.PerformClick()
+        Application.DoEvents()
+        Check(shown = ITELDATEC.Rom_Type.SLMCA, "Debug ▸ SLMC: the image passes as SLMC-A and the version dialog gets that type: " & shown.ToString())
+        Dialogs.Reset()
+    End Sub
+
     ' ---- job 7: register window -----------------------------------------------------------------------------------
 
     Public Sub TestRegisterWindowTreeHoldsMapClassesAndRegistersSorted()

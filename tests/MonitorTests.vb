@@ -24,6 +24,21 @@ Public Class MonitorTests
         Return found
     End Function
 
+    ''' <summary>Communication ▸ Register monitor with PNO_SV1 on grid row 1.</summary>
+    Private Shared Function OpenRegisterMonitor(mdi As MDIParent) As Form
+        WriteGridFile(mdi, "RegisterGrid.txt", "PNO_SV1")
+        OpenFromCommunicationMenu(mdi, mdi.RegisterMonitorToolStripMenuItem)
+        Return Opened(mdi, "SYVEVIA.RegisterMonitor")
+    End Function
+
+    ''' <summary>Closes a register monitor opened outside RUN, answering the communication form's message OK.</summary>
+    Private Shared Sub CloseOutsideRun(rm As Form)
+        Dialogs.Answer(Press(DialogResult.OK))
+        rm.Close()
+        Application.DoEvents()
+        Check(rm.IsDisposed, "the register monitor closes")
+    End Sub
+
     ''' <summary>Communication ▸ (item): answers the communication form with Connect, then — outside the answer, so
     ''' that the next queued answers can come — the execute button once the device has answered.</summary>
     Private Shared Sub OpenFromCommunicationMenu(mdi As MDIParent, item As ToolStripMenuItem, ParamArray more As Action(Of Form)())
@@ -248,9 +263,7 @@ Public Class MonitorTests
         _dev = New DeviceStandIn("PNO_ETRWR=0", "PNO_PV1=47.5", "PNO_SV1=62.5", "PNO_MV1=33.3")
         Try
             Dim mdi As MDIParent = Host.Configuration()
-            WriteGridFile(mdi, "RegisterGrid.txt", "PNO_SV1")
-            OpenFromCommunicationMenu(mdi, mdi.RegisterMonitorToolStripMenuItem)
-            Dim rm As Form = Opened(mdi, "SYVEVIA.RegisterMonitor")
+            Dim rm As Form = OpenRegisterMonitor(mdi)
             Dim grid As DataGridView = AllControls(rm).OfType(Of DataGridView)().First()
             Dim loop1 As Control = AllControls(rm).First(Function(c) c.GetType.Name = "Loopctrl")
             Dim texts As Func(Of String) = Function() String.Join("|", AllControls(loop1).OfType(Of Label)().Select(Function(l) l.Text))
@@ -269,10 +282,7 @@ Public Class MonitorTests
             MenuItem(rm, "DataReadCycleToolStripMenuItem").PerformClick()
             Check(CInt(rm.GetType.GetProperty("ReadCycleSetting").GetValue(rm)) = 3000, "the read cycle is 3 s")
 
-            Dialogs.Answer(Press(DialogResult.OK))
-            rm.Close()
-            Application.DoEvents()
-            Check(rm.IsDisposed, "the register monitor closes")
+            CloseOutsideRun(rm)
         Finally
             StopDevice()
         End Try
@@ -284,9 +294,7 @@ Public Class MonitorTests
         _dev = New DeviceStandIn("PNO_ETRWR=0", "PNO_ADRS=7")
         Try
             Dim mdi As MDIParent = Host.Configuration()
-            WriteGridFile(mdi, "RegisterGrid.txt", "PNO_SV1")
-            OpenFromCommunicationMenu(mdi, mdi.RegisterMonitorToolStripMenuItem)
-            Dim rm As Form = Opened(mdi, "SYVEVIA.RegisterMonitor")
+            Dim rm As Form = OpenRegisterMonitor(mdi)
             Dim grid As DataGridView = AllControls(rm).OfType(Of DataGridView)().First()
             Check(Pump(Function() GridValue(grid, 0) <> "", 10), "the grid is read")
             If mdi._registerwindow Is Nothing OrElse Not mdi._registerwindow.Visible Then MenuItem(rm, "RegisterWindowToolStripMenuItem").PerformClick()
@@ -313,10 +321,7 @@ Public Class MonitorTests
             Check(CStr(grid.Rows(3).Cells(1).Value) = node.Text, "row 4 names the dropped register " & node.Text & ", got " & CStr(grid.Rows(3).Cells(1).Value))
             Check(Pump(Function() GridValue(grid, 3) = "7", 5), "row 4 shows the device's station address 7, got '" & GridValue(grid, 3) & "'")
 
-            Dialogs.Answer(Press(DialogResult.OK))
-            rm.Close()
-            Application.DoEvents()
-            Check(rm.IsDisposed, "the register monitor closes")
+            CloseOutsideRun(rm)
         Finally
             StopDevice()
         End Try
@@ -389,9 +394,7 @@ Public Class MonitorTests
         _dev = New DeviceStandIn("PNO_ETRWR=0", "PNO_SV1=62.5")
         Try
             Dim mdi As MDIParent = Host.Configuration()
-            WriteGridFile(mdi, "RegisterGrid.txt", "PNO_SV1")
-            OpenFromCommunicationMenu(mdi, mdi.RegisterMonitorToolStripMenuItem)
-            Dim rm As Form = Opened(mdi, "SYVEVIA.RegisterMonitor")
+            Dim rm As Form = OpenRegisterMonitor(mdi)
             Dim grid As DataGridView = AllControls(rm).OfType(Of DataGridView)().First()
             Check(Pump(Function() GridValue(grid, 0) = "62.5", 10), "row 1 shows PNO_SV1 of the device, got '" & GridValue(grid, 0) & "'")
 

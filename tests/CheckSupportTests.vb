@@ -23,18 +23,6 @@ Public Class CheckSupportTests
 
     Private ReadOnly _texts As New List(Of String)
 
-    ''' <summary>The communication form: Connect, then (outside the answer) its execute button once enabled.</summary>
-    Private Shared Function ConnectExec() As Action(Of Form)
-        Return Sub(f)
-                   Dim cf As CommunicationForm = CType(f, CommunicationForm)
-                   cf.ButtonConnect.PerformClick()
-                   cf.BeginInvoke(New MethodInvoker(Sub()
-                                                        Pump(Function() cf.ButtonExec.Enabled, 10)
-                                                        cf.ButtonExec.PerformClick()
-                                                    End Sub))
-               End Sub
-    End Function
-
     ''' <summary>An answer for the file dialog (Mono's own form): types the path and presses its OK button.</summary>
     Private Shared Function ChooseFile(file As String) As Action(Of Form)
         Return Sub(f)

@@ -24,18 +24,7 @@ Public Class EditorTests
 
     ''' <summary>A mouse click on the File window's node with this text, as the tree raises it; returns the new MDI child.</summary>
     Private Shared Function OpenNode(mdi As MDIParent, text As String) As Form
-        Dim all As New List(Of TreeNode)
-        Dim walk As Action(Of TreeNodeCollection) = Sub(nodes)
-                                                        For Each n As TreeNode In nodes
-                                                            all.Add(n)
-                                                            walk(n.Nodes)
-                                                        Next
-                                                    End Sub
-        walk(mdi._filewindow.TreeView1.Nodes)
-        Dim node As TreeNode = all.First(Function(n) n.Text = text)
-        GetType(TreeView).GetMethod("OnNodeMouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
-            .Invoke(mdi._filewindow.TreeView1, {New TreeNodeMouseClickEventArgs(node, MouseButtons.Left, 1, 0, 0)})
-        Application.DoEvents()
+        ClickNode(mdi, Node(mdi, text))
         Return mdi.ActiveMdiChild
     End Function
 

@@ -22,26 +22,6 @@ Public Class FileTests
         Check(mdi.GetParmNoByName(pno, key) = 0 AndAlso mdi.SetWritePara(pno, value) = 0, "the table takes " & key & "=" & value)
     End Sub
 
-    ''' <summary>The File window's node with this text.</summary>
-    Private Shared Function Node(mdi As MDIParent, text As String) As TreeNode
-        Dim all As New List(Of TreeNode)
-        Dim walk As Action(Of TreeNodeCollection) = Sub(nodes)
-                                                        For Each n As TreeNode In nodes
-                                                            all.Add(n)
-                                                            walk(n.Nodes)
-                                                        Next
-                                                    End Sub
-        walk(mdi._filewindow.TreeView1.Nodes)
-        Return all.FirstOrDefault(Function(n) n.Text = text)
-    End Function
-
-    ''' <summary>A mouse click on a File window node, as the tree raises it.</summary>
-    Private Shared Sub ClickNode(mdi As MDIParent, n As TreeNode)
-        GetType(TreeView).GetMethod("OnNodeMouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
-            .Invoke(mdi._filewindow.TreeView1, {New TreeNodeMouseClickEventArgs(n, MouseButtons.Left, 1, 0, 0)})
-        Application.DoEvents()
-    End Sub
-
     ''' <summary>An answer for a password form: types the password (and its confirmation) and presses OK.</summary>
     Private Shared Function EnterPassword(password As String, Optional confirm As String = Nothing) As Action(Of Form)
         Return Sub(f)

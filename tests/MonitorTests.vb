@@ -44,16 +44,7 @@ Public Class MonitorTests
     Private Shared Sub OpenFromCommunicationMenu(mdi As MDIParent, item As ToolStripMenuItem, ParamArray more As Action(Of Form)())
         mdi.CommunicationToolStripMenuItem.ShowDropDown()
         Check(item.Enabled, item.Text & " is enabled")
-        Dim connect As Action(Of Form) =
-            Sub(f)
-                Dim cf As CommunicationForm = CType(f, CommunicationForm)
-                cf.ButtonConnect.PerformClick()
-                cf.BeginInvoke(New MethodInvoker(Sub()
-                                                     Pump(Function() cf.ButtonExec.Enabled, 10)
-                                                     cf.ButtonExec.PerformClick()
-                                                 End Sub))
-            End Sub
-        Dialogs.Answer({connect}.Concat(more).ToArray())
+        Dialogs.Answer({ConnectExec()}.Concat(more).ToArray())
         item.PerformClick()
         mdi.CommunicationToolStripMenuItem.HideDropDown()
     End Sub

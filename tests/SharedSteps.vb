@@ -117,16 +117,53 @@ Friend Module SharedSteps
 
     ''' <summary>New project (File ▸ New, System data OK) of a YS1700 in programmable mode with a module program.</summary>
     Function NewModuleProject() As MDIParent
+        Return NewProgrammableProject(IYSS_Host.ProgramType.Modules)
+    End Function
+
+    ''' <summary>New project (File ▸ New, System data OK) of a YS1700 in programmable mode with a program of this type.</summary>
+    Function NewProgrammableProject(programType As IYSS_Host.ProgramType) As MDIParent
         Dim mdi As MDIParent = Host.Configuration()
         mdi.NewToolStripMenuItem.PerformClick()
         Application.DoEvents()
         Dim sdf As SystemdataForm = mdi.MdiChildren.OfType(Of SystemdataForm)().First()
         sdf.ComboBoxControllermode.SelectedIndex = IYSS_Host.ControllerModes.ProgramableMode
-        sdf.ComboBoxProgType.SelectedIndex = IYSS_Host.ProgramType.Modules
+        sdf.ComboBoxProgType.SelectedIndex = programType
         Dialogs.Answer()
         sdf.ButtonOK.PerformClick()
         Application.DoEvents()
         Return mdi
+    End Function
+
+    ''' <summary>The File window's node with this text, or Nothing.</summary>
+    Function Node(mdi As MDIParent, text As String) As TreeNode
+        Dim all As New List(Of TreeNode)
+        Dim walk As Action(Of TreeNodeCollection) = Sub(nodes)
+                                                        For Each n As TreeNode In nodes
+                                                            all.Add(n)
+                                                            walk(n.Nodes)
+                                                        Next
+                                                    End Sub
+        walk(mdi._filewindow.TreeView1.Nodes)
+        Return all.FirstOrDefault(Function(n) n.Text = text)
+    End Function
+
+    ''' <summary>A mouse click on a File window node, as the tree raises it.</summary>
+    Sub ClickNode(mdi As MDIParent, n As TreeNode)
+        GetType(TreeView).GetMethod("OnNodeMouseClick", BindingFlags.NonPublic Or BindingFlags.Instance) _
+            .Invoke(mdi._filewindow.TreeView1, {New TreeNodeMouseClickEventArgs(n, MouseButtons.Left, 1, 0, 0)})
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>The communication form: Connect, then (outside the answer) its execute button once enabled.</summary>
+    Function ConnectExec() As Action(Of Form)
+        Return Sub(f)
+                   Dim cf As CommunicationForm = CType(f, CommunicationForm)
+                   cf.ButtonConnect.PerformClick()
+                   cf.BeginInvoke(New MethodInvoker(Sub()
+                                                        Pump(Function() cf.ButtonExec.Enabled, 10)
+                                                        cf.ButtonExec.PerformClick()
+                                                    End Sub))
+               End Sub
     End Function
 
     ''' <summary>Exactly count bytes from the stream, or Nothing when it closes first.</summary>

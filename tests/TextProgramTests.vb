@@ -52,16 +52,7 @@ Public Class TextProgramTests
     Private Shared Function NewTextProject() As MDIParent
         ' The previous test's window is closed first: its questions (save the changed program?) are cancelled.
         Dialogs.Answer()
-        Dim mdi As MDIParent = Host.Configuration()
-        mdi.NewToolStripMenuItem.PerformClick()
-        Application.DoEvents()
-        Dim sdf As SystemdataForm = mdi.MdiChildren.OfType(Of SystemdataForm)().First()
-        sdf.ComboBoxControllermode.SelectedIndex = IYSS_Host.ControllerModes.ProgramableMode
-        sdf.ComboBoxProgType.SelectedIndex = IYSS_Host.ProgramType.Text
-        Dialogs.Answer()
-        sdf.ButtonOK.PerformClick()
-        Application.DoEvents()
-        Return mdi
+        Return NewProgrammableProject(IYSS_Host.ProgramType.Text)
     End Function
 
     ''' <summary>File window ▸ Program ▸ Text, as a click on the node does.</summary>

@@ -457,10 +457,12 @@ Public Class ConvData
     ''' <remarks></remarks>
     Public Function ExistYSS20FILES(ByVal FilePath As String) As Boolean Implements YSSAddin.ITELDATEC.ExistYSS20FILES
         Dim HDFile, PrgFile, PmtFile, ObjFile As String
-        HDFile = System.IO.Path.ChangeExtension(FilePath, ".hd")
-        PmtFile = System.IO.Path.ChangeExtension(FilePath, ".pmt")
-        PrgFile = System.IO.Path.ChangeExtension(FilePath, ".prg")
-        ObjFile = System.IO.Path.ChangeExtension(FilePath, ".obj")
+        ' The set is looked for in the case of the chosen file's extension (PLANT1.HD: PLANT1.PMT, ...).
+        Dim Lower As Boolean = System.IO.Path.GetExtension(FilePath) = LCase(System.IO.Path.GetExtension(FilePath))
+        HDFile = System.IO.Path.ChangeExtension(FilePath, If(Lower, ".hd", ".HD"))
+        PmtFile = System.IO.Path.ChangeExtension(FilePath, If(Lower, ".pmt", ".PMT"))
+        PrgFile = System.IO.Path.ChangeExtension(FilePath, If(Lower, ".prg", ".PRG"))
+        ObjFile = System.IO.Path.ChangeExtension(FilePath, If(Lower, ".obj", ".OBJ"))
         If IO.File.Exists(HDFile) = False Or IO.File.Exists(PmtFile) = False Or IO.File.Exists(PrgFile) = False Or IO.File.Exists(ObjFile) = False Then
             Return False
         End If

@@ -162,7 +162,7 @@ Public Class ConvertTests
         Check(mdi.m_YSS_Data.ControlFunc = YSSAddin.IYSS_Host.ControlFunction.SingleLoopControl, "BSC makes it single-loop control")
         Dim prg As String = mdi.m_YSS_Data.TextProgramData(0)
         Dim lines As String() = prg.Split({vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
-        Check(lines.Take(7).SequenceEqual({"@001 LD X1", "@002 LD P1", "@003 +", "@004 ST Y1", "@005 BSC", "@006 GO @002", "     END"}), "the ROM's program becomes the text program: " & prg)
+        Check(lines.Take(7).SequenceEqual({"@001 LD X1", "@002 LD P1", "@003 +", "@004 ST Y1", "@005 BSC1", "@006 GO @002", "     END"}), "the ROM's program becomes the text program: " & prg)
         Dim values As List(Of String) = ParameterValues(mdi.m_YSS_Data)
         Check(values.Contains("PNO_SV1=25.0") AndAlso values.Contains("PNO_CNT1=1") AndAlso values.Contains("PNO_TAG1=FIC-01"), "the ROM's parameters are set: " & String.Join(",", values.Where(Function(v) v.StartsWith("PNO_SV1") OrElse v.StartsWith("PNO_CNT1") OrElse v.StartsWith("PNO_TAG1"))))
         Check(mdi._filewindow IsNot Nothing AndAlso mdi._filewindow.TreeView1.Nodes.Count > 0, "the File window holds the new project")
@@ -245,6 +245,14 @@ Public Class ConvertTests
             Dim sys As YSS_SystemData = mdi.m_YSS_Data.SystemData
             Check(sys.Model = YSSAddin.IYSS_Host.YS_Model.YS1700 AndAlso sys.UserProgramName = "YS100PRG", "the image's model and user program name make the project")
             Check(mdi.m_YSS_Data.TextProgramData(0).Contains("@005 BSC"), "the image's program becomes the text program")
+            ' Its BSC and END lines are ones the compiler takes: Tool > Program check in the text program editor says OK.
+            mdi.m_YSS_Data.Upload = NeedsSaving ' as the conversion left it, so the editor opens without the mode picker
+            ClickNode(mdi, Node(mdi, Res.FOLDER_TEXTPRG))
+            Dim said As New List(Of String)
+            Dialogs.Answer(Note(said, DialogResult.OK))
+            CType(Field(Child(mdi, "TextProgramForm"), "ProgramCheckToolStripMenuItem"), ToolStripItem).PerformClick()
+            Check(said.SequenceEqual({AddinText(mdi.pluginTXT, "MSG_PROGRAMCHECK_OK")}) AndAlso Child(mdi, "CompileErrListForm") Is Nothing, "the converted program passes the program check: " & String.Join(" / ", said) & " " & mdi.m_YSS_Data.TextProgramData(0))
+            mdi.m_YSS_Data.Upload = False
         Check(ParameterValues(mdi.m_YSS_Data).Contains("PNO_SV1=50.0"), "the image's parameters are set")
         Finally
             If Not device.HasExited Then device.Kill()

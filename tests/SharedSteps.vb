@@ -62,6 +62,12 @@ Friend Module SharedSteps
                End Sub
     End Function
 
+    ''' <summary>A string of an add-in's own resources (the add-ins are loaded from addins/, not referenced).</summary>
+    Function AddinText(addin As Object, key As String) As String
+        Dim asm As Assembly = addin.GetType().Assembly
+        Return New Resources.ResourceManager(asm.GetName().Name & ".Resources", asm).GetString(key)
+    End Function
+
     ''' <summary>A new empty folder under the temporary folder.</summary>
     Function TempFolder() As String
         Dim dir As String = Path.Combine(Path.GetTempPath(), "VELNORIA.Tests_" & Guid.NewGuid().ToString("N"))

@@ -17,12 +17,6 @@ Public Class TextProgramTests
         Application.DoEvents()
     End Sub
 
-    ''' <summary>A string of an add-in's own resources (the add-ins are loaded from addins/, not referenced).</summary>
-    Private Shared Function AddinText(addin As Object, key As String) As String
-        Dim asm As Assembly = addin.GetType().Assembly
-        Return New Resources.ResourceManager(asm.GetName().Name & ".Resources", asm).GetString(key)
-    End Function
-
 
 
     ''' <summary>An answer for the user program name asked before the first save of a program.</summary>

@@ -25,6 +25,9 @@ Public Class CommTests
     ''' <summary>How a message box is answered: OK (Yes where the box asks) unless the test says otherwise.</summary>
     Private Answer As Func(Of String, DialogResult) = Function(t) If(t.Contains("error list"), DialogResult.No, DialogResult.OK)
 
+    ''' <summary>What is typed into a password form before its OK.</summary>
+    Private Password As String = "not-the-password"
+
     ''' <summary>Answers the message boxes that open (also inside the program's own modal loops) by the rule Answer.</summary>
     Private Sub AnswerMessages(sender As Object, e As EventArgs)
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
@@ -41,7 +44,7 @@ Public Class CommTests
             ElseIf TypeOf f Is PasswordForm Then
                 _handled.Add(f)
                 Dim pf As PasswordForm = DirectCast(f, PasswordForm)
-                pf.TextBoxPassword.Text = "not-the-password"
+                pf.TextBoxPassword.Text = Password
                 pf.BeginInvoke(New Action(Sub() pf.OK_Button.PerformClick()))
             End If
         Next
@@ -340,10 +343,10 @@ Public Class CommTests
         Dim dev As New DeviceStandIn("PNO_ETRWR=0")
         Dim mdi As MDIParent = Nothing
         Try
-            mdi = Project(dev)
+            mdi = Host.Configuration()
             dev.SetReg(REG_RSCOMM, 1)
-            ' Initialize ▸ YS1000 asks for its password (kept in force); the job behind it is the form's Write_PINT
-            Drive(Sub() mdi.ShowCommunicationForm(IYSS_Host.CommunicationFormOopenType.Write_PINT, mdi.SystemData.USE_PARA_VER),
+            Password = "YS1000-INIT"
+            Drive(Sub() mdi.InitializeYS1000ToolStripMenuItem.PerformClick(),
                   Sub(cf)
                       Connected(cf)
                       cf.ButtonExec.PerformClick()

@@ -54,10 +54,7 @@ Module Module2
     Public Const HEDDERFILE As String = ".hd"       'YSS20 header file (TELDATEC reads <name>.HD/.PMT/.PRG/.OBJ)
 #End Region
 
-    ''' <summary>
-    ''' Password of Debug ▸ Initialize YS1000. Its value is not in the first commit; this one cannot be
-    ''' typed (longer than the 11 characters the password box takes), so the check stays closed.
-    ''' </summary>
-    Public Const YS1000INITILIZE_PASS As String = "<not-set-in-source>"
+    ''' <summary>Password of Initialize ▸ YS1000, the value that PasswordForm checks for that window.</summary>
+    Public Const YS1000INITILIZE_PASS As String = "YS1000-INIT"
 
 End Module

@@ -4,7 +4,7 @@ ys100_device.py - STAND-IN for an older YS100 controller on a serial line (YS100
 ---------------------------------------------------------------------------------------------
 What it is: the device end of the YS100 upload of 010_TELDATEC (YS100CommunicationForm ->
 YS100Communication.vb).  It opens a pseudo-terminal, links its port name to PATH (default
-/tmp/ys100), and answers the ASCII commands the tool sends (gaps/E-...md section 6):
+/tmp/ys100), and answers the ASCII commands the tool sends (YS100Communication.vb):
 
   "<command> 00 <args>" CR LF       (00 = station number)
   DG 00 01 ID        -> "DG 00 01 ID 00 YS100" CR LF          (connection check)

@@ -2,7 +2,7 @@
 """ys_device_tcp.py - STAND-IN for the YS1000-series controller reached over Ethernet.
 
 What it is: a small TCP server on 127.0.0.1 that answers the Modbus/TCP-style frames which
-009_VELNORIA/src/Communication.vb sends (gaps/C §6.3), so the program's communication screens can be
+009_VELNORIA/src/Communication.vb sends (framing below), so the program's communication screens can be
 run on a machine without the device.  It keeps 16-bit D-registers and a byte memory (the flash
 image) for as long as it runs.  The program is pointed at it by CommSetting.xml (CommType 2 =
 Ethernet, Et_IP 127.0.0.1, Et_lPort = the port given here); the program's default 192.168.1.1 is

@@ -2,7 +2,7 @@ Imports System.IO
 Imports System.Reflection
 Imports VELNORIA
 
-''' <summary>Issue 12: the check-support tool (LANNOMEX add-in), reached from the start screen's check choice.</summary>
+''' <summary>The check-support tool (LANNOMEX add-in), reached from the start screen's check choice.</summary>
 Public Class CheckSupportTests
 
     Private _dev As DeviceStandIn

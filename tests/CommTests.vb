@@ -3,7 +3,7 @@ Imports VELNORIA
 Imports YSSAddin
 
 ''' <summary>
-''' Issue 5: the Communication menu's jobs, each through CommunicationForm (Connect, then Exec) against the device
+''' The Communication menu's jobs, each through CommunicationForm (Connect, then Exec) against the device
 ''' stand-in stubs/ys_device_tcp.py, which each test starts on a free loopback port. With COMM_DEVICE_LOG=1 set, the
 ''' stand-in's frames and the answered messages are printed.
 ''' </summary>
@@ -155,7 +155,7 @@ Public Class CommTests
         Drive(Sub() mdi.UploadAlldataToolStripMenuItem.PerformClick(),
               Sub(cf) closed = Connected(cf) AndAlso Exec(cf))
         ' Under Mono the side panel hides itself when the file window is added while the modal form is open (a
-        ' child's Enabled reads False then; see the report): the window is shown again as the host does.
+        ' child's Enabled reads False then): the window is shown again as the host does.
         If Not mdi.SubWindowPanel1.Visible Then
             mdi.RemoveWindow(IYSS_Host.TypeSubWindow.FileWindow)
             mdi.ShowFileWindow()
@@ -445,7 +445,7 @@ Public Class CommTests
 
     Public Sub TestCommunicationCycleDialogKeepsValidSeconds()
         ' The cycle dialog is reached through the host's ShowDialogComcycletime, which the monitors call
-        ' (the Monitor ▸ Communication cycle menu item has no handler; see the report).
+        ' (the Monitor ▸ Communication cycle menu item has no handler).
         Dim mdi As MDIParent = Host.Configuration()
         Dim entries As New Queue(Of String)({"0", "5"})
         Dim t As New Timer With {.Interval = 50}

@@ -3,7 +3,7 @@ Imports VELNORIA
 Imports Res = VELNORIA.My.Resources.Resources
 
 ''' <summary>
-''' Issue 13: the configuration tool's Convert menu (TELDATEC add-in): YS80 ROM read, YSS20 file read and YS100 all
+''' The configuration tool's Convert menu (TELDATEC add-in): YS80 ROM read, YSS20 file read and YS100 all
 ''' upload, each from the menu to the conversion list and the new project; the inputs are made by the tests, the YS100
 ''' is the pty stand-in stubs/ys100_device.py (Mono opens a pty only with stubs/ptyserial preloaded, see tests/run).
 ''' </summary>

@@ -3,7 +3,7 @@ Imports VELNORIA
 Imports Res = VELNORIA.My.Resources.Resources
 
 ''' <summary>
-''' Issues 6 and 10: the data sheet, parameter and event editors (add-ins ELLEZA and SOLRELIX) opened from the File
+''' The data sheet, parameter and event editors (add-ins ELLEZA and SOLRELIX) opened from the File
 ''' window of a project made by File > New, and the mock event against the device stand-in.
 ''' </summary>
 Public Class EditorTests

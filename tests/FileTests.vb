@@ -3,7 +3,7 @@ Imports VELNORIA
 Imports Res = VELNORIA.My.Resources.Resources
 
 ''' <summary>
-''' Issue 4: the project-file jobs of the configuration tool, driven through the main window's File and View menus,
+''' The project-file jobs of the configuration tool, driven through the main window's File and View menus,
 ''' its toolbar, the System data screen and the File window, with the parameter-table add-in over its stand-in.
 ''' </summary>
 Public Class FileTests

@@ -2,7 +2,7 @@ Imports System.IO
 Imports VELNORIA
 Imports YSSAddin
 
-''' <summary>Issue 15: the main window's remaining menus (Help, Debug, Edit, View, Window), the register window and
+''' <summary>The main window's remaining menus (Help, Debug, Edit, View, Window), the register window and
 ''' the main window's keyboard and child-activation events, each driven from the configuration tool.</summary>
 Public Class MenuTests
 

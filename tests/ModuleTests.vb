@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports VELNORIA
 Imports YSSAddin
 
-''' <summary>Issues 8 and 9: the module program editor (TELDATOR add-in) opened from the host.</summary>
+''' <summary>The module program editor (TELDATOR add-in) opened from the host.</summary>
 Public Class ModuleTests
 
 
@@ -100,7 +100,7 @@ Public Class ModuleTests
         Application.DoEvents()
     End Sub
 
-    ' ---- Issue 8: opening, placing, wiring, undo, sheets ----
+    ' ---- opening, placing, wiring, undo, sheets ----
 
     Public Sub TestFileWindowModuleOpensEditorWithCatalogueModules()
         Dim mdi As MDIParent = NewModuleProject()
@@ -207,7 +207,7 @@ Public Class ModuleTests
         Done(mdi)
     End Sub
 
-    ' ---- Issue 9: program check, conversion and compile, host checks ----
+    ' ---- program check, conversion and compile, host checks ----
 
     Public Sub TestProgramCheckListsUnconnectedInputWithItsPart()
         Dim mdi As MDIParent = NewModuleProject()
@@ -430,7 +430,7 @@ Public Class ModuleTests
         Done(mdi)
     End Sub
 
-    ' ---- Issue 8 jobs 1, 4, 5, 6: control block diagram, editing parts, sheets and pages, views ----
+    ' ---- control block diagram, editing parts, sheets and pages, views ----
 
     Public Sub TestControlBlockDiagramShowsTheChosenControlFunction()
         Dim mdi As MDIParent = NewModuleProject()
@@ -732,7 +732,7 @@ Public Class ModuleTests
         Done(mdi)
     End Sub
 
-    ' ---- Issue 8 job 7: the module monitor against the device stand-in ----
+    ' ---- the module monitor against the device stand-in ----
 
     ''' <summary>Opens a Communication menu item as the mouse does.</summary>
     Private Shared Function Clicks(item As ToolStripMenuItem) As Action

@@ -1,7 +1,7 @@
 Imports System.IO
 Imports VELNORIA
 
-''' <summary>Issue 11: the register monitor, tuning and control-block monitor, opened from the Communication menu
+''' <summary>The register monitor, tuning and control-block monitor, opened from the Communication menu
 ''' against the device stand-in (stubs/ys_device_tcp.py).</summary>
 Public Class MonitorTests
 

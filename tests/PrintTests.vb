@@ -4,7 +4,7 @@ Imports VELNORIA
 Imports YSSAddin
 
 ''' <summary>
-''' Issue 14: printing. The print documents the program makes are printed through a PrintController that counts the
+''' Printing. The print documents the program makes are printed through a PrintController that counts the
 ''' pages (and keeps each page as a bitmap), set on the document when the print dialog shows; no printer is needed.
 ''' </summary>
 Public Class PrintTests

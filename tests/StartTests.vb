@@ -1,6 +1,6 @@
 Imports VELNORIA
 
-''' <summary>Issue 2/3: the program starts to the start screen, and the tool choice sets the main window up.</summary>
+''' <summary>The program starts to the start screen, and the tool choice sets the main window up.</summary>
 Public Class StartTests
 
     Public Sub TestStartLoadsAddinsAndConfigurationChoiceSetsUpMainWindow()

@@ -4,7 +4,7 @@ Imports VELNORIA
 Imports YSSAddin
 
 ''' <summary>
-''' Issue 7: the text program editor (CYVILOR add-in) and the compiler (GARVOVEX add-in), reached from a new project of
+''' The text program editor (CYVILOR add-in) and the compiler (GARVOVEX add-in), reached from a new project of
 ''' a YS1700 in programmable mode through the File window ▸ Program ▸ Text, as a user does.
 ''' </summary>
 Public Class TextProgramTests

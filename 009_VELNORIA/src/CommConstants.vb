@@ -1,6 +1,5 @@
 ''' <summary>
-''' Constants of the controller communication that Communication.vb and CommunicationForm use but
-''' that the first commit declares nowhere.
+''' Constants of the controller communication that Communication.vb and CommunicationForm use.
 ''' </summary>
 Module CommConstants
 

@@ -1,6 +1,6 @@
 ''' <summary>
-''' File names, tag names and keys of the host that the code uses but the first commit declares
-''' nowhere. Reachable project-wide without qualification, like Module1.
+''' File names, tag names and keys of the host that the code uses. Reachable project-wide without
+''' qualification, like Module1.
 ''' </summary>
 Module Module2
 

@@ -74,7 +74,7 @@
  *                                              f32Start..f32End
  *  R  revision-history line (2 fields)   R text
  *
- * THE FUNCTIONS (plain name <- Windows alias; what the bridge expects, gaps/F §6.1)
+ * THE FUNCTIONS (plain name <- Windows alias; what the bridge 004_YSSYSP/src/YspParaDllBridge.vb expects)
  *  Strings: every text argument is a writable buffer of at least 128 bytes (VB ByVal String
  *  marshalled as VBByRefStr); outputs are written as at most 127 bytes + NUL.  Inputs are
  *  NUL-terminated UTF-8.

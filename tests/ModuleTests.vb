@@ -181,7 +181,7 @@ Public Class ModuleTests
     End Sub
 
     Public Sub TestClosingWithSaveHandsProgramToHost()
-        Dim mdi As MDIParent = NewModuleProject()
+        Dim mdi As MDIParent = NewModuleProject("MODPRG1")
         Dim ed As Form = OpenEditor(mdi)
         PlaceAndWire(mdi, ed)
         Dim before As String = String.Join(";", mdi.pluginMOD.PartsInfos.Select(Function(p) p.PartsID & p.KeyName & String.Join(",", p.PartsIDIn)))
@@ -192,6 +192,9 @@ Public Class ModuleTests
         Application.DoEvents()
         Check(Dialogs.AllAnswered AndAlso Child(mdi, "ModuleProgram") Is Nothing, "editor closed; dialogs: " & String.Join("|", Dialogs.Captions))
         Check(IO.File.Exists(file), "the project was saved to " & file)
+        Dim saved As New YSS_Data
+        mdi.Decompression_All(file, saved, False)
+        Check(saved.SystemData.UserProgramName = "MODPRG1", "the .sys keeps the user program name typed on System data: " & saved.SystemData.UserProgramName)
         Dim kept As String = String.Join(";", mdi.m_YSS_Data.Module_PartsInfo.Select(Function(p) p.PartsID & p.KeyName & String.Join(",", p.PartsIDIn)))
         Check(kept = before, "the host keeps the same parts and links: " & kept & " / " & before)
         ' Program ▸ Module again: the editor opens with the same sheets, parts and links.

@@ -116,18 +116,19 @@ Friend Module SharedSteps
     End Function
 
     ''' <summary>New project (File ▸ New, System data OK) of a YS1700 in programmable mode with a module program.</summary>
-    Function NewModuleProject() As MDIParent
-        Return NewProgrammableProject(IYSS_Host.ProgramType.Modules)
+    Function NewModuleProject(Optional programName As String = "") As MDIParent
+        Return NewProgrammableProject(IYSS_Host.ProgramType.Modules, programName)
     End Function
 
-    ''' <summary>New project (File ▸ New, System data OK) of a YS1700 in programmable mode with a program of this type.</summary>
-    Function NewProgrammableProject(programType As IYSS_Host.ProgramType) As MDIParent
+    ''' <summary>New project (File ▸ New, System data OK) of a YS1700 in programmable mode with a program of this type (and the user program name typed).</summary>
+    Function NewProgrammableProject(programType As IYSS_Host.ProgramType, Optional programName As String = "") As MDIParent
         Dim mdi As MDIParent = Host.Configuration()
         mdi.NewToolStripMenuItem.PerformClick()
         Application.DoEvents()
         Dim sdf As SystemdataForm = mdi.MdiChildren.OfType(Of SystemdataForm)().First()
         sdf.ComboBoxControllermode.SelectedIndex = IYSS_Host.ControllerModes.ProgramableMode
         sdf.ComboBoxProgType.SelectedIndex = programType
+        sdf.TextBoxUserProgName.Text = programName
         Dialogs.Answer()
         sdf.ButtonOK.PerformClick()
         Application.DoEvents()

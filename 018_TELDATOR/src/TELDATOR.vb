@@ -740,6 +740,8 @@ Public Class TELDATOR
                         Return False
                     End If
                 End If
+                ' Before the host's save (PreFilePath) the user program name is taken from the host, asked when none is set.
+                If CheckType = ITELDATOR.ModiChkType.PreFilePath Then Return _Host.Check_Userprogramname(_UserProgramname)
                 Return True
         End Select
     End Function

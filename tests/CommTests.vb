@@ -3,7 +3,7 @@ Imports VELNORIA
 Imports YSSAddin
 
 ''' <summary>
-''' Issue 5: the Communication menu's jobs, each through CommunicationForm (Connect, then Exec) against the device
+''' The Communication menu's jobs, each through CommunicationForm (Connect, then Exec) against the device
 ''' stand-in stubs/ys_device_tcp.py, which each test starts on a free loopback port. With COMM_DEVICE_LOG=1 set, the
 ''' stand-in's frames and the answered messages are printed.
 ''' </summary>
@@ -25,6 +25,9 @@ Public Class CommTests
     ''' <summary>How a message box is answered: OK (Yes where the box asks) unless the test says otherwise.</summary>
     Private Answer As Func(Of String, DialogResult) = Function(t) If(t.Contains("error list"), DialogResult.No, DialogResult.OK)
 
+    ''' <summary>What is typed into a password form before its OK.</summary>
+    Private Password As String = "not-the-password"
+
     ''' <summary>Answers the message boxes that open (also inside the program's own modal loops) by the rule Answer.</summary>
     Private Sub AnswerMessages(sender As Object, e As EventArgs)
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
@@ -41,7 +44,7 @@ Public Class CommTests
             ElseIf TypeOf f Is PasswordForm Then
                 _handled.Add(f)
                 Dim pf As PasswordForm = DirectCast(f, PasswordForm)
-                pf.TextBoxPassword.Text = "not-the-password"
+                pf.TextBoxPassword.Text = Password
                 pf.BeginInvoke(New Action(Sub() pf.OK_Button.PerformClick()))
             End If
         Next
@@ -152,7 +155,7 @@ Public Class CommTests
         Drive(Sub() mdi.UploadAlldataToolStripMenuItem.PerformClick(),
               Sub(cf) closed = Connected(cf) AndAlso Exec(cf))
         ' Under Mono the side panel hides itself when the file window is added while the modal form is open (a
-        ' child's Enabled reads False then; see the report): the window is shown again as the host does.
+        ' child's Enabled reads False then): the window is shown again as the host does.
         If Not mdi.SubWindowPanel1.Visible Then
             mdi.RemoveWindow(IYSS_Host.TypeSubWindow.FileWindow)
             mdi.ShowFileWindow()
@@ -340,10 +343,10 @@ Public Class CommTests
         Dim dev As New DeviceStandIn("PNO_ETRWR=0")
         Dim mdi As MDIParent = Nothing
         Try
-            mdi = Project(dev)
+            mdi = Host.Configuration()
             dev.SetReg(REG_RSCOMM, 1)
-            ' Initialize ▸ YS1000 asks for its password (kept in force); the job behind it is the form's Write_PINT
-            Drive(Sub() mdi.ShowCommunicationForm(IYSS_Host.CommunicationFormOopenType.Write_PINT, mdi.SystemData.USE_PARA_VER),
+            Password = "YS1000-INIT"
+            Drive(Sub() mdi.InitializeYS1000ToolStripMenuItem.PerformClick(),
                   Sub(cf)
                       Connected(cf)
                       cf.ButtonExec.PerformClick()
@@ -442,7 +445,7 @@ Public Class CommTests
 
     Public Sub TestCommunicationCycleDialogKeepsValidSeconds()
         ' The cycle dialog is reached through the host's ShowDialogComcycletime, which the monitors call
-        ' (the Monitor ▸ Communication cycle menu item has no handler; see the report).
+        ' (the Monitor ▸ Communication cycle menu item has no handler).
         Dim mdi As MDIParent = Host.Configuration()
         Dim entries As New Queue(Of String)({"0", "5"})
         Dim t As New Timer With {.Interval = 50}

@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports VELNORIA
 Imports YSSAddin
 
-''' <summary>Issues 8 and 9: the module program editor (TELDATOR add-in) opened from the host.</summary>
+''' <summary>The module program editor (TELDATOR add-in) opened from the host.</summary>
 Public Class ModuleTests
 
 
@@ -100,7 +100,7 @@ Public Class ModuleTests
         Application.DoEvents()
     End Sub
 
-    ' ---- Issue 8: opening, placing, wiring, undo, sheets ----
+    ' ---- opening, placing, wiring, undo, sheets ----
 
     Public Sub TestFileWindowModuleOpensEditorWithCatalogueModules()
         Dim mdi As MDIParent = NewModuleProject()
@@ -181,7 +181,7 @@ Public Class ModuleTests
     End Sub
 
     Public Sub TestClosingWithSaveHandsProgramToHost()
-        Dim mdi As MDIParent = NewModuleProject()
+        Dim mdi As MDIParent = NewModuleProject("MODPRG1")
         Dim ed As Form = OpenEditor(mdi)
         PlaceAndWire(mdi, ed)
         Dim before As String = String.Join(";", mdi.pluginMOD.PartsInfos.Select(Function(p) p.PartsID & p.KeyName & String.Join(",", p.PartsIDIn)))
@@ -192,6 +192,9 @@ Public Class ModuleTests
         Application.DoEvents()
         Check(Dialogs.AllAnswered AndAlso Child(mdi, "ModuleProgram") Is Nothing, "editor closed; dialogs: " & String.Join("|", Dialogs.Captions))
         Check(IO.File.Exists(file), "the project was saved to " & file)
+        Dim saved As New YSS_Data
+        mdi.Decompression_All(file, saved, False)
+        Check(saved.SystemData.UserProgramName = "MODPRG1", "the .sys keeps the user program name typed on System data: " & saved.SystemData.UserProgramName)
         Dim kept As String = String.Join(";", mdi.m_YSS_Data.Module_PartsInfo.Select(Function(p) p.PartsID & p.KeyName & String.Join(",", p.PartsIDIn)))
         Check(kept = before, "the host keeps the same parts and links: " & kept & " / " & before)
         ' Program ▸ Module again: the editor opens with the same sheets, parts and links.
@@ -207,7 +210,7 @@ Public Class ModuleTests
         Done(mdi)
     End Sub
 
-    ' ---- Issue 9: program check, conversion and compile, host checks ----
+    ' ---- program check, conversion and compile, host checks ----
 
     Public Sub TestProgramCheckListsUnconnectedInputWithItsPart()
         Dim mdi As MDIParent = NewModuleProject()
@@ -430,7 +433,7 @@ Public Class ModuleTests
         Done(mdi)
     End Sub
 
-    ' ---- Issue 8 jobs 1, 4, 5, 6: control block diagram, editing parts, sheets and pages, views ----
+    ' ---- control block diagram, editing parts, sheets and pages, views ----
 
     Public Sub TestControlBlockDiagramShowsTheChosenControlFunction()
         Dim mdi As MDIParent = NewModuleProject()
@@ -732,7 +735,7 @@ Public Class ModuleTests
         Done(mdi)
     End Sub
 
-    ' ---- Issue 8 job 7: the module monitor against the device stand-in ----
+    ' ---- the module monitor against the device stand-in ----
 
     ''' <summary>Opens a Communication menu item as the mouse does.</summary>
     Private Shared Function Clicks(item As ToolStripMenuItem) As Action

@@ -168,15 +168,17 @@ Public Class CheckSupportTests
         Return Enumerable.Repeat(one, 12).ToArray()
     End Function
 
-    ''' <summary>Check list: types the date and author as the user does (the cell's validation copies them).</summary>
-    Private Shared Sub EnterDateAndAuthor(chk As Object, author As String)
-        Dim list As Object = Field(chk, "_checklistwindow")
-        Dim grid As DataGridView = Ctl(Of DataGridView)(list, "DataGridView1")
-        Dim handler As MethodInfo = chk.GetType.GetMethod("Checklistwindow_DataGridView1_CellValidated", BindingFlags.NonPublic Or BindingFlags.Instance)
-        grid(0, 0).Value = Date.Today.ToString("yyyy/MM/dd")
-        handler.Invoke(chk, {grid, New DataGridViewCellEventArgs(0, 0)})
-        grid(0, 1).Value = author
-        handler.Invoke(chk, {grid, New DataGridViewCellEventArgs(0, 1)})
+    ''' <summary>Check list: types the author, temperature 23 and humidity 45 into their cells through the grid's own edit,
+    ''' as the user does (the date is the one the list fills in); the last edit ends when the list's menu is used.</summary>
+    Private Shared Sub EnterHeader(chk As Object, author As String)
+        Dim grid As DataGridView = Ctl(Of DataGridView)(Field(chk, "_checklistwindow"), "DataGridView1")
+        Dim typed As String() = {author, "23", "45"}
+        grid.Focus()
+        For row As Integer = 1 To 3
+            grid.CurrentCell = grid(0, row)
+            grid.BeginEdit(True)
+            grid.EditingControl.Text = typed(row - 1)
+        Next
     End Sub
 
     ''' <summary>Runs DI1 to OK (input on, then off) and types the Y1 0 % value on its step, leaving it with Next.</summary>
@@ -216,7 +218,7 @@ Public Class CheckSupportTests
             Dim saved As Object = Field(chk, "CheckData")
             Dim y As Double(,) = CType(Field(saved, "Y"), Double(,))
             Check(y(0, 0) = 4.013, "the typed Y1 value is kept rounded to 3 places (4-20 mA), got " & y(0, 0))
-            EnterDateAndAuthor(chk, "Tester")
+            EnterHeader(chk, "Tester")
             Dim file As String = CheckFolderFile(mdi, "check_" & _dev.Port & ".1ck")
             Dialogs.Reset()
             Dialogs.Answer(Auto(file))
@@ -237,6 +239,7 @@ Public Class CheckSupportTests
             Check(Result(chk, DI1) = 1, "DI1 is OK in the opened check")
             Check(CType(Field(opened, "Y"), Double(,))(0, 0) = 4.013, "the Y1 value is read back")
             Check(CStr(Field(opened, "Author")) = "Tester" AndAlso CDate(Field(opened, "Date")) = Date.Today, "author and date are read back")
+            Check(CStr(Field(opened, "Temperature")) = "23" AndAlso CStr(Field(opened, "Humidity")) = "45", "temperature and humidity are read back")
             Dim list As Object = Field(chk, "_checklistwindow")
             Dim yRow As Integer = CInt(Field(list, "YRowIndex"))
             Dim grid As DataGridView = Ctl(Of DataGridView)(list, "DataGridView2")
@@ -253,7 +256,7 @@ Public Class CheckSupportTests
     Private Function DownloadedCheck(ByRef mdi As MDIParent) As Object
         Dim chk As Object = StartCheck(mdi)
         RunTwoSteps(chk, "12")
-        EnterDateAndAuthor(chk, "Tester")
+        EnterHeader(chk, "Tester")
         Dim file As String = CheckFolderFile(mdi, "dl_" & _dev.Port & ".1ck")
         Dialogs.Reset()
         Dialogs.Answer(Auto(file))
@@ -380,7 +383,7 @@ Public Class CheckSupportTests
             Dim mdi As MDIParent = Nothing
             Dim chk As Object = StartCheck(mdi)
             RunTwoSteps(chk, "12")
-            EnterDateAndAuthor(chk, "Tester")
+            EnterHeader(chk, "Tester")
             Dim counter As New PrintTests.PageCounter
             Dialogs.Reset()
             Dialogs.Answer(PrintTests.PrintThrough(counter))

@@ -366,7 +366,7 @@ Partial Public Class LANNOMEX
     ''' </summary>
     Private Function CheckDataWindow_FormClosing() As Boolean
         If IsNothing(_checklistwindow) = False Then
-            ' Moving focus off DataGridView1 validates its current cell, so the last edit reaches
+            ' Moving focus off DataGridView1 ends the edit of its current cell, so the last edit reaches
             ' CheckData and Modified before they are read.
             _checklistwindow.DataGridView2.Focus()
             If _checklistwindow.Modified Then
@@ -478,9 +478,10 @@ Partial Public Class LANNOMEX
 
     ''' <summary>
     ''' Copies column 0 of DataGridView1 into CheckData by row: 0 date, 1 author, 2 temperature, 3
-    ''' humidity, 7 memo. Other rows are not copied.
+    ''' humidity, 7 memo. Other rows are not copied. It runs when an edit ends (under Mono CellValidated
+    ''' comes before the new value is in the cell).
     ''' </summary>
-    Private Sub Checklistwindow_DataGridView1_CellValidated(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub Checklistwindow_DataGridView1_CellEndEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
 
         If e.ColumnIndex <> 0 Then
             Return
@@ -580,6 +581,8 @@ Partial Public Class LANNOMEX
         SetYSInfoToCheckData()
         GetCheckSupportData(False)
         ShowCheckListWindow(CheckListOpenType.CheckStart)                       'チェック結果表を表示する
+        ' The date that the list fills in when it opens is the check's date until it is edited.
+        Checklistwindow_DataGridView1_CellEndEdit(_checklistwindow.DataGridView1, New DataGridViewCellEventArgs(0, 0))
         ShowSelectCheckItemWindow()                                             'スタートしたとき項目選択画面表示
     End Sub
 #End Region
@@ -1088,7 +1091,7 @@ Partial Public Class LANNOMEX
             _checklistwindow.Modified = False
             AddHandler _checklistwindow.FormClosing, AddressOf CheckWindow_FormClosing
             AddHandler _checklistwindow.FormClosed, AddressOf CheckListWindow_FormClosed
-            AddHandler _checklistwindow.DataGridView1.CellValidated, AddressOf Checklistwindow_DataGridView1_CellValidated
+            AddHandler _checklistwindow.DataGridView1.CellEndEdit, AddressOf Checklistwindow_DataGridView1_CellEndEdit
             AddHandler _checklistwindow.DownloadCheckDataToolStripMenuItem.Click, AddressOf DownloadCheckDataToolStripMenuItem_Click
             AddHandler _checklistwindow.SaveToolStripMenuItem.Click, AddressOf SaveToolStripMenuItem_Click
             AddHandler _checklistwindow.SaveAsToolStripMenuItem.Click, AddressOf SaveAsToolStripMenuItem_Click

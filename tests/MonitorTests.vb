@@ -179,8 +179,8 @@ Public Class MonitorTests
         End Try
     End Sub
 
-    ''' <summary>Tuning: the time-scale list sets the trend's shown span, zoom in halves it, and undo and redo of the
-    ''' view go back and forth between the two.</summary>
+    ''' <summary>Tuning: the time-scale list of the trend's toolbar (shown, not under the graph) sets the trend's shown
+    ''' span, zoom in halves it, and undo and redo of the view go back and forth between the two.</summary>
     Public Sub TestTuningTimeScaleZoomUndoRedo()
         _dev = New DeviceStandIn("PNO_ETRWR=0", "PNO_PV1=47.5")
         Try
@@ -192,7 +192,11 @@ Public Class MonitorTests
             Dim span As Func(Of Double) = Function() (CDate(Field(trend, "graphEndTime")) - CDate(Field(trend, "graphStartTime"))).TotalSeconds
             Dim button As Func(Of String, ToolStripButton) = Function(name) CType(Field(trend, name), ToolStripButton)
 
-            CType(Field(trend, "cmbTimeScale"), ToolStripComboBox).SelectedIndex = 2
+            Dim strip As ToolStrip = CType(Field(trend, "ToolStrip1"), ToolStrip)
+            Dim list As ToolStripComboBox = CType(Field(trend, "cmbTimeScale"), ToolStripComboBox)
+            Dim at As Point = strip.Location + New Size(list.Bounds.X + list.Width \ 2, list.Bounds.Y + list.Height \ 2)
+            Check(CType(trend, Control).GetChildAtPoint(at) Is strip, "the toolbar's time-scale list is on top, where the user picks it")
+            list.SelectedIndex = 2
             Check(span() = 600, "the 10-minute scale shows 600 s, got " & span())
             Check(Not button("btnUndo").Enabled, "nothing to undo after a new scale")
             button("btnZoomIn").PerformClick()

@@ -18,6 +18,9 @@ Partial Public Class TrendGraph
 
         ' この呼び出しは、Windows フォーム デザイナで必要です。
         InitializeComponent()
+        ' The designer leaves the tool strip undocked under the fill-docked split container; docked at the top it
+        ' docks before the split container (added before it) fills the rest, so it shows above the graph.
+        ToolStrip1.Dock = DockStyle.Top
 
         Dim i As Integer
 

@@ -283,6 +283,27 @@ Public Class TextProgramTests
         Check(Not Application.OpenForms.OfType(Of CommunicationForm)().Any(), "and no communication starts")
     End Sub
 
+    ' ---- A selection over lines (Shift+Down): the status bar shows the caret's own line and column ----
+
+    Public Sub TestSelectionOverLinesShowsTheCaretsLineAndColumn()
+        Dim mdi As MDIParent = NewTextProject()
+        Dim ed As Form = OpenEditor(mdi, Program1)
+        Dim box As RichTextBox = EditorBox(ed)
+        ' Shift+Down, Shift+End from line 1: the box gets the keys (WM_KEYDOWN) while Mono's X keyboard state holds Shift.
+        Dim keyboard As Byte() = CType(Field(GetType(Form).Assembly.GetType("System.Windows.Forms.XplatUIX11").GetField("Keyboard", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing), "key_state_table"), Byte())
+        box.Select(2, 0)
+        keyboard(Keys.ShiftKey) = &H80
+        Try
+            For Each key As Keys In {Keys.Down, Keys.End}
+                GetType(Control).GetMethod("WndProc", Any).Invoke(box, {Message.Create(box.Handle, &H100, New IntPtr(key), IntPtr.Zero)})
+            Next
+        Finally
+            keyboard(Keys.ShiftKey) = 0
+        End Try
+        Dim status As String = CType(Field(ed, "ToolStripStatusLabel1"), ToolStripItem).Text
+        Check(status = AddinText(mdi.pluginTXT, "STATUS_ROW") & "2, " & AddinText(mdi.pluginTXT, "STATUS_COL") & "13", "line 2, column 13: " & status)
+    End Sub
+
     ' ---- 6. The host compiles on file open into CompileData.txt / CompileError.txt ----
 
     ''' <summary>A project saved with the program typed into the editor (closed with Yes to save); then closed.</summary>

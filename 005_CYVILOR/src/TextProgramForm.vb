@@ -1343,8 +1343,11 @@ Public Class TextProgramForm
         ' 現在の行位置
         Dim RowIndex As Integer = Me._rowToCurrentPage + RichTextBox2.GetLineFromCharIndex((RichTextBox2.GetFirstCharIndexOfCurrentLine)) + 1
         ' 現在のカラム位置（先頭文字列をカウントしない）
-        LineIndex = Me.sjisEnc.GetByteCount((Mid(RichTextBox2.Text, RichTextBox2.GetFirstCharIndexOfCurrentLine + 1, RichTextBox2.SelectionStart - RichTextBox2.GetFirstCharIndexOfCurrentLine))) + 1
-        LineStr = (Mid(RichTextBox2.Text, RichTextBox2.GetFirstCharIndexOfCurrentLine + 1, RichTextBox2.SelectionStart - RichTextBox2.GetFirstCharIndexOfCurrentLine))
+        ' A selection made downwards (Shift+Down) has the caret at its end, on a line below SelectionStart
+        ' (SelectedText.Length, as Mono's SelectionLength counts each line break twice).
+        Dim CaretIndex As Integer = If(RichTextBox2.SelectionStart < RichTextBox2.GetFirstCharIndexOfCurrentLine, RichTextBox2.SelectionStart + RichTextBox2.SelectedText.Length, RichTextBox2.SelectionStart)
+        LineIndex = Me.sjisEnc.GetByteCount((Mid(RichTextBox2.Text, RichTextBox2.GetFirstCharIndexOfCurrentLine + 1, CaretIndex - RichTextBox2.GetFirstCharIndexOfCurrentLine))) + 1
+        LineStr = (Mid(RichTextBox2.Text, RichTextBox2.GetFirstCharIndexOfCurrentLine + 1, CaretIndex - RichTextBox2.GetFirstCharIndexOfCurrentLine))
 
         ' タブ文字の判定
         LineIndex = LineIndex + Me.GetTabLength(LineStr)
@@ -1821,7 +1824,8 @@ Public Class TextProgramForm
     ''' </summary>
     Private Function CheckMaxByteperRow(ByVal LineData As String) As Boolean
         Dim ByteCount As Integer
-        ByteCount = Me.sjisEnc.GetByteCount((Mid(Me.RichTextBox2.Text, Me.RichTextBox2.GetFirstCharIndexOfCurrentLine + 1, Me.RichTextBox2.SelectionStart - Me.RichTextBox2.GetFirstCharIndexOfCurrentLine)))
+        Dim CaretIndex As Integer = If(Me.RichTextBox2.SelectionStart < Me.RichTextBox2.GetFirstCharIndexOfCurrentLine, Me.RichTextBox2.SelectionStart + Me.RichTextBox2.SelectedText.Length, Me.RichTextBox2.SelectionStart)
+        ByteCount = Me.sjisEnc.GetByteCount((Mid(Me.RichTextBox2.Text, Me.RichTextBox2.GetFirstCharIndexOfCurrentLine + 1, CaretIndex - Me.RichTextBox2.GetFirstCharIndexOfCurrentLine)))
         ByteCount += Me.GetTabLength(LineData) + 1
 
         Return (ByteCount <= Me.MAXBYTE_COLUM)

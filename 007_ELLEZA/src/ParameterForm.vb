@@ -447,6 +447,7 @@ Public Class ParameterForm
                     .Columns(ix2).Name = strColName(ix2)
                     If ix2 <> GridCol.COL_VALUE Then
                         .Columns(ix2).DefaultCellStyle.BackColor = _MyOwner.HEADER_BACKCOLOR
+                        .Columns(ix2).ReadOnly = True
                     End If
                 End With
             Next
@@ -515,8 +516,6 @@ Public Class ParameterForm
             Next ix3
 
             'グリッドの設定
-            .Columns(GridCol.COL_NAME).ReadOnly = True
-            .Columns(GridCol.COL_UNIT).ReadOnly = True
 
             .Item(GridCol.COL_VALUE, 0).Selected = True
 

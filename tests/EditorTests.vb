@@ -289,17 +289,19 @@ Public Class EditorTests
     End Sub
 
     ''' <summary>
-    ''' Event 3 with an ON trigger is saved and downloaded (Communication > Event download); then Communication > Mock
-    ''' event display reads the events back and opens the mock event panel.
+    ''' Events 1 and 3 with an ON trigger are saved and downloaded (Communication > Event download, a picture of each);
+    ''' then Communication > Mock event display reads the events back and opens the mock event panel.
     ''' </summary>
     Public Sub TestMockEventButtonWritesEventNumberAndCloseWritesZero()
         Dim dev As New DeviceStandIn("PNO_ETRWR=0")
         Try
             Dim mdi As MDIParent = SavedProject(Path.Combine(TempFolder(), "plant.xip"))
             Dim ef As Form = OpenNode(mdi, Res.FOLDER_EVENT)
-            CType(Ctl(ef, "Trigger_Combo3"), ComboBox).SelectedIndex = 1
-            DropFlag(mdi, Ctl(ef, "Event_Text3"), "PNO_SV1")
-            Ctl(ef, "Top_rich3").Text = "Test"
+            For Each n As String In {"1", "3"}
+                CType(Ctl(ef, "Trigger_Combo" & n), ComboBox).SelectedIndex = 1
+                DropFlag(mdi, Ctl(ef, "Event_Text" & n), "PNO_SV1")
+                Ctl(ef, "Top_rich" & n).Text = "Test"
+            Next
             Dialogs.Answer(Press(DialogResult.Yes))
             ef.Close()
             Application.DoEvents()
@@ -311,7 +313,7 @@ Public Class EditorTests
                            mock = mdi.MdiChildren.FirstOrDefault(Function(f) f.GetType().Name = "MockEvent")
                            Return mock IsNot Nothing
                        End Function, 20), "the mock event panel opens after connecting")
-            Check(Ctl(mock, "Button3").Enabled AndAlso Not Ctl(mock, "Button2").Enabled, "only the triggered event's button can be pressed")
+            Check(Ctl(mock, "Button1").Enabled AndAlso Ctl(mock, "Button3").Enabled AndAlso Not Ctl(mock, "Button2").Enabled, "only the triggered events' buttons can be pressed")
             CType(Ctl(mock, "Button3"), Button).PerformClick()
             Check(Pump(Function() dev.Reg(429) = 3, 10), "button 3 writes 3 to PNO_EV_TEST: " & dev.Reg(429))
             mock.Close()

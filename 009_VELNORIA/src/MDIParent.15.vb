@@ -395,10 +395,6 @@ Partial Public Class MDIParent
     Public Function GetEventBMPPath(ByVal EventData As YSSAddin.ISOLRELIX.EventData) As String() Implements IYSS_Host.GetEventBMPPath
         Dim strRet(EventData.Events.Length - 1) As String
         Dim BMP(EventData.Events.Length - 1) As Bitmap
-        Dim form As New CreateBMPForm
-        form.Owner = Me
-        form.TopMost = True
-        form.Visible = False
         For i As Integer = 0 To EventData.Events.Length - 1
             ' An event without a trigger gets an empty path and no file. A cancelled dialog leaves
             ' its slot Nothing. Indexes match EventData.Events.
@@ -406,7 +402,13 @@ Partial Public Class MDIParent
                 strRet(i) = ""
                 BMP(i) = Nothing
             Else
+                ' One form per event: its capture runs in Shown, which Mono raises only on a form's first showing.
+                Dim form As New CreateBMPForm
+                form.Owner = Me
+                form.TopMost = True
+                form.Visible = False
                 Dim rsl As DialogResult = form.ShowDialog(EventData.Events(i))
+                form.Close()
                 If rsl = DialogResult.OK Then
                     BMP(i) = form._Bmp
                     ' A random name keeps each call from overwriting files saved earlier in the
@@ -422,9 +424,6 @@ Partial Public Class MDIParent
                 End If
             End If
         Next
-
-        form.Visible = False
-        form.Close()
 
         Return strRet
     End Function

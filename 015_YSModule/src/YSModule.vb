@@ -541,6 +541,8 @@ Partial Public Class YSModule
                 Else
                     FocusBorder.BorderStyle = BorderStyle.None
                 End If
+                FocusBorder.SendToBack() ' Mono recreates the label's window above the others: it goes back under them,
+                ForFocus.SendToBack()    ' and the focus box behind it, as the designer orders them.
 
                 FocusBox0.Visible = value
                 FocusBox1.Visible = value

@@ -732,7 +732,7 @@ Public Class ModuleTests
         Done(mdi)
     End Sub
 
-    ' ---- Issue 8 job 7: the module monitor against the device stand-in ----
+    ' ---- Issues 8 (job 7) and 21: a module program downloaded, then the module monitor against the device stand-in ----
 
     ''' <summary>Opens a Communication menu item as the mouse does.</summary>
     Private Shared Function Clicks(item As ToolStripMenuItem) As Action
@@ -777,23 +777,29 @@ Public Class ModuleTests
         Dim mdi As MDIParent = NewModuleProject()
         Try
             Check(PoolCaughtUp(60), "the main window's communication workers run")
-            ' A module program X1 → Y1, kept by the host and downloaded to the stopped device.
-            mdi.m_YSS_Data.Module_PartsInfo = {MakePart(1, ITELDATOR.TypePartsInfo.TypeInput, "PNO_X1", 0, {}), MakePart(2, ITELDATOR.TypePartsInfo.TypeOutput, "PNO_Y1", 1, {1})}
-            mdi.m_YSS_Data.Module_PartsInfo(1).Location = New Point(20, 1600)
+            ' A module program X1 → ADD → Y1, kept by the host and downloaded to the stopped device.
+            mdi.m_YSS_Data.Module_PartsInfo = {MakePart(1, ITELDATOR.TypePartsInfo.TypeInput, "PNO_X1", 0, {}), MakePart(2, ITELDATOR.TypePartsInfo.TypeModule, "ADD", 1, {1, 1}),
+                                               MakePart(3, ITELDATOR.TypePartsInfo.TypeOutput, "PNO_Y1", 2, {2})}
+            mdi.m_YSS_Data.Module_PartsInfo(1).Location = New Point(20, 200)
+            mdi.m_YSS_Data.Module_PartsInfo(2).Location = New Point(20, 1600)
+            mdi.m_YSS_Data.Module_SheetInfo = {New ITELDATOR.SheetInfo With {.SheetType = ITELDATOR.TypeSheet.TypeMAIN, .SheetNo = 1, .Title = {""}}}
             mdi.m_YSS_Data.SystemData.UserProgramName = "MODMON"
             mdi.FilePath = IO.Path.Combine(IO.Path.GetTempPath(), "modmon" & dev.Port & ".xip")
             Dim msgs As New List(Of String)
             Dim success As String = Global.VELNORIA.My.Resources.MSG_DOWNLOAD_SUCCESS
             CommJob(Clicks(mdi.UserProgramDownloadToolStripMenuItem), msgs, Function() msgs.Contains(success))
             Check(msgs.Contains(success), "downloaded: " & String.Join("|", msgs))
-            ' Flow test (TEST2, through PNO_RSCOMM) and a value on X1 (a float register): Module monitor opens read-only with it.
+            ' Flow test (TEST2, through PNO_RSCOMM), a value on X1 (a float register) and on ADD's output MM001: Module monitor opens read-only with them.
             dev.SetReg(403, 3)
             dev.SetReg(521, BitConverter.ToInt32(BitConverter.GetBytes(0.1234F), 0))
+            dev.SetReg(601, 123)
             CommJob(Clicks(mdi.ModuleMonitorToolStripMenuItem), msgs, Function() False)
             Dim mon As Form = CType(Field(mdi.pluginMOD, "_MonitorForm"), Form)
             Check(mon IsNot Nothing, "the monitor opens: " & String.Join("|", msgs))
             Dim x1 As Control = PartControl(mon, 1)
             Check(Pump(Function() CStr(Field(x1, "StrValue")) = "0.1234", 10), "X1 shows the device's value: " & CStr(Field(x1, "StrValue")))
+            Dim addOut As Control = Ctl(PartControl(mon, 2), "Output_Label")
+            Check(Pump(Function() addOut.Text = "12.3", 10), "ADD's output shows the device's MM001: " & addOut.Text)
             ' Double-click X1 → DataSetWindow → 0.25 is written to the device.
             Dim written As Func(Of Boolean) = Function() BitConverter.ToSingle(BitConverter.GetBytes(dev.Reg(521)), 0) = 0.25F
             Dialogs.Answer(Sub(f)

@@ -190,7 +190,7 @@ Partial Public Class CommunicationForm
             Dim DontCompile As Boolean
             Dim COMP_VER As String
 
-            pathcheck = Mdi.GetCompilePath(IYSS_Host.GetFile.CompFile, _YS_COMP_VER, strSrcPath, False)
+            pathcheck = Mdi.GetCompilePath(IYSS_Host.GetFile.ModPFile, _YS_COMP_VER, strSrcPath, False)
             DontCompile = False
 
             'Extract PARA_VER

@@ -151,13 +151,6 @@ Public Class CommTests
         Dim closed As Boolean
         Drive(Sub() mdi.UploadAlldataToolStripMenuItem.PerformClick(),
               Sub(cf) closed = Connected(cf) AndAlso Exec(cf))
-        ' Under Mono the side panel hides itself when the file window is added while the modal form is open (a
-        ' child's Enabled reads False then; see the report): the window is shown again as the host does.
-        If Not mdi.SubWindowPanel1.Visible Then
-            mdi.RemoveWindow(IYSS_Host.TypeSubWindow.FileWindow)
-            mdi.ShowFileWindow()
-            Pump(Function() mdi._filewindow.TreeView1.Nodes.Count > 0, 2)
-        End If
         Return closed
     End Function
 
@@ -197,6 +190,7 @@ Public Class CommTests
             Check(UploadAll(mdi), "the form closes after the upload")
             Check(Said(Global.VELNORIA.My.Resources.MSG_UPLOAD_SUCCESS), "success is reported")
             Check(mdi.m_YSS_Data.Upload, "the project is marked uploaded")
+            Check(mdi._filewindow IsNot Nothing AndAlso mdi._filewindow.Visible, "the File window, added while the form was open, is shown after it")
             Check(Para(mdi, "PNO_ADRS") = "7", "the project holds the controller's station address: " & Para(mdi, "PNO_ADRS"))
         Finally
             Finish(mdi, dev)

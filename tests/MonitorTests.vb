@@ -288,8 +288,7 @@ Public Class MonitorTests
             Dim rm As Form = OpenRegisterMonitor(mdi)
             Dim grid As DataGridView = AllControls(rm).OfType(Of DataGridView)().First()
             Check(Pump(Function() GridValue(grid, 0) <> "", 10), "the grid is read")
-            If mdi._registerwindow Is Nothing OrElse Not mdi._registerwindow.Visible Then MenuItem(rm, "RegisterWindowToolStripMenuItem").PerformClick()
-            Check(Pump(Function() mdi._registerwindow IsNot Nothing AndAlso mdi._registerwindow.TreeView1.Nodes.Count > 0, 5), "the register window shows the registers")
+            Check(mdi._registerwindow IsNot Nothing AndAlso mdi._registerwindow.Visible AndAlso mdi._registerwindow.TreeView1.Nodes.Count > 0, "the register window shows the registers")
 
             Dim regs As YSSAddin.IYSS_Host.DRegisterInfo() = CType(Field(mdi._registerwindow, "strDRegInfo"), YSSAddin.IYSS_Host.DRegisterInfo())
             Dim nodes As New List(Of TreeNode)

@@ -158,6 +158,9 @@ Public Class SubWindowPanel : Inherits Panel
             AddForm.FormBorderStyle = Windows.Forms.FormBorderStyle.None
             AddForm.Dock = System.Windows.Forms.DockStyle.Fill
             AddForm.Visible = True
+            ' Under Mono a modal dialog sets Enabled of every open form (and so, through the main window, of every
+            ' docked one) to False, and back after it.
+            AddHandler AddForm.EnabledChanged, AddressOf SubWindow_EnabledChanged
             RefleshDisp()
         ElseIf WindowType = TypeSubWindow.FileWindow Then
             ' A second FileWindow add is dropped without counting, so a single RemoveWindow closes it.
@@ -270,8 +273,10 @@ Public Class SubWindowPanel : Inherits Panel
     End Sub
     ''' <summary>
     ''' The whole panel hides when no slot is shown. With only the upper pair shown, the upper
-    ''' container fills the panel; in every other case it docks at the top above the splitter and
-    ''' the lower container fills the rest.
+    ''' container fills the panel; when a lower slot is shown it docks at the top above the splitter
+    ''' and the lower container fills the rest. With no slot shown the docking stays: under Mono a
+    ''' dock change resets a hidden container to its first size (200 wide), which a later layout of
+    ''' the same size does not undo.
     ''' </summary>
     Private Sub SetVisible(ByVal Enabled() As Boolean)
         Me.Visible = Enabled(0) Or Enabled(1) Or Enabled(2) Or Enabled(3)
@@ -284,7 +289,7 @@ Public Class SubWindowPanel : Inherits Panel
         End If
         If (Enabled(0) Or Enabled(1)) And Not (Enabled(2) Or Enabled(3)) Then
             _SplitPanel(0).Dock = DockStyle.Fill
-        Else
+        ElseIf Enabled(2) Or Enabled(3) Then
             _SplitPanel(0).Dock = DockStyle.Top
             _Splitter.Dock = DockStyle.Top
             _SplitPanel(1).Dock = DockStyle.Fill
@@ -326,6 +331,13 @@ Public Class SubWindowPanel : Inherits Panel
         If SplitterPanel.HasChildren = False Then Return True
         Return Not SplitterPanel.Controls(0).Enabled
     End Function
+    ''' <summary>
+    ''' A docked form's Enabled is its shown flag. While the main window is disabled (a modal dialog is open) the
+    ''' flags say nothing, so the layout is built again only when they are back.
+    ''' </summary>
+    Private Sub SubWindow_EnabledChanged(ByVal sender As Object, ByVal e As EventArgs)
+        If Me.Enabled Then RefleshDisp()
+    End Sub
     Private Function GetEnabledPanelCount(ByVal SplitterPanel As SplitterPanel) As Integer
         If SplitterPanel.HasChildren = False Then Return 0
         If SplitterPanel.Controls(0).Enabled = True Then

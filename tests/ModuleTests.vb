@@ -61,13 +61,20 @@ Public Class ModuleTests
         Return mdi.pluginMOD.PartsInfos.First(Function(p) p.KeyName = key)
     End Function
 
-    ''' <summary>Places ADD, the input PV1 and the output MV1 on the MAIN page and wires PV1 → ADD input 1 → MV1.</summary>
+    ''' <summary>The register of a node of the Register window that the editor shows, as the node's drag hands it over.</summary>
+    Private Shared Function FromRegisterWindow(mdi As MDIParent, mark As String) As IYSS_Host.DRegisterInfo
+        Check(mdi._registerwindow IsNot Nothing AndAlso mdi._registerwindow.Visible, "the editor shows the Register window")
+        Dim n As TreeNode = Node(mdi, mark, mdi._registerwindow.TreeView1)
+        Check(n IsNot Nothing, mark & " is listed in the Register window")
+        Return CType(Field(mdi._registerwindow, "strDRegInfo"), IYSS_Host.DRegisterInfo())(CInt(n.Tag))
+    End Function
+
+    ''' <summary>Places ADD, and from the Register window the input PV1 and the output MV1, on the MAIN page and wires
+    ''' PV1 → ADD input 1 → MV1.</summary>
     Private Shared Sub PlaceAndWire(mdi As MDIParent, ed As Form)
-        Dim ip As IYSS_Host = mdi
-        Dim ver As String = mdi.SystemData.USE_PARA_VER
-        DropOn(ed, ip.GetModuleInfo("ADD"), New Point(300, 200))
-        DropOn(ed, ip.GetDRegInfoByKeyname("PNO_PV1", ver), New Point(300, 30))
-        DropOn(ed, ip.GetDRegInfoByKeyname("PNO_MV1", ver), New Point(300, 72 + 1500 + 40))
+        DropOn(ed, CType(mdi, IYSS_Host).GetModuleInfo("ADD"), New Point(300, 200))
+        DropOn(ed, FromRegisterWindow(mdi, "PV1"), New Point(300, 30))
+        DropOn(ed, FromRegisterWindow(mdi, "MV1"), New Point(300, 72 + 1500 + 40))
         Dim add As Control = PartControl(ed, Part(mdi, "ADD").PartsID)
         ClickOn(Ctl(PartControl(ed, Part(mdi, "PNO_PV1").PartsID), "Input_LinkLabel"))
         ClickOn(Ctl(add, "Input1_LinkLabel"))
@@ -191,6 +198,8 @@ Public Class ModuleTests
         ed.Close()
         Application.DoEvents()
         Check(Dialogs.AllAnswered AndAlso Child(mdi, "ModuleProgram") Is Nothing, "editor closed; dialogs: " & String.Join("|", Dialogs.Captions))
+        Check(Not mdi.VisibleWindow(IYSS_Host.TypeSubWindow.ModuleWindow) AndAlso Not mdi.VisibleWindow(IYSS_Host.TypeSubWindow.PartsWindow) AndAlso
+              mdi._registerwindow Is Nothing, "the module, parts and register windows close with the editor")
         Check(IO.File.Exists(file), "the project was saved to " & file)
         Dim kept As String = String.Join(";", mdi.m_YSS_Data.Module_PartsInfo.Select(Function(p) p.PartsID & p.KeyName & String.Join(",", p.PartsIDIn)))
         Check(kept = before, "the host keeps the same parts and links: " & kept & " / " & before)
@@ -715,10 +724,11 @@ Public Class ModuleTests
         Menu(ed, "MenuBAR_Windows_SplitNone").PerformClick()
         Application.DoEvents()
         Check(page.Panel2Collapsed, "no split")
-        ' View ▸ Module window / Parts window hide and show the host's sub-windows.
+        ' View ▸ Module window / Parts window / Register window hide and show the host's sub-windows.
         Dim host As IYSS_Host = mdi
         For Each w As KeyValuePair(Of String, IYSS_Host.TypeSubWindow) In {New KeyValuePair(Of String, IYSS_Host.TypeSubWindow)("MenuBAR_View_ModuleWindow", IYSS_Host.TypeSubWindow.ModuleWindow),
-                                                                              New KeyValuePair(Of String, IYSS_Host.TypeSubWindow)("MenuBAR_View_PartsWindow", IYSS_Host.TypeSubWindow.PartsWindow)}
+                                                                              New KeyValuePair(Of String, IYSS_Host.TypeSubWindow)("MenuBAR_View_PartsWindow", IYSS_Host.TypeSubWindow.PartsWindow),
+                                                                              New KeyValuePair(Of String, IYSS_Host.TypeSubWindow)("MenuBAR_View_RegisterWindow", IYSS_Host.TypeSubWindow.RegisterWindow)}
             Dim item As ToolStripMenuItem = Menu(ed, w.Key)
             Dim was As Boolean = host.VisibleWindow(w.Value)
             item.Checked = was   ' as the editor's activation shows it

@@ -134,8 +134,8 @@ Friend Module SharedSteps
         Return mdi
     End Function
 
-    ''' <summary>The File window's node with this text, or Nothing.</summary>
-    Function Node(mdi As MDIParent, text As String) As TreeNode
+    ''' <summary>The File window's node with this text (or the tree's, when one is given), or Nothing.</summary>
+    Function Node(mdi As MDIParent, text As String, Optional tree As TreeView = Nothing) As TreeNode
         Dim all As New List(Of TreeNode)
         Dim walk As Action(Of TreeNodeCollection) = Sub(nodes)
                                                         For Each n As TreeNode In nodes
@@ -143,7 +143,7 @@ Friend Module SharedSteps
                                                             walk(n.Nodes)
                                                         Next
                                                     End Sub
-        walk(mdi._filewindow.TreeView1.Nodes)
+        walk(If(tree, mdi._filewindow.TreeView1).Nodes)
         Return all.FirstOrDefault(Function(n) n.Text = text)
     End Function
 

@@ -419,6 +419,8 @@ Public Class TELDATOR
             If node IsNot Nothing Then _ModuleWindow.ModuleInfoNode = node
             _ModuleWindow.TopLevel = False
             _Host.AddSubWindow(IYSS_Host.TypeSubWindow.ModuleWindow, _ModuleWindow)
+            ' The host's register window, whose registers become the input and output terminals.
+            _Host.ShowRegisterWindow()
         End If
         If _PartsWindow Is Nothing OrElse _PartsWindow.IsDisposed Then
             _PartsWindow = New PartsFileWindow
@@ -426,6 +428,15 @@ Public Class TELDATOR
             _PartsWindow.TopLevel = False
             _Host.AddSubWindow(IYSS_Host.TypeSubWindow.PartsWindow, _PartsWindow)
         End If
+    End Sub
+
+    ''' <summary>Gives the module, parts and register windows back to the host, which closes them (once for each
+    ''' ShowSubWindows that made them, so a register window that another editor also asked for stays).</summary>
+    Private Sub CloseSubWindows()
+        If _ModuleWindow Is Nothing OrElse _ModuleWindow.IsDisposed Then Exit Sub
+        _Host.RemoveWindow(IYSS_Host.TypeSubWindow.ModuleWindow)
+        _Host.RemoveWindow(IYSS_Host.TypeSubWindow.PartsWindow)
+        _Host.CloseRegisterWindow()
     End Sub
 
     Public Sub ActivateModuleProgram() Implements ITELDATOR.ActivateModuleProgram
@@ -466,6 +477,8 @@ Public Class TELDATOR
                 If changed Then _ProgramForm.Modified = True
                 _ProgramForm.Activate()
             End If
+        ElseIf _ProgramForm Is Nothing Then
+            CloseSubWindows()
         End If
     End Sub
 
@@ -544,6 +557,7 @@ Public Class TELDATOR
     Private Sub _ProgramForm_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles _ProgramForm.FormClosed
         _ProgramForm = Nothing
         If _ErrListForm IsNot Nothing AndAlso Not _ErrListForm.IsDisposed Then _ErrListForm.Close()
+        CloseSubWindows()
         RaiseEvent ChangedUndoRedo(False, False)
     End Sub
 

@@ -1343,9 +1343,7 @@ Public Class TextProgramForm
         ' 現在の行位置
         Dim RowIndex As Integer = Me._rowToCurrentPage + RichTextBox2.GetLineFromCharIndex((RichTextBox2.GetFirstCharIndexOfCurrentLine)) + 1
         ' 現在のカラム位置（先頭文字列をカウントしない）
-        ' A selection made downwards (Shift+Down) has the caret at its end, on a line below SelectionStart
-        ' (SelectedText.Length, as Mono's SelectionLength counts each line break twice).
-        Dim CaretIndex As Integer = If(RichTextBox2.SelectionStart < RichTextBox2.GetFirstCharIndexOfCurrentLine, RichTextBox2.SelectionStart + RichTextBox2.SelectedText.Length, RichTextBox2.SelectionStart)
+        Dim CaretIndex As Integer = Me.CaretCharIndex()
         LineIndex = Me.sjisEnc.GetByteCount((Mid(RichTextBox2.Text, RichTextBox2.GetFirstCharIndexOfCurrentLine + 1, CaretIndex - RichTextBox2.GetFirstCharIndexOfCurrentLine))) + 1
         LineStr = (Mid(RichTextBox2.Text, RichTextBox2.GetFirstCharIndexOfCurrentLine + 1, CaretIndex - RichTextBox2.GetFirstCharIndexOfCurrentLine))
 
@@ -1817,6 +1815,15 @@ Public Class TextProgramForm
 
 
     ''' <summary>
+    ''' The caret's character index: a selection made downwards (Shift+Down) has the caret at its end, on a line
+    ''' below SelectionStart (SelectedText.Length, as Mono's SelectionLength counts each line break twice).
+    ''' </summary>
+    Private Function CaretCharIndex() As Integer
+        If Me.RichTextBox2.SelectionStart < Me.RichTextBox2.GetFirstCharIndexOfCurrentLine Then Return Me.RichTextBox2.SelectionStart + Me.RichTextBox2.SelectedText.Length
+        Return Me.RichTextBox2.SelectionStart
+    End Function
+
+    ''' <summary>
     ''' Counts the Shift_JIS bytes from the start of the caret's line up to the caret, adds the tab
     ''' padding of LineData and one more, and allows at most MAXBYTE_COLUM. The result depends on
     ''' the caret in RichTextBox2, not only on LineData. Example: with the caret after "AB" and
@@ -1824,7 +1831,7 @@ Public Class TextProgramForm
     ''' </summary>
     Private Function CheckMaxByteperRow(ByVal LineData As String) As Boolean
         Dim ByteCount As Integer
-        Dim CaretIndex As Integer = If(Me.RichTextBox2.SelectionStart < Me.RichTextBox2.GetFirstCharIndexOfCurrentLine, Me.RichTextBox2.SelectionStart + Me.RichTextBox2.SelectedText.Length, Me.RichTextBox2.SelectionStart)
+        Dim CaretIndex As Integer = Me.CaretCharIndex()
         ByteCount = Me.sjisEnc.GetByteCount((Mid(Me.RichTextBox2.Text, Me.RichTextBox2.GetFirstCharIndexOfCurrentLine + 1, CaretIndex - Me.RichTextBox2.GetFirstCharIndexOfCurrentLine)))
         ByteCount += Me.GetTabLength(LineData) + 1
 

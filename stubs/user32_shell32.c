@@ -4,8 +4,9 @@
  *   LockWindowUpdate(hwnd)         - stops/starts window redrawing while the editor recolours text; returns nonzero (success).
  *   SendMessageA(hWnd, msg, w, l)  - used only for EM_GETLANGOPTIONS / EM_SETLANGOPTIONS (Rich Edit language options,
  *                                    turning off IMF_DUALFONT); Mono's RichTextBox has no such options, so it returns 0.
- *   PrintWindow(hwnd, hdc, flags)  - VELNORIA CreateBMPForm: copies a window into a bitmap; draws nothing, returns 0,
- *                                    so the event picture stays blank.
+ *   PrintWindow(hwnd, hdc, flags)  - VELNORIA CreateBMPForm: copies a window into a bitmap; reads the window's pixels
+ *                                    (hwnd is its X window id) with XGetImage and draws them at 0,0 into the hdc (on Mono
+ *                                    the libgdiplus graphics that Graphics.GetHdc holds busy); returns nonzero on success.
  *   SHGetFileInfo(path, attr, psfi, cb, flags) - VELNORIA TableList (Help > Table list) asks for each file's shell icon;
  *                                    there is no shell: it gives one blank 16x16 icon for every file (on Mono an icon
  *                                    handle is a libgdiplus bitmap) and returns nonzero, so the file's row is listed.
@@ -13,10 +14,36 @@
  * stubs/SOLRELIX.dll.config for SOLRELIX.dll, 009_VELNORIA/src/App.config (VELNORIA.exe.config) user32/shell32 for VELNORIA.exe.
  */
 #include <dlfcn.h>
+#include <X11/Xlib.h>
+#include <X11/Xutil.h>
 
 int LockWindowUpdate(int hwnd) { (void)hwnd; return 1; }
 int SendMessageA(void *hWnd, int wMsg, int wParam, int lParam) { (void)hWnd; (void)wMsg; (void)wParam; (void)lParam; return 0; }
-int PrintWindow(void *hwnd, void *hdc, int flags) { (void)hwnd; (void)hdc; (void)flags; return 0; }
+
+int PrintWindow(void *hwnd, void *hdc, int flags)
+{
+    void *gdip = dlopen("libgdiplus.so.0", RTLD_LAZY), *bmp, *again;
+    int (*release)(void *, void *) = dlsym(gdip, "GdipReleaseDC"), (*get)(void *, void **) = dlsym(gdip, "GdipGetDC");
+    int (*create)(int, int, int, int, void *, void **) = dlsym(gdip, "GdipCreateBitmapFromScan0");
+    int (*draw)(void *, void *, int, int) = dlsym(gdip, "GdipDrawImageI"), (*dispose)(void *) = dlsym(gdip, "GdipDisposeImage");
+    Display *d = XOpenDisplay(NULL);
+    XWindowAttributes a;
+    XImage *img = 0;
+    int ok = 0;
+    (void)flags;
+    if (d && XGetWindowAttributes(d, (Window)hwnd, &a))
+        img = XGetImage(d, (Window)hwnd, 0, 0, a.width, a.height, AllPlanes, ZPixmap);
+    if (img && img->bits_per_pixel == 32 && release(hdc, hdc) == 0) {  /* the graphics is free to draw in */
+        if (create(img->width, img->height, img->bytes_per_line, 0x22009 /* PixelFormat32bppRGB */, img->data, &bmp) == 0) {
+            ok = draw(hdc, bmp, 0, 0) == 0;
+            dispose(bmp);
+        }
+        get(hdc, &again);  /* busy again, so the caller's ReleaseHdc pairs */
+    }
+    if (img) XDestroyImage(img);
+    if (d) XCloseDisplay(d);
+    return ok;
+}
 
 void *SHGetFileInfo(const char *path, int attr, void **psfi, int cb, int flags)
 {

@@ -51,6 +51,8 @@ Public Class CreateBMPForm
         Button1.Focus()
         ' Forces the new RTF to be painted before the window is captured.
         RichTextBoxBMP.Refresh()
+        ' One pass of the message loop, so the painting has reached the display when PrintWindow reads it back.
+        Application.DoEvents()
 
         ' 80 by 150 matches the text box size, so both must change together.
         _Bmp = New Bitmap(80, 150, System.Drawing.Imaging.PixelFormat.Format32bppArgb)

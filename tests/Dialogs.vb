@@ -1,6 +1,7 @@
 ''' <summary>
 ''' Answers the modal windows (message boxes, dialogs) that the program opens while a test drives it: each queued
-''' answer is applied, in order, to the next modal form that shows. The caption of each answered form is kept.
+''' answer is applied, in order, to the next modal form that shows (not a see-through one, which the user cannot answer,
+''' such as the form that an event picture is captured from). The caption of each answered form is kept.
 ''' </summary>
 Public Module Dialogs
 
@@ -58,7 +59,7 @@ Public Module Dialogs
 
     Private Sub Tick(sender As Object, e As EventArgs) Handles _timer.Tick
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-            If Not f.Modal OrElse Not f.Visible OrElse _seen.Contains(f) Then Continue For
+            If Not f.Modal OrElse Not f.Visible OrElse f.Opacity = 0 OrElse _seen.Contains(f) Then Continue For
             _seen.Add(f)
             If _answers.Count = 0 Then
                 f.DialogResult = DialogResult.Cancel

@@ -289,8 +289,9 @@ Public Class EditorTests
     End Sub
 
     ''' <summary>
-    ''' Events 1 and 3 with an ON trigger are saved and downloaded (Communication > Event download, a picture of each);
-    ''' then Communication > Mock event display reads the events back and opens the mock event panel.
+    ''' Events 1 and 3 with an ON trigger are saved and downloaded (Communication > Event download, a picture of each,
+    ''' event 1's showing its message inside the border in flash sector 9); then Communication > Mock event display reads
+    ''' the events back and opens the mock event panel.
     ''' </summary>
     Public Sub TestMockEventButtonWritesEventNumberAndCloseWritesZero()
         Dim dev As New DeviceStandIn("PNO_ETRWR=0")
@@ -306,6 +307,8 @@ Public Class EditorTests
             ef.Close()
             Application.DoEvents()
             RunCommunication(mdi, mdi.EventDownloadToolStripMenuItem, dev, True)
+            Dim pic As Byte() = dev.Mem(&H260000 + 16, 12000)   ' sector 9 after its 16-byte header: event 1's 80 columns of 150 colour codes
+            Check(Enumerable.Range(150, 78 * 150).Where(Function(n) n Mod 150 > 0 AndAlso n Mod 150 < 149).Select(Function(n) pic(n)).Distinct().Count() > 1, "event 1's picture is not one colour inside its border")
 
             RunCommunication(mdi, mdi.MockEventDisplayToolStripMenuItem, dev, False)
             Dim mock As Form = Nothing

@@ -82,6 +82,18 @@ Public Class ModuleTests
         ClickOn(Ctl(PartControl(ed, Part(mdi, "PNO_MV1").PartsID), "Input_LinkLabel"))
     End Sub
 
+    ''' <summary>The names of a control's child controls in the X server's stacking order, bottom first (Mono's X11 windows).</summary>
+    Private Shared Function XStack(parent As Control) As List(Of String)
+        Dim st As BindingFlags = BindingFlags.Static Or BindingFlags.NonPublic Or BindingFlags.Public
+        Dim x11 As Type = GetType(Control).Assembly.GetType("System.Windows.Forms.XplatUIX11")
+        Dim hwnd As Type = GetType(Control).Assembly.GetType("System.Windows.Forms.Hwnd")
+        Dim args As Object() = {x11.GetField("DisplayHandle", st).GetValue(Nothing), Field(hwnd.GetMethod("ObjectFromHandle", st).Invoke(Nothing, {parent.Handle}), "ClientWindow"),
+                                IntPtr.Zero, IntPtr.Zero, IntPtr.Zero, 0}
+        x11.GetMethod("XQueryTree", st).Invoke(Nothing, args)
+        Return Enumerable.Range(0, CInt(args(5))).Select(Function(i) Control.FromHandle(CType(hwnd.GetMethod("GetHandleFromWindow", st).Invoke(Nothing,
+                                {Runtime.InteropServices.Marshal.ReadIntPtr(CType(args(4), IntPtr), i * IntPtr.Size)}), IntPtr))).Select(Function(c) If(c Is Nothing, "?", c.Name)).ToList()
+    End Function
+
     ''' <summary>The rows of the editor's program-check list (ErrState names), each with its part's key.</summary>
     Private Shared Function ErrRows(mdi As MDIParent) As List(Of String)
         Dim rows As New List(Of String)
@@ -131,6 +143,11 @@ Public Class ModuleTests
         Dim mv As ITELDATOR.PartsInfo = Part(mdi, "PNO_MV1")
         Check(add.PartsIDIn(0) = pv.PartsID AndAlso (add.PartsIDIn.Length = 1 OrElse add.PartsIDIn(1) = -1), "ADD input 1 ← PV1, input 2 open")
         Check(mv.PartsIDIn(0) = add.PartsID, "MV1 ← ADD")
+        ' A click selects PV1; its label's window stays above the focus border's (X stacking, bottom first), as the designer orders them.
+        Dim pvc As Control = PartControl(ed, pv.PartsID)
+        ClickOn(Ctl(pvc, "Input_Label"))
+        Dim stack As List(Of String) = XStack(pvc)
+        Check(CBool(Field(pvc, "Focused")) AndAlso stack.IndexOf("Input_Label") > stack.IndexOf("FocusBorder"), "the clicked PV1 keeps its label above the focus border: " & String.Join(",", stack))
         Check(CType(Field(ed, "Modified"), Boolean), "the editor is marked changed")
         ' Wires of the page as the host prints them (ConnectorLine.Calc).
         mdi.pluginMOD.PrintInfoInit()

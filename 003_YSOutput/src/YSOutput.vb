@@ -319,6 +319,8 @@ Public Class YSOutput
                 Else
                     Me.FocusBorder.BorderStyle = BorderStyle.None
                 End If
+                Me.FocusBorder.SendToBack() ' Mono recreates the label's window above the others: it goes back under them,
+                Me.ForFocus.SendToBack()    ' and the focus box behind it, as the designer orders them.
 
                 Me.FocusBox0.Visible = value
                 Me.FocusBox1.Visible = value

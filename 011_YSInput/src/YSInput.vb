@@ -140,6 +140,8 @@ Partial Public Class YSInput
             Else
                 FocusBorder.BorderStyle = BorderStyle.None
             End If
+            FocusBorder.SendToBack() ' Mono recreates the label's window above the others: it goes back under them,
+            ForFocus.SendToBack()    ' and the focus box behind it, as the designer orders them.
 
             Me.FocusBox0.Visible = value
             Me.FocusBox1.Visible = value

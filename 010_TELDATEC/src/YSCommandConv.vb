@@ -176,9 +176,8 @@ Module YSCommandConv
 
         If CommandCode0 = nEND Then
             'Return命令(YS1000)を作成。
-            ' The first commit named ecYS1000toYS80 here, the way into a YS80 text, which none of the
-            ' conversions takes: all write a YS1000 text, where "END@007" is no line. YS20File decodes
-            ' no words, so YS80 and YS100 words both write END as their table has it (Else).
+            ' Every conversion writes a YS1000 text, where "END@007" is no line: YS20File words are not
+            ' decoded here, so YS80 and YS100 words both write END as their table has it (Else).
             If (ConvertType = ITELDATEC.Convert_Type.YS20File) And (CommandCode1 = 0) Then
                 ' This line carries no label. It keeps the first 4 characters of the text and then
                 ' names its own step: nStep 8 after the increment gives "@007".

@@ -227,7 +227,8 @@ Partial Public Class ModuleProgram
         ' Only monitor windows that are not running hide the communication form when closed.
         If WindowType = YSSAddin.ITELDATOR.ModuleWindowType.ModuleMonitorWindow Then
             '通信中以外の時
-            If InitCtrlStatus <> TypeCtrlStatus.ptnRUN AndAlso WindowType = YSSAddin.ITELDATOR.ModuleWindowType.ModuleMonitorWindow AndAlso Not MyOwner.IsMonitorRun Then ' only after the add-in lets the monitor go (its FormClosed): Mono also disposes a closed MDI child once before that
+            ' Only after the add-in has let the monitor go (its FormClosed): Mono also disposes a closed MDI child once before that.
+            If InitCtrlStatus <> TypeCtrlStatus.ptnRUN AndAlso WindowType = YSSAddin.ITELDATOR.ModuleWindowType.ModuleMonitorWindow AndAlso Not MyOwner.IsMonitorRun Then
                 MyOwner.Host.ShowCommunicationForm(YSSAddin.IYSS_Host.CommunicationFormOopenType.Monitor_Module, MyOwner.PARA_VER)
             End If
         End If

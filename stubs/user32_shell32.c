@@ -20,12 +20,15 @@
 int LockWindowUpdate(int hwnd) { (void)hwnd; return 1; }
 int SendMessageA(void *hWnd, int wMsg, int wParam, int lParam) { (void)hWnd; (void)wMsg; (void)wParam; (void)lParam; return 0; }
 
+/* An entry of libgdiplus, which Mono's System.Drawing has already loaded. */
+static void *gdip(const char *name) { return dlsym(dlopen("libgdiplus.so.0", RTLD_LAZY), name); }
+
 int PrintWindow(void *hwnd, void *hdc, int flags)
 {
-    void *gdip = dlopen("libgdiplus.so.0", RTLD_LAZY), *bmp, *again;
-    int (*release)(void *, void *) = dlsym(gdip, "GdipReleaseDC"), (*get)(void *, void **) = dlsym(gdip, "GdipGetDC");
-    int (*create)(int, int, int, int, void *, void **) = dlsym(gdip, "GdipCreateBitmapFromScan0");
-    int (*draw)(void *, void *, int, int) = dlsym(gdip, "GdipDrawImageI"), (*dispose)(void *) = dlsym(gdip, "GdipDisposeImage");
+    void *bmp, *again;
+    int (*release)(void *, void *) = gdip("GdipReleaseDC"), (*get)(void *, void **) = gdip("GdipGetDC");
+    int (*create)(int, int, int, int, void *, void **) = gdip("GdipCreateBitmapFromScan0");
+    int (*draw)(void *, void *, int, int) = gdip("GdipDrawImageI"), (*dispose)(void *) = gdip("GdipDisposeImage");
     Display *d = XOpenDisplay(NULL);
     XWindowAttributes a;
     XImage *img = 0;
@@ -50,8 +53,7 @@ void *SHGetFileInfo(const char *path, int attr, void **psfi, int cb, int flags)
     static void *blank;  /* GpBitmap*, the first field of SHFILEINFO is hIcon */
     (void)path; (void)attr; (void)cb; (void)flags;
     if (!blank) {
-        int (*create)(int, int, int, int, void *, void **) =
-            (int (*)(int, int, int, int, void *, void **))dlsym(dlopen("libgdiplus.so.0", RTLD_LAZY), "GdipCreateBitmapFromScan0");
+        int (*create)(int, int, int, int, void *, void **) = gdip("GdipCreateBitmapFromScan0");
         if (!create || create(16, 16, 0, 0x26200A /* PixelFormat32bppARGB */, 0, &blank) != 0) return 0;
     }
     psfi[0] = blank;

@@ -167,13 +167,12 @@ Partial Public Class TrendGraph
             _DecimalPoint(i) = Integer.Parse(array(paramRow)(2))
             _ScaleMin(i) = Integer.Parse(array(paramRow)(3))
             _ScaleMax(i) = Integer.Parse(array(paramRow)(4))
-            If i < 2 Then
-                ' scaleNum(i) indexes the arrays being filled. Entries above i still hold their
-                ' values from before this call.
-                saveScaleMin(i) = _ScaleMin(scaleNum(i))
-                saveScaleMax(i) = _ScaleMax(scaleNum(i))
-            End If
             paramRow += 1
+        Next
+        ' scaleNum(i) indexes the arrays filled above.
+        For i = 0 To 1
+            saveScaleMin(i) = _ScaleMin(scaleNum(i))
+            saveScaleMax(i) = _ScaleMax(scaleNum(i))
         Next
     End Sub
 
@@ -454,6 +453,8 @@ Partial Public Class TrendGraph
                 Next
             End If
         Next
+        drawPen.Dispose()
+        myGraphics.Dispose()
     End Sub
     Private Sub startgraph()
         graphStartTime = Format(Date.Now, "yyyy/M/d HH:mm:ss")

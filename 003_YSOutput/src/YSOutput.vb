@@ -398,13 +398,14 @@ Public Class YSOutput
     End Property
 
     ''' <summary>
-    ''' Control.Scale multiplies the current size by the factor, so each new factor is applied on
-    ''' top of the previous one. Repeating the same factor is skipped.
+    ''' Control.Scale multiplies the current size by the factor, so only the ratio of the new
+    ''' factor to the previous one is applied. Repeating the same factor is skipped.
     ''' </summary>
     Public Sub MyScale(ByVal newScale As SizeF)
         If newScale.Equals(Me._MyScale) Then Exit Sub
+        Dim oldScale As SizeF = Me._MyScale
         Me._MyScale = newScale
-        Me.Scale(Me._MyScale)
+        Me.Scale(New SizeF(newScale.Width / oldScale.Width, newScale.Height / oldScale.Height))
     End Sub
 
     ''' <summary>

@@ -127,6 +127,7 @@ Public Class ControlBlockForm
 
         '---画像表示
         If IsNothing(PictureBox1.Image) = False Then PictureBox1.Image.Dispose()
+        PictureBox1.Image = Nothing
         ' Each page's Tag holds one of the _pngIndex constants, set in ControlModeTabSetting. A
         ' page with any other tag shows nothing.
         Select Case CInt(TabControl1.SelectedTab.Tag)
@@ -207,6 +208,8 @@ Public Class ControlBlockForm
         End Select
 
         'タブ削除
+        TableLayoutPanel1.Parent = TabControl1.TabPages(0)
+        TableLayoutPanel1.Dock = DockStyle.Fill
         For i As Integer = TabControl1.TabCount - 1 To 1 Step -1
             TabControl1.TabPages(i).Dispose()
         Next
@@ -272,7 +275,7 @@ Public Class ControlBlockForm
         Next
 
         '---resize array
-        ReDim _pngpath(path.Length - 1)
+        ReDim _pngpath(_pngIndex_IO)
 
         ' Entries whose attribute was skipped stay Nothing and match no case. If a type name
         ' repeats, the later node's path wins.

@@ -365,13 +365,13 @@ Public Class FindExchangeForm
             For k = 0 To strFP.Length - 1
                 If strFP(k).nPage = nStartPage Then
                     If (nUpper = 1) Then
-                        If strFP(k).nPosi < nStartPosition Then
+                        If strFP(k).nPosi + nSelectStartPosition < nStartPosition Then
                             '次のカーソル位置を探す
                             Continue For
                         End If
                         Exit For
                     Else
-                        If strFP(k).nPosi >= nStartPosition Then
+                        If strFP(k).nPosi + nSelectStartPosition >= nStartPosition Then
                             Exit For
                         End If
                     End If

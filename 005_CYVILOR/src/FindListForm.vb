@@ -106,25 +106,19 @@ Public Class FindListForm
                 '違う単語の中に含まれているときcontinue?単語の単位で部分的に検索する
                 If j = aryFindText.Length Then
 
-                    ' All tokens matched; IndexOf from the running offset finds where the phrase
-                    ' starts in sText.
-                    nPosition = sText.IndexOf(sFindText, nPosition, nUpLow) 'センチネルに出くわす '最初の検索位置
-
-                    If nPosition = -1 Then Exit For '見つからなかった
+                    ' All tokens matched; the running offset is where the phrase starts in sText.
                     k += 1
                     ReDim Preserve strFP(k)
                     '検索位置格納 
                     strFP(k).setFindPosition(Page, nPosition + nSelectStartPosition)
-                    nPosition += 1 '検索位置カウントアップ
 
                 End If
 
-            Else
-                ' Advances past the token and one delimiter character; consecutive delimiters give
-                ' empty tokens that still add 1.
-                nPosition += aryText(i).Length + 1
-
             End If
+
+            ' Advances past the token and one delimiter character; consecutive delimiters give
+            ' empty tokens that still add 1.
+            nPosition += aryText(i).Length + 1
         Next
 
     End Sub
@@ -217,6 +211,7 @@ Public Class FindListForm
         SetButtonEnabled()
         '全変数の初期化
         subCleared()
+        ListView1.Items.Clear()
 
     End Sub
 

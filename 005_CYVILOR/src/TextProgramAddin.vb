@@ -302,7 +302,7 @@ Public Class TextProgramAddin
     Private Sub CloseTextProgramForm()
         If Not IsNothing(_txtprgForm) Then
             _txtprgForm.Close()
-            _txtprgForm.Modified = False
+            If Not IsNothing(_txtprgForm) Then _txtprgForm.Modified = False
         End If
     End Sub
 
@@ -422,7 +422,9 @@ Public Class TextProgramAddin
 
     Private Sub TabSelectedChanged(ByVal SelectedTabIndex As Integer)
 
-        Host.TreeViewSet_Txt(_ctrblockForm.TreeViewLD, _ctrblockForm.TreeViewST, XMLData, _ctrblockForm.TabControl1.SelectedIndex, ControlFunc, _txtprgForm.TextData, TextProgramData)
+        If IsNothing(_txtprgForm) = False Then
+            Host.TreeViewSet_Txt(_ctrblockForm.TreeViewLD, _ctrblockForm.TreeViewST, XMLData, _ctrblockForm.TabControl1.SelectedIndex, ControlFunc, _txtprgForm.TextData, TextProgramData)
+        End If
 
     End Sub
     Private Sub UndoRedoChange(ByVal bCanUndo As Boolean, ByVal bCanRedo As Boolean)

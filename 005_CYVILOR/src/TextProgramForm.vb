@@ -415,6 +415,10 @@ Public Class TextProgramForm
         AddHandler Application.Idle, AddressOf Application_Idle
 
     End Sub
+
+    Private Sub TextProgramForm_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+        RemoveHandler Application.Idle, AddressOf Application_Idle
+    End Sub
 #End Region
 
 #Region "System"
@@ -764,9 +768,9 @@ Public Class TextProgramForm
     ''' before use. Example: "150%" sets ZoomFactor to 1.5.
     ''' </summary>
     Private Sub TabControl1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TabControl1.SelectedIndexChanged
-        Dim zoomfac As Integer
+        Dim zoomfac As Single
         If Not (IsNothing(Me._zoom)) Then
-            zoomfac = Integer.Parse(_zoom.Replace("%", ""))
+            zoomfac = Single.Parse(_zoom.Replace("%", ""))
             RichTextBox2.ZoomFactor = zoomfac / 100
             ZoomRichSetting()
         End If
@@ -789,6 +793,16 @@ Public Class TextProgramForm
         For PageIndex = 0 To TabControl1.SelectedIndex - 1
             Me._rowToCurrentPage += CInt(TabControl1.TabPages(PageIndex).Tag)
         Next
+    End Sub
+
+    Private Sub SetPageRowTags()
+        Dim wkRtf As New System.Windows.Forms.RichTextBox
+        Dim PageIndex As Integer
+        For PageIndex = 0 To Me._Data.Rtf.Length - 1
+            wkRtf.Rtf = Me._Data.Rtf(PageIndex)
+            Me.TabControl1.TabPages(PageIndex).Tag = Math.Max(wkRtf.Lines.Length, 1)
+        Next
+        wkRtf.Dispose()
     End Sub
 
     ''' <summary>
@@ -882,7 +896,7 @@ Public Class TextProgramForm
     Friend Sub Undo()
         If Me._EditHistory.CanUndo Then
             Me.Cursor = Cursors.WaitCursor
-            Me.RichTextBox2.SuspendLayout()
+            Me.SuspendLayout()
 
             LockWindowUpdate(RichTextBox2.Handle.ToInt32)
             Me._IsKeyEdit = False
@@ -899,7 +913,7 @@ Public Class TextProgramForm
                 Tp = New TabPage((Me.grvTabPageName & (Me.TabControl1.TabPages.Count + 1)))
                 Me.TabControl1.TabPages.Add(Tp)
                 Me.TabControl1.SelectedIndex = Me._Data.PageIndex
-                Me.TabControl1.TabPages.Item(Me._Data.PageIndex).Tag = Me._Data.Rtf.Length.ToString
+                Me.SetPageRowTags()
 
             End If
             Panel1.Parent = TabControl1.SelectedTab
@@ -909,6 +923,8 @@ Public Class TextProgramForm
             Me.RichTextBox2.SelectionLength = Me._Data.SelectionLength
             Panel1.Parent = TabControl1.SelectedTab
             RichTextBox2.Focus()
+            Me.RichTextBox1.Clear()
+            Me.CalcCurrentPageRowCount()
             Me.DisplayRowNumber()
 
             RaiseEvent ChangeUndoRedo(Me._EditHistory.CanUndo, Me._EditHistory.CanRedo)
@@ -946,7 +962,7 @@ Public Class TextProgramForm
                 Tp = New TabPage((Me.grvTabPageName & (Me.TabControl1.TabPages.Count + 1)))
                 Me.TabControl1.TabPages.Add(Tp)
                 Me.TabControl1.SelectedIndex = Me._Data.PageIndex
-                Me.TabControl1.TabPages.Item(Me._Data.PageIndex).Tag = Me._Data.Rtf.Length.ToString
+                Me.SetPageRowTags()
 
             End If
             Me.Panel1.Parent = Me.TabControl1.SelectedTab
@@ -956,6 +972,8 @@ Public Class TextProgramForm
             Me.RichTextBox2.SelectionLength = Me._Data.SelectionLength
 
             Me.Panel1.Parent = Me.TabControl1.SelectedTab
+            Me.RichTextBox1.Clear()
+            Me.CalcCurrentPageRowCount()
             Me.DisplayRowNumber()
 
             RaiseEvent ChangeUndoRedo(Me._EditHistory.CanUndo, Me._EditHistory.CanRedo)
@@ -1232,6 +1250,9 @@ Public Class TextProgramForm
         For Textnum = Me._Data.Rtf.Length - 2 To i + 1 Step -1
             Me._Data.Rtf(Textnum + 1) = Me._Data.Rtf(Textnum)
         Next
+        For Textnum = TabControl1.TabCount - 1 To i + 2 Step -1
+            TabControl1.TabPages(Textnum).Tag = TabControl1.TabPages(Textnum - 1).Tag
+        Next
 
         If Not (String.IsNullOrEmpty(RichTextBox2.Text)) Then
             RichTextBox2.SelectionLength = RichTextBox2.Text.Length - RichTextBox2.SelectionStart
@@ -1415,6 +1436,9 @@ Public Class TextProgramForm
         ToolStripProgressBar1.Maximum = cnt
         ToolStripProgressBar1.Value = 0
         For index As Integer = argStartLineNum To argEndLineNum
+            ' The caret goes before the line's last character, so the line is counted as when that
+            ' character was typed, and a line the editor let through passes.
+            RichTextBox2.SelectionStart = RichTextBox2.GetFirstCharIndexFromLine(index) + Math.Max(richTextBoxLines(index).Length - 1, 0)
             If CheckMaxByteperRow(richTextBoxLines(index)) = False Then
                 ToolStripProgressBar1.Visible = False
                 Return False
@@ -1719,8 +1743,8 @@ Public Class TextProgramForm
             If Array.IndexOf(_hashdata, Command) >= 0 Then
                 Exit Sub
             End If
-            startIdx = _hashdata.Length - 1
-            ReDim Preserve _hashdata(startIdx + 1)
+            startIdx = _hashdata.Length
+            ReDim Preserve _hashdata(startIdx)
         Else
             startIdx = 0
             ReDim _hashdata(startIdx)

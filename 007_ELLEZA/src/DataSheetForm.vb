@@ -398,6 +398,9 @@ Public Class DataSheetForm
         If Not (IsNothing(TextEditCtrl)) Then
             RemoveHandler TextEditCtrl.KeyPress, AddressOf TextEditCtrl_KeyPress
             RemoveHandler TextEditCtrl.TextChanged, AddressOf TextEditCtrl_TextChanged
+            RemoveHandler TextEditCtrl.Enter, AddressOf Text_Enter
+            RemoveHandler TextEditCtrl.KeyPress, AddressOf Text_KeyPress
+            RemoveHandler TextEditCtrl.TextChanged, AddressOf Text_TextChanged
             TextEditCtrl = Nothing
         End If
 

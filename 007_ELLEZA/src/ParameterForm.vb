@@ -626,7 +626,7 @@ Public Class ParameterForm
         ' Raised for the whole reload so that CellValidating does not write while rows are
         ' rebuilt.
         blnDispFlg = True
-        If Node.Nodes.Count = 0 Then
+        If Node.Nodes.Count = 0 AndAlso Node.Level = 2 Then
             GroupIndex = Val(Node.Parent.Name)
             ParaNo = Val(Node.Name)
 
@@ -679,6 +679,7 @@ Public Class ParameterForm
     Private Sub DataGridView1_CellEndEdit(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellEndEdit
         'EventControlに設定したイベントを解除
         If Not IsNothing(TextEditCtrl) Then
+            RemoveHandler TextEditCtrl.KeyDown, AddressOf Me.TextEditCtrl_Keydown
             RemoveHandler TextEditCtrl.KeyPress, AddressOf Me.TextEditCtrl_KeyPress
             RemoveHandler TextEditCtrl.TextChanged, AddressOf Me.TextEditCtrl_TextChanged
             TextEditCtrl = Nothing
@@ -702,9 +703,7 @@ Public Class ParameterForm
         Select Case e.KeyCode
             Case Keys.X, Keys.V, Keys.Z, Keys.C
                 'Ctrl + X, Ctrl + V, Ctrl + Z, Ctrl + Cの時
-                If (e.Control = True) Then
-                    blnKeyCtrlFlg = True
-                End If
+                blnKeyCtrlFlg = (e.Control = True)
             Case Else
                 blnKeyCtrlFlg = False
         End Select
@@ -965,8 +964,8 @@ Public Class ParameterForm
         End Select
 
         ' An unchanged value is accepted without writing to the controller. For text values the
-        ' comparison includes the padding.
-        If Trim(Me._MyOwner.Host.ExPeriodNumberToGlobalNumber(GridInfo(GridRowIdx).ParaData)).Equals(DispData) Then
+        ' comparison ignores the trailing padding.
+        If Trim(Me._MyOwner.Host.ExPeriodNumberToGlobalNumber(GridInfo(GridRowIdx).ParaData)).Equals(RTrim(DispData)) Then
             Exit Sub
         End If
 

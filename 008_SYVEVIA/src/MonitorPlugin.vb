@@ -150,7 +150,7 @@ Public Class MonitorPlugin
         ' Clearing the reference makes the next ShowRegisterMonitor build a new form instead of
         ' activating a disposed one.
         _regsterForm = Nothing
-        _isRun = False
+        _isRun = _TuningRun
         Host.ReloadWorkRegisterInformation()
     End Sub
     Public Sub ShowTunning() Implements YSSAddin.ISYVEVIA.ShowTunning

@@ -349,6 +349,8 @@ Public Class RegisterMonitor
     ''' </summary>
     Private Function DataFormatInt(ByVal DP As Integer, ByVal FData As String) As String
         Dim strFData As String
+        Dim dData As Double
+        If Not Double.TryParse(FData, dData) Then Return FData
         Select Case DP
             Case DecimalPoint.Non           'DP無し
                 strFData = CDbl(FData).ToString("F0")
@@ -444,6 +446,9 @@ Public Class RegisterMonitor
     Private TimeFormat As String = "yyyy/MM/dd HH:mm:ss.fff"
 
     Private Sub RegisterMonitor_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    End Sub
+    Private Sub RegisterMonitor_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        RemoveHandler Application.Idle, AddressOf Application_Idle
     End Sub
     Public Function RegisterClosing() As Boolean
         ' Before opening completes, nothing is saved or stopped and False is returned. The flag
@@ -1449,6 +1454,7 @@ Stp_Repeat:
                 _CommType(Dnm).AdrList(i).DRegNum = _CommType(Dnm).AdrList(i - 1).DRegNum + 2
                 _CommType(Dnm).AdrList(i).IsFloat = _mdi.IsFloat(_CommType(Dnm).AdrList(i).DRegNum)
             Next
+            Dcount = Dcount + Rnosize
         End If
         _GridModified = True
     End Sub

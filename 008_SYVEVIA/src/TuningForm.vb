@@ -261,6 +261,9 @@ Public Class TuningForm
 
     Private Sub TuningForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
     End Sub
+    Private Sub TuningForm_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+        RemoveHandler Application.Idle, AddressOf Application_Idle
+    End Sub
     ''' <summary>
     ''' チューニング画面がクローズされる事にデータファイル保存処理を行い、クローズすること
     ''' </summary>
@@ -485,7 +488,7 @@ Public Class TuningForm
             ' Grid registers are appended after the ListCount fixed entries so that one read
             ' covers both. CommReturn cuts the list back to ListCount once the reply has been
             ' handled.
-            ReDim Preserve _CommType(0).AdrList(ListCount + DCount - 1)
+            ReDim Preserve _CommType(0).AdrList(ListCount + _CommType(2).AdrList.Length - 1)
             Array.ConstrainedCopy(_CommType(2).AdrList, 0, _CommType(0).AdrList, ListCount, _CommType(2).AdrList.Length)
         End If
         Call RequestCommand(_CommType(0))
@@ -538,7 +541,7 @@ Public Class TuningForm
         Dim Str1 As String
         Dim FileName As String = ""
         Dim Ext As String = ".csv"
-        Dim FS As System.IO.StreamWriter
+        Dim FS As System.IO.StreamWriter = Nothing
         'ファイル保存
         Dim str2 As String = Nothing
         Try
@@ -751,6 +754,12 @@ Public Class TuningForm
             Next
             FS.Close()
         Catch
+            If FS IsNot Nothing Then
+                Try
+                    FS.Close()
+                Catch
+                End Try
+            End If
             Return False
         End Try
         ' A save can take long. Moving an overdue NextTime to Now makes the timer send a single
@@ -816,7 +825,10 @@ Public Class TuningForm
                     End If
                     SendData = BitConverter.GetBytes(Single.Parse(ReturnDataset))
                 Else
-                    ReturnDataset = DataFormatInt(_CommType(6).AdrList(0).DP, ReturnDataset)
+                    Dim DataDbl As Double
+                    If Double.TryParse(ReturnDataset, DataDbl) Then
+                        ReturnDataset = DataFormatInt(_CommType(6).AdrList(0).DP, ReturnDataset)
+                    End If
                     Dim DataInt As Integer
                     If Not Int32.TryParse(ReturnDataset, DataInt) Then
                         Call MsgBox(My.Resources.DataSet_ErrorMsg, MsgBoxStyle.Exclamation, Me.Text)
@@ -940,7 +952,11 @@ Public Class TuningForm
         PartsData1.SetRegisterName(index2) = Dreg(index2).DRegInfo.sDRegMark
         DCount = DCount + 1
         DCT = CommTypes.DregGrid
-        index = DCount - 1
+        If DCount = 1 Then
+            index = 0
+        Else
+            index = _CommType(DCT).AdrList.Length
+        End If
         ' The first add reuses the single placeholder entry made by CreateCommList.
         ReDim Preserve _CommType(DCT).AdrList(index)
 
@@ -1660,7 +1676,7 @@ Public Class TuningForm
         If _LoopDataOpen(0).ShapecCode.Equals(YS1700) Or _LoopDataOpen(0).ShapecCode.Equals(YS1500) Then
             If _LoopDataOpen(0).ControlerMode.Equals(CTL_CAS) Or _LoopDataOpen(0).ControlerMode.Equals(CTL_SELECT) Then
                 _mode_Model = ControlMode_Model.CasSelect
-            ElseIf _LoopDataOpen(0).ControlerMode.Equals(CTL_PROG) And _
+            ElseIf _LoopDataOpen(0).ShapecCode.Equals(YS1700) And _LoopDataOpen(0).ControlerMode.Equals(CTL_PROG) And _
                     (ControlF = MonitorPlugin.ControlFacilit.CSC Or ControlF = MonitorPlugin.ControlFacilit.SSC) Then
                 _mode_Model = ControlMode_Model.Prog_CSCSSC
             Else

@@ -24,7 +24,7 @@ Public Class CommCycle
         End If
 
         '入力された周期
-        cycle = CInt(Val(TextBoxCycle.Text))
+        cycle = CInt(Math.Max(0, Math.Min(Val(TextBoxCycle.Text), 3601)))
 
         '入力チェック
         If 1 <= cycle And cycle <= 3600 Then
@@ -40,7 +40,7 @@ Public Class CommCycle
         End If
 
 
-        CycleSecond = Integer.Parse(TextBoxCycle.Text)
+        CycleSecond = cycle
         Me.DialogResult = Windows.Forms.DialogResult.OK
         Me.Close()
 

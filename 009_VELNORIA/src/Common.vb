@@ -86,6 +86,9 @@ Public Module Common
         intWritedCnt = 0
 
         'フォントオブジェクト生成
+        If Font_Header IsNot Nothing Then Font_Header.Dispose()
+        If Font_DataArea IsNot Nothing Then Font_DataArea.Dispose()
+        If Font_Footer IsNot Nothing Then Font_Footer.Dispose()
         Font_Header = New System.Drawing.Font(form.Font.Name, sizeHeader, System.Drawing.FontStyle.Bold)
         ' Fonts take the form's font family. GetStrWidth and the wrapping measure with
         ' Font_DataArea, so this must run before printing.
@@ -142,9 +145,10 @@ Public Module Common
         'ヘッダー・フッター出力
         If Not String.IsNullOrEmpty(PrintTitle) Then
             ' X_Start, X_End, Y_Start, Y_End and the page number are set only inside
-            ' WriteHeaderFooter. With an empty title the table uses values left from an earlier
-            ' page, or zero.
+            ' WriteHeaderFooter. With an empty title the header is drawn without a title.
             WriteHeaderFooter(e, PrintTitle)
+        Else
+            WriteHeaderFooter(e, String.Empty)
         End If
         '印刷データエリアの座標設定
         Dim X_Start_DataArea As Single = X_Start
@@ -261,6 +265,7 @@ Public Module Common
             e.HasMorePages = False
 
         Catch ex As Exception
+            Throw
 
         Finally
 
@@ -539,12 +544,13 @@ Public Module Common
         e.Graphics.DrawString(Title, Font_Header, System.Drawing.Brushes.Black, X_Start, HeaderLine2)
         'ヘッダーカラム名記載部下罫線
         e.Graphics.DrawLine(BottomPen, X_Start, Line_HeaderBottom, X_End, Line_HeaderBottom)
+        BottomPen.Dispose()
 
         'フッター描画
         'フッター罫線はなくて良い。
 
         'ページ番号印刷
-        e.Graphics.DrawString(CurrentPage.ToString, Font_Footer, System.Drawing.Brushes.Black, X_Start + PageOutputX - GetStrWidth(CurrentPage.ToString, e, Font_Header), pY + pH - (Font_Footer.Height * 1))
+        e.Graphics.DrawString(CurrentPage.ToString, Font_Footer, System.Drawing.Brushes.Black, X_Start + PageOutputX - GetStrWidth(CurrentPage.ToString, e, Font_Footer) / 2, pY + pH - (Font_Footer.Height * 1))
 
         'データ印刷エリア座標の更新
         Y_Start = HeaderLine2 + Font_DataArea.Height

@@ -328,9 +328,9 @@ Partial Public Class CommunicationForm
                     ' with no overlap.
                     If p(idx).ParaDisp(idx1).DispName.Equals("COMM") Then
                         If keylist.Contains(p(idx).ParaDisp(idx1).ParaInfo(idx2).ParaKeyName) Then
-                            IsBypass = bCOMMOnly
-                        Else
                             IsBypass = Not bCOMMOnly
+                        Else
+                            IsBypass = bCOMMOnly
                         End If
                     Else
                         IsBypass = bCOMMOnly
@@ -409,7 +409,7 @@ Partial Public Class CommunicationForm
         Dim Dp_Real As Integer = Mdi.GetDPReal(ParaInfo.ParaNo, DownloadParameter_USE_PARA_VER)
         Dim DaType As Integer
         Dim No As Integer = 0
-        Call Mdi.GetParameterNoByKeyname(ParaInfo.ParaKeyName, No, _USE_PARA_VER)
+        Call Mdi.GetParameterNoByKeyname(ParaInfo.ParaKeyName, No, DownloadParameter_USE_PARA_VER)
         Call Mdi.GetDRegNo(No, DataType, DaType, DownloadParameter_USE_PARA_VER)
 
         If Mdi.IsFloat(DataType) = False Then

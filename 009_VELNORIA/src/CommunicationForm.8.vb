@@ -440,8 +440,8 @@ Partial Public Class CommunicationForm
         Select Case (_CommSet.CommType)
             Case YSSAddin.IYSS_Host.CommunicationType.Front
                 Me.RadioButtonFront.Checked = True
-                Me.GroupBoxFront.Enabled = True
                 Me.RadioButtonFront.Enabled = False
+                Me.GroupBoxFront.Enabled = True
                 Me.GroupBoxRS485.Enabled = False
                 Me.RadioButtonRS485.Enabled = False
                 Me.GroupBoxEthernet.Enabled = False

@@ -364,6 +364,7 @@ Partial Public Class CommunicationForm
                 Dim dlg As New PasswordForm()
                 dlg.Password = _UserProgramPassword 'パスワードをセット
                 If dlg.ShowDialog(PasswordForm.WindowType.ChkUserPGPwd) = Windows.Forms.DialogResult.Cancel Then
+                    dlg.Dispose()
                     Return False
                 End If
                 dlg.Dispose()
@@ -408,7 +409,9 @@ Partial Public Class CommunicationForm
                         If dlg.ShowDialog(PasswordForm.WindowType.SetUserPGPwd) = Windows.Forms.DialogResult.OK Then
                             _UserProgramPassword = dlg.Password
                             _SysData.IsLowLevelPassword = dlg.IsLowLevelPassword
+                            dlg.Dispose()
                         Else
+                            dlg.Dispose()
                             Return False
                         End If
                     End If

@@ -720,6 +720,9 @@ Public Class CompareList
         'ページ数の初期化
         intWritedCnt = 0
         ' Fonts take the form font's name with fixed point sizes of 8, 10 and 5.
+        If Font_Header IsNot Nothing Then Font_Header.Dispose()
+        If Font_DataArea IsNot Nothing Then Font_DataArea.Dispose()
+        If Font_Footer IsNot Nothing Then Font_Footer.Dispose()
         Font_Header = New Font(Me.Font.Name, HEADER_FONT_SIZE, FontStyle.Bold)
         Font_DataArea = New Font(Me.Font.Name, DATA_AREA_FONT_SIZE, FontStyle.Regular)
         Font_Footer = New Font(Me.Font.Name, FOOTER_FONT_SIZE, FontStyle.Regular)
@@ -990,7 +993,7 @@ Public Class CompareList
         ' The date is drawn starting its own width left of X_End, measured with Font_Header.
         str = "DATE : " & DateTime.Today.ToString("yy/MM/dd")
         e.Graphics.DrawString(str, Font_Header, _
-                Brushes.Black, X_End - Common.GetStrWidth(str, e, Font_Header), HeaderLine_X, RightAlign)
+                Brushes.Black, X_End - Common.GetStrWidth(str, e, Font_Header), HeaderLine_X, LeftAlign)
 
         'ヘッダー部とタイトル区切りの二重線を印字
         e.Graphics.DrawLine(PenObj, X_Start, TitleLine_Y, X_End, TitleLine_Y)
@@ -1001,6 +1004,7 @@ Public Class CompareList
 
         'フッター部と一覧の区切りの二重線を印字
         e.Graphics.DrawLine(PenObj, X_Start, Footer_Y, X_End, Footer_Y)
+        PenObj.Dispose()
 
         ' ページ番号の印字
         e.Graphics.DrawString(CurrentPage.ToString, Font_Footer, _

@@ -259,10 +259,10 @@ Partial Public Class MDIParent
             End If
         End If
         If SaveType And FileType.Program Then                       'プログラムの内容が保存された
-            If pluginMOD.IsRun = True Then
+            If Not IsNothing(pluginMOD) AndAlso pluginMOD.IsRun = True Then
                 pluginMOD.Saved()
             End If
-            If pluginTXT.IsRun = True Then
+            If Not IsNothing(pluginTXT) AndAlso pluginTXT.IsRun = True Then
                 pluginTXT.Saved()
             End If
         End If
@@ -645,6 +645,7 @@ Partial Public Class MDIParent
         ' The value is copied back whether the dialog ends with OK or Cancel; the caller must
         ' check the DialogResult.
         CycleSecond = diaLog.CycleSecond    '値を返す（OK,キャンセル）
+        diaLog.Dispose()
     End Function
 
     Public Function ExchangeTimeToMillisecond(ByVal Time As String, ByVal ExchangeMode As YSSAddin.IYSS_Host.TimeExchange) As Integer Implements YSSAddin.IYSS_Host.ExchangeTimeToMillisecond
@@ -654,7 +655,7 @@ Partial Public Class MDIParent
             Return (0)
         End If
 
-        returnvalue = Integer.Parse(Time)
+        Integer.TryParse(Time, returnvalue)
 
         Select Case ExchangeMode
             Case YSSAddin.IYSS_Host.TimeExchange.HourToMilliseconds

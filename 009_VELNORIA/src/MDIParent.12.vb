@@ -35,7 +35,7 @@ Partial Public Class MDIParent
             Try
 
                 ' Runtimeファイルの読み込み
-                Dim xmlReader As XmlReader = New XmlTextReader(Path_YSS_CMD)
+                Using xmlReader As XmlReader = New XmlTextReader(Path_YSS_CMD)
 
                 ' ParamElementの中身を取得
                 While (xmlReader.Read())
@@ -92,6 +92,7 @@ Partial Public Class MDIParent
 
                     End If
                 End While
+                End Using
 
             Catch
 
@@ -594,6 +595,9 @@ Partial Public Class MDIParent
         ' ２byteにDataSheetData部の長さ-----------------'
         '-------------------------------------------------'
         Dim DATA_SHEETBinaryData() As Byte = GetCompressedBinaryData(m_YSS_Data.DataSheetData)
+        If IsNothing(DATA_SHEETBinaryData) Then
+            Return Nothing
+        End If
         Dim DATA_SHEETLength As Integer = DATA_SHEETBinaryData.Length
         ' The compressed sheet length also has to fit in the 2-byte length field and in the
         ' 65536-byte image after the header and name.
@@ -661,8 +665,8 @@ Partial Public Class MDIParent
         XipFile_NAME = ZIPFILE_NAME & XipFile_NAME
 
         ' On a write or compress failure this returns Nothing. On an exception the user sees a
-        ' message, and the result is Nothing unless ReadFile had already succeeded. The .xip file
-        ' is deleted in every case.
+        ' message, and the result is Nothing unless ReadFile had already succeeded. The .xip and
+        ' .dat files are deleted in every case.
         Try
             'DataSheets書き込み
             If fio.DataSheetWrite(DATSheets_PATH, DataSheetData) = False Then
@@ -681,6 +685,7 @@ Partial Public Class MDIParent
             MsgBox(My.Resources.MSG_ERR_FILEOUTPUT, MsgBoxStyle.Exclamation, Nothing)
         Finally
             System.IO.File.Delete(XipFile_NAME)
+            System.IO.File.Delete(DATSheets_PATH)
         End Try
 
         Return COMP_BinaryData

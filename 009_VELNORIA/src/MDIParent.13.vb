@@ -418,9 +418,9 @@ Partial Public Class MDIParent
             ReturnByte = ReadFile(yipFile)
 
         Catch ex As Exception
-            ' On failure only a message is shown, and ReturnByte keeps what the caller passed in,
-            ' so the caller must check it.
+            ' On failure a message is shown and the exception is passed up to the caller.
             MsgBox(My.Resources.MSG_ERR_FILEOUTPUT, MsgBoxStyle.Exclamation)
+            Throw
         Finally
             '圧縮ファイルを削除する
             File.Delete(yipFile)

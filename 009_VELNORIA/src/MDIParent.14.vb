@@ -53,7 +53,7 @@ Partial Public Class MDIParent
         ' byteArray is ByRef, so the caller's array is replaced by this slice.
         byteArray = tmp2
         'ユーザーデータ解析
-        DecordModuleData(tmp2, cmd, _tmp_YSS_Data.Module_SheetInfo, _tmp_YSS_Data.Module_PartsInfo)
+        ret = DecordModuleData(tmp2, cmd, _tmp_YSS_Data.Module_SheetInfo, _tmp_YSS_Data.Module_PartsInfo)
 
         GetBinaryToModuledata = ret
 
@@ -193,10 +193,9 @@ Partial Public Class MDIParent
             If IsNothing(_CompArray.OpeCode) Then
                 FuncMode = True
             Else
-                ' Op code &H79 with operand 3 marks the end of the main part. The check skips the
-                ' last element (index must be below Length - 1). It also runs after FuncMode is
-                ' set, so a later &H79/3 in this area overwrites MainSize and Step1.
-                If ArrayPointer < _CompArray.OpeCode.Length - 1 AndAlso _
+                ' Op code &H79 with operand 3 marks the end of the main part. Only the first
+                ' marker counts; once FuncMode is set, MainSize and Step1 are kept.
+                If Not FuncMode AndAlso ArrayPointer <= _CompArray.OpeCode.Length - 1 AndAlso _
                    (_CompArray.OpeCode(ArrayPointer) = &H79 _
                    And _CompArray.Operand(ArrayPointer) = &H3) Then
                     '演算コード 79 オペランド 3 で1000 word以内に出力 移動後 "MainSize"
@@ -250,6 +249,9 @@ Partial Public Class MDIParent
 
         'ユーザーデータ
         TmpByteArray = GetCompressedBinaryData(m_YSS_Data.ControlFunc, m_YSS_Data.Module_SheetInfo, m_YSS_Data.Module_PartsInfo)
+        If IsNothing(TmpByteArray) Then
+            Return Nothing
+        End If
         ' The size counts the two-byte size word and is rounded up to even: a 1,001-byte archive
         ' gives 1,003, stored as 1,004.
         ArchiveSize = TmpByteArray.Length + 2  '2byte加算(ワードサイズで設定する為)
@@ -320,7 +322,7 @@ Partial Public Class MDIParent
 
 
         ' Finally also runs on the early Return Nothing paths. File.Delete does not throw when the
-        ' .xip was never created.
+        ' .mod or .xip was never created.
         Try
 
             'モジュールファイル出力
@@ -344,6 +346,7 @@ Partial Public Class MDIParent
         Finally
             '一時ファイル削除
             File.Delete(OutFileFullpath)
+            File.Delete(ModuleFullpath)
         End Try
 
         Return RtnOutFileData

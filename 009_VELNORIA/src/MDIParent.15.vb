@@ -45,22 +45,46 @@ Partial Public Class MDIParent
 
         i = 0
         tmpCnt = 0
-        oldNo = SourceParts(i).Order
+        oldNo = TmpParts(i).SheetNO
+        oldSty = TmpParts(i).SheetType
         OldIndex = 0
         Do
             i += 1
             If i = TmpParts.Length Then
+                If OldIndex <> i Then PartsOrderSort(OldIndex, i - 1, TmpParts)
                 Exit Do
             End If
 
-            NewNo = TmpParts(i).Order
-            If oldNo <> NewNo Then
-                PartsDataSort(OldIndex, i - 1, TmpParts)
+            NewNo = TmpParts(i).SheetNO
+            NewSty = TmpParts(i).SheetType
+            If oldNo <> NewNo Or oldSty <> NewSty Then
+                PartsOrderSort(OldIndex, i - 1, TmpParts)
                 OldIndex = i
-                oldNo = TmpParts(i).Order
+                oldNo = NewNo
+                oldSty = NewSty
             End If
         Loop
 
+        For k As Integer = 0 To TmpParts.Length - 1
+            ValueCopy(TmpParts(k), SourceParts(k))
+        Next
+
+    End Sub
+
+    Private Sub PartsOrderSort(ByVal intSortStartIdx As Integer, ByVal intSortEndIdx As Integer, ByRef t1() As ITELDATOR.PartsInfo)
+        Dim BOrder, AOrder As Integer
+        Dim Work As ITELDATOR.PartsInfo
+        For i As Integer = intSortStartIdx To intSortEndIdx - 1
+            For j As Integer = intSortEndIdx To i + 1 Step -1
+                BOrder = t1(j - 1).Order
+                AOrder = t1(j).Order
+                If BOrder > AOrder Then
+                    Work = t1(j - 1)
+                    t1(j - 1) = t1(j)
+                    t1(j) = Work
+                End If
+            Next
+        Next
     End Sub
 
     ''' <summary>
@@ -416,10 +440,11 @@ Partial Public Class MDIParent
                     Dim fln As String = String.Concat(System.IO.Path.GetRandomFileName, ".bmp")
                     strRet(i) = Path.Combine(GetFolderPath_VELNORIA_Temp, fln)
 
-                    Dim g As Graphics = Graphics.FromImage(BMP(i))
-                    ' Width - 1 and Height - 1 keep the one-pixel border inside the bitmap, since
-                    ' DrawRectangle covers width + 1 pixels.
-                    g.DrawRectangle(New Pen(New SolidBrush(Color.FromArgb(EventData.Events(i).BorderColorARGB))), 0, 0, BMP(i).Size.Width - 1, BMP(i).Size.Height - 1)
+                    Using g As Graphics = Graphics.FromImage(BMP(i)), br As New SolidBrush(Color.FromArgb(EventData.Events(i).BorderColorARGB)), pn As New Pen(br)
+                        ' Width - 1 and Height - 1 keep the one-pixel border inside the bitmap, since
+                        ' DrawRectangle covers width + 1 pixels.
+                        g.DrawRectangle(pn, 0, 0, BMP(i).Size.Width - 1, BMP(i).Size.Height - 1)
+                    End Using
                     BMP(i).Save(strRet(i), System.Drawing.Imaging.ImageFormat.Bmp)
                 End If
             End If

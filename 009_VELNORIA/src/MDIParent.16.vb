@@ -381,7 +381,7 @@ Partial Public Class MDIParent
     Public Sub SetUpVersion_FormClosed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs)
         ' The abort message appears only when the user closes the dialog. Closes made by code pass
         ' silently.
-        If e.CloseReason = CloseReason.UserClosing Then
+        If e.CloseReason = CloseReason.UserClosing AndAlso Not IsNothing(Me._setupVersion) Then
             Dim ConvName As String = GetConvertName(Me._setupVersion.ConvertType)   'コンバート名称とる
             Dim AbortMsg As String = Replace(My.Resources.MSG_ABORT_CONVERT, "@CONVERTNAME@", ConvName)
             MsgBox(AbortMsg, MsgBoxStyle.Information)

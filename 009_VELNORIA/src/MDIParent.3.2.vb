@@ -63,9 +63,10 @@ Partial Public Class MDIParent
         byteArray = textProgramBinary
 
         '圧縮されたテキストプログラムを戻す
-        DecordModuleData(textProgramBinary, ControlFunc, _tmp_YSS_Data.TextProgramData)
+        Dim decodeResult As Boolean = DecordModuleData(textProgramBinary, ControlFunc, _tmp_YSS_Data.TextProgramData)
 
         TextProgram = _tmp_YSS_Data.TextProgramData
+        Return decodeResult
     End Function
 
 
@@ -196,8 +197,8 @@ Partial Public Class MDIParent
             If IsNothing(_CompArray.OpeCode) Then
                 TextEof = True
 
-            ElseIf TextEofIndex < (_CompArray.OpeCode.Length - 1) Then
-                ' The last array element is never tested as a marker.
+            ElseIf TextEofIndex <= (_CompArray.OpeCode.Length - 1) Then
+                ' The last array element is tested as a marker too.
                 If _CompArray.OpeCode(TextEofIndex) = &H79 And _
                     _CompArray.Operand(TextEofIndex) = &H3 Then
 
@@ -255,6 +256,7 @@ Partial Public Class MDIParent
         '圧縮区分エリアデータ配列を生成
 
         ArchiveBinary = GetCompressedBinaryData(m_YSS_Data.ControlFunc, m_YSS_Data.TextProgramData)
+        If IsNothing(ArchiveBinary) Then Return Nothing
         ' The size counts the archive plus its 2-byte size field, rounded up to even: a 1001-byte
         ' archive gives 1003, then 1004.
         ArchiveSize = ArchiveBinary.Length + 2
@@ -344,6 +346,7 @@ Partial Public Class MDIParent
         Finally
             '圧縮ファイルを削除する
             File.Delete(xipFile)
+            File.Delete(TextFile)
         End Try
 
         Return BinaryData
@@ -377,6 +380,7 @@ Partial Public Class MDIParent
             End If
 
         Catch ex As Exception
+            Return False
         Finally
             '一時ファイルを削除する
             If Not String.IsNullOrEmpty(filename) Then
@@ -424,6 +428,7 @@ Partial Public Class MDIParent
             Return Nothing
         Finally
             File.Delete(xipFile)
+            File.Delete(CheckFile)
         End Try
 
 

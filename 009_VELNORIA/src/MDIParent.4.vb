@@ -618,7 +618,7 @@ Partial Public Class MDIParent
         ' コメントをクリアしセット
         PartsStruct.Comment = ""
         ' Any exception from reading or showing the check form is caught here, so on failure the
-        ' check form is not shown and no message appears.
+        ' check form is not shown and the error message is displayed.
         Try
             ' パーツ読込
             Call clsFIO.ModuleRead(FilePath, File_YSSData.ControlFunc, File_YSSData.Module_SheetInfo, File_YSSData.Module_PartsInfo, PartsStruct.PartsKind, PartsStruct.Comment)
@@ -632,6 +632,7 @@ Partial Public Class MDIParent
             Flg = True
 
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical, Me.Text)
         Finally
 
         End Try
@@ -653,6 +654,7 @@ Partial Public Class MDIParent
 
             Flg = True
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical, Me.Text)
         Finally
             ' If writing throws, the file at SavePath is deleted so no partly written parts file
             ' remains.

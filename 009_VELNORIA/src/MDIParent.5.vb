@@ -116,6 +116,7 @@ Partial Public Class MDIParent
             .Mdi = Me
 
             .ShowDialog()
+            .Dispose()
         End With
     End Sub
     ''' <summary>比較リストフォーム表示 イベント</summary>
@@ -127,6 +128,7 @@ Partial Public Class MDIParent
             .Mdi = Me
 
             .ShowDialog()
+            .Dispose()
         End With
 
     End Sub
@@ -139,6 +141,7 @@ Partial Public Class MDIParent
             .Mdi = Me
 
             .ShowDialog()
+            .Dispose()
         End With
 
     End Sub
@@ -151,6 +154,7 @@ Partial Public Class MDIParent
             .Mdi = Me
 
             .ShowDialog()
+            .Dispose()
         End With
     End Sub
 
@@ -162,6 +166,7 @@ Partial Public Class MDIParent
             .Mdi = Me
 
             .ShowDialog()
+            .Dispose()
         End With
     End Sub
 
@@ -278,7 +283,7 @@ Partial Public Class MDIParent
 
             'パスワード確認
             If (m_YSS_Data.DebugPasswordCancel = False) And (CYssData.SystemData.Password <> "") Then
-                Dim PassForm As New PasswordForm
+                Using PassForm As New PasswordForm
                 ' Password entry is limited to 8 characters.
                 PassForm.MaxLength = 8
                 PassForm.Password = CYssData.SystemData.Password
@@ -286,6 +291,7 @@ Partial Public Class MDIParent
                 If (PassForm.ShowDialog(PasswordForm.WindowType.ChkUserFilePass) <> Windows.Forms.DialogResult.OK) Then
                     Exit Sub
                 End If
+                End Using
             End If
 
             ' ワークデータに工場出力データセット

@@ -97,7 +97,7 @@ Partial Public Class MDIParent
             End If
             .TUni = TInfo.Unit.Trim
             If (CInfo.ParaType = IYSS_Host.TE_PARA_TYPE.type_SELECT) Then
-                .CVal = getSelectionString(CInfo, TPver)
+                .CVal = getSelectionString(CInfo, CPver)
             Else
                 .CVal = CInfo.data.Trim
             End If
@@ -127,6 +127,7 @@ Partial Public Class MDIParent
         End If
         Dim targetValue As Integer = 0
         If Integer.TryParse(Parameter.data, targetValue) Then
+            ' GetParamRangeByName gives the upper limit first: minValue holds the upper limit, maxValue the lower.
             If maxValue <= targetValue And targetValue <= minValue Then
                 Dim targetName As String = String.Empty
                 If GetSelectionName(PNo, targetValue, targetName, DLLVersoin) = 0 Then
@@ -193,7 +194,7 @@ Partial Public Class MDIParent
                 ED = My.Resources.COMPARE_EVENTDISP & (Index + 1).ToString
                 Para = My.Resources.COMPARE_EVENTFLAG
                 TSt = GetMark(TEvt.FlagKey, TUPV)
-                CSt = GetMark(CEvt.FlagKey, TUPV)
+                CSt = GetMark(CEvt.FlagKey, CUPV)
 
             Case CompareList.EventErrTypes.BackColor
                 ED = My.Resources.COMPARE_EVENTDISP & (Index + 1).ToString

@@ -163,8 +163,8 @@ Partial Public Class MDIParent
 
         '1命令のデータにする
         liCount = 0
-        ' ReturnTxtData is cut down as lines are taken, so after this loop each element holds only
-        ' the text after its last Lf. The caller's GetTxtData stays as it was, since the loop
+        ' ReturnTxtData is cut down as lines are taken, so it is copied again from GetTxtData
+        ' after this loop. The caller's GetTxtData stays as it was, since the loop
         ' works on the copy.
         For i = 0 To ReturnTxtData.Length - 1
             lbEof = False
@@ -198,6 +198,9 @@ Partial Public Class MDIParent
 
             End While
         Next i
+
+        '戻り値データを再度コピーする
+        ReturnTxtData = GetTxtData.Clone
 
         'データ(タブ(0x9)、スペース(0x20),改行(0x13)
         For j = 0 To UBound(DammySourse) - 1

@@ -9,8 +9,10 @@ Public Class md5
     ''' </summary>
     Public Function getMd5Hash(ByVal input As String) As String
 
-        Dim md5Hasher As New MD5CryptoServiceProvider()
-        Dim data As Byte() = md5Hasher.ComputeHash(Encoding.Default.GetBytes(input))
+        Dim data As Byte()
+        Using md5Hasher As New MD5CryptoServiceProvider()
+            data = md5Hasher.ComputeHash(Encoding.Default.GetBytes(input))
+        End Using
 
         Dim sBuilder As New StringBuilder
         Dim i As Integer

@@ -315,21 +315,22 @@ Friend Class PrintInfo_Ex
 
             ''' <summary>
             ''' Shrinks the font one unit at a time until the text fits argRect. For example, a
-            ''' 10-unit font that overflows tries 9, then 8, and so on. For a whole-number
-            ''' starting size it stops at 1 and returns that font even if the text still
-            ''' overflows.
+            ''' 10-unit font that overflows tries 9, then 8, and so on. It stops at the last size
+            ''' above 0 (1 for a whole-number starting size) and returns that font even if the
+            ''' text still overflows.
             ''' </summary>
             Public Function FontStr(ByVal argFont As System.Drawing.Font, ByVal argStr As String, ByVal Device As System.Drawing.Graphics, ByVal argRect As System.Drawing.RectangleF) As System.Drawing.Font
                 Dim Buff As System.Drawing.Font = argFont
                 NewFont = argFont
                 While ChekFontSize(argStr, Device, argRect.Size, NewFont) = False
-                    If NewFont.Size - 1 = 0 Then
+                    If NewFont.Size - 1 <= 0 Then
                         Exit While
                     End If
 
                     ' Only the size changes. Family, style, unit, character set and vertical
                     ' flag are carried over.
                     Buff = New System.Drawing.Font(NewFont.FontFamily.Name, NewFont.Size - 1, NewFont.Style, NewFont.Unit, NewFont.GdiCharSet, NewFont.GdiVerticalFont)
+                    If NewFont IsNot argFont Then NewFont.Dispose()
                     NewFont = Buff
                     Buff = Nothing
                 End While

@@ -659,6 +659,7 @@ Public Class PrintSelectForm
         ' line plus 5 above the footer rule.
         intY_DataAreaEnd = intY_FooterLine1 - Font_DataArea.Height - 5
 
+        blackPen.Dispose()
     End Sub
 
     ''' <summary>
@@ -1450,7 +1451,8 @@ Public Class PrintSelectForm
 
             ' After the last ParaInfo of a ParaDisp, move on to the next ParaDisp and print its
             ' header.
-            If intMaxPage_MaxCnt > UBound(Print_YSS_Data.ParameterData(GroupCurrentCnt).ParaDisp(CurrentPage).ParaInfo) Then
+            If Not IsNothing(Print_YSS_Data.ParameterData(GroupCurrentCnt).ParaDisp(CurrentPage).ParaInfo) AndAlso _
+                intMaxPage_MaxCnt > UBound(Print_YSS_Data.ParameterData(GroupCurrentCnt).ParaDisp(CurrentPage).ParaInfo) Then
                 '　一つのItemの印刷終了し、次の項目（ParaDisp)へ移った
                 CurrentPage += 1
                 intMaxPage_MaxCnt = 0
@@ -1827,7 +1829,7 @@ Public Class PrintSelectForm
         evtPrintData.X_WriteWidth = evtPrintData.X_WriteEnd - evtPrintData.X_WriteStart
 
         evtPrintData.Y_WriteStart = intY_DataAreaStart
-        evtPrintData.W_Guide_Line = CInt(evtPrintData.Y_WriteStart + GetStrWidth(My.Resources.Langugaue, e))  '言語印刷を１行で行なうためのcalc
+        evtPrintData.W_Guide_Line = CInt(evtPrintData.X_WriteStart + GetStrWidth(My.Resources.Langugaue, e))  '言語印刷を１行で行なうためのcalc
         ' Centres an 80-wide swatch in a column. For example, with intX_Div6 at 123 the gap is 22
         ' (21.5 rounded to even).
         evtPrintData.Data_Space = (intX_Div6 - Cyousei_80) / 2
@@ -2013,7 +2015,9 @@ Public Class PrintSelectForm
         f.Visible = False
         f.ShowDialog(Print_YSS_Data.EventsData.Events(intDataCnt))
 
-        Return f._Bmp
+        Dim bmp As Bitmap = f._Bmp
+        f.Dispose()
+        Return bmp
     End Function
 
     '原因不明のエラーが発生して使用不能なため、メソッドとして残す
@@ -2200,6 +2204,7 @@ Public Class PrintSelectForm
 
                 intWritedTxtPgRowCnt = strDivValueRow
                 intWritedCnt = ReadRowCount
+                intWritedDivRowDataCnt = 0
                 blnLoopflg = True
 
                 If ReadRowCount > Print_YSS_Data.TextProgramData.Length - 1 Then    'テキストデータがもうなかったら
@@ -2219,6 +2224,7 @@ Public Class PrintSelectForm
                     intWritedTxtPgRowCnt = strDivValueRow
 
                     intWritedCnt = ReadRowCount
+                    intWritedDivRowDataCnt = WriteRow
 
                     blnLoopflg = True
                     e.HasMorePages = True
@@ -2991,8 +2997,8 @@ Public Class PrintSelectForm
                             g.DrawRectangle(Pens.Black, .Rects(i).X, .Rects(i).Y, .Rects(i).Width, .Rects(i).Height)
 
                             '文字列描画
-                            g.DrawString(strSetupbll, .FontStr(Font_DataArea, strSetupbll, g, .Rect), Brushes.Black, _
-                                         .PtRectStr(g, .Rect, strSetupbll))
+                            g.DrawString(strSetupbll, .FontStr(Font_DataArea, strSetupbll, g, .Rects(i)), Brushes.Black, _
+                                         .PtRectStr(g, .Rects(i), strSetupbll))
 
                             '三角形描画
                             g.FillPolygon(Brushes.Blue, PInfo.ParaTrps(i).Trp)
@@ -3443,6 +3449,7 @@ Public Class PrintSelectForm
                         Exit Do
                     End If
                     SubRdCnt = 0
+                    intWritedDivCnt = 0
                 End If
 
                 Dim strParentWork As String = PrintTxt(RdCnt).PTxt
@@ -3453,7 +3460,7 @@ Public Class PrintSelectForm
                 ' A parent with no children prints its wrapped lines alone, each underlined.
                 If PrintTxt(RdCnt).CTxt.Length - 1 < 0 Then
                     '子要素無し
-                    Dim TrCnt As Integer = 0
+                    Dim TrCnt As Integer = intWritedDivCnt
                     Do
                         Line = GyouKeisan * AddY
                         LineStart = Y_Start + Line
@@ -3617,10 +3624,9 @@ Public Class PrintSelectForm
             End If
         Next
 
-        ' The array gets one slot per counted node, while BSC, CSC, SSC and IO always go to slots
-        ' 0 to 3. All four slots exist only when the file holds at least four such nodes. A
-        ' repeated name keeps the last path.
-        ReDim _pngpath(path.Length - 1)
+        ' The array always has slots 0 to 3, for BSC, CSC, SSC and IO. A name missing from the
+        ' file leaves its slot empty. A repeated name keeps the last path.
+        ReDim _pngpath(_pngIndex_IO)
         For len = 0 To attr.Length - 1
 
             Select Case attr(len)

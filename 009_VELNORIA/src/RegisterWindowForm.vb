@@ -122,8 +122,8 @@ Partial Public Class RegisterWindowForm
         Private _strDRegInfo() As YSSAddin.IYSS_Host.DRegisterInfo
 
         ''' <summary>
-        ''' Orders register nodes by DRegNum. Untagged group nodes compare as greater on either
-        ''' side.
+        ''' Orders register nodes by DRegNum. Untagged group nodes sort after tagged nodes and
+        ''' compare equal to each other.
         ''' </summary>
         Public Function Compare(ByVal x As Object, ByVal y As Object) As Integer Implements System.Collections.IComparer.Compare
             Dim TV1 As System.Windows.Forms.TreeNode = CType(x, System.Windows.Forms.TreeNode)
@@ -131,10 +131,13 @@ Partial Public Class RegisterWindowForm
             Dim DRegInfo1 As YSSAddin.IYSS_Host.DRegisterInfo
             Dim DRegInfo2 As YSSAddin.IYSS_Host.DRegisterInfo
             If IsNothing(TV1.Tag) Then
+                If IsNothing(TV2.Tag) Then
+                    Return 0
+                End If
                 Return 1
             End If
             If IsNothing(TV2.Tag) Then
-                Return 1
+                Return -1
             End If
             DRegInfo1 = _strDRegInfo(CInt(TV1.Tag))
             DRegInfo2 = _strDRegInfo(CInt(TV2.Tag))

@@ -10,6 +10,7 @@
  *   SHGetFileInfo(path, attr, psfi, cb, flags) - VELNORIA TableList (Help > Table list) asks for each file's shell icon;
  *                                    there is no shell: it gives one blank 16x16 icon for every file (on Mono an icon
  *                                    handle is a libgdiplus bitmap) and returns nonzero, so the file's row is listed.
+ *   DestroyIcon(hIcon)             - TableList frees each file's icon handle; the one shared blank icon stays, returns nonzero.
  * Built by CYVILOR.vbproj as addins/libuser32_shell32.so; stubs/CYVILOR.dll.config maps user32.dll to it for CYVILOR.dll,
  * stubs/SOLRELIX.dll.config for SOLRELIX.dll, 009_VELNORIA/src/App.config (VELNORIA.exe.config) user32/shell32 for VELNORIA.exe.
  */
@@ -59,3 +60,5 @@ void *SHGetFileInfo(const char *path, int attr, void **psfi, int cb, int flags)
     psfi[0] = blank;
     return (void *)1;
 }
+
+int DestroyIcon(void *hIcon) { (void)hIcon; return 1; }

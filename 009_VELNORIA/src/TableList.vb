@@ -36,6 +36,8 @@ Public Class TableList
     ''' </summary>
     Private Declare Function SHGetFileInfo Lib "shell32.dll" (ByVal pszPath As String, ByVal dwFileAttributes As Integer, ByRef psfi As SHFILEINFO, ByVal cbFileInfo As Integer, ByVal uFlags As Integer) As IntPtr
 
+    Private Declare Function DestroyIcon Lib "User32.dll" (ByVal hIcon As IntPtr) As Boolean
+
     ''' <summary>
     ''' Lists every file directly inside the Table folder beside the executable, one row per file
     ''' with its icon and its size in KB. A missing Table folder makes GetFiles throw here.
@@ -92,6 +94,7 @@ Public Class TableList
                 i = i + 1
 
                 ico.Dispose()
+                DestroyIcon(info.hIcon)
                 Bmp.Dispose()
             End If
         Next

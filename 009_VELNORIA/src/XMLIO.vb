@@ -92,9 +92,9 @@ Public Class XMLIO
                 ' same file.
                 sr.Close()
                 sr.Dispose()
-                ' CheckDirPath is not passed, so the file written here gets the constructor's
-                ' Check path. SettingData.CheckDirPath is still taken from the data read before.
-                SaveSetting(SettingData.UsrFileDirPath, SettingData.PartsPGFileDirPath, SettingData.ConvertFileDirPath, DefaultComponetsPath)
+                ' The Check path read before is passed on, so the file written here keeps it.
+                ' SettingData.CheckDirPath is still taken from the data read before.
+                SaveSetting(SettingData.UsrFileDirPath, SettingData.PartsPGFileDirPath, SettingData.ConvertFileDirPath, DefaultComponetsPath, DirSet.CheckDirPath)
                 SettingData.ComponentsDirPath = DefaultComponetsPath
             End If
             SettingData.CheckDirPath = DirSet.CheckDirPath
@@ -148,6 +148,7 @@ Public Class XMLIO
             Dim sd As XmlSerializer = New XmlSerializer(GetType(DirSetting))
             sw = New StreamWriter(SettingXMLPath)
             sd.Serialize(sw, WriteSetData)
+            Return True
         Catch ex As Exception
             Exit Function
         Finally
@@ -170,6 +171,7 @@ Public Class XMLIO
             Dim sd As XmlSerializer = New XmlSerializer(GetType(CommSetting))
             sw = New StreamWriter(CommXMLPath)
             sd.Serialize(sw, CommSettingData)
+            Return True
 
         Catch ex As Exception
             Exit Function

@@ -28,6 +28,7 @@ Public Class ZipFile
             thisReader = New ZipReader(baseStream, zipName.Substring(slash, dot - slash))
             zipEntries = thisReader.GetAllEntries
         Catch ex As IOException
+            Throw
         End Try
     End Sub
 

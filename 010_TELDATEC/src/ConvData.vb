@@ -1217,8 +1217,8 @@ L0:
         Dim CommDataAll As Integer
         Dim CommDataSeries As Integer = 0
 
-        ' New entries start at the current list length, so convParaList must not be Nothing.
-        CommDataAll = convParaList.Length
+        ' New entries start at the current list length, or at 0 when convParaList is Nothing.
+        CommDataAll = If(convParaList Is Nothing, 0, convParaList.Length)
 
         'デュアル1のインデックスを取得
         If Model = YS_Model.YS1310_S2 Then
@@ -1758,8 +1758,8 @@ L0:
         Dim qjc1_1 As Integer
         Dim qjc4_1 As String
 
-        ' Tabs and the two-character sequence both become single spaces before any splitting.
-        Text = TextData.Replace(ControlChars.Tab, Space(1)).Replace(ChrW(&H81) & "@", Space(1))
+        ' Tabs and full-width spaces both become single spaces before any splitting.
+        Text = TextData.Replace(ControlChars.Tab, Space(1)).Replace(ChrW(&H3000), Space(1))
 
         ' Text from ";" on is a comment and is dropped.
         ib1 = Text.IndexOf(";")

@@ -100,7 +100,9 @@ Public Class YS100Communication
     ''' <remarks></remarks>
     Private Sub SerialPort_DataReceived(ByVal sender As System.Object, ByVal e As System.IO.Ports.SerialDataReceivedEventArgs) Handles SerialPort.DataReceived
         ' Only the state is changed here; the bytes are read on the worker thread in RECIVING.
-        reqThreadCommand = ThreadCommand.RSSEQ_RECIVING
+        SyncLock MessagesLock
+            reqThreadCommand = ThreadCommand.RSSEQ_RECIVING
+        End SyncLock
     End Sub
 
     Private Sub backgroundWorker1_DoWork(ByVal sender As Object, ByVal e As DoWorkEventArgs) Handles backgroundWorker1.DoWork
@@ -182,6 +184,7 @@ Public Class YS100Communication
     ''' </summary>
     ''' <remarks></remarks>
     Private Sub XModemTimerElapsed(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs)
+        SyncLock MessagesLock
         ' Each XModem timeout without a packet adds one; once the count exceeds 10 the transfer is
         ' cancelled with CAN.
         If XModemReSendCount > XModemTimerMax Then
@@ -189,6 +192,7 @@ Public Class YS100Communication
             Call StopXModemTimer()
             XModemFlg = False
             RaiseEvent YS100_ErrorDataReceived(My.Resources.MSG_ERR_YSS100_PORT_COMMAND, True)
+            Exit Sub
         End If
 
         ' The first timeout before any packet sends NAK, which tells the sender to start; packet
@@ -206,6 +210,7 @@ Public Class YS100Communication
         If SendCommand_XModem(XmodemCommand.NAK) = False Then
             RaiseEvent YS100_ErrorDataReceived(My.Resources.MSG_ERR_YSS100_PORT_COMMAND, True)
         End If
+        End SyncLock
     End Sub
 
     ''' <summary>
@@ -213,6 +218,7 @@ Public Class YS100Communication
     ''' </summary>
     ''' <remarks></remarks>
     Private Sub CommTimerElapsed(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs)
+        SyncLock MessagesLock
         ' With the 2000 ms interval, the first three timeouts resend the same command and the
         ' fourth, about 8 s after sending, reports an error and stops the timer.
         If CommTimerCount >= CommTimerMax Then
@@ -230,6 +236,7 @@ Public Class YS100Communication
 
         CommTimerCount += 1
         reqThreadCommand = ThreadCommand.RSSEQ_SENDREQUEST
+        End SyncLock
     End Sub
 
     ''' <summary>
@@ -593,7 +600,7 @@ Public Class YS100Communication
             ' A packet numbered one past the last accepted one is stored; a repeat of the last
             ' number means our ACK was lost, so it is acknowledged again but not stored twice; any
             ' other number cancels the transfer.
-            If XModemPacketNo = byteData(1) - 1 Then
+            If (XModemPacketNo + 1) Mod 256 = byteData(1) Then
                 Call SetData_XModem(byteData)
                 Call SendCommand_XModem(XmodemCommand.ACK)
 
@@ -644,15 +651,15 @@ Public Class YS100Communication
     ''' </summary>
     ''' <param name="byteData"></param>
     Private Function SetData_XModem(ByVal byteData() As Byte) As Boolean
-        ReDim Preserve XModemData(XModemDataCount + 128)
+        ReDim Preserve XModemData(XModemDataCount + 127)
 
-        For i As Integer = 0 To 128
+        For i As Integer = 0 To 127
             XModemData(XModemDataCount + i) = byteData(3 + i)
         Next
 
         ' The number of the packet just stored becomes the one the next packet must follow.
         XModemPacketNo = byteData(1)
-        XModemDataCount = UBound(XModemData)
+        XModemDataCount = UBound(XModemData) + 1
 
     End Function
 
@@ -741,7 +748,7 @@ Public Class YS100Communication
 
     Private Function backgroundWorker1_SENDREQUEST() As Boolean
         Try
-            Dim lockobj As New Object
+            Dim lockobj As Object = MessagesLock
 
             SyncLock lockobj
                 If StopFlg = True Then
@@ -778,6 +785,8 @@ Public Class YS100Communication
 
                 If SerialPort.IsOpen = False Then
                     If YS100PortOpen(PortName) = False Then
+                        CommReciveFlg = False
+                        reqThreadCommand = ThreadCommand.RSSEQ_IDOLE
                         Return False
                     End If
                 End If
@@ -807,7 +816,7 @@ Public Class YS100Communication
     End Function
 
     Private Function backgroundWorker1_RECIVING() As Boolean
-        Dim lockobj As New Object
+        Dim lockobj As Object = MessagesLock
         Dim ReadByte As Integer
         Dim readCnt As Integer
         Dim nStartIndex As Integer

@@ -54,10 +54,10 @@ Module YSCommandConv
         ' The special command codes differ by direction, so every later comparison depends on this
         ' choice.
         If ConvertType = ITELDATEC.Convert_Type.YS80Rom Then
-            ReDim RUN1(1)
-            ReDim RUN2(1)
-            ReDim SUBR1(1)
-            ReDim SUBR2(1)
+            ReDim RUN1(0)
+            ReDim RUN2(0)
+            ReDim SUBR1(0)
+            ReDim SUBR2(0)
             RUN1(0) = 1
             RUN2(0) = 40
             SUBR1(0) = 93
@@ -74,10 +74,10 @@ Module YSCommandConv
             RCFColumn(1) = &H20
             RCFColumn(2) = &H1F
         Else
-            ReDim RUN1(2)
-            ReDim RUN2(2)
-            ReDim SUBR1(2)
-            ReDim SUBR2(2)
+            ReDim RUN1(1)
+            ReDim RUN2(1)
+            ReDim SUBR1(1)
+            ReDim SUBR2(1)
             RUN1(0) = &H71
             RUN1(1) = &H72
             RUN2(0) = &H73

@@ -450,7 +450,7 @@ Public Class Compile
                                 ' non-label entries before it. GO and GIF match only "@" label
                                 ' entries, while the SUB-call keywords match only SUB entries. If
                                 ' no entry matches, the operand stays 0.
-                                Do While i < UBound(Kiridasi, 1) And nFind = 0
+                                Do While i <= UBound(Kiridasi, 1) And nFind = 0
                                     '同じ文字列が存在するかチェック
                                     If (Microsoft.VisualBasic.Left(Kiridasi(i).CmdData, 1).Equals("@") And (sSyori.Equals("GO") Or sSyori.Equals("GIF"))) Then
                                         k = InStr(Kiridasi(i).CmdData, "@")
@@ -780,8 +780,7 @@ Public Class Compile
                                         NotExistErr = False
                                         If ErrListFunc("ERMSG21", Kiridasi(i).RowNo, ErrList) Then Return False
                                     Else
-                                        RetInt = Integer.Parse(ss2)
-                                        If RetInt < CmdArea(ch).MinOperand Or RetInt > CmdArea(ch).MaxOperand Or Len(ss2) > 3 Then
+                                        If Not Integer.TryParse(ss2, RetInt) OrElse RetInt < CmdArea(ch).MinOperand Or RetInt > CmdArea(ch).MaxOperand Or Len(ss2) > 3 Then
                                             l = 0
                                         End If
                                     End If
@@ -1398,8 +1397,7 @@ Public Class Compile
                     End If
                     ' BSC counts only with a numeric operand inside the BSC row's Min..Max range.
                     ' Any other BSC form is left to Undeffindword.
-                    If IsNumeric(cTs9) Then
-                        ValueInt = Integer.Parse(cTs9)
+                    If IsNumeric(cTs9) AndAlso Integer.TryParse(cTs9, ValueInt) Then
                         If ValueInt >= CmdArea(j).MinOperand And ValueInt <= CmdArea(j).MaxOperand And Len(fncName) <= 3 Then
                             If Not (bscF = 0) And Not (bscF = 1) Then
                                 If PrgKind = YSSAddin.IGARVOVEX.ProgramKind.Textprogram Then

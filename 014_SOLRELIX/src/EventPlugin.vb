@@ -223,7 +223,9 @@ Implements YSSAddin.ISOLRELIX
                                 .SizeMode = PictureBoxSizeMode.AutoSize
                                 ' AutoSize has fixed the box size first, and the new image is made
                                 ' to that size.
+                                Dim oldImage As Image = .Image
                                 .Image = New Bitmap(.Size.Width, .Size.Height)
+                                If Not IsNothing(oldImage) Then oldImage.Dispose()
                                 Dim tmp_g As Graphics = Graphics.FromImage(.Image)
                                 ' A Bitmap loaded from a file keeps that file locked until it is
                                 ' disposed, so it must be disposed before BMPDelete removes the
@@ -417,8 +419,9 @@ Implements YSSAddin.ISOLRELIX
                 ' The width and height minus 1 keep the outline inside the bitmap, because
                 ' DrawRectangle covers one pixel more than its size. For example, an 80x150 bitmap
                 ' gets an outline from 0 to 79 and 0 to 149.
-                Dim p As New Pen(New SolidBrush(Color.FromArgb(EventDisp.BorderColorARGB)))
-                g.DrawRectangle(p, 0, 0, bmp.Size.Width - 1, bmp.Size.Height - 1)
+                Using pBrs As New SolidBrush(Color.FromArgb(EventDisp.BorderColorARGB)), p As New Pen(pBrs)
+                    g.DrawRectangle(p, 0, 0, bmp.Size.Width - 1, bmp.Size.Height - 1)
+                End Using
             End If
         End Using
         ' A random name in the host temp folder keeps captures from colliding. The caller deletes
@@ -565,22 +568,32 @@ Implements YSSAddin.ISOLRELIX
                     g.DrawString(EventRichTextString, EventRichTextFont, SrcBrs, EventRichRichTextBoxStringPoint.X - SubStrSize, _
                                   EventRichRichTextBoxStringPoint.Y + (LineHightInPixels(newLine) - ImageFontHeight) + EventRichTextBox.Margin.Top, MesureString)
                 Else
+                    SrcBrs.Dispose()
                     Exit For
                 End If
             Else
+                SrcBrs.Dispose()
                 Exit For
             End If
+            SrcBrs.Dispose()
         Next
         ' The caret goes to the end before repainting is released.
         EventRichTextBox.SelectionStart = EventRichTextBox.TextLength
         LockWindowUpdate(0)
-        Dim myPen As New Pen(New SolidBrush(ArgColor))
+        Dim myBrs As New SolidBrush(ArgColor)
+        Dim myPen As New Pen(myBrs)
         g.DrawRectangle(myPen, 0, 0, canvasMain.Size.Width - 1, canvasMain.Size.Height - 1)
+        myPen.Dispose()
+        myBrs.Dispose()
+        gPen.Dispose()
+        GBrs.Dispose()
+        g.Dispose()
 
         ' The file name comes from a new form handle and is relative, so it is written to the
         ' process's current directory.
         Dim TO_FilePath As String = BMPForm.Handle.ToString & ".bmp"
         hBox1.Image.Save(TO_FilePath, System.Drawing.Imaging.ImageFormat.Bmp)
+        BMPForm.Dispose()
         If Not (hBox1.Image Is Nothing) Then
             hBox1.Image.Dispose()
             hBox1.Image = Nothing

@@ -440,7 +440,9 @@ Public Class MockEvent
             .FuncCode = 103                                 'D書込み
             .uDRWrite.lDataCnt = _CommType.AdrList.Length    'アドレス数
             ReDim .uDRWrite.lDRNo(.uDRWrite.lDataCnt - 1)
-            .uDRWrite.lDRNo(0) = _CommType.AdrList(0).DRegNum
+            For i As Integer = 0 To .uDRWrite.lDataCnt - 1
+                .uDRWrite.lDRNo(i) = _CommType.AdrList(i).DRegNum
+            Next
             .uDRWrite.byteDRData = byteData
             'タイムアウト時間
             .TimeOutVal = 1500

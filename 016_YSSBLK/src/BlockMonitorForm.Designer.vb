@@ -342,7 +342,7 @@ Partial Class BlockMonitorForm
         Me.MenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.MonitorToolStripMenuItem})
         resources.ApplyResources(Me.MenuStrip1, "MenuStrip1")
         Me.MenuStrip1.Name = "MenuStrip1"
-        Me.MenuStrip1.UseWaitCursor = True
+        Me.MenuStrip1.UseWaitCursor = False
         '
         'MonitorToolStripMenuItem
         '

@@ -251,9 +251,12 @@ Public Class BlockMonitorForm
                     CommCycleRecived = True
                 Case Convert.ToInt32(ComMode.WriteCtrlStatus)
                     CommWriteCtrlStatusRecived = True
+                    ComboBox1.Enabled = True
                     ' After a failed state write, the state is still re-read, so the combo shows
                     ' what the controller actually holds.
                     RequestCommand(ComMode.ReReadCtrlStatus, Convert.ToInt32(ComMode.ReReadCtrlStatus))
+                Case Is >= WriteBSC1Data
+                    Recived_WriteMonitorValue(CommReceive, CommReceive.SourceId_Kbn)
             End Select
             Exit Sub
         End If
@@ -378,6 +381,7 @@ Public Class BlockMonitorForm
         Dim CommMode As ComMode = CommReceive.SourceId_Kbn
         Dim tmpAdr As CommList
         Dim Idx As Integer
+        Dim ParIdx As Integer = 0
 
         MyOwner.Host.ExchangeRecieveData(_CommType(CommMode).AdrList, CommReceive.byteRecvData)
         For Idx = 0 To _CommType(CommMode).AdrList.Length - 1
@@ -401,15 +405,18 @@ Public Class BlockMonitorForm
                     End If
                 Case Else
                     ' AdrList holds PNO_RSDISP and PNO_LDMAX at 0 and 1, so the parameters start
-                    ' at 2 (Idx - 2). Values apply only when the reply belongs to the tab still
+                    ' at 2. Entries expanded from one parameter share its KeyName and count once.
+                    ' Values apply only when the reply belongs to the tab still
                     ' selected. A reply for a tab the user has left is dropped.
+                    If Idx > 0 AndAlso tmpAdr.KeyName = _CommType(CommMode).AdrList(Idx - 1).KeyName Then Continue For
                     If CommMode = TabControl1.SelectedIndex + 2 _
-                        AndAlso (Idx - 2) <= UBound(TabInfoData(TabControl1.SelectedIndex).TabParameterData) Then
+                        AndAlso ParIdx <= UBound(TabInfoData(TabControl1.SelectedIndex).TabParameterData) Then
                         ' Rows with a write in flight keep the user's value.
-                        If TabInfoData(TabControl1.SelectedIndex).TabParameterData(Idx - 2).EditingFlg = False Then
-                            TabInfoData(TabControl1.SelectedIndex).TabParameterData(Idx - 2).nData = _CommType(CommMode).AdrList(Idx).nData
+                        If TabInfoData(TabControl1.SelectedIndex).TabParameterData(ParIdx).EditingFlg = False Then
+                            TabInfoData(TabControl1.SelectedIndex).TabParameterData(ParIdx).nData = _CommType(CommMode).AdrList(Idx).nData
                         End If
                     End If
+                    ParIdx += 1
             End Select
         Next
         DataGridViewSet(InitType.DataReLoad)
@@ -459,24 +466,27 @@ Public Class BlockMonitorForm
 
         Dim TabInfo As TabInfo = TabControl1.TabPages(TabControl1.SelectedIndex).Tag
 
-        Select Case TabInfo.CommType
-            Case ComMode.WriteBSC1Data
-                ReadData = CType(Hex(WriteBSC1Data)(0).ToString, Integer)
-            Case ComMode.WriteBSC2Data
-                ReadData = CType(Hex(WriteBSC2Data)(0).ToString, Integer)
-            Case ComMode.WriteCSCData
-                ReadData = CType(Hex(WriteCSCData)(0).ToString, Integer)
-            Case ComMode.WriteSSCData
-                ReadData = CType(Hex(WriteSSCData)(0).ToString, Integer)
-            Case ComMode.WriteIOData
-                ReadData = CType(Hex(WriteIOData)(0).ToString, Integer)
-        End Select
+        For TabIdx As Integer = 0 To UBound(TabInfoData)
+            TabInfo = TabInfoData(TabIdx)
+            Select Case TabInfo.CommType
+                Case ComMode.WriteBSC1Data
+                    ReadData = CType(Hex(WriteBSC1Data)(0).ToString, Integer)
+                Case ComMode.WriteBSC2Data
+                    ReadData = CType(Hex(WriteBSC2Data)(0).ToString, Integer)
+                Case ComMode.WriteCSCData
+                    ReadData = CType(Hex(WriteCSCData)(0).ToString, Integer)
+                Case ComMode.WriteSSCData
+                    ReadData = CType(Hex(WriteSSCData)(0).ToString, Integer)
+                Case ComMode.WriteIOData
+                    ReadData = CType(Hex(WriteIOData)(0).ToString, Integer)
+            End Select
 
-        ' A reply is matched only against the write kind of the tab now shown. The matching row's
-        ' EditingFlg is cleared, so polling updates that row again.
-        If SelectedCom = ReadData Then
-            TabInfoData(TabControl1.SelectedIndex).TabParameterData(Convert.ToInt32(ReadDataStr)).EditingFlg = False
-        End If
+            ' A reply is matched against the write kind of each tab. The matching row's
+            ' EditingFlg is cleared, so polling updates that row again.
+            If SelectedCom = ReadData Then
+                TabInfoData(TabIdx).TabParameterData(Convert.ToInt32(ReadDataStr)).EditingFlg = False
+            End If
+        Next
     End Sub
     Private Sub BlockMonitorForm_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         _ActivateWindow = True
@@ -584,6 +594,9 @@ Public Class BlockMonitorForm
             ' An empty context menu removes the right-click menu from the edit box.
             .ContextMenu = New ContextMenu
         End With
+        RemoveHandler Me.TextEditCtrl.KeyDown, AddressOf TextEditCtrl_Keydown
+        RemoveHandler Me.TextEditCtrl.KeyPress, AddressOf TextEditCtrl_KeyPress
+        RemoveHandler Me.TextEditCtrl.TextChanged, AddressOf TextEditCtrl_TextChanged
         AddHandler Me.TextEditCtrl.KeyDown, AddressOf TextEditCtrl_Keydown
         AddHandler Me.TextEditCtrl.KeyPress, AddressOf TextEditCtrl_KeyPress
         AddHandler Me.TextEditCtrl.TextChanged, AddressOf TextEditCtrl_TextChanged
@@ -650,19 +663,21 @@ Public Class BlockMonitorForm
         ' Input that is not numeric ends validation silently, with no write and no message.
         If IsNumeric(str) = False Then Exit Sub
 
-        ' The comparison is textual against the value shown when the cell was entered. "1.50"
-        ' against 1.5 therefore still counts as a change and is written.
-        If str.Equals(mBeforeEditValue.ToString) = True Then Exit Sub '変化がなかった場合
+        ' The comparison is numeric against the value shown when the cell was entered. "1.50"
+        ' against 1.5 therefore counts as no change and is not written.
+        If CDbl(str) = mBeforeEditValue Then Exit Sub '変化がなかった場合
 
         Dim TabInfo As TabInfo = TabControl1.TabPages(TabControl1.SelectedIndex).Tag
         CommMode = CType(TabInfo.CommType, ComMode)
+        Dim ParIdx As Integer = GetGrid1ParamIndex(e.RowIndex)
 
         ' AdrList is an array, so setting KeyName here changes the write mode's own single entry.
         ' SetCommAdress then resolves that entry's register for this row.
+        ReDim _CommType(CommMode).AdrList(0)
         Dim CommList() As CommList = _CommType(CommMode).AdrList
-        CommList(0).KeyName = TabInfoData(TabControl1.SelectedIndex).TabParameterData(e.RowIndex).KeyName
+        CommList(0).KeyName = TabInfoData(TabControl1.SelectedIndex).TabParameterData(ParIdx).KeyName
         SetCommAdress(_CommType(CommMode))
-        If TabInfoData(TabControl1.SelectedIndex).TabParameterData(e.RowIndex).IsFloat = True Then
+        If _CommType(CommMode).AdrList(0).IsFloat = True Then
             Dim FData As Single = 0
             '入力値のフォーマットチェック
             If Single.TryParse(str, FData) Then
@@ -676,7 +691,7 @@ Public Class BlockMonitorForm
             Dim MulVal As Double
             Dim DivVal As Integer
             Dim DblData As Double = 0
-            DivVal = TabInfoData(TabControl1.SelectedIndex).TabParameterData(e.RowIndex).DP_Num
+            DivVal = TabInfoData(TabControl1.SelectedIndex).TabParameterData(ParIdx).DP_Num
             '入力値のフォーマットチェック
             If Double.TryParse(str, DblData) Then
                 MulVal = DblData
@@ -711,16 +726,28 @@ Public Class BlockMonitorForm
 
         ' Example: WriteIOData &H500 plus row 3 gives &H503. Recived_WriteMonitorValue decodes
         ' this value when the reply returns.
-        ReadCom += e.RowIndex
+        ReadCom += ParIdx
 
         RequestCommand(CommMode, ReadCom, ReqDataByte)
         ' The row keeps the typed value, and polls do not overwrite it until the write reply
         ' clears this flag.
-        TabInfoData(TabControl1.SelectedIndex).TabParameterData(e.RowIndex).EditingFlg = True
+        TabInfoData(TabControl1.SelectedIndex).TabParameterData(ParIdx).EditingFlg = True
         ' The grid is about to leave edit mode. Clearing TextEditCtrl keeps DataGridViewSet from
         ' re-attaching handlers to it.
         TextEditCtrl = Nothing
     End Sub
+    Private Function GetGrid1ParamIndex(ByVal RowIndex As Integer) As Integer
+        Dim RowCnt As Integer = 0
+        For parIdx As Integer = 0 To UBound(TabInfoData(TabControl1.SelectedIndex).TabParameterData)
+            With TabInfoData(TabControl1.SelectedIndex).TabParameterData(parIdx)
+                If .Line >= 1 And .Line <= 100 Then
+                    If RowCnt = RowIndex Then Return parIdx
+                    RowCnt += 1
+                End If
+            End With
+        Next
+        Return RowIndex
+    End Function
     Private Sub TextEditCtrl_Keydown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
         ' Ctrl+X/V/C is flagged so KeyPress lets the clipboard character through unchecked.
         If e.KeyCode = Keys.X Or e.KeyCode = Keys.V Or e.KeyCode = Keys.C Then
@@ -1148,6 +1175,7 @@ Public Class BlockMonitorForm
         If Not IsNothing(PictureBox1.Image) Then
             ' The previous image is released before the next is loaded.
             PictureBox1.Image.Dispose()
+            PictureBox1.Image = Nothing
         End If
 
         Dim ImagePath As String = TabInfoData(TabControl1.SelectedIndex).ImgPath

@@ -299,7 +299,7 @@ Public Class YSS_BLK
         ' the newest window gets results and settings pushes.
         _blockMonitorForm = New BlockMonitorForm()
 
-        ' The handler is attached before Show so that closing the window always sets IsRun
+        ' The handler is attached before Show so that closing the current window sets IsRun
         ' back to False.
         AddHandler _blockMonitorForm.FormClosed, AddressOf blickmonitor_FormClosed
         AddHandler _blockMonitorForm.Activated, AddressOf BlockMonitor_Activated
@@ -386,7 +386,9 @@ Public Class YSS_BLK
     ''' </summary>
     Private Shadows Sub blickmonitor_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs)
         ' Only the running flag is reset. The window reference is kept.
-        _isRun = False
+        If sender Is _blockMonitorForm Then
+            _isRun = False
+        End If
     End Sub
 
 #Region "ChangeMonitorvalueType Event Definition"

@@ -601,12 +601,14 @@ Public Class CheckListWindow
 
             '水平方向マージの描写（可視部分）
             If Not MyOwner.IsHorizontalMarge(HeadDataSetting, e.RowIndex, e.ColumnIndex, PreviousCellParts) Then
+                gridLinePen.Dispose()
                 gridLinePen = MyOwner.GetgridPen(gridLineColorBrush, PreviousCellParts)
                 e.Graphics.DrawLine(gridLinePen, e.CellBounds.Left, e.CellBounds.Bottom - 1, e.CellBounds.Right - 1, e.CellBounds.Bottom - 1)
             End If
 
             '垂直方向マージの描写（可視部分）
             If Not MyOwner.IsVerticalMarge(HeadDataSetting, e.RowIndex, e.ColumnIndex, PreviousCellParts) Then
+                gridLinePen.Dispose()
                 gridLinePen = MyOwner.GetgridPen(gridLineColorBrush, PreviousCellParts)
                 e.Graphics.DrawLine(gridLinePen, e.CellBounds.Right - 1, e.CellBounds.Top, e.CellBounds.Right - 1, e.CellBounds.Bottom)
             End If
@@ -640,6 +642,7 @@ Public Class CheckListWindow
             gridLinePen.Dispose()
             gridLineColorBrush.Dispose()
             backColorBrush.Dispose()
+            foreColorBrush.Dispose()
         End Try
 
     End Sub

@@ -17,12 +17,15 @@ Public Class HelpWindow
         Set(ByVal value As String)
             _path = value
             Try
-                ' Load errors are swallowed, so the title keeps its previous text on failure.
+                ' Load errors clear the path and are reported, so the title keeps its previous text on failure.
                 AxAcroPDF1.LoadFile(Path)
                 Dim PdfName As String = System.IO.Path.GetFileName(_path)
                 Me.Text = My.Resources.SupportHelpTitle + " - [" + PdfName + "]"
             Catch ex As Exception
-
+                _path = String.Empty
+                If Not String.IsNullOrEmpty(value) Then
+                    MsgBox(ex.Message, MsgBoxStyle.Exclamation, Text)
+                End If
             End Try
 
         End Set

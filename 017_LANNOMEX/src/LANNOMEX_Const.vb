@@ -119,7 +119,7 @@ Friend Module LANNOMEX_Const
     ''' Derived: 64 - 16 = 48, so the author field always ends exactly at CheckSelect.
     ''' </summary>
     Public Const CheckAuthorLen As Integer = CheckSelect - CheckAuthor
-    Public Const CheckSelectLen As Integer = 16
+    Public Const CheckSelectLen As Integer = 10
     Public Const CheckResultDataLen As Integer = 20
     Public Const CheckXDataLen As Integer = 4
     Public Const CheckYDataLen As Integer = 4

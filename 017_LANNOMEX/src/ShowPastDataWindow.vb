@@ -187,6 +187,7 @@ Public Class ShowPastDataWindow
             e.Graphics.FillRectangle(myBackColor, e.CellBounds)
             'デフォルト以外の線を引くとき可視線が変わって見えるので上線を引く
             If Not MyOwner.IsHorizontalMarge(HeadDataSetting, e.RowIndex, e.ColumnIndex, longLine) Then
+                myGridPen.Dispose()
                 myGridPen = MyOwner.GetgridPen(myGridColor, longLine)
                 e.Graphics.DrawLine(myGridPen, _
                                        e.CellBounds.Left, _
@@ -196,6 +197,7 @@ Public Class ShowPastDataWindow
             End If
 
             If Not MyOwner.IsVerticalMarge(HeadDataSetting, e.RowIndex, e.ColumnIndex, longLine) Then
+                myGridPen.Dispose()
                 myGridPen = MyOwner.GetgridPen(myGridColor, longLine)
                 e.Graphics.DrawLine(myGridPen, _
                                        e.CellBounds.Right - 1, _
@@ -251,6 +253,7 @@ Public Class ShowPastDataWindow
             myGridPen.Dispose()
             myGridColor.Dispose()
             myBackColor.Dispose()
+            myForColor.Dispose()
 
         End Try
 
@@ -301,6 +304,9 @@ Public Class ShowPastDataWindow
                     drawRect.Y -= headerBounds.Height - e.InheritedRowStyle.Padding.Bottom - 4
 
                     ' The label colour follows the selection state of the block's first cell.
+                    If Not IsNothing(brushForeColor) Then
+                        brushForeColor.Dispose()
+                    End If
                     If gridPastData.Item(i * 6 + 2, e.RowIndex).Selected Then
                         brushForeColor = New SolidBrush(e.InheritedRowStyle.SelectionForeColor)
                     Else

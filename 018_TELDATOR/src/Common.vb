@@ -118,6 +118,9 @@ Public Module Common
 
         intWritedCnt = 0
 
+        If Font_Header IsNot Nothing Then Font_Header.Dispose()
+        If Font_DataArea IsNot Nothing Then Font_DataArea.Dispose()
+        If Font_Footer IsNot Nothing Then Font_Footer.Dispose()
         Font_Header = New Font(form.Font.Name, sizeHeader, FontStyle.Bold)
         Font_DataArea = New Font(form.Font.Name, sizeData, FontStyle.Regular)
         Font_Footer = New Font(form.Font.Name, sizeFooter, FontStyle.Regular)
@@ -174,6 +177,8 @@ Public Module Common
             ' Besides drawing, this call sets X_Start, X_End, Y_Start and Y_End, which all row and
             ' grid positions below read.
             WriteHeaderFooter(e, PrintTitle)
+        Else
+            WriteHeaderFooter(e, String.Empty)
         End If
 
         ' リストデータを印刷
@@ -205,8 +210,7 @@ Public Module Common
         Dim myGraphic As Graphics = e.Graphics
 
         ' Finally also runs on the Exit Sub for a full page, so grid lines are drawn on every
-        ' page. Any exception ends the page without being rethrown, and HasMorePages keeps its
-        ' last value.
+        ' page. Any exception is rethrown after the grid lines are drawn.
         Try
 
             ' 行ごとに出力
@@ -241,10 +245,10 @@ Public Module Common
                 MaxCol = GetMaxRowCnt(intListRowCnt, aryTargetArray, MakeColWidth, e)
                 ' The page-fit test uses the row's full wrapped height. With a 20-unit pitch, 5
                 ' lines already used and a 3-line row, the row ends at y1 + 160 and must stay
-                ' below Y_End.
+                ' below Y_End, unless it is the first row under the header, which no page could hold.
                 RowChangeSize = intColumsCount * (intRowCnt + MaxCol)
                 y = y1 + RowChangeSize
-                If y >= Y_End Then
+                If y >= Y_End AndAlso intListRowCnt <> intWritedCnt Then
                     ' The row that did not fit is remembered here. The next page prints the header
                     ' row (index -1) first and then resumes at this row, so column captions repeat
                     ' on every page.
@@ -311,7 +315,7 @@ Public Module Common
 
 
         Catch ex As Exception
-
+            Throw
         Finally
 
             '---- 終了罫線印字
@@ -566,7 +570,7 @@ Public Module Common
         Dim hY4 As Single
         Dim fY As Single
 
-        ' The page number is counted here, so it only advances when a title is set.
+        ' The page number is counted here, once for every page.
         ' PrintInitialized sets it to 0, so the first page shows 1.
         CurrentPage = CurrentPage + 1
 
@@ -591,7 +595,7 @@ Public Module Common
         ' replaced by the culture's date separator.
         e.Graphics.DrawString(strDate, Font_Header, Brushes.Black, _
                               X_End - GetStrWidth(strDate, e, Font_Header) _
-                              , hY, New StringFormat(StringFormatFlags.NoClip))
+                              , hY, LeftAlign)
 
         e.Graphics.DrawLine(MyPen, X_Start, hY2, X_End, hY2)
         '印刷範囲最上部にバージョン情報を出力する。
@@ -600,13 +604,15 @@ Public Module Common
         e.Graphics.DrawLine(MyPen, X_Start, fY, X_End, fY)
 
         e.Graphics.DrawString(CurrentPage.ToString, Font_Footer, Brushes.Black _
-                              , X_Start + HeadCenter - GetStrWidth(CurrentPage.ToString, e, Font_Header) _
+                              , X_Start + HeadCenter - GetStrWidth(CurrentPage.ToString, e, Font_Footer) / 2 _
                               , pY + pH - Font_Footer.Height * 1)
 
         ' Rows may only be drawn between these two bounds, which lie one data line inside the
         ' header title and 5 units above the footer rule.
         Y_Start = hY3 + Font_DataArea.Height
         Y_End = fY - Font_DataArea.Height - 5
+
+        MyPen.Dispose()
 
     End Sub
 

@@ -802,6 +802,8 @@ Public Class ConnectorLine
                         ElseIf p2.X + WIRE_BLANK * 2 <= p3.X Then
                             p2.X -= WIRE_BLANK
                             directS = TypeDirection.ToTop
+                        Else
+                            directS = TypeDirection.Errors
                         End If
                     Case TypeDirection.ToTop
                         If p3.X < p2.X And p3.Y < p2.Y Then
@@ -1632,7 +1634,7 @@ Public Class ConnectorLine
                             If bCheck Then
                                 _CrossObjectInfo = Nothing
                                 If p4.X = wireInfo.PointInfoE.Pos.X And p4.Y = wireInfo.PointInfoE.Pos.Y Then
-                                    p4.X += 9
+                                    p4.X -= 9
                                     p3.Y = objectInfo.Rectangle.Bottom + WIRE_BLANK
                                     If p3.Y < wireInfo.PointInfoE.Pos.Y + WIRE_BLANK Then
                                         p3.Y = wireInfo.PointInfoE.Pos.Y + WIRE_BLANK
@@ -1991,11 +1993,15 @@ Public Class ConnectorLine
     ''' the wire segments and the junction dots, scaling each by factor.
     ''' </summary>
     Public Sub Drawing(ByVal objProgramPanel As ProgramPanel, ByVal factor As SizeF)
-        ' RemoveByKey removes one control per call, so the loop runs until no "line" control
-        ' remains.
+        ' Each pass disposes one control, which also removes it from the panel, so the loop
+        ' runs until no "line" control remains.
         Do
             If objProgramPanel.Controls.ContainsKey("line") = False Then Exit Do
-            objProgramPanel.Controls.RemoveByKey("line")
+            Dim oldLine As Control = objProgramPanel.Controls("line")
+            Dim oldFont As Font = oldLine.Font
+            Dim bOwnFont As Boolean = oldFont IsNot objProgramPanel.Font
+            oldLine.Dispose()
+            If bOwnFont Then oldFont.Dispose()
         Loop
         Dim _Label As Windows.Forms.Button
         Dim oPageConnector As PageConnector

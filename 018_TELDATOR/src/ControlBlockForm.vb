@@ -331,10 +331,10 @@ Public Class ControlBlockForm
             End If
 
         Next
-        ' Sized by the element count, so fewer than four elements leaves higher slots out of
-        ' range. Unmatched entries stay Nothing and fill no slot, and a repeated value overwrites
+        ' Always sized for all four slots, so a slot with no element stays Nothing.
+        ' Unmatched entries stay Nothing and fill no slot, and a repeated value overwrites
         ' the earlier path.
-        ReDim _pngpath(Vals.Length - 1)
+        ReDim _pngpath(pngIdx.IO)
         For idx As Integer = 0 To Attrs.Length - 1
             Select Case Attrs(idx)
                 Case BSC

@@ -92,10 +92,6 @@ Friend Class MouseMoveBox : Implements IDisposable
         _OffsetX = CInt(location.X / _MyScale.Width) - _PointIni.X
         _OffsetY = CInt(location.Y / _MyScale.Height) - _PointIni.Y
 
-        ' This call must come after the offsets are set, because CurrentPoint positions the lines
-        ' from them.
-        CurrentPoint(mousePoint)
-
         _Size.Width = CInt(size.Width / _MyScale.Width)
         _Size.Height = CInt(size.Height / _MyScale.Height)
 
@@ -103,6 +99,10 @@ Friend Class MouseMoveBox : Implements IDisposable
         _lLine.Size = New Size(1, size.Height)
         _rLine.Size = New Size(1, size.Height)
         _bLine.Size = New Size(size.Width, 1)
+
+        ' This call must come after the offsets and line sizes are set, because CurrentPoint
+        ' positions the lines from them.
+        CurrentPoint(mousePoint)
     End Sub
 
     Public Sub Reset()
@@ -239,10 +239,10 @@ Friend Class MouseMoveBox : Implements IDisposable
         Set(ByVal value As SizeF)
             _MyScale = value
 
-            ' _PointCur and _Size are unscaled, so multiplying them by the new scale redraws the
-            ' box at the new zoom.
-            Dim x As Integer = CInt(_PointCur.X * _MyScale.Width)
-            Dim y As Integer = CInt(_PointCur.Y * _MyScale.Height)
+            ' _PointCur, the offsets and _Size are unscaled, so multiplying them by the new scale
+            ' redraws the box at the new zoom.
+            Dim x As Integer = CInt(_PointCur.X * _MyScale.Width) + CInt(_OffsetX * _MyScale.Width)
+            Dim y As Integer = CInt(_PointCur.Y * _MyScale.Height) + CInt(_OffsetY * _MyScale.Height)
             Dim w As Integer = CInt(_Size.Width * _MyScale.Width)
             Dim h As Integer = CInt(_Size.Height * _MyScale.Height)
 

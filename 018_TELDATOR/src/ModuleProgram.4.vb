@@ -24,7 +24,7 @@ Partial Public Class ModuleProgram
         ' later paste cannot refer to a removed page.
         If _ProgramData.ClipPasteSheetType = _ProgramData.SheetType And _
             _ProgramData.ClipPasteSheetNO = _ProgramData.SheetNO And _
-            _ProgramData.ClipPastePageIndex = _ProgramData.PageSelectedIndex Then
+            _ProgramData.ClipPastePageIndex = Me.Program_Pages.SelectedIndex Then
             _ProgramData.ClipReset()
         End If
         ' PageRemove acts on the data's selected index, so it is synced to the visible tab first.
@@ -369,6 +369,7 @@ Partial Public Class ModuleProgram
                 End If
             End If
         Next
+        fm.Dispose()
 
         ' Redraw and a single undo snapshot happen only when at least one name or sheet changed.
         If changed Then

@@ -247,6 +247,8 @@ Partial Public Class ModuleProgram
         Dim SubadNo As Integer = 200
         Dim OldSubNo As Integer
         Dim SheetName As String
+        Dim NoMoved(Pinfos.Length - 1) As Boolean
+        Dim KeyMoved(Pinfos.Length - 1) As Boolean
 
         If CheckSheet = ITELDATOR.TypeSheet.TypeCSCPR Then
             ' CSCPR numbers are only 1 or 2: 2 when the open program already has CSCPR sheet 1.
@@ -284,17 +286,19 @@ Partial Public Class ModuleProgram
 
                 For j = 0 To Pinfos.Length - 1
                     ' Parts move with their sheet by matching its old number.
-                    If Pinfos(j).SheetType = CheckSheet And Pinfos(j).SheetNO = OldSubNo Then
+                    If NoMoved(j) = False And Pinfos(j).SheetType = CheckSheet And Pinfos(j).SheetNO = OldSubNo Then
                         Pinfos(j).SheetNO = Sinfos(i).SheetNo
+                        NoMoved(j) = True
                     End If
                     If SubFlg Then
                         '※ISPR/CSPRが使用する"PR@SUBxNo.xxx"形式のKeyの番号も変更する
-                        If IsNothing(Pinfos(j).KeyName) = False Then
+                        If IsNothing(Pinfos(j).KeyName) = False And KeyMoved(j) = False Then
                             If Pinfos(j).KeyName.Equals(SheetName.ToString & OldSubNo) Or Pinfos(j).KeyName.Equals("IF" & SheetName.ToString & OldSubNo) Or Pinfos(j).KeyName.Equals("GT" & SheetName.ToString & OldSubNo) Then
                                 ' Keeps the text up to and including the first "@" and appends the
                                 ' new number, e.g. "IFSUB@3" becomes "IFSUB@7"; only exact key
                                 ' matches are rewritten.
                                 Pinfos(j).KeyName = Strings.Left(Pinfos(j).KeyName, Pinfos(j).KeyName.IndexOf("@") + 1) & Sinfos(i).SheetNo
+                                KeyMoved(j) = True
                             End If
                         End If
                     End If
@@ -364,11 +368,11 @@ Partial Public Class ModuleProgram
                     End If
                 Next
             Else
-                SubNoChange(sh, SInfos, PInfos, CheckSheet, AddMessage, False)
+                SubNoChange(sh, SInfos, PInfos, CheckSheet, AddMessage, CheckSheet = ITELDATOR.TypeSheet.TypeSSUB And SInfos.Length > 1)
             End If
 
             '孫ブロックがすでに設定されていれば孫ブロックの番号変更
-            If SInfos.Length > 1 Then
+            If SInfos.Length > 1 And CheckSheet <> ITELDATOR.TypeSheet.TypeSSUB Then
                 ' With more than one incoming sheet, SSUB sheets are renumbered and their keys
                 ' rewritten after the other types.
                 SubNoChange(sh, SInfos, PInfos, ITELDATOR.TypeSheet.TypeSSUB, AddMessage, True)

@@ -197,7 +197,7 @@ Partial Class ModuleProgram
         '
         resources.ApplyResources(Me.ShortCutMenu_TitleUndo, "ShortCutMenu_TitleUndo")
         Me.ShortCutMenu_TitleUndo.Name = "ShortCutMenu_TitleUndo"
-        Me.ShortCutMenu_TitleUndo.ShortcutKeyDisplayString = My.Resources.Resources.Msg_Parts_Err
+        Me.ShortCutMenu_TitleUndo.ShortcutKeyDisplayString = "Ctrl+Z"
         '
         'ShortCutMenu_TitleSP
         '

@@ -75,7 +75,7 @@ Public Class ModuleWindowForm
 
         ' Only leaf nodes can be dragged. The drag data is the ModuleInfo itself, looked up by the
         ' node's Tag index.
-        If _Node.SelectedNode.GetNodeCount(True) = 0 Then
+        If _Node.SelectedNode.GetNodeCount(True) = 0 AndAlso Not IsNothing(_Node.SelectedNode.Tag) Then
             Dim _Cd As Integer = CInt(_Node.SelectedNode.Tag)
             _Node.DoDragDrop(strModInfo(_Cd), DragDropEffects.All)
         End If

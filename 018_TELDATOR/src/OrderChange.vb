@@ -79,10 +79,17 @@ Public Class OrderChange
         Dim dropIndex As Integer = dropItem.Index
 
         Dim dragItem As ListViewItem = e.Data.GetData(GetType(ListViewItem))
+        If dragItem Is Nothing Then
+            Exit Sub
+        End If
 
         Dim dragIndex As Integer = dragItem.Index
 
         Dim selectedIdxs As ListView.SelectedIndexCollection = PartsOrderList.SelectedIndices
+        If selectedIdxs.Count = 0 OrElse Not ((dropIndex < dragIndex AndAlso dropIndex < selectedIdxs.Item(0)) OrElse _
+            (dropIndex > dragIndex AndAlso selectedIdxs.Item(selectedIdxs.Count - 1) < dropIndex)) Then
+            Exit Sub
+        End If
 
         Dim count As Integer = 0
         Dim oldstr As String = ""

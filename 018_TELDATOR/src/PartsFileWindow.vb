@@ -110,9 +110,9 @@ Public Class PartsFileWindow
         Dim br As IO.BinaryReader = Nothing
         Dim ReadCommentSize As Integer = 40
         Try
-            ' File.Open with only a mode opens for read and write without sharing, so a read-only
-            ' or in-use file throws here and ends in the catch with both strings empty.
-            br = New System.IO.BinaryReader(IO.File.Open(FPath, IO.FileMode.Open))
+            ' The file is opened for reading only and shared, so a read-only or in-use file can
+            ' still be read. Any other open error ends in the catch with both strings empty.
+            br = New System.IO.BinaryReader(IO.File.Open(FPath, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite))
             Dim SubComSize As Integer
             Dim buf As Byte() = Nothing
             Dim buf2 As Byte()
@@ -435,7 +435,7 @@ Public Class PartsFileWindow
             If IO.File.Exists(PPath) = False Then Exit Sub
 
             Dim er As System.Text.Encoding = System.Text.Encoding.Unicode
-            br = New System.IO.BinaryReader(IO.File.Open(PPath, IO.FileMode.Open))
+            br = New System.IO.BinaryReader(IO.File.Open(PPath, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite))
 
             'コンポーネント読み込み
             If br.BaseStream.Position < br.BaseStream.Length Then

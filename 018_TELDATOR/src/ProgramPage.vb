@@ -236,7 +236,7 @@ Public Class ProgramPage
                 _moveAreaBox.Reset()
                 Exit Sub
 
-            Else
+            ElseIf CheckWindowFlg >= 0 Then
                 ' クリップ（カット・コピー・ペースト中）でないならエリア選択モード
                 _selectAreaBox.Initialize(ptDownPoint)
                 _selectAreaBox.Parent = objProgramPanel
@@ -508,6 +508,7 @@ Public Class ProgramPage
             ' unchanged.
             _CustomColors = dlg.CustomColors
         Else
+            dlg.Dispose()
             Exit Sub
         End If
 
@@ -2152,6 +2153,7 @@ Public Class ProgramPage
                 If ProgramPanel.RECTANGLE_Module.Height <= objPartsInfo.Location.Y + objInstance.Size.Height Then
                     objPartsInfo.Location.Y = ProgramPanel.RECTANGLE_Module.Height - objInstance.Size.Height - 1
                 End If
+                objInstance.Dispose()
 
                 'オブジェクト描画
                 _Parts_Prot(Page_Panel1, objPartsInfo, False)
@@ -2720,9 +2722,9 @@ Public Class ProgramPage
                             ' ペアコントロールの右側
                             objPartsInfo = New PartsInfo
                             objPartsInfo.Location = ProgramPanel.PanelAreaOffset(_moveAreaBox.Location, _MyScale)
-                            ' B is placed to the right of A, offset by the width of A's control in
-                            ' Page_Panel1 plus _PairsSpan.
-                            objPartsInfo.Location.X += objControlIN.Size.Width + _PairsSpan
+                            ' B is placed to the right of A, offset by A's unscaled width from the
+                            ' size template plus _PairsSpan.
+                            objPartsInfo.Location.X += _orgSizeYSModule.Size.Width + _PairsSpan
                             objPartsInfo.PartsType = YSSAddin.ITELDATOR.TypePartsInfo.TypeModule
                             objPartsInfo.ModuleInfo = _Host.GetModuleInfo(strBaseName & "B")
                         Else
@@ -3954,6 +3956,7 @@ Public Class ProgramPage
             frmSelect.ShowDialog()
 
             result = frmSelect.SelectedSheetNO
+            frmSelect.Dispose()
             Dim iPartsID As Integer
             Dim objPartsInfo As PartsInfo
 

@@ -148,11 +148,21 @@ Partial Public Class ProgramPanel
     Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)
         ' _MyScale is zero until MyScale runs, so every rectangle is empty and nothing is filled
         ' before then.
-        e.Graphics.FillRectangle(New SolidBrush(COLOR_PanelPageInput), RECTANGLE_PageInput(_MyScale))
-        e.Graphics.FillRectangle(New SolidBrush(COLOR_PanelInput), RECTANGLE_Input(_MyScale))
-        e.Graphics.FillRectangle(New SolidBrush(COLOR_PanelModule), RECTANGLE_Module(_MyScale))
-        e.Graphics.FillRectangle(New SolidBrush(COLOR_PanelOutput), RECTANGLE_Output(_MyScale))
-        e.Graphics.FillRectangle(New SolidBrush(COLOR_PanelPageOutput), RECTANGLE_PageOutput(_MyScale))
+        Using brush As New SolidBrush(COLOR_PanelPageInput)
+            e.Graphics.FillRectangle(brush, RECTANGLE_PageInput(_MyScale))
+        End Using
+        Using brush As New SolidBrush(COLOR_PanelInput)
+            e.Graphics.FillRectangle(brush, RECTANGLE_Input(_MyScale))
+        End Using
+        Using brush As New SolidBrush(COLOR_PanelModule)
+            e.Graphics.FillRectangle(brush, RECTANGLE_Module(_MyScale))
+        End Using
+        Using brush As New SolidBrush(COLOR_PanelOutput)
+            e.Graphics.FillRectangle(brush, RECTANGLE_Output(_MyScale))
+        End Using
+        Using brush As New SolidBrush(COLOR_PanelPageOutput)
+            e.Graphics.FillRectangle(brush, RECTANGLE_PageOutput(_MyScale))
+        End Using
         ' Called last so Paint event handlers draw over the area backgrounds.
         MyBase.OnPaint(e)
     End Sub

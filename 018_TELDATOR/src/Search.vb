@@ -517,7 +517,7 @@ Public Class Search
     Private Sub ListView1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListView1.Click
         ' SelectedIndices(0) maps straight onto _PartsInfos because DispFindResult adds one row
         ' per entry, in the same order and from an empty list.
-        Dim idx As Integer = ListView1.SelectedIndices(0)
+        Dim idx As Integer = If(ListView1.SelectedIndices.Count > 0, ListView1.SelectedIndices(0), -1)
         If idx >= 0 Then
             JumpFindObject(_PartsInfos(idx))
         End If

@@ -204,8 +204,11 @@ Public Class SelectSubprogram
         '   入力コントロール
         _TextEditCtl = CType(e.Control, DataGridViewTextBoxEditingControl)
         'コンテキストメニュー設定
-        Dim cms As New ContextMenu
-        _TextEditCtl.ContextMenu = cms
+        If _TextEditCtl.ContextMenu Is Nothing Then
+            Dim cms As New ContextMenu
+            _TextEditCtl.ContextMenu = cms
+        End If
+        RemoveHandler _TextEditCtl.KeyPress, AddressOf Me._TextEditCtl_KeyPress
         AddHandler _TextEditCtl.KeyPress, AddressOf Me._TextEditCtl_KeyPress
 
     End Sub

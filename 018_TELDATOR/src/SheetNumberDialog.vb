@@ -69,7 +69,7 @@ Public Class SheetNumberDialog
             Return
         End If
 
-        Dim no As Integer = CInt(Me.Input_SheetNumber.Text)
+        Dim no As Double = Math.Round(CDbl(Me.Input_SheetNumber.Text))
         ' Both bounds are inclusive. With 1 to 200, the values 1 and 200 pass, and 0 or 201 are
         ' rejected.
         If (no < _minNO) Or (_maxNO < no) Then

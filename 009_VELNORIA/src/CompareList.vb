@@ -1008,7 +1008,7 @@ Public Class CompareList
 
         ' ページ番号の印字
         e.Graphics.DrawString(CurrentPage.ToString, Font_Footer, _
-                Brushes.Black, X_Start + Footer_Middle_CenterX - Common.GetStrWidth(CurrentPage.ToString, e, Font_Header), pY + pH - Font_Footer.Height * 1)
+                Brushes.Black, X_Start + Footer_Middle_CenterX - Common.GetStrWidth(CurrentPage.ToString, e, Font_Footer) / 2, pY + pH - Font_Footer.Height * 1)
 
         'タイトル区切り線よりデータ開始行Ｙ座標値セット
         Y_Start = FooterLine_Y + Font_DataArea.Height

@@ -872,6 +872,7 @@ Public Class CompareList
                 intWritedCnt = 0
                 e.HasMorePages = False
             Catch ex As Exception
+                Throw
             Finally
                 '縦線の終了印刷
                 .DrawLine(Pens.Black, __X_Start, Y, __X_End, Y)

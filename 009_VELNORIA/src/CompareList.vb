@@ -1020,6 +1020,8 @@ Public Class CompareList
         ' RightAlign is rebuilt with Far alignment here, after the header is drawn, so the data
         ' rows of every page use it. WriteHeaderFooter must therefore run before any row is
         ' printed.
+        LeftAlign.Dispose()
+        RightAlign.Dispose()
         LeftAlign = New StringFormat(StringFormatFlags.NoClip)
         RightAlign = New StringFormat(LeftAlign)
         RightAlign.Alignment = StringAlignment.Far

@@ -536,7 +536,7 @@ Public Module Common
         strHeaderUse = "DATE : " & DateTime.Today.ToString("yy/MM/dd")    'ヘッダーで右寄せ表示するもの
         ' Right-aligned by subtracting the measured width from X_End. In a custom format "/" is
         ' replaced by the current culture's date separator.
-        e.Graphics.DrawString(strHeaderUse, Font_Header, System.Drawing.Brushes.Black, X_End - GetStrWidth(strHeaderUse, e, Font_Header), TitleHeight, New System.Drawing.StringFormat(System.Drawing.StringFormatFlags.NoClip))
+        e.Graphics.DrawString(strHeaderUse, Font_Header, System.Drawing.Brushes.Black, X_End - GetStrWidth(strHeaderUse, e, Font_Header), TitleHeight, LeftAlign)
 
         'ヘッダー罫線
         e.Graphics.DrawLine(BottomPen, X_Start, HeaderLine1, X_End, HeaderLine1)

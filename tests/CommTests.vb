@@ -464,6 +464,41 @@ Public Class CommTests
         mdi.Close()
     End Sub
 
+    Public Sub TestCommunicationCycleDialogRefusesNumberTooLongForSeconds()
+        ' Eleven digits are more than an Integer holds: the range message shows, and the dialog stays open.
+        Dim mdi As MDIParent = Host.Configuration()
+        Dim entries As New Queue(Of String)({"99999999999", "7"})
+        Dim thrown As Exception = Nothing
+        Dim t As New Timer With {.Interval = 50}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                   If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible AndAlso f.DialogResult = DialogResult.None Then
+                                       Messages.Add(MessageText(f))
+                                       f.DialogResult = DialogResult.OK
+                                   End If
+                               Next
+                               Dim c As CommCycle = Application.OpenForms.OfType(Of CommCycle)().FirstOrDefault(Function(x) x.Visible)
+                               If c Is Nothing OrElse entries.Count = 0 OrElse Not c.OK_Button.Enabled Then Return
+                               c.TextBoxCycle.Text = entries.Dequeue()
+                               c.BeginInvoke(New Action(Sub()
+                                                            Try
+                                                                c.OK_Button.PerformClick()
+                                                            Catch ex As Exception
+                                                                thrown = ex
+                                                                c.Close()
+                                                            End Try
+                                                        End Sub))
+                           End Sub
+        t.Start()
+        Dim seconds As Integer = 1
+        Dim r As DialogResult = mdi.ShowDialogComcycletime(seconds)
+        t.Stop()
+        Check(thrown Is Nothing, "no error: " & If(thrown Is Nothing, "", thrown.Message))
+        Check(Said(Global.VELNORIA.My.Resources.MSG_CommCycle), "the long number is refused: " & String.Join("|", Messages))
+        Check(r = DialogResult.OK AndAlso seconds = 7, "7 seconds is taken: " & seconds)
+        mdi.Close()
+    End Sub
+
     ''' <summary>A project uploaded from the device, saved under a name, with a single-loop program PROG1 (LD X1, ST Y2).</summary>
     Private Function ProjectWithProgram(dev As DeviceStandIn) As MDIParent
         Dim mdi As MDIParent = Project(dev)

@@ -202,6 +202,33 @@ Public Class PrintTests
         CheckHeadingOnEveryPage(counter)
     End Sub
 
+    Public Sub TestCompareListPrintsDateInPlaceOnSecondPage()
+        Dim mdi As MDIParent = Host.Configuration()
+        Dim rows As CompareList.ParameterErr() = Enumerable.Range(1, 60).Select(
+            Function(i) New CompareList.ParameterErr With {.Mark = "P" & i, .TVal = i.ToString(), .TUni = "%", .CVal = (i + 1).ToString(), .CUni = "%"}).ToArray()
+        Dim counter As New PageCounter
+        Dim list As New CompareList(rows) With {.Mdi = mdi}
+        Dialogs.Answer(Sub(f) f.BeginInvoke(Sub()
+                                                CType(f, CompareList).BtnPrint.PerformClick()
+                                                f.Close()
+                                            End Sub),
+                       PrintThrough(counter))
+        list.ShowDialog()
+        Check(counter.Pages.Count = 2, "pages: " & counter.Pages.Count)
+        ' The file name and the date, above the header rule, stand where they stand on the first page.
+        Dim top As Func(Of Bitmap, String) = Function(page)
+                                                 Dim sb As New Text.StringBuilder
+                                                 For y As Integer = 0 To Rules(page)(0) - 1
+                                                     For x As Integer = 0 To page.Width - 1
+                                                         sb.Append(If(page.GetPixel(x, y).GetBrightness() < 0.5, "#"c, "."c))
+                                                     Next
+                                                 Next
+                                                 Return sb.ToString()
+                                             End Function
+        Check(top(counter.Pages(0)).Contains("#"), "the first page shows the file name and date")
+        Check(top(counter.Pages(1)) = top(counter.Pages(0)), "page 2 shows the date where page 1 does")
+    End Sub
+
     ' ---- 3. Error lists: print with the heading row on every page ----
 
     Public Sub TestCompileErrorListPrintsHeadingOnEveryPage()

@@ -608,7 +608,7 @@ Public Class ModuleProgramCheck
         End If
 
         If (_ProgramData.ClipPasteSheetType = _ProgramData.SheetType) And (_ProgramData.ClipPasteSheetNO = _ProgramData.SheetNO) And _
-        (_ProgramData.ClipPastePageIndex = _ProgramData.PageSelectedIndex) Then
+        (_ProgramData.ClipPastePageIndex = Program_Pages.SelectedIndex) Then
             _ProgramData.ClipReset()
         End If
 

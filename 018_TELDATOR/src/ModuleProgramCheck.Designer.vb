@@ -481,7 +481,7 @@ Partial Class ModuleProgramCheck
         '
         resources.ApplyResources(Me.ShortCutMenu_TitleUndo, "ShortCutMenu_TitleUndo")
         Me.ShortCutMenu_TitleUndo.Name = "ShortCutMenu_TitleUndo"
-        Me.ShortCutMenu_TitleUndo.ShortcutKeyDisplayString = Global.TELDATOR.My.Resources.Resources.Msg_Parts_Err
+        Me.ShortCutMenu_TitleUndo.ShortcutKeyDisplayString = "Ctrl+Z"
         '
         'StatusBAR_CommentLabel
         '

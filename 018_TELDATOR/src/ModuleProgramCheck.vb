@@ -909,6 +909,7 @@ Public Class ModuleProgramCheck
                 End If
             End If
         Next
+        _SubProgramForm.Dispose()
         If PartsChanged Then
             Program_Page.ProtAllParts()
             _ChangedPartsInfo()

@@ -407,6 +407,39 @@ Public Class ModuleTests
         Done(mdi)
     End Sub
 
+    Public Sub TestPageCallingTwoSubsUsedBesideSubOneKeepsEachSubApart()
+        Dim mdi As MDIParent = NewModuleProject()
+        Dim ed As Form = OpenEditor(mdi)
+        Dim sheets As TabControl = CType(Field(ed, "Program_Sheets"), TabControl)
+        ' A MAIN page calling SUB 1 (ADD on it) and SUB 2 (ABS on it), saved as a page parts file with both sheets.
+        Dialogs.Answer()
+        DropOn(ed, CType(mdi, IYSS_Host).GetModuleInfo("SUB@1"), New Point(300, 200))
+        DropOn(ed, CType(mdi, IYSS_Host).GetModuleInfo("SUB@2"), New Point(600, 400))
+        ClickOn(Ctl(PartControl(ed, Part(mdi, "SUB@1").PartsID), "Jump_Button"))
+        DropOn(ed, CType(mdi, IYSS_Host).GetModuleInfo("ADD"), New Point(300, 200))
+        sheets.SelectedIndex = 0
+        Application.DoEvents()
+        ClickOn(Ctl(PartControl(ed, Part(mdi, "SUB@2").PartsID), "Jump_Button"))
+        DropOn(ed, CType(mdi, IYSS_Host).GetModuleInfo("ABS"), New Point(300, 200))
+        sheets.SelectedIndex = 0
+        Application.DoEvents()
+        Dim file As String = IO.Path.Combine(CType(mdi, IYSS_Host).PartsPath, "Page", "ps" & Guid.NewGuid().ToString("N").Substring(0, 6) & ".ppg")
+        SaveParts(ed, "MenuBAR_File_SaveParts_Page", file)
+        Done(mdi)
+        ' Another program that has only SUB 1 uses the page: its SUB 1 and SUB 2 become SUB 2 and SUB 3, each with its own parts.
+        mdi = NewModuleProject()
+        ed = OpenEditor(mdi)
+        Dialogs.Answer()
+        DropOn(ed, CType(mdi, IYSS_Host).GetModuleInfo("SUB@1"), New Point(300, 200))
+        UseParts(mdi, file, Press(DialogResult.Yes), Press(DialogResult.OK), Press(DialogResult.OK), Press(DialogResult.OK))
+        Dim parts() As ITELDATOR.PartsInfo = mdi.pluginMOD.PartsInfos
+        Dim where As Func(Of String, String) = Function(k) String.Join(",", parts.Where(Function(p) p.KeyName = k).Select(Function(p) p.SheetType.ToString() & p.SheetNO))
+        Check(where("ADD") = "TypeSUB2" AndAlso where("ABS") = "TypeSUB3", "ADD on SUB 2 and ABS on SUB 3: " & where("ADD") & " / " & where("ABS") & " dialogs " & String.Join("|", Dialogs.Captions))
+        Dim calls As String = String.Join(",", parts.Where(Function(p) p.PageIndex = 1 AndAlso p.KeyName.StartsWith("SUB@")).Select(Function(p) p.KeyName).OrderBy(Function(k) k))
+        Check(calls = "SUB@2,SUB@3", "the used page calls SUB 2 and SUB 3: " & calls)
+        Done(mdi)
+    End Sub
+
     Public Sub TestProgramPartsFileReplacesTheWholeProgram()
         Dim mdi As MDIParent = NewModuleProject()
         Dim ed As Form = OpenEditor(mdi)

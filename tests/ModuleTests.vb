@@ -645,6 +645,38 @@ Public Class ModuleTests
         Done(mdi)
     End Sub
 
+    Public Sub TestOrderChangeDropOfTheSelectionOntoItselfMovesNothing()
+        Dim mdi As MDIParent = NewModuleProject()
+        Dim ed As Form = OpenEditor(mdi)
+        Dialogs.Answer()
+        DropOn(ed, CType(mdi, IYSS_Host).GetModuleInfo("ADD"), New Point(300, 200))
+        DropOn(ed, CType(mdi, IYSS_Host).GetModuleInfo("ABS"), New Point(600, 400))
+        ' Edit ▸ Order change: both rows selected, the last one (ABS) dropped back onto itself; a question would be answered Yes.
+        Dim failure As Exception = Nothing
+        Dialogs.Answer(Sub(f)
+                           f.BeginInvoke(New MethodInvoker(Sub()
+                                                               Dim lv As ListView = CType(Ctl(f, "PartsOrderList"), ListView)
+                                                               For Each item As ListViewItem In lv.Items
+                                                                   item.Selected = True
+                                                               Next
+                                                               Dim dragged As ListViewItem = lv.Items(lv.Items.Count - 1)
+                                                               Dim at As Point = lv.PointToScreen(New Point(dragged.Bounds.X + 5, dragged.Bounds.Y + 2))
+                                                               Try
+                                                                   CallOn(f, "PartsOrderList_DragDrop", lv, New DragEventArgs(New DataObject(dragged), 0, at.X, at.Y, DragDropEffects.Move, DragDropEffects.Move))
+                                                               Catch ex As Exception
+                                                                   failure = ex
+                                                               End Try
+                                                               f.Close()
+                                                           End Sub))
+                       End Sub, Press(DialogResult.Yes))
+        Menu(ed, "MenuBAR_Edit_OrderChange").PerformClick()
+        Application.DoEvents()
+        Check(failure Is Nothing, "the drop does not fail: " & If(failure Is Nothing, "", failure.GetBaseException().Message))
+        Dim order As String = String.Join(",", mdi.pluginMOD.PartsInfos.OrderBy(Function(p) p.Order).Select(Function(p) p.KeyName))
+        Check(Dialogs.Captions.Count = 1 AndAlso order = "ADD,ABS", "no move is asked about or made: " & order & " dialogs " & String.Join("|", Dialogs.Captions))
+        Done(mdi)
+    End Sub
+
     ''' <summary>A mouse button pressed or released (handler name) at a point of the editor's page, the pointer there.</summary>
     Private Shared Sub PanelMouse(ed As Form, handler As String, at As Point)
         Dim page As Object = Field(ed, "Program_Page")

@@ -336,20 +336,15 @@ Public Class FindExchangeForm
                     End If
                 Next
                 If j = searchword.Length Then
-                    nPosition = sText.IndexOf(sFindText, nPosition, nUpLow)
-                    If nPosition = -1 Then
-                        Exit For
-                    End If
+                    ' All tokens matched; the running offset is where the phrase starts in sText.
                     k = k + 1
                     ReDim Preserve strFP(k)
                     strFP(k).setFindPosition(nPosition, h)
-                    nPosition += 1
                 End If
-            Else
-                ' Moves nPosition past the token and one separator, to the start of the next
-                ' token. For example, "foo bar" goes from 0 to 4.
-                nPosition = nPosition + wword(i).Length + 1
             End If
+            ' Moves nPosition past the token and one separator, to the start of the next
+            ' token. For example, "foo bar" goes from 0 to 4.
+            nPosition = nPosition + wword(i).Length + 1
         Next i
     End Sub
 

@@ -907,6 +907,7 @@ Public Class TextProgramForm
                 Me.RichTextBox1.Clear()
                 Me.TabControl1.SelectedIndex = Me._Data.PageIndex
                 Me.TabControl1.TabPages.RemoveAt(Me.TabControl1.TabPages.Count - 1)
+                Me.SetPageRowTags()
             ElseIf Me._Data.PageCount > Me.TabControl1.TabCount Then
                 Dim Tp As TabPage
                 Me.RichTextBox1.Clear()
@@ -956,6 +957,7 @@ Public Class TextProgramForm
                 Me.RichTextBox1.Clear()
                 Me.TabControl1.SelectedIndex = Me._Data.PageIndex
                 Me.TabControl1.TabPages.RemoveAt(Me.TabControl1.TabPages.Count - 1)
+                Me.SetPageRowTags()
             ElseIf Me._Data.PageCount > Me.TabControl1.TabCount Then
                 Dim Tp As TabPage
                 Me.RichTextBox1.Clear()
@@ -1484,6 +1486,9 @@ Public Class TextProgramForm
             Me._Data.Rtf(index) = Me._Data.Rtf(index + 1)
         Next index
         ReDim Preserve Me._Data.Rtf(Me._Data.Rtf.Length - 2)
+        For index = pageidx + 1 To Me.TabControl1.TabCount - 2
+            Me.TabControl1.TabPages(index).Tag = Me.TabControl1.TabPages(index + 1).Tag
+        Next index
         Me.TabControl1.TabPages.RemoveAt(Me.TabControl1.TabPages.Count - 1)
 
         StartRow = Me.RichTextBox2.GetLineFromCharIndex(Me.RichTextBox2.Text.Length)

@@ -353,7 +353,9 @@ Public Class EventForm
         Dim strFilePath As String = _MyOwner.CreateBMP(EvtDisp, Top_rich(i))
         If System.IO.File.Exists(strFilePath) Then
             With Under_pic(i)
+                Dim oldImage As Image = .Image
                 .Image = New Bitmap(.Size.Width, .Size.Height)
+                If Not IsNothing(oldImage) Then oldImage.Dispose()
                 Using g As Graphics = Graphics.FromImage(.Image)
                     Using bmp As New Bitmap(strFilePath)
                         g.DrawImage(bmp, 0, 0)

@@ -174,6 +174,18 @@ Public Class TextProgramTests
         Check(CType(Ctl(ed, "TabControl1"), TabControl).TabCount = 2, "a second page")
         Dim p As String() = Pages(mdi)
         Check(p.Length = 2 AndAlso p(1) = "LD X3" & vbLf & "GO @L1" & vbLf & "END" AndAlso p(0).TrimEnd(CChar(vbLf)) = "BSC1" & vbLf & "LD X3 ;input" & vbLf & "@L1 ST Y2", "pages: " & String.Join("#", p).Replace(vbLf, "|"))
+
+        ' Edit ▸ Clear on page 2, then Undo from page 1: page 2 comes back with its own line numbers.
+        Dim tabs As TabControl = CType(Ctl(ed, "TabControl1"), TabControl)
+        Dim numbers As RichTextBox = CType(Ctl(ed, "RichTextBox1"), RichTextBox)
+        Dim page2Numbers As String = String.Join(",", numbers.Lines.Take(3))
+        box.Select(0, 2)
+        Click(ed, "ClearToolStripMenuItem")
+        tabs.SelectedIndex = 0
+        Application.DoEvents()
+        Click(ed, "UndoToolStripMenuItem")
+        Check(tabs.SelectedIndex = 1 AndAlso box.Text.StartsWith("LD X3"), "undo shows page 2 again: " & box.Text.Replace(vbLf, "|"))
+        Check(String.Join(",", numbers.Lines.Take(3)) = page2Numbers, "page 2 numbered " & page2Numbers & ": " & String.Join(",", numbers.Lines))
     End Sub
 
     ' ---- 3. Control-block view ----

@@ -215,7 +215,7 @@ Partial Public Class MDIParent
             'Ver3.04-VBUG0232
             ' タブをスペースに置き換える時、ダブルバイトコードの
             ' 誤変換をダブルバイトの半角スペースを使用することで防止
-            DammySourse(j) = DammySourse(j).Replace(ControlChars.Tab, Space(1)).Replace(ChrW(&H81) & "@", Space(1))
+            DammySourse(j) = DammySourse(j).Replace(ControlChars.Tab, Space(1)).Replace(ChrW(&H3000), Space(1))
 
             'Vbug89(2012/02/10)
             DammySourse(j) = Replace(DammySourse(j), ControlChars.Cr, "")

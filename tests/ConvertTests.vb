@@ -240,6 +240,7 @@ Public Class ConvertTests
             Dim bin As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "VELNORIA", "YS100Data.BIN")
             Dim sent As Byte() = File.ReadAllBytes(image)
             Check(File.Exists(bin) AndAlso File.ReadAllBytes(bin).Take(sent.Length).SequenceEqual(sent), "YS100Data.BIN holds the image the device sent")
+            Check(File.Exists(bin) AndAlso File.ReadAllBytes(bin).Length = ((sent.Length + 127) \ 128) * 128, "YS100Data.BIN holds the 128-byte packets' data and no checksum byte")
             Check(SetUpShown AndAlso Rows.Count > 0, "the upload goes on to the version dialog and the conversion list")
             Check(Rows.Any(Function(r) r.Split("|"c)(1) = "2" AndAlso r.EndsWith("|" & ITeldatecText("CONVERT_RESULT_DATA"))), "LOOP2 = 2 is listed as a data change: " & String.Join(" / ", Rows))
             Dim sys As YSS_SystemData = mdi.m_YSS_Data.SystemData

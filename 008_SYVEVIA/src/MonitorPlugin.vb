@@ -192,7 +192,7 @@ Public Class MonitorPlugin
 
         _TuningRun = False
         _tuningForm = Nothing
-        _isRun = False
+        _isRun = _RegisterRun
         Host.ReloadWorkRegisterInformation()
     End Sub
     ''' <summary>

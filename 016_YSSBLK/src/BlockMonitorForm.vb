@@ -363,8 +363,10 @@ Public Class BlockMonitorForm
                         End If
                     End If
                 ' Each entry that is not one of the fixed keys is taken as the next parameter of
-                ' tab 0, in list order.
+                ' tab 0, in list order. Entries expanded from one parameter share its KeyName and
+                ' count once.
                 Case Else
+                    If Idx > 0 AndAlso CommType.AdrList(Idx).KeyName = CommType.AdrList(Idx - 1).KeyName Then Continue For
                     ''編集中かチェック
                     '編集中の場合放置
                     If TabInfoData(0).TabParameterData(OutIdx).EditingFlg = True Then

@@ -151,6 +151,30 @@ Public Class MonitorTests
         End Try
     End Sub
 
+    ''' <summary>Tuning: a grid row of a parameter that spans several registers (TAG1, three) before another row is
+    ''' read with it in every poll: both rows show the device's values and the trend goes on getting samples.</summary>
+    Public Sub TestTuningGridRowSpanningSeveralRegisters()
+        _dev = New DeviceStandIn("PNO_ETRWR=0", "PNO_PV1=47.5", "PNO_SV1=62.5")
+        Try
+            Dim mdi As MDIParent = Host.Configuration()
+            WriteGridFile(mdi, "TuningGrid.txt", "PNO_TAG1", "PNO_SV1")
+            OpenFromCommunicationMenu(mdi, mdi.TuningToolStripMenuItem)
+            Dim tf As Form = Opened(mdi, "SYVEVIA.TuningForm")
+            Dim grid As DataGridView = AllControls(tf).OfType(Of DataGridView)().First()
+            Dim trend As Object = AllControls(tf).First(Function(c) c.GetType.FullName = "TrendGraph.TrendGraph")
+            Check(Pump(Function() GridValue(grid, 0) = "FIC-001" AndAlso GridValue(grid, 1) = "62.5" AndAlso Samples(trend).Count >= 2, 10),
+                  "the rows show TAG1 and SV1 of the device and the trend gets samples, got '" & GridValue(grid, 0) & "' / '" & GridValue(grid, 1) & "' / " & Samples(trend).Count)
+
+            Dialogs.Answer(Press(DialogResult.No), Press(DialogResult.OK))
+            tf.Close()
+            Application.DoEvents()
+            Check(tf.IsDisposed, "the tuning window closes")
+            CType(tf.GetType.GetField("_RegMnt", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(tf), Form).Dispose()
+        Finally
+            StopDevice()
+        End Try
+    End Sub
+
     ''' <summary>Control-block monitor: the tab of the device's control function (none here: the Output tab) shows
     ''' the rows of YSControl.xml with the device's values, tags and status, and follows a change at the device
     ''' within a poll.</summary>
@@ -277,6 +301,24 @@ Public Class MonitorTests
             MenuItem(rm, "DataReadCycleToolStripMenuItem").PerformClick()
             Check(CInt(rm.GetType.GetProperty("ReadCycleSetting").GetValue(rm)) = 3000, "the read cycle is 3 s")
 
+            CloseOutsideRun(rm)
+        Finally
+            StopDevice()
+        End Try
+    End Sub
+
+    ''' <summary>Register monitor: a grid row of a parameter that spans several registers (TAG1, three) before another
+    ''' row is read whole, and the next row is read as well.</summary>
+    Public Sub TestRegisterMonitorRowSpanningSeveralRegisters()
+        _dev = New DeviceStandIn("PNO_ETRWR=0", "PNO_SV1=62.5")
+        Try
+            Dim mdi As MDIParent = Host.Configuration()
+            WriteGridFile(mdi, "RegisterGrid.txt", "PNO_TAG1", "PNO_SV1")
+            OpenFromCommunicationMenu(mdi, mdi.RegisterMonitorToolStripMenuItem)
+            Dim rm As Form = Opened(mdi, "SYVEVIA.RegisterMonitor")
+            Dim grid As DataGridView = AllControls(rm).OfType(Of DataGridView)().First()
+            Check(Pump(Function() GridValue(grid, 0) = "FIC-001" AndAlso GridValue(grid, 1) = "62.5", 10),
+                  "the rows show TAG1 and SV1 of the device, got '" & GridValue(grid, 0) & "' / '" & GridValue(grid, 1) & "'")
             CloseOutsideRun(rm)
         Finally
             StopDevice()

@@ -190,10 +190,11 @@ Partial Public Class YSInput
         If newScale.Equals(_MyScale) Then Exit Sub
 
         'スケールの保存
+        Dim oldScale As SizeF = Me._MyScale
         Me._MyScale = newScale
 
         'スケール
-        Scale(_MyScale)
+        Scale(New SizeF(newScale.Width / oldScale.Width, newScale.Height / oldScale.Height))
 
     End Sub
 

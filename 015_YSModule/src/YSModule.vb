@@ -635,15 +635,15 @@ Partial Public Class YSModule
 
     Public Sub MyScale(ByVal newScale As SizeF)
         'Scaleがフィールドと異なった場合スケール変更
+        Dim oldScale As SizeF = _MyScale
         If newScale.Equals(_MyScale) Then
             Return
         Else
             _MyScale = newScale
         End If
-        ' Control.Scale multiplies the current size and position, so each new factor is applied to
-        ' the bounds as they already are. The equality check above skips calling it again with an
-        ' unchanged factor.
-        Me.Scale(_MyScale)
+        ' Control.Scale multiplies the current size and position, so only the ratio of the new
+        ' factor to the previous one is applied. The equality check above skips an unchanged factor.
+        Me.Scale(New SizeF(newScale.Width / oldScale.Width, newScale.Height / oldScale.Height))
     End Sub
     Property Location() As Point
         'モジュールのPLが設定された場合PLを格納し、

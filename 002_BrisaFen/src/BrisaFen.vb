@@ -347,8 +347,9 @@ Public Class BrisaFen
         ' Scale is relative to the current size, so applying the same factor twice would compound
         ' it.
         If newScale.Equals(_MyScale) Then Exit Sub   ' 通常は、一時的に親の Scale を Reset された場合
+        Dim oldScale As SizeF = _MyScale
         _MyScale = newScale
-        Me.Scale(_MyScale)
+        Me.Scale(New SizeF(newScale.Width / oldScale.Width, newScale.Height / oldScale.Height))
     End Sub
 
 

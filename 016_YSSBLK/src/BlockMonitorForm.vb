@@ -209,14 +209,15 @@ Public Class BlockMonitorForm
         ' SourceId_Kbn comes back in the reply and is how BlockMonitorForm_CommReturn routes it.
         CommRequest.SourceId_Kbn = SourceId_Kbn
         Select Case CommType.Type
-            ' Type 5 and types 7 to 11 are writes (&H67). Only the first register number is set,
-            ' and the bytes in byteData are written from there. Every other type is a read (&H66)
-            ' of all listed registers.
+            ' Type 5 and types 7 to 11 are writes (&H67) of byteData to the listed registers.
+            ' Every other type is a read (&H66) of all listed registers.
             Case 5, 7, 8, 9, 10, 11
                 CommRequest.FuncCode = &H67
                 CommRequest.uDRWrite.lDataCnt = CommType.AdrList.Length
                 ReDim CommRequest.uDRWrite.lDRNo(CommRequest.uDRWrite.lDataCnt - 1)
-                CommRequest.uDRWrite.lDRNo(0) = CommType.AdrList(0).DRegNum
+                For ii As Integer = 0 To CommType.AdrList.Length - 1
+                    CommRequest.uDRWrite.lDRNo(ii) = CommType.AdrList(ii).DRegNum
+                Next
                 CommRequest.uDRWrite.byteDRData = byteData
             Case Else
                 CommRequest.FuncCode = &H66

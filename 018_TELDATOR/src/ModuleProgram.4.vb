@@ -686,9 +686,7 @@ Partial Public Class ModuleProgram
         End If
     End Sub
     ''' <summary>
-    ''' CommRequest is a field reused by every call. A write lists only the first address in lDRNo
-    ''' while lDataCnt is the full address count, so a write needs at least one address. A read
-    ''' lists every address.
+    ''' CommRequest is a field reused by every call. A write or a read lists every address.
     ''' </summary>
     Private Sub RequestCommand(ByVal CommMode As ModuleProgram.CommTypes, Optional ByVal Source_IDKbn As Integer = 0, Optional ByVal byteData() As Byte = Nothing)
 
@@ -701,7 +699,9 @@ Partial Public Class ModuleProgram
                 CommRequest.FuncCode = &H67
                 CommRequest.uDRWrite.lDataCnt = tmpCommType.AdrList.Length
                 ReDim CommRequest.uDRWrite.lDRNo(CommRequest.uDRWrite.lDataCnt - 1)
-                CommRequest.uDRWrite.lDRNo(0) = tmpCommType.AdrList(0).DRegNum
+                For i As Integer = 0 To tmpCommType.AdrList.Length - 1
+                    CommRequest.uDRWrite.lDRNo(i) = tmpCommType.AdrList(i).DRegNum
+                Next
                 CommRequest.uDRWrite.byteDRData = byteData
             Case Else
                 CommRequest.FuncCode = &H66

@@ -776,7 +776,7 @@ Public Class clsFileIO
             SheetInf = Nothing
             PartsInf = Nothing
 
-            br = New System.IO.BinaryReader(System.IO.File.Open(FilePath, System.IO.FileMode.Open))
+            br = New System.IO.BinaryReader(System.IO.File.Open(FilePath, System.IO.FileMode.Open, System.IO.FileAccess.Read, System.IO.FileShare.ReadWrite))
 
             ' Same test as ModuleWrite: a non-Nothing PartsComment from the caller means the
             ' file starts with the kind, reserved and comment header.

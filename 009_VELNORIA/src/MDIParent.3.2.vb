@@ -197,8 +197,8 @@ Partial Public Class MDIParent
             If IsNothing(_CompArray.OpeCode) Then
                 TextEof = True
 
-            ElseIf TextEofIndex <= (_CompArray.OpeCode.Length - 1) Then
-                ' The last array element is tested as a marker too.
+            ElseIf Not TextEof AndAlso TextEofIndex <= (_CompArray.OpeCode.Length - 1) Then
+                ' The last array element is tested as a marker too. Only the first marker counts.
                 If _CompArray.OpeCode(TextEofIndex) = &H79 And _
                     _CompArray.Operand(TextEofIndex) = &H3 Then
 

@@ -424,6 +424,7 @@ Partial Public Class MDIParent
         Finally
             '圧縮ファイルを削除する
             File.Delete(yipFile)
+            File.Delete(evtFile)
 
         End Try
 

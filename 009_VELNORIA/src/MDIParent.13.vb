@@ -517,7 +517,9 @@ Partial Public Class MDIParent
             Return False
         Finally
             '開いたファイルを閉じる
-            objStream.Close()
+            If Not IsNothing(objStream) Then
+                objStream.Close()
+            End If
             File.Delete(GetFilePath)
         End Try
 

@@ -99,6 +99,7 @@ Partial Public Class MDIParent
                 ' ShowDialog blocks until the form is closed. The OK handler runs while it is
                 ' open, and Compare closes it once a list is about to be shown.
                 .ShowDialog()
+                .Dispose()
 
             End With
         Else

@@ -330,6 +330,19 @@ Public Class ModuleTests
         Done(mdi)
     End Sub
 
+    Public Sub TestPartsConvertToTextByTheirOrderNotTheirPlaceInTheList()
+        Dim mdi As MDIParent = NewModuleProject()
+        OpenEditor(mdi)
+        Dim m As ITELDATOR = mdi.pluginMOD
+        ' X1 drives Y1 (order 2) and Y2 (order 1); Y1 comes first in the list.
+        Dim x1 As ITELDATOR.PartsInfo = MakePart(1, ITELDATOR.TypePartsInfo.TypeInput, "PNO_X1", 0, {})
+        Dim y1 As ITELDATOR.PartsInfo = MakePart(2, ITELDATOR.TypePartsInfo.TypeOutput, "PNO_Y1", 2, {1})
+        Dim y2 As ITELDATOR.PartsInfo = MakePart(3, ITELDATOR.TypePartsInfo.TypeOutput, "PNO_Y2", 1, {1})
+        Dim text As String = m.CreateTextProgram(m.SheetInfos, {x1, y1, y2}, mdi.SystemData.USE_COMP_VER)
+        Check(text.Replace(vbLf, ";") = "LD X1;ST Y2;LD X1;ST Y1;END;", "text: " & text.Replace(vbLf, ";"))
+        Done(mdi)
+    End Sub
+
     ''' <summary>File ▸ Save parts ▸ (the menu) → confirm → comment → the host's save dialog → the host writes the file.</summary>
     Private Shared Sub SaveParts(ed As Form, menuName As String, file As String)
         Dialogs.Answer(Press(DialogResult.Yes), Comment("PV1 plus"), ChooseFile(file))

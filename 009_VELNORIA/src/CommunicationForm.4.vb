@@ -114,7 +114,7 @@ Partial Public Class CommunicationForm
 		If sender Is TextBoxDecimal Then
 			If IsNumeric(sender.Text) Then
 				If tb.Text.Trim <> "" Then
-					InputValue = Integer.Parse(tb.Text, Globalization.NumberStyles.Integer)
+					Integer.TryParse(tb.Text, Globalization.NumberStyles.Integer, Nothing, InputValue)
 					' Accepts only &H1F6 (502) or 1024 through 65535. For example, hex "1f6"
 					' leaves "502" in the decimal box and "01F6" in the hex box, so both boxes
 					' agree after every pass.

@@ -330,6 +330,19 @@ Public Class ModuleTests
         Done(mdi)
     End Sub
 
+    Public Sub TestPartsConvertToTextByTheirOrderNotTheirPlaceInTheList()
+        Dim mdi As MDIParent = NewModuleProject()
+        OpenEditor(mdi)
+        Dim m As ITELDATOR = mdi.pluginMOD
+        ' X1 drives Y1 (order 2) and Y2 (order 1); Y1 comes first in the list.
+        Dim x1 As ITELDATOR.PartsInfo = MakePart(1, ITELDATOR.TypePartsInfo.TypeInput, "PNO_X1", 0, {})
+        Dim y1 As ITELDATOR.PartsInfo = MakePart(2, ITELDATOR.TypePartsInfo.TypeOutput, "PNO_Y1", 2, {1})
+        Dim y2 As ITELDATOR.PartsInfo = MakePart(3, ITELDATOR.TypePartsInfo.TypeOutput, "PNO_Y2", 1, {1})
+        Dim text As String = m.CreateTextProgram(m.SheetInfos, {x1, y1, y2}, mdi.SystemData.USE_COMP_VER)
+        Check(text.Replace(vbLf, ";") = "LD X1;ST Y2;LD X1;ST Y1;END;", "text: " & text.Replace(vbLf, ";"))
+        Done(mdi)
+    End Sub
+
     ''' <summary>File ▸ Save parts ▸ (the menu) → confirm → comment → the host's save dialog → the host writes the file.</summary>
     Private Shared Sub SaveParts(ed As Form, menuName As String, file As String)
         Dialogs.Answer(Press(DialogResult.Yes), Comment("PV1 plus"), ChooseFile(file))
@@ -404,6 +417,39 @@ Public Class ModuleTests
         Dim added As ITELDATOR.PartsInfo = parts.First(Function(p) p.KeyName = "ADD" AndAlso p.PageIndex = 1)
         Dim pv As ITELDATOR.PartsInfo = parts.First(Function(p) p.KeyName = "PNO_PV1" AndAlso p.PageIndex = 1)
         Check(added.PartsIDIn(0) = pv.PartsID, "links follow the new numbers")
+        Done(mdi)
+    End Sub
+
+    Public Sub TestPageCallingTwoSubsUsedBesideSubOneKeepsEachSubApart()
+        Dim mdi As MDIParent = NewModuleProject()
+        Dim ed As Form = OpenEditor(mdi)
+        Dim sheets As TabControl = CType(Field(ed, "Program_Sheets"), TabControl)
+        ' A MAIN page calling SUB 1 (ADD on it) and SUB 2 (ABS on it), saved as a page parts file with both sheets.
+        Dialogs.Answer()
+        DropOn(ed, CType(mdi, IYSS_Host).GetModuleInfo("SUB@1"), New Point(300, 200))
+        DropOn(ed, CType(mdi, IYSS_Host).GetModuleInfo("SUB@2"), New Point(600, 400))
+        ClickOn(Ctl(PartControl(ed, Part(mdi, "SUB@1").PartsID), "Jump_Button"))
+        DropOn(ed, CType(mdi, IYSS_Host).GetModuleInfo("ADD"), New Point(300, 200))
+        sheets.SelectedIndex = 0
+        Application.DoEvents()
+        ClickOn(Ctl(PartControl(ed, Part(mdi, "SUB@2").PartsID), "Jump_Button"))
+        DropOn(ed, CType(mdi, IYSS_Host).GetModuleInfo("ABS"), New Point(300, 200))
+        sheets.SelectedIndex = 0
+        Application.DoEvents()
+        Dim file As String = IO.Path.Combine(CType(mdi, IYSS_Host).PartsPath, "Page", "ps" & Guid.NewGuid().ToString("N").Substring(0, 6) & ".ppg")
+        SaveParts(ed, "MenuBAR_File_SaveParts_Page", file)
+        Done(mdi)
+        ' Another program that has only SUB 1 uses the page: its SUB 1 and SUB 2 become SUB 2 and SUB 3, each with its own parts.
+        mdi = NewModuleProject()
+        ed = OpenEditor(mdi)
+        Dialogs.Answer()
+        DropOn(ed, CType(mdi, IYSS_Host).GetModuleInfo("SUB@1"), New Point(300, 200))
+        UseParts(mdi, file, Press(DialogResult.Yes), Press(DialogResult.OK), Press(DialogResult.OK), Press(DialogResult.OK))
+        Dim parts() As ITELDATOR.PartsInfo = mdi.pluginMOD.PartsInfos
+        Dim where As Func(Of String, String) = Function(k) String.Join(",", parts.Where(Function(p) p.KeyName = k).Select(Function(p) p.SheetType.ToString() & p.SheetNO))
+        Check(where("ADD") = "TypeSUB2" AndAlso where("ABS") = "TypeSUB3", "ADD on SUB 2 and ABS on SUB 3: " & where("ADD") & " / " & where("ABS") & " dialogs " & String.Join("|", Dialogs.Captions))
+        Dim calls As String = String.Join(",", parts.Where(Function(p) p.PageIndex = 1 AndAlso p.KeyName.StartsWith("SUB@")).Select(Function(p) p.KeyName).OrderBy(Function(k) k))
+        Check(calls = "SUB@2,SUB@3", "the used page calls SUB 2 and SUB 3: " & calls)
         Done(mdi)
     End Sub
 
@@ -609,6 +655,38 @@ Public Class ModuleTests
         connector.PerformClick()
         Application.DoEvents()
         Check(pages.SelectedIndex = 0 AndAlso CBool(Field(PartControl(ed, notId), "Focused")), "the connector shows page 1 with NOT selected: page " & pages.SelectedIndex)
+        Done(mdi)
+    End Sub
+
+    Public Sub TestOrderChangeDropOfTheSelectionOntoItselfMovesNothing()
+        Dim mdi As MDIParent = NewModuleProject()
+        Dim ed As Form = OpenEditor(mdi)
+        Dialogs.Answer()
+        DropOn(ed, CType(mdi, IYSS_Host).GetModuleInfo("ADD"), New Point(300, 200))
+        DropOn(ed, CType(mdi, IYSS_Host).GetModuleInfo("ABS"), New Point(600, 400))
+        ' Edit ▸ Order change: both rows selected, the last one (ABS) dropped back onto itself; a question would be answered Yes.
+        Dim failure As Exception = Nothing
+        Dialogs.Answer(Sub(f)
+                           f.BeginInvoke(New MethodInvoker(Sub()
+                                                               Dim lv As ListView = CType(Ctl(f, "PartsOrderList"), ListView)
+                                                               For Each item As ListViewItem In lv.Items
+                                                                   item.Selected = True
+                                                               Next
+                                                               Dim dragged As ListViewItem = lv.Items(lv.Items.Count - 1)
+                                                               Dim at As Point = lv.PointToScreen(New Point(dragged.Bounds.X + 5, dragged.Bounds.Y + 2))
+                                                               Try
+                                                                   CallOn(f, "PartsOrderList_DragDrop", lv, New DragEventArgs(New DataObject(dragged), 0, at.X, at.Y, DragDropEffects.Move, DragDropEffects.Move))
+                                                               Catch ex As Exception
+                                                                   failure = ex
+                                                               End Try
+                                                               f.Close()
+                                                           End Sub))
+                       End Sub, Press(DialogResult.Yes))
+        Menu(ed, "MenuBAR_Edit_OrderChange").PerformClick()
+        Application.DoEvents()
+        Check(failure Is Nothing, "the drop does not fail: " & If(failure Is Nothing, "", failure.GetBaseException().Message))
+        Dim order As String = String.Join(",", mdi.pluginMOD.PartsInfos.OrderBy(Function(p) p.Order).Select(Function(p) p.KeyName))
+        Check(Dialogs.Captions.Count = 1 AndAlso order = "ADD,ABS", "no move is asked about or made: " & order & " dialogs " & String.Join("|", Dialogs.Captions))
         Done(mdi)
     End Sub
 

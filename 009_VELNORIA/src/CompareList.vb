@@ -720,6 +720,9 @@ Public Class CompareList
         'ページ数の初期化
         intWritedCnt = 0
         ' Fonts take the form font's name with fixed point sizes of 8, 10 and 5.
+        If Font_Header IsNot Nothing Then Font_Header.Dispose()
+        If Font_DataArea IsNot Nothing Then Font_DataArea.Dispose()
+        If Font_Footer IsNot Nothing Then Font_Footer.Dispose()
         Font_Header = New Font(Me.Font.Name, HEADER_FONT_SIZE, FontStyle.Bold)
         Font_DataArea = New Font(Me.Font.Name, DATA_AREA_FONT_SIZE, FontStyle.Regular)
         Font_Footer = New Font(Me.Font.Name, FOOTER_FONT_SIZE, FontStyle.Regular)
@@ -869,6 +872,7 @@ Public Class CompareList
                 intWritedCnt = 0
                 e.HasMorePages = False
             Catch ex As Exception
+                Throw
             Finally
                 '縦線の終了印刷
                 .DrawLine(Pens.Black, __X_Start, Y, __X_End, Y)
@@ -990,7 +994,7 @@ Public Class CompareList
         ' The date is drawn starting its own width left of X_End, measured with Font_Header.
         str = "DATE : " & DateTime.Today.ToString("yy/MM/dd")
         e.Graphics.DrawString(str, Font_Header, _
-                Brushes.Black, X_End - Common.GetStrWidth(str, e, Font_Header), HeaderLine_X, RightAlign)
+                Brushes.Black, X_End - Common.GetStrWidth(str, e, Font_Header), HeaderLine_X, LeftAlign)
 
         'ヘッダー部とタイトル区切りの二重線を印字
         e.Graphics.DrawLine(PenObj, X_Start, TitleLine_Y, X_End, TitleLine_Y)
@@ -1001,10 +1005,11 @@ Public Class CompareList
 
         'フッター部と一覧の区切りの二重線を印字
         e.Graphics.DrawLine(PenObj, X_Start, Footer_Y, X_End, Footer_Y)
+        PenObj.Dispose()
 
         ' ページ番号の印字
         e.Graphics.DrawString(CurrentPage.ToString, Font_Footer, _
-                Brushes.Black, X_Start + Footer_Middle_CenterX - Common.GetStrWidth(CurrentPage.ToString, e, Font_Header), pY + pH - Font_Footer.Height * 1)
+                Brushes.Black, X_Start + Footer_Middle_CenterX - Common.GetStrWidth(CurrentPage.ToString, e, Font_Footer) / 2, pY + pH - Font_Footer.Height * 1)
 
         'タイトル区切り線よりデータ開始行Ｙ座標値セット
         Y_Start = FooterLine_Y + Font_DataArea.Height
@@ -1015,6 +1020,8 @@ Public Class CompareList
         ' RightAlign is rebuilt with Far alignment here, after the header is drawn, so the data
         ' rows of every page use it. WriteHeaderFooter must therefore run before any row is
         ' printed.
+        LeftAlign.Dispose()
+        RightAlign.Dispose()
         LeftAlign = New StringFormat(StringFormatFlags.NoClip)
         RightAlign = New StringFormat(LeftAlign)
         RightAlign.Alignment = StringAlignment.Far

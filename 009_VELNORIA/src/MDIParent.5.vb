@@ -99,6 +99,7 @@ Partial Public Class MDIParent
                 ' ShowDialog blocks until the form is closed. The OK handler runs while it is
                 ' open, and Compare closes it once a list is about to be shown.
                 .ShowDialog()
+                .Dispose()
 
             End With
         Else
@@ -116,6 +117,7 @@ Partial Public Class MDIParent
             .Mdi = Me
 
             .ShowDialog()
+            .Dispose()
         End With
     End Sub
     ''' <summary>比較リストフォーム表示 イベント</summary>
@@ -127,6 +129,7 @@ Partial Public Class MDIParent
             .Mdi = Me
 
             .ShowDialog()
+            .Dispose()
         End With
 
     End Sub
@@ -139,6 +142,7 @@ Partial Public Class MDIParent
             .Mdi = Me
 
             .ShowDialog()
+            .Dispose()
         End With
 
     End Sub
@@ -151,6 +155,7 @@ Partial Public Class MDIParent
             .Mdi = Me
 
             .ShowDialog()
+            .Dispose()
         End With
     End Sub
 
@@ -162,6 +167,7 @@ Partial Public Class MDIParent
             .Mdi = Me
 
             .ShowDialog()
+            .Dispose()
         End With
     End Sub
 
@@ -278,7 +284,7 @@ Partial Public Class MDIParent
 
             'パスワード確認
             If (m_YSS_Data.DebugPasswordCancel = False) And (CYssData.SystemData.Password <> "") Then
-                Dim PassForm As New PasswordForm
+                Using PassForm As New PasswordForm
                 ' Password entry is limited to 8 characters.
                 PassForm.MaxLength = 8
                 PassForm.Password = CYssData.SystemData.Password
@@ -286,6 +292,7 @@ Partial Public Class MDIParent
                 If (PassForm.ShowDialog(PasswordForm.WindowType.ChkUserFilePass) <> Windows.Forms.DialogResult.OK) Then
                     Exit Sub
                 End If
+                End Using
             End If
 
             ' ワークデータに工場出力データセット

@@ -163,8 +163,8 @@ Partial Public Class MDIParent
 
         '1命令のデータにする
         liCount = 0
-        ' ReturnTxtData is cut down as lines are taken, so after this loop each element holds only
-        ' the text after its last Lf. The caller's GetTxtData stays as it was, since the loop
+        ' ReturnTxtData is cut down as lines are taken, so it is copied again from GetTxtData
+        ' after this loop. The caller's GetTxtData stays as it was, since the loop
         ' works on the copy.
         For i = 0 To ReturnTxtData.Length - 1
             lbEof = False
@@ -199,6 +199,9 @@ Partial Public Class MDIParent
             End While
         Next i
 
+        '戻り値データを再度コピーする
+        ReturnTxtData = GetTxtData.Clone
+
         'データ(タブ(0x9)、スペース(0x20),改行(0x13)
         For j = 0 To UBound(DammySourse) - 1
 
@@ -212,7 +215,7 @@ Partial Public Class MDIParent
             'Ver3.04-VBUG0232
             ' タブをスペースに置き換える時、ダブルバイトコードの
             ' 誤変換をダブルバイトの半角スペースを使用することで防止
-            DammySourse(j) = DammySourse(j).Replace(ControlChars.Tab, Space(1)).Replace(ChrW(&H81) & "@", Space(1))
+            DammySourse(j) = DammySourse(j).Replace(ControlChars.Tab, Space(1)).Replace(ChrW(&H3000), Space(1))
 
             'Vbug89(2012/02/10)
             DammySourse(j) = Replace(DammySourse(j), ControlChars.Cr, "")

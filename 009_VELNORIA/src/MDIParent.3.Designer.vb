@@ -1,4 +1,0 @@
-Partial Class MDIParent
-    Inherits System.Windows.Forms.Form
-
-End Class

@@ -251,7 +251,7 @@ Public Class BrisaFen
         Set(ByVal p_value As Color)
             Input_Area.ForeColor = p_value
             Input_Mask.ForeColor = p_value
-            Input_Area.BackColor = RenvaRix.calcReverseColor(Input_Area.ForeColor)
+            Input_Area.BackColor = ReverseColor.calcReverseColor(Input_Area.ForeColor)
             Input_Mask.BackColor = Input_Area.BackColor
         End Set
     End Property
@@ -263,7 +263,7 @@ Public Class BrisaFen
         Set(ByVal p_value As Color)
             Input_Area.BackColor = p_value
             Input_Mask.BackColor = p_value
-            Input_Area.ForeColor = RenvaRix.calcReverseColor(Input_Area.BackColor)
+            Input_Area.ForeColor = ReverseColor.calcReverseColor(Input_Area.BackColor)
             Input_Mask.ForeColor = Input_Area.ForeColor
         End Set
     End Property

@@ -422,7 +422,7 @@ Partial Public Class YSModule
             Call SuspendLayout()
             ' Connector labels and parameter labels get the inverse colour as background; the
             ' input and output value labels keep their designer colours.
-            Dim colorBackColor As Color = RenvaRix.calcReverseColor(value)
+            Dim colorBackColor As Color = ReverseColor.calcReverseColor(value)
             'フォント色の反転。入力１の接続ポイント
             setLinkLabelColor(ModuleIO.Input1, value, colorBackColor)
             'フォント色の反転。入力２の接続ポイント
@@ -479,7 +479,7 @@ Partial Public Class YSModule
                 Call Parent.SuspendLayout()
             End If
             Call SuspendLayout()
-            Dim colorForeColor As Color = RenvaRix.calcReverseColor(value)
+            Dim colorForeColor As Color = ReverseColor.calcReverseColor(value)
             'フォント色の反転。入力１の接続ポイント
             setLinkLabelColor(ModuleIO.Input1, colorForeColor, value)
             'フォント色の反転。入力２の接続ポイント

@@ -1,4 +1,4 @@
-Public Module RenvaRix
+Public Module ReverseColor
     Public Function calcReverseColor(ByVal backColor As Color) As Color
         ' Alpha is not carried over; three-argument FromArgb always gives an opaque colour.
         If backColor = Color.Transparent Then

@@ -1754,9 +1754,9 @@ L0:
     Private Function GetSplitCommand(TextData As String) As String
         Dim Text As String
         Dim ib1, ib2 As Integer
-        Dim qjj1, qjj2, ia1 As Integer
-        Dim qjc1_1 As Integer
-        Dim qjc4_1 As String
+        Dim atPos, prevSpace, ia1 As Integer
+        Dim textLen As Integer
+        Dim afterAt As String
 
         ' Tabs and full-width spaces both become single spaces before any splitting.
         Text = TextData.Replace(ControlChars.Tab, Space(1)).Replace(ChrW(&H3000), Space(1))
@@ -1774,18 +1774,18 @@ L0:
         TextData = Text.Trim
         Text = ""
 
-        qjj2 = 0
+        prevSpace = 0
 
         ' Runs of spaces collapse to one, so the label strip below can assume exactly one space.
         For ib2 = 1 To Len(TextData)
 
             If Mid(TextData, ib2, 1) = " " Then
-                If qjj2 = 0 Then
+                If prevSpace = 0 Then
                     Text = Text & Mid(TextData, ib2, 1)
-                    qjj2 = 1
+                    prevSpace = 1
                 End If
             Else
-                qjj2 = 0
+                prevSpace = 0
                 Text = Text & Mid(TextData, ib2, 1)
             End If
         Next ib2
@@ -1794,11 +1794,11 @@ L0:
             ' A leading "@label " is removed. Example: "@L1  bsc1 ; x" becomes "BSC1". A label
             ' with no command after it stays as it is.
             If Left(Text, 1) = "@" Then
-                qjj1 = InStr(Text, "@")                         'Check for "@" Sign position
-                If qjj1 > 0 Then
-                    qjc1_1 = Len(Text)                          'Get length
-                    qjc4_1 = Right(Text, qjc1_1 - qjj1)         'Strip "@" and Labl
-                    ia1 = InStr(qjc4_1, " ")                    'Find next space
+                atPos = InStr(Text, "@")                         'Check for "@" Sign position
+                If atPos > 0 Then
+                    textLen = Len(Text)                          'Get length
+                    afterAt = Right(Text, textLen - atPos)         'Strip "@" and Labl
+                    ia1 = InStr(afterAt, " ")                    'Find next space
                     If ia1 > 0 Then
                         ' ia1 counts within the text after "@", so adding 2 skips both that
                         ' one-character offset and the single space.

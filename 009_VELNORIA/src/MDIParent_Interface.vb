@@ -83,7 +83,6 @@ Partial Public Class MDIParent
 
     Private Sub SetMenuEnabled()
         Dim DataExist As Boolean = False
-        Dim SystemDataLoaded As Boolean = False
         Dim IsExecMonitor As Boolean = IsExec_Monitor
         Dim PlayerMonitorClosed As Boolean = True
         Dim PVMonitorClosed As Boolean = True
@@ -93,11 +92,6 @@ Partial Public Class MDIParent
             ' group counts as loaded data.
             If m_YSS_Data.ParameterData.Length > 1 Then DataExist = True
             Isprotected = m_YSS_Data.SystemData.IsLowLevelPassword
-        End If
-
-        If DataExist Then
-            SystemDataLoaded = (m_YSS_Data.SystemData.Model = YSSAddin.IYSS_Host.YS_Model.YS1700) And
-                (m_YSS_Data.SystemData.ControllerMode = YSSAddin.IYSS_Host.ControllerModes.ProgramableMode)
         End If
 
         NewToolStripMenuItem.Enabled = Not IsExecMonitor

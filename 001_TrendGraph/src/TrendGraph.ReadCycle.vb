@@ -24,9 +24,7 @@ Partial Public Class TrendGraph
     ''' </summary>
     Default Public WriteOnly Property SetTrendDisp(ByVal index As Integer) As Boolean
         Set(ByVal Value As Boolean)
-            ' The cast to Control is needed to reach Enabled; TrendValueVisible is set through the
-            ' readout's own type on the next line.
-            DirectCast(Me._degitalloop(index), Control).Enabled = Value
+            Me._degitalloop(index).Enabled = Value
             Me._degitalloop(index).TrendValueVisible = Value
         End Set
     End Property
@@ -59,7 +57,7 @@ Partial Public Class TrendGraph
             If _Loop2Flg = False Then
                 Dim i As Integer
                 For i = 3 To 5
-                    DirectCast(_degitalloop(i), Control).Enabled = False
+                    _degitalloop(i).Enabled = False
                 Next
             End If
         End Set

@@ -590,7 +590,7 @@ Public Class RegisterMonitor
             .CommSet = CommSet
         End With
         MyOwner.CommRequested(CommRequest)
-        CType(_mdi, YSSAddin.IYSS_Host).SetCommStatusICON(ToolStripStatusLabelCommStatus, YSSAddin.IYSS_Host.CommStatusICON.CommStatus_ON)
+        _mdi.SetCommStatusICON(ToolStripStatusLabelCommStatus, YSSAddin.IYSS_Host.CommStatusICON.CommStatus_ON)
     End Sub
 
     'YS1000設定ファイル検索キー

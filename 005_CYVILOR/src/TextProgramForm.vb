@@ -1873,7 +1873,7 @@ Public Class TextProgramForm
 
         ' NowSaveFlg stays set for the whole duration of the check.
         NowSaveFlg = True
-        If MyOwner.ModifiedCheck(YSSAddin.ICYVILOR.ModiChkType.PGErrChk, BlIsChange, Me.Text, False, Nothing, CType(1, IYSS_Host.ControlFunction)) Then
+        If MyOwner.ModifiedCheck(YSSAddin.ICYVILOR.ModiChkType.PGErrChk, BlIsChange, Me.Text, False, Nothing, IYSS_Host.ControlFunction.SingleLoopControl) Then
             If Not BlIsChange Then
                 MsgBox(My.Resources.MSG_PROGRAMCHECK_OK, MsgBoxStyle.Information, Me.Text)
             End If

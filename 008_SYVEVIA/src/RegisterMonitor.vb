@@ -586,7 +586,7 @@ Public Class RegisterMonitor
 
         With CommRequest
             .FuncCode = function_code
-            .TimeOutVal = 1500
+            .TimeOutVal = YSSAddin.IYSS_Host.uCommRequest.COMM_DEFAULT_TIMEOUT
             .CommSet = CommSet
         End With
         MyOwner.CommRequested(CommRequest)

@@ -445,7 +445,7 @@ Public Class MockEvent
             Next
             .uDRWrite.byteDRData = byteData
             'タイムアウト時間
-            .TimeOutVal = 1500
+            .TimeOutVal = YSSAddin.IYSS_Host.uCommRequest.COMM_DEFAULT_TIMEOUT
             'スレッド番号
             .CommSet = MyOwner.CommSet
         End With

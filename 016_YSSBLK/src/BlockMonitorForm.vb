@@ -227,7 +227,7 @@ Public Class BlockMonitorForm
                     CommRequest.uDRRead.lDRNo(ii) = CommType.AdrList(ii).DRegNum
                 Next
         End Select
-        CommRequest.TimeOutVal = 1500
+        CommRequest.TimeOutVal = uCommRequest.COMM_DEFAULT_TIMEOUT
         CommRequest.CommSet = CommSet
         MyOwner.CommRequested(CommRequest)
     End Sub

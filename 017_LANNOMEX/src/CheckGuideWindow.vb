@@ -835,7 +835,7 @@ Public Class CheckGuideWindow
         CommRequest.SourceId_Kbn = CommProcess.Type
         CommRequest.CommSet = MyOwner.CommSet
 
-        CommRequest.TimeOutVal = 1500       '送受信のみだと66msかかる
+        CommRequest.TimeOutVal = IYSS_Host.uCommRequest.COMM_DEFAULT_TIMEOUT       '送受信のみだと66msかかる
 
         CommRequest.Address = ""
 

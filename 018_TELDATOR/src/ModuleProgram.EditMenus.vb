@@ -711,7 +711,7 @@ Partial Public Class ModuleProgram
                 For i = 0 To tmpCommType.AdrList.Length - 1
                     CommRequest.uDRRead.lDRNo(i) = tmpCommType.AdrList(i).DRegNum
                 Next
-                CommRequest.TimeOutVal = 1500
+                CommRequest.TimeOutVal = YSSAddin.IYSS_Host.uCommRequest.COMM_DEFAULT_TIMEOUT
 
                 CommRequest.CommSet = CommSet
 

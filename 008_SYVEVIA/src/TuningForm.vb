@@ -1067,7 +1067,7 @@ Public Class TuningForm
         End Select
         CommRequest.FuncCode = FuncCode
 
-        CommRequest.TimeOutVal = YSSAddin.IYSS_Host.uCommRequest.COMM_DEFAULT_TIMEOUT ' 200 → 1500 に変更 2013/09/19 障害情報 No.234 /No.235 対応
+        CommRequest.TimeOutVal = YSSAddin.IYSS_Host.uCommRequest.COMM_DEFAULT_TIMEOUT ' 200 → 1500 に変更 2013/09/19
         CommRequest.CommSet = CommSet
         MyOwner.CommRequested(CommRequest)
         _mdi.SetCommStatusICON(ToolStripStatusLabelCommStatus, YSSAddin.IYSS_Host.CommStatusICON.CommStatus_ON)

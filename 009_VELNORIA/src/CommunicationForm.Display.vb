@@ -621,7 +621,7 @@ Partial Public Class CommunicationForm
         '------------------------
         'フロント／ DATA LENGTH 
         ''------------------------
-        ' リソース文字化け対応 ###3218
+        ' リソース文字化け対応
         ReDim DataLength(0)
         ' The data length is fixed at 8 bits and the box is disabled, so it cannot be changed.
         DataLength(0) = "8 bit"

@@ -106,7 +106,7 @@ Public Class MenuTests
         Return list
     End Function
 
-    ' ---- job 1: Help ▸ About, toolbar Help -------------------------------------------------------------------------
+    ' ---- Help ▸ About, toolbar Help -------------------------------------------------------------------------
 
     Public Sub TestHelpAboutListsProgramAndEveryAddinWithVersion()
         Dim mdi As MDIParent = Host.Configuration()
@@ -149,7 +149,7 @@ Public Class MenuTests
         Check(shownAgain, "toolbar Help shows About")
     End Sub
 
-    ' ---- job 2: Help ▸ Release information --------------------------------------------------------------------------
+    ' ---- Help ▸ Release information --------------------------------------------------------------------------
 
     Public Sub TestHelpReleaseInfoShowsRevisionTextOfProjectParameterVersion()
         Dim mdi As MDIParent = NewProject()
@@ -168,7 +168,7 @@ Public Class MenuTests
         Check(shown = expected, "Release information shows the table's revision text: [" & shown & "]")
     End Sub
 
-    ' ---- job 3: Help ▸ Table list -----------------------------------------------------------------------------------
+    ' ---- Help ▸ Table list -----------------------------------------------------------------------------------
 
     Public Sub TestHelpTableListListsTableFilesWithSizeAndIcon()
         Dim mdi As MDIParent = Host.Configuration()
@@ -196,7 +196,7 @@ Public Class MenuTests
         Next
     End Sub
 
-    ' ---- job 4 and 8: Debug menu unlock (Ctrl+Alt+Shift on the main window, right click on the menu bar, password) -
+    ' ---- Debug menu unlock (Ctrl+Alt+Shift on the main window, right click on the menu bar, password) -
 
     Public Sub TestDebugMenuUnlocksOnlyWithKeysRightClickAndPassword()
         Dim mdi As MDIParent = Host.Configuration()
@@ -247,7 +247,7 @@ Public Class MenuTests
         Check(Dialogs.AllAnswered AndAlso Not mdi.DebugToolStripMenuItem.Visible, "Cancel leaves the Debug menu hidden")
     End Sub
 
-    ' ---- job 4: Debug menu items ----------------------------------------------------------------------------------
+    ' ---- Debug menu items ----------------------------------------------------------------------------------
 
     Public Sub TestDebugPasswordCancelAndHiddenModulesFollowProjectData()
         Dim mdi As MDIParent = NewProject()
@@ -312,7 +312,7 @@ Public Class MenuTests
         Dialogs.Reset()
     End Sub
 
-    ' ---- job 7: register window -----------------------------------------------------------------------------------
+    ' ---- register window -----------------------------------------------------------------------------------
 
     Public Sub TestRegisterWindowTreeHoldsMapClassesAndRegistersSorted()
         Dim mdi As MDIParent = NewProject()
@@ -384,7 +384,7 @@ Public Class MenuTests
         Check(AllNodes(mdi._registerwindow.TreeView1.Nodes).Where(Function(n) n.Tag IsNot Nothing).Count() = before, "Hidden registers off removes them")
     End Sub
 
-    ' ---- job 5: Edit menu and toolbar ----------------------------------------------------------------------------
+    ' ---- Edit menu and toolbar ----------------------------------------------------------------------------
 
     Public Sub TestEditUndoRedoReachActiveEditorAndButtonsFollow()
         Dim mdi As MDIParent = NewProject()
@@ -435,7 +435,7 @@ Public Class MenuTests
         CloseEditorDiscarding(rich.FindForm())
     End Sub
 
-    ' ---- job 6: View and Window menus ----------------------------------------------------------------------------
+    ' ---- View and Window menus ----------------------------------------------------------------------------
 
     Public Sub TestViewShowsAndHidesToolbarStatusBarAndFileWindow()
         Dim mdi As MDIParent = NewProject()
@@ -484,7 +484,7 @@ Public Class MenuTests
               "Cascade offsets them diagonally")
     End Sub
 
-    ' ---- job 8: child activation ---------------------------------------------------------------------------------
+    ' ---- child activation ---------------------------------------------------------------------------------
 
     Public Sub TestActivatingAnEditorSelectsItInFileWindow()
         Dim mdi As MDIParent = NewProject()

@@ -586,11 +586,11 @@ Public Class RegisterMonitor
 
         With CommRequest
             .FuncCode = function_code
-            .TimeOutVal = 1500
+            .TimeOutVal = YSSAddin.IYSS_Host.uCommRequest.COMM_DEFAULT_TIMEOUT
             .CommSet = CommSet
         End With
         MyOwner.CommRequested(CommRequest)
-        CType(_mdi, YSSAddin.IYSS_Host).SetCommStatusICON(ToolStripStatusLabelCommStatus, YSSAddin.IYSS_Host.CommStatusICON.CommStatus_ON)
+        _mdi.SetCommStatusICON(ToolStripStatusLabelCommStatus, YSSAddin.IYSS_Host.CommStatusICON.CommStatus_ON)
     End Sub
 
     'YS1000設定ファイル検索キー

@@ -896,8 +896,9 @@ Public Class TuningForm
         End If
     End Sub
     Public Sub DeleteGridItem(ByVal Index2 As Integer)
-        ' An Index2 of 99 clears every row. Otherwise one row is removed: list entries after it
-        ' move up by one, and DataGridTable indexes above it drop by one so they keep pointing at
+        ' An Index2 of 99 clears every row. Otherwise one row is removed with the copies of a
+        ' multi-register parameter (they share its RegisterIndex): list entries after them move up
+        ' by that count, and DataGridTable indexes above it drop by it so they keep pointing at
         ' the same entries.
         If Index2 = 99 Then
             Array.Clear(Dreg, 0, Dreg.Length)
@@ -907,23 +908,27 @@ Public Class TuningForm
             DCount = 0
         Else
             Dreg(Index2) = Nothing
-            For i As Integer = 0 To 49
-                If DataGridTable(i) > DataGridTable(Index2) Then
-                    DataGridTable(i) = DataGridTable(i) - 1
-                End If
-            Next
-            DataGridTable(Index2) = 0
             Dim j As Integer
             For j = 0 To _CommType(2).AdrList.Length - 1
                 If _CommType(2).AdrList(j).RegisterIndex = Index2 Then
                     Exit For
                 End If
             Next
-            Array.Clear(_CommType(2).AdrList, j, 1)
-            For x As Integer = j To _CommType(2).AdrList.Length - 2
-                _CommType(2).AdrList(x) = _CommType(2).AdrList(x + 1)
+            Dim n As Integer = 1
+            Do While j + n < _CommType(2).AdrList.Length AndAlso _CommType(2).AdrList(j + n).RegisterIndex = Index2
+                n = n + 1
+            Loop
+            For i As Integer = 0 To 49
+                If DataGridTable(i) > DataGridTable(Index2) Then
+                    DataGridTable(i) = DataGridTable(i) - n
+                End If
             Next
-            ReDim Preserve _CommType(2).AdrList(_CommType(2).AdrList.Length - 2)
+            DataGridTable(Index2) = 0
+            Array.Clear(_CommType(2).AdrList, j, n)
+            For x As Integer = j To _CommType(2).AdrList.Length - 1 - n
+                _CommType(2).AdrList(x) = _CommType(2).AdrList(x + n)
+            Next
+            ReDim Preserve _CommType(2).AdrList(_CommType(2).AdrList.Length - 1 - n)
             DCount = DCount - 1
         End If
         ' Makes TuningClosing rewrite the grid file.

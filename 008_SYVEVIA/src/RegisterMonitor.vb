@@ -1358,28 +1358,35 @@ Stp_Repeat:
             ' Resets one row to an empty entry so its KeyName no longer matches late replies.
             Dreg(index2) = New PartsData.PartsData.DregisterDataGrid
             Dim i As Integer
-            For i = 0 To 49
-                ' DregGrid slots after the removed one shift down by one, so every row pointing
-                ' past it is decremented. Example: rows 3, 7 and 9 in slots 0, 1 and 2; deleting
-                ' row 7 moves row 9 to slot 1.
-                If DataGridTable(i) > DataGridTable(index2) Then            '関数名テーブル更新
-                    DataGridTable(i) = DataGridTable(i) - 1
-                End If
-            Next
-            DataGridTable(index2) = Nothing
             Dim j As Integer
             For j = 0 To _CommType(CommTypes.DregGrid).AdrList.Length - 1
                 If _CommType(CommTypes.DregGrid).AdrList(j).RegisterIndex = index2 Then
                     Exit For
                 End If
             Next
-            Array.Clear(_CommType(CommTypes.DregGrid).AdrList, j, 1)
-            For i = j To _CommType(CommTypes.DregGrid).AdrList.Length - 2           'ForNext失敗バグ
-                _CommType(CommTypes.DregGrid).AdrList(i) = _CommType(CommTypes.DregGrid).AdrList(i + 1)
+            ' The copies of a multi-register parameter follow its slot and share its RegisterIndex;
+            ' they go with it.
+            Dim n As Integer = 1
+            Do While j + n < _CommType(CommTypes.DregGrid).AdrList.Length AndAlso _CommType(CommTypes.DregGrid).AdrList(j + n).RegisterIndex = index2
+                n = n + 1
+            Loop
+            For i = 0 To 49
+                ' DregGrid slots after the removed ones shift down by their count, so every row
+                ' pointing past them is decremented by it. Example: rows 3, 7 and 9 in slots 0, 1
+                ' and 2; deleting row 7 moves row 9 to slot 1.
+                If DataGridTable(i) > DataGridTable(index2) Then            '関数名テーブル更新
+                    DataGridTable(i) = DataGridTable(i) - n
+                End If
             Next
-            ' Shrinks the list by one after the shift. A list of one entry becomes empty.
-            ReDim Preserve _CommType(CommTypes.DregGrid).AdrList(_CommType(CommTypes.DregGrid).AdrList.Length - 2)
-            Dcount = Dcount - 1
+            DataGridTable(index2) = Nothing
+            Array.Clear(_CommType(CommTypes.DregGrid).AdrList, j, n)
+            For i = j To _CommType(CommTypes.DregGrid).AdrList.Length - 1 - n           'ForNext失敗バグ
+                _CommType(CommTypes.DregGrid).AdrList(i) = _CommType(CommTypes.DregGrid).AdrList(i + n)
+            Next
+            ' Shrinks the list by the removed count after the shift. A list of only those entries
+            ' becomes empty.
+            ReDim Preserve _CommType(CommTypes.DregGrid).AdrList(_CommType(CommTypes.DregGrid).AdrList.Length - 1 - n)
+            Dcount = Dcount - n
         End If
         ' Marks the grid for saving when the window closes.
         _GridModified = True

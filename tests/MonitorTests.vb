@@ -59,6 +59,21 @@ Public Class MonitorTests
             Invoke(grid, New Object() {New DataGridViewCellEventArgs(2, row)})
     End Sub
 
+    ''' <summary>Deletes a grid row with the grid's "Delete row" menu, then drops a register (as the register window
+    ''' drags it) on another row.</summary>
+    Private Shared Sub DeleteRowAndDropAgain(grid As DataGridView, row As Integer, key As String, toRow As Integer)
+        grid.CurrentCell = grid.Rows(row).Cells(0)
+        grid.ContextMenuStrip.Items(0).PerformClick()
+        Dim reg As New YSSAddin.IYSS_Host.DRegisterInfo
+        reg.KeyName = key
+        Dim cell As Rectangle = grid.GetCellDisplayRectangle(2, toRow, False)
+        Dim at As Point = grid.PointToScreen(New Point(cell.X + 2, cell.Y + 2))
+        Dim drag As New DragEventArgs(New DataObject(CObj(reg)), 0, at.X, at.Y, DragDropEffects.All, DragDropEffects.Copy)
+        For Each name As String In {"OnDragEnter", "OnDragDrop"}
+            GetType(DataGridView).GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grid, {drag})
+        Next
+    End Sub
+
     Private Shared Sub WriteGridFile(mdi As MDIParent, name As String, ParamArray keys As String())
         Dim dir As String = CType(mdi, YSSAddin.IYSS_Host).GetFolderPath_VELNORIASettingDataTuning()
         Directory.CreateDirectory(dir)
@@ -164,6 +179,9 @@ Public Class MonitorTests
             Dim trend As Object = AllControls(tf).First(Function(c) c.GetType.FullName = "TrendGraph.TrendGraph")
             Check(Pump(Function() GridValue(grid, 0) = "FIC-001" AndAlso GridValue(grid, 1) = "62.5" AndAlso Samples(trend).Count >= 2, 10),
                   "the rows show TAG1 and SV1 of the device and the trend gets samples, got '" & GridValue(grid, 0) & "' / '" & GridValue(grid, 1) & "' / " & Samples(trend).Count)
+            DeleteRowAndDropAgain(grid, 0, "PNO_TAG1", 2)
+            Check(Pump(Function() GridValue(grid, 2) = "FIC-001", 5) AndAlso GridValue(grid, 1) = "62.5",
+                  "after deleting the TAG1 row and dropping TAG1 on row 3, the rows show SV1 and TAG1, got '" & GridValue(grid, 1) & "' / '" & GridValue(grid, 2) & "'")
 
             Dialogs.Answer(Press(DialogResult.No), Press(DialogResult.OK))
             tf.Close()
@@ -319,6 +337,9 @@ Public Class MonitorTests
             Dim grid As DataGridView = AllControls(rm).OfType(Of DataGridView)().First()
             Check(Pump(Function() GridValue(grid, 0) = "FIC-001" AndAlso GridValue(grid, 1) = "62.5", 10),
                   "the rows show TAG1 and SV1 of the device, got '" & GridValue(grid, 0) & "' / '" & GridValue(grid, 1) & "'")
+            DeleteRowAndDropAgain(grid, 0, "PNO_TAG1", 2)
+            Check(Pump(Function() GridValue(grid, 2) = "FIC-001", 5) AndAlso GridValue(grid, 1) = "62.5",
+                  "after deleting the TAG1 row and dropping TAG1 on row 3, the rows show SV1 and TAG1, got '" & GridValue(grid, 1) & "' / '" & GridValue(grid, 2) & "'")
             CloseOutsideRun(rm)
         Finally
             StopDevice()

@@ -306,7 +306,7 @@ Public Class TuningForm
     ''' </summary>
     ''' <remarks>テキストファイルを開けない場合例外処理</remarks>
     Private Sub SaveGridItem()
-        Dim FS As IO.StreamWriter
+        Dim FS As IO.StreamWriter = Nothing
         Dim i As Integer
         Dim FileName As String
         If _GridModified = False Then Exit Sub
@@ -321,6 +321,12 @@ Public Class TuningForm
                 .Close()
             End With
         Catch
+            If FS IsNot Nothing Then
+                Try
+                    FS.Close()
+                Catch
+                End Try
+            End If
         End Try
     End Sub
 
@@ -359,8 +365,9 @@ Public Class TuningForm
     Private Sub Save_GraphColor()
         Dim FileName As String = IO.Path.Combine(MyOwner.Host.GetFolderPath_VELNORIASettingDataTuning, TrendColorFileName)
 
+        Dim FS As System.IO.StreamWriter = Nothing
         Try
-            Dim FS As New System.IO.StreamWriter(FileName, False)
+            FS = New System.IO.StreamWriter(FileName, False)
             With FS
                 For i As Integer = 0 To 15
                     .Write(TrendGraph1.degitalloop_TrendColor(i).ToArgb())
@@ -371,7 +378,12 @@ Public Class TuningForm
                 .Close()
             End With
         Catch
-
+            If FS IsNot Nothing Then
+                Try
+                    FS.Close()
+                Catch
+                End Try
+            End If
         End Try
     End Sub
     ''' <summary>

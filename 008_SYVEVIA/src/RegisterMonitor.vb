@@ -497,8 +497,9 @@ Public Class RegisterMonitor
     Private Sub SaveGridItem()
         If _GridModified = False Then Exit Sub
         Dim GridFilePath As String = System.IO.Path.Combine(MyOwner.Host.GetFolderPath_VELNORIASettingDataTuning, GridFileName)
+        Dim objStreamWriter As System.IO.StreamWriter = Nothing
         Try
-            Dim objStreamWriter As New System.IO.StreamWriter(GridFilePath, False)
+            objStreamWriter = New System.IO.StreamWriter(GridFilePath, False)
             Dim j As Integer
             With objStreamWriter
                 For j = 0 To 49
@@ -508,6 +509,12 @@ Public Class RegisterMonitor
                 .Close()
             End With
         Catch
+            If objStreamWriter IsNot Nothing Then
+                Try
+                    objStreamWriter.Close()
+                Catch
+                End Try
+            End If
         End Try
 
     End Sub

@@ -143,13 +143,9 @@ Public Module Common
     '--------------------------------------------------------------------------------
     Public Sub PrintListviewData(ByVal e As System.Drawing.Printing.PrintPageEventArgs)
         'ヘッダー・フッター出力
-        If Not String.IsNullOrEmpty(PrintTitle) Then
-            ' X_Start, X_End, Y_Start, Y_End and the page number are set only inside
-            ' WriteHeaderFooter. With an empty title the header is drawn without a title.
-            WriteHeaderFooter(e, PrintTitle)
-        Else
-            WriteHeaderFooter(e, String.Empty)
-        End If
+        ' X_Start, X_End, Y_Start, Y_End and the page number are set only inside
+        ' WriteHeaderFooter. With an empty title the header is drawn without a title.
+        WriteHeaderFooter(e, If(PrintTitle, String.Empty))
         '印刷データエリアの座標設定
         Dim X_Start_DataArea As Single = X_Start
         Dim X_End_DataArea As Single = X_End

@@ -173,13 +173,9 @@ Public Module Common
         Dim strTitle As String                                  'タイトル
 
         '引数のタイトルが入力されている場合ヘッダーに挿入する（引数にタイトル設定があった場合）
-        If Not String.IsNullOrEmpty(PrintTitle) Then
-            ' Besides drawing, this call sets X_Start, X_End, Y_Start and Y_End, which all row and
-            ' grid positions below read.
-            WriteHeaderFooter(e, PrintTitle)
-        Else
-            WriteHeaderFooter(e, String.Empty)
-        End If
+        ' Besides drawing, this call sets X_Start, X_End, Y_Start and Y_End, which all row and
+        ' grid positions below read. With an empty title the header is drawn without a title.
+        WriteHeaderFooter(e, If(PrintTitle, String.Empty))
 
         ' リストデータを印刷
 

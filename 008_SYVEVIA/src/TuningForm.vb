@@ -837,10 +837,7 @@ Public Class TuningForm
                     End If
                     SendData = BitConverter.GetBytes(Single.Parse(ReturnDataset))
                 Else
-                    Dim DataDbl As Double
-                    If Double.TryParse(ReturnDataset, DataDbl) Then
-                        ReturnDataset = DataFormatInt(_CommType(6).AdrList(0).DP, ReturnDataset)
-                    End If
+                    ReturnDataset = DataFormatInt(_CommType(6).AdrList(0).DP, ReturnDataset)
                     Dim DataInt As Integer
                     If Not Int32.TryParse(ReturnDataset, DataInt) Then
                         Call MsgBox(My.Resources.DataSet_ErrorMsg, MsgBoxStyle.Exclamation, Me.Text)
@@ -864,6 +861,8 @@ Public Class TuningForm
     ''' <returns>小数点をなくした(10¹・°倍した)Integerデータを返す</returns>
     Private Function DataFormatInt(ByVal DP As Integer, ByVal FData As String) As String
         Dim str As String
+        Dim dData As Double
+        If Not Double.TryParse(FData, dData) Then Return FData
         Select Case DP
             Case Is = 0
                 str = CDbl(FData).ToString("F0")

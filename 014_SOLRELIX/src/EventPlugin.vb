@@ -535,7 +535,6 @@ Implements YSSAddin.ISOLRELIX
             EventRichTextString = EventRichTextBox.SelectedText
             Dim EventRichRichTextBoxStringPoint As Point = EventRichTextBox.GetPositionFromCharIndex(i)
             Dim NowColor As Color = EventRichTextBox.SelectionColor
-            Dim SrcBrs As New SolidBrush(EventRichTextBox.SelectionColor)
             Dim MeasureRectangle As New RectangleF
             MeasureRectangle = g.MeasureCharacterRanges _
                 (EventRichTextBox.SelectedText, EventRichTextBox.SelectionFont, TextBoxPosition, MesureString)(0).GetBounds(g)
@@ -565,17 +564,16 @@ Implements YSSAddin.ISOLRELIX
                     ImageFontHeight = (Fontheight / Fontlinespace) * (EventRichTextBox.SelectionFont.GetHeight(g))
                     ' Each character is pushed down by the tallest ascent on its line minus its
                     ' own ascent, so characters of mixed sizes share one baseline.
-                    g.DrawString(EventRichTextString, EventRichTextFont, SrcBrs, EventRichRichTextBoxStringPoint.X - SubStrSize, _
-                                  EventRichRichTextBoxStringPoint.Y + (LineHightInPixels(newLine) - ImageFontHeight) + EventRichTextBox.Margin.Top, MesureString)
+                    Using SrcBrs As New SolidBrush(EventRichTextBox.SelectionColor)
+                        g.DrawString(EventRichTextString, EventRichTextFont, SrcBrs, EventRichRichTextBoxStringPoint.X - SubStrSize, _
+                                      EventRichRichTextBoxStringPoint.Y + (LineHightInPixels(newLine) - ImageFontHeight) + EventRichTextBox.Margin.Top, MesureString)
+                    End Using
                 Else
-                    SrcBrs.Dispose()
                     Exit For
                 End If
             Else
-                SrcBrs.Dispose()
                 Exit For
             End If
-            SrcBrs.Dispose()
         Next
         ' The caret goes to the end before repainting is released.
         EventRichTextBox.SelectionStart = EventRichTextBox.TextLength

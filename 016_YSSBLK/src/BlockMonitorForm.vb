@@ -467,7 +467,7 @@ Public Class BlockMonitorForm
         ReadDataStr = Convert.ToInt32(RecivedCom.Substring(1, RecivedCom.Length - 1), 16).ToString()
 
 
-        Dim TabInfo As TabInfo = TabControl1.TabPages(TabControl1.SelectedIndex).Tag
+        Dim TabInfo As TabInfo
 
         For TabIdx As Integer = 0 To UBound(TabInfoData)
             TabInfo = TabInfoData(TabIdx)

@@ -526,6 +526,36 @@ Public Class CommTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Controllers whose compile version has no module table here (the program counts as compiled): the download goes
+    ''' to one older than the project's compile version and is refused for one newer.
+    ''' </summary>
+    Public Sub TestProgramDownloadNeedsProjectCompileVersionAtLeastControllers()
+        For Each v As String In {"R1.00.00", "R3.00.00"}
+            Dim dev As New DeviceStandIn("PNO_ETRWR=0", "PNO_COMP_VER=" & v)
+            Dim mdi As MDIParent = Nothing
+            Answer = Function(t) If(t.Contains("error list"), DialogResult.No, DialogResult.OK)
+            Try
+                mdi = ProjectWithProgram(dev)
+                mdi.m_YSS_Data.SystemData.COMP_VER = "R2.01.01"   ' as the System data screen gives a programmable YS1700
+                Drive(Sub() mdi.UserProgramDownloadToolStripMenuItem.PerformClick(),
+                      Sub(cf)
+                          Connected(cf)
+                          Download(cf, If(v = "R1.00.00", 30, 5))
+                      End Sub)
+                Dim written As Boolean = dev.Mem(&H224D20, 2).Any(Function(b) b <> 0)
+                If v = "R1.00.00" Then
+                    Check(Said(Global.VELNORIA.My.Resources.MSG_DOWNLOAD_SUCCESS) AndAlso written, "the older controller takes the program: " & String.Join("|", Messages))
+                Else
+                    Check(Said(Global.VELNORIA.My.Resources.MSG_E_NOTEXIST_COMPILETABLE.Replace("@PARA_VER@", "R2.01.01").Replace("@COMP_VER@", v)) AndAlso Not written,
+                          "the newer controller is refused: " & String.Join("|", Messages))
+                End If
+            Finally
+                Finish(mdi, dev)
+            End Try
+        Next
+    End Sub
+
     Public Sub TestDownloadAllWritesParametersAndProgram()
         Dim dev As New DeviceStandIn("PNO_ETRWR=0", "PNO_COMP_VER=R2.01.01")
         Dim mdi As MDIParent = Nothing

@@ -570,9 +570,9 @@ Public Module Common
             Dim ver1 As New Version(VersionA.Substring(1))
             Dim ver2 As New Version(VersionB.Substring(1))
 
-            ' True when the parsed VersionA is less than or equal to VersionB. Parts compare
-            ' numerically, so "v2.0" against "v12.0" gives True.
-            retBoolean = ver1.CompareTo(ver2) <= 0
+            ' True when the parsed VersionA is greater than or equal to VersionB. Parts compare
+            ' numerically, so "v12.0" against "v2.0" gives True.
+            retBoolean = ver1.CompareTo(ver2) >= 0
 
         Catch ex As Exception
             retBoolean = False

@@ -204,7 +204,8 @@ Partial Public Class CommunicationForm
             End If
 
             ' An empty path means no assembly information was found. The program is then treated
-            ' as compiled and accepted only if the controller's COMP_VER is at least _YS_COMP_VER.
+            ' as compiled and accepted only if the project's COMP_VER is at least the controller's
+            ' _YS_COMP_VER.
             If String.IsNullOrEmpty(pathcheck) = False Then
 
                 ' バイナリデータ取得

@@ -634,9 +634,9 @@ Public Module Common
             ' major.minor, so "v1" fails and returns False.
             Dim verB As New Version(VersionB.Substring(1))
 
-            ' The result is True when A is lower than or equal to B. For example, "v1.2" against
-            ' "v1.10" compares 1.2 with 1.10 and gives True.
-            aBackup = (verA.CompareTo(verB) <= 0)
+            ' The result is True when A is greater than or equal to B. For example, "v1.10" against
+            ' "v1.2" compares 1.10 with 1.2 and gives True.
+            aBackup = (verA.CompareTo(verB) >= 0)
 
         Catch ex As Exception
 

@@ -118,6 +118,8 @@ Public Class Communication
 #Region "内部変数定義"
     ' 通信条件
     Private SerialTimer As System.Timers.Timer
+    ' Guards the request queue (RSCommand) between setRSCommand and the worker's SendEnd_Init.
+    Private ReadOnly sINTRlock As New Object
     Private _DREG As DREGMode
     Private _IsWriteLog As Boolean = False
 
@@ -147,7 +149,6 @@ Public Class Communication
 
 
         Friend Function setRSCommand(ByVal CommRequest As IYSS_Host.uCommRequest, ByRef BuffSetPoint As Integer) As Boolean
-            Dim sINTRlock As New Object
             SyncLock sINTRlock
                 Dim DRIndex As Integer
                 If RSCommand.nCount >= RSREQUEST_MAX Then
@@ -545,7 +546,9 @@ Public Class Communication
             Me.RSCommand.nSendIndex = 0
         End If
 
-        Me.RSCommand.nCount -= 1
+        SyncLock sINTRlock
+            Me.RSCommand.nCount -= 1
+        End SyncLock
         Me.CommSeq.nSeqNum = RSSEQ_IDOLE
         Me.CommSeq.lErrCode = 0
         Me.CommSeq.CommRequest.uDRRead.lDRNo = Nothing

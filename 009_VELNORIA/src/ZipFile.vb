@@ -33,8 +33,8 @@ Public Class ZipFile
     End Sub
 
     ''' <summary>
-    ''' If opening fails, the exception is swallowed and zipEntries stays Nothing. After that, only
-    ''' CheckFileExists and Close work without throwing.
+    ''' If opening fails (an IO error, or a name with no separator or no dot), the file is closed
+    ''' and the exception is passed to the caller.
     ''' </summary>
     Public Sub New(ByVal name As String)
         Try
@@ -46,7 +46,11 @@ Public Class ZipFile
             thisReader = New ZipReader(baseStream, zipName.Substring(slash, dot - slash))
             zipEntries = thisReader.GetAllEntries
         Catch ex As IOException
+            Close()
+            Throw
         Catch ex As ArgumentOutOfRangeException
+            Close()
+            Throw
         End Try
     End Sub
 

@@ -291,7 +291,7 @@ Public Class EditorTests
     ''' <summary>
     ''' Events 1 and 3 with an ON trigger are saved and downloaded (Communication > Event download, a picture of each,
     ''' event 1's showing its message inside the border in flash sector 9); then Communication > Mock event display reads
-    ''' the events back and opens the mock event panel.
+    ''' the events back and opens the mock event panel, whose closing brings the communication window back.
     ''' </summary>
     Public Sub TestMockEventButtonWritesEventNumberAndCloseWritesZero()
         Dim dev As New DeviceStandIn("PNO_ETRWR=0")
@@ -319,8 +319,23 @@ Public Class EditorTests
             Check(Ctl(mock, "Button1").Enabled AndAlso Ctl(mock, "Button3").Enabled AndAlso Not Ctl(mock, "Button2").Enabled, "only the triggered events' buttons can be pressed")
             CType(Ctl(mock, "Button3"), Button).PerformClick()
             Check(Pump(Function() dev.Reg(429) = 3, 10), "button 3 writes 3 to PNO_EV_TEST: " & dev.Reg(429))
+            ' the communication window comes back after the panel; Execute there leaves its controls usable
+            Dim after As CommunicationForm = Nothing, usable As Boolean
+            Dialogs.Reset()
+            Dialogs.Answer(Sub(f)
+                               after = CType(f, CommunicationForm)
+                               after.ButtonConnect.PerformClick()
+                               after.BeginInvoke(New MethodInvoker(Sub()
+                                                                      Pump(Function() after.ButtonExec.Enabled, 10)
+                                                                      after.ButtonExec.PerformClick()
+                                                                      Pump(Function() False, 1)
+                                                                      usable = after.ButtonExec.Enabled AndAlso after.GroupBoxController_Status.Enabled
+                                                                      after.Close()
+                                                                  End Sub))
+                           End Sub, Press(DialogResult.OK))
             mock.Close()
             Check(Pump(Function() dev.Reg(429) = 0, 10), "closing writes 0: " & dev.Reg(429))
+            Check(Pump(Function() after IsNot Nothing AndAlso after.IsDisposed, 20) AndAlso usable, "the window after the panel keeps Execute and RUN/STOP usable after Execute")
         Finally
             dev.Stop()
             GC.Collect()

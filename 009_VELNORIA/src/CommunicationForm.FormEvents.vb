@@ -628,8 +628,7 @@ Partial Public Class CommunicationForm
                 Exit Sub
 
             Case CommunicationFormOopenType.Check_Upload '    点検データ アップロード
-                ' This is the only failing case that re-enables the status and exec controls
-                ' before exiting.
+                ' This failing case re-enables the status and exec controls before exiting.
                 If Not Mdi.pluginCHK.CheckClosePastDataWindow() Then
                     EnabledController_Status(True) 'コントローラステータスの制御を有効にする
                     Enabled_ExecButton(True)  'コマンド実行制御を有効にする
@@ -644,6 +643,10 @@ Partial Public Class CommunicationForm
                 Exit Sub
 
             Case Else
+                ' No job runs for the other open types (such as MockEventAfter): the controls
+                ' disabled above are enabled again.
+                EnabledController_Status(True)
+                Enabled_ExecButton(True)
                 Exit Sub
 
         End Select

@@ -607,6 +607,7 @@ Partial Public Class MDIParent
     End Sub
 
     Private Function UploadCheck() As Boolean
+        If IsNothing(m_YSS_Data) Then Return False
         If MdiChildren.Length > 0 Then
             ''比較元 or 比較先どちらかのウィンドウが開いていたら・・・（エラートーストを表示)
             MsgBox(My.Resources.MSG_CLOSEWIN_UPLOAD, vbOKOnly + vbInformation)

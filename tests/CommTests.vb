@@ -200,6 +200,12 @@ Public Class CommTests
         End Try
     End Sub
 
+    Public Sub TestUploadAllOnStartScreenWithNoDataDoesNothing()
+        Dim mdi As MDIParent = Host.Started()
+        mdi.UploadAlldataToolStripMenuItem.PerformClick()
+        Check(mdi._startForm IsNot Nothing AndAlso Not Application.OpenForms.OfType(Of CommunicationForm)().Any(), "no data is open: the start screen stays and no upload starts")
+    End Sub
+
     Public Sub TestUploadParametersBringsChangedValue()
         Dim dev As New DeviceStandIn("PNO_ETRWR=0")
         Dim mdi As MDIParent = Nothing

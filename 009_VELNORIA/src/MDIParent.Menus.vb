@@ -748,6 +748,7 @@ Partial Public Class MDIParent
     ''' <remarks></remarks>
     Private Sub UploadAlldataToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UploadAlldataToolStripMenuItem.Click
         Dim Ans As MsgBoxResult = MsgBoxResult.No
+        If IsNothing(m_YSS_Data) Then Exit Sub
 
         If m_YSS_Data.ParameterData.Length > 1 Then
             '許可・密許可モードの場合は保存していない

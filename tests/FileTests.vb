@@ -344,6 +344,45 @@ Public Class FileTests
         Check(lines.Any(Function(l) l.Contains("SCH1") AndAlso l.Contains("250.0") AndAlso l.Contains("100.0")), "the CSV holds it")
     End Sub
 
+    Public Sub TestCompareListsParametersThatOnlyTheComparedFileHas()
+        Dim dir As String = TempFolder()
+        Dim plain As String = Path.Combine(dir, "plain.xip")
+        Dim ethernet As String = Path.Combine(dir, "ethernet.xip")
+        Dim mdi As MDIParent = SavedProject(plain)
+        ' System data: Communication 2 NONE -> ETHERNET, saved as a second file that then holds the Ethernet parameters.
+        ClickNode(mdi, Node(mdi, Res.FOLDER_SYSTEM))
+        Dim sdf As SystemdataForm = mdi.MdiChildren.OfType(Of SystemdataForm)().Single()
+        sdf.DataGridView1.CurrentCell = sdf.DataGridView1.Item(6, 0)
+        CType(sdf.DataGridView1.EditingControl, ComboBox).SelectedItem = "ETHERNET"
+        sdf.DataGridView1.CurrentCell = sdf.DataGridView1.Item(7, 0)
+        Dialogs.Answer(CompileVersionAnswer(mdi))
+        Dialogs.Answer(Press(DialogResult.Yes), ChooseFile(ethernet))
+        sdf.ButtonOK.PerformClick()
+        Application.DoEvents()
+        Check(ParameterValues(mdi.m_YSS_Data).Contains("PNO_IPAD1=192"), "the Ethernet project has the IP address parameters")
+
+        ' The project without Ethernet, compared with the Ethernet file.
+        Dialogs.Answer(ChooseFile(plain))
+        mdi.OpenToolStripMenuItem.PerformClick()
+        Check(Not ParameterValues(mdi.m_YSS_Data).Any(Function(v) v.StartsWith("PNO_IPAD1=")), "the plain project has none")
+        Dim rows As New List(Of String)
+        Dialogs.Answer(Sub(f)
+                           Dim cf As CompareForm = CType(f, CompareForm)
+                           cf.RadioButton1.Checked = True
+                           cf.BeginInvoke(Sub() cf.OK_Button.PerformClick())
+                       End Sub,
+                       ChooseFile(ethernet),
+                       Sub(f)
+                           Dim list As CompareList = CType(f, CompareList)
+                           For Each r As DataGridViewRow In list.DataGridView1.Rows
+                               rows.Add(String.Join("|", r.Cells.Cast(Of DataGridViewCell).Select(Function(c) CStr(c.Value))))
+                           Next
+                           list.BeginInvoke(Sub() list.BtnOK.PerformClick())
+                       End Sub)
+        mdi.CompareToolStripMenuItem.PerformClick()
+        Check(rows.Any(Function(r) r.EndsWith("|IPAD1|||192|")), "a parameter only the compared file has is listed with its value on that side: " & String.Join(" / ", rows))
+    End Sub
+
     ' ---- 9. Option > Path ----
 
     Public Sub TestPathWritesDirSettingAndCreatesPartsFolders()

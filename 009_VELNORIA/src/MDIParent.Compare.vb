@@ -872,9 +872,14 @@ Partial Public Class MDIParent
                     BasePara(iCnt).data = ExPeriodNumberToGlobalNumber(BasePara(iCnt).data.Trim)
 
                     GetParaInfo(BPVer, BasePara(iCnt))
-                    ' A key present only on the base side is recorded with NoCmpData, and only
-                    ' when the tool data is the base.
+                    ' A key present only on the tool side is recorded with NoCmpData, and one
+                    ' present only on the compared side with NoToolData.
                     SetParaErr(BasePara(iCnt), CompareForm.ErrParaMode.NoCmpData, BPVer, Paramerr)
+                Else
+                    BasePara(iCnt).data = ExPeriodNumberToGlobalNumber(BasePara(iCnt).data.Trim)
+
+                    GetParaInfo(CPVer, BasePara(iCnt))
+                    SetParaErr(BasePara(iCnt), CompareForm.ErrParaMode.NoToolData, CPVer, Paramerr)
                 End If
 
             End If

@@ -134,6 +134,8 @@ Public Class EditorTests
         Dialogs.Answer(Press(DialogResult.OK))
         EditCell(grid, row, "123456")
         Check(Dialogs.Captions.Count = 1 AndAlso TableValue(mdi, "PNO_SCH1") = "250.0", "a value out of its limits is refused with a message and the table unchanged")
+        Dim hi, lo As Double
+        Check(mdi.GetParamRangeByName("PNO_SCH1", hi, lo) = 0 AndAlso mdi.GetParamRangeByName("PNO_NOSUCH", hi, lo) <> 0, "the host gives the limits of a table parameter, and an error for a name the table lacks")
         grid.CancelEdit()
         grid.EndEdit()
 

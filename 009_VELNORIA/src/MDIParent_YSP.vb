@@ -492,8 +492,10 @@ Partial Public Class MDIParent
         wzKeyName = ""
         sunit = ""
         sSpan = ""
-        ' If the name is not found, Hi and Lo are left unchanged and 0 is returned.
-        If GetParmNoByName(pnos, SName, DLLVersion) Then Return 0
+        ' If the name is not found, Hi and Lo are left unchanged and the lookup's nonzero code is
+        ' returned.
+        Dim ret As Integer = GetParmNoByName(pnos, SName, DLLVersion)
+        If ret <> 0 Then Return ret
         ' Hi and Lo receive the upper and lower limits from GetParaData.
         Return GetParaData(pnos, wzPName, wzDmark, wzKeyName, sunit, sSpan, Hi, Lo, wBit(0), wBit(1), wBit(2), wBit(3), wBit(4), DLLVersion)
 

@@ -180,6 +180,7 @@ Public Class FileTests
         Check(mdi.SystemData.Model = sys.Model AndAlso mdi.SystemData.USE_PARA_VER = sys.USE_PARA_VER AndAlso mdi.SystemData.USE_COMP_VER = sys.USE_COMP_VER AndAlso mdi.SystemData.ControllerMode = sys.ControllerMode, "same system data")
         Dim reopened As List(Of String) = ParameterValues(mdi.m_YSS_Data)
         Check(reopened.SequenceEqual(values), "same parameter values: " & String.Join(",", reopened.Except(values)) & " / " & String.Join(",", values.Except(reopened)))
+        Check(Not mdi.m_YSS_Data.Modified AndAlso Not mdi.m_YSS_Data.Clone().Modified, "the opened project, and a copy of it, are unmodified")
         Dim pno As Integer, sch1 As String = ""
         mdi.GetParmNoByName(pno, "PNO_SCH1")
         mdi.GetReadPara(pno, sch1)

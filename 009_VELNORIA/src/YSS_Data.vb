@@ -351,14 +351,14 @@ Public Class YSS_Data
         obj.EventsData = EventsData
         obj.FileName = FileName
         obj.InputMode = InputMode
-        ' This must come after FileName and InputMode, because those setters change Modified. Set
-        ' earlier, the clone would lose the source's flag.
-        obj.Modified = Modified
         obj.Module_PartsInfo = Module_PartsInfo
         obj.Module_SheetInfo = Module_SheetInfo
         obj.ParameterData = ParameterData
         obj.TextProgramData = TextProgramData
         obj.CancelProgramWarningcheck = CancelProgramWarningcheck
+        ' This must come after the FileName, InputMode, ParameterData and TextProgramData setters,
+        ' which change Modified. Set earlier, the clone would lose the source's flag.
+        obj.Modified = Modified
         Return obj
     End Function
 

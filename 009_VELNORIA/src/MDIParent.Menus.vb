@@ -607,6 +607,7 @@ Partial Public Class MDIParent
     End Sub
 
     Private Function UploadCheck() As Boolean
+        If IsNothing(m_YSS_Data) Then Return False
         If MdiChildren.Length > 0 Then
             ''比較元 or 比較先どちらかのウィンドウが開いていたら・・・（エラートーストを表示)
             MsgBox(My.Resources.MSG_CLOSEWIN_UPLOAD, vbOKOnly + vbInformation)
@@ -747,6 +748,7 @@ Partial Public Class MDIParent
     ''' <remarks></remarks>
     Private Sub UploadAlldataToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UploadAlldataToolStripMenuItem.Click
         Dim Ans As MsgBoxResult = MsgBoxResult.No
+        If IsNothing(m_YSS_Data) Then Exit Sub
 
         If m_YSS_Data.ParameterData.Length > 1 Then
             '許可・密許可モードの場合は保存していない

@@ -330,7 +330,7 @@ Partial Public Class ModuleProgram
         ' True when "SARG" starts at the fifth character, or "SSARG" does.
         If Not IsNothing(KeyName) AndAlso KeyName.Length >= 4 _
             AndAlso (InStr(KeyName, "SARG") <> 0 Or InStr(KeyName, "SSARG") <> 0) _
-            AndAlso (KeyName.Substring(4, 4).Equals("SARG") Or KeyName.Substring(4, 5).Equals("SSARG")) Then
+            AndAlso (Mid(KeyName, 5, 4).Equals("SARG") Or Mid(KeyName, 5, 5).Equals("SSARG")) Then
             Return True
         Else
             Return False

@@ -1263,7 +1263,7 @@ Public Class ModuleProgramCheck
             Case IsNothing(KeyName)
             Case KeyName.Length < 4
             Case InStr(KeyName, "SARG") <> 0 Or InStr(KeyName, "SSARG") <> 0 _
-            AndAlso KeyName.Substring(4, 4).Equals("SARG") Or KeyName.Substring(4, 5).Equals("SSARG")
+            AndAlso Mid(KeyName, 5, 4).Equals("SARG") Or Mid(KeyName, 5, 5).Equals("SSARG")
                 Return True
             Case Else
         End Select

@@ -1533,7 +1533,7 @@ Public Class ModuleProgramCheck
                 End If
 
             Case Else
-                If Integer.TryParse((CDbl(FData) * (10 * ModuleDP)).ToString("F0"), TmpData) = True Then
+                If Integer.TryParse((CDbl(FData) * (10 ^ ModuleDP)).ToString("F0"), TmpData) = True Then
                     RetData = TmpData
                 Else
                     Return False

@@ -59,6 +59,20 @@ Public Class MonitorTests
             Invoke(grid, New Object() {New DataGridViewCellEventArgs(2, row)})
     End Sub
 
+    ''' <summary>Double-clicks a grid row and, in the DataSetWindow that opens, writes the text and waits for the read-back.</summary>
+    Private Shared Sub WriteFromDialog(grid As DataGridView, row As Integer, text As String)
+        Dialogs.Answer(Sub(f)
+                           Dim box As TextBox = CType(f.Controls.Find("TextBoxData", True)(0), TextBox)
+                           Dim ok As Button = CType(f.Controls.Find("Button1", True)(0), Button)
+                           Pump(Function() box.Enabled, 5)
+                           box.Text = text
+                           ok.PerformClick()
+                           Pump(Function() ok.Enabled, 5)
+                           f.Close()
+                       End Sub)
+        DoubleClickRow(grid, row)
+    End Sub
+
     ''' <summary>Deletes a grid row with the grid's "Delete row" menu, then drops a register (as the register window
     ''' drags it) on another row.</summary>
     Private Shared Sub DeleteRowAndDropAgain(grid As DataGridView, row As Integer, key As String, toRow As Integer)
@@ -167,7 +181,8 @@ Public Class MonitorTests
     End Sub
 
     ''' <summary>Tuning: a grid row of a parameter that spans several registers (TAG1, three) before another row is
-    ''' read with it in every poll: both rows show the device's values and the trend goes on getting samples.</summary>
+    ''' read with it in every poll: both rows show the device's values and the trend goes on getting samples;
+    ''' text written to the TAG1 row from the dialog fills all its registers, and a number written next goes to SV1 alone.</summary>
     Public Sub TestTuningGridRowSpanningSeveralRegisters()
         _dev = New DeviceStandIn("PNO_ETRWR=0", "PNO_PV1=47.5", "PNO_SV1=62.5")
         Try
@@ -182,6 +197,11 @@ Public Class MonitorTests
             DeleteRowAndDropAgain(grid, 0, "PNO_TAG1", 2)
             Check(Pump(Function() GridValue(grid, 2) = "FIC-001", 5) AndAlso GridValue(grid, 1) = "62.5",
                   "after deleting the TAG1 row and dropping TAG1 on row 3, the rows show SV1 and TAG1, got '" & GridValue(grid, 1) & "' / '" & GridValue(grid, 2) & "'")
+            WriteFromDialog(grid, 2, "1234")
+            Check(_dev.Reg(219) = &H31323334 AndAlso _dev.Reg(221) = 0 AndAlso _dev.Reg(223) = 0, "text written to the TAG1 row fills its three registers, got " & _dev.Reg(219) & "/" & _dev.Reg(221) & "/" & _dev.Reg(223))
+            Check(Pump(Function() GridValue(grid, 2) = "1234", 5), "the row shows the new tag, got '" & GridValue(grid, 2) & "'")
+            WriteFromDialog(grid, 1, "70.0")
+            Check(_dev.Reg(263) = 700 AndAlso _dev.Reg(219) = &H31323334, "a number written next to the SV1 row goes to SV1 alone, got " & _dev.Reg(263) & "/" & _dev.Reg(219))
 
             Dialogs.Answer(Press(DialogResult.No), Press(DialogResult.OK))
             tf.Close()
@@ -326,7 +346,8 @@ Public Class MonitorTests
     End Sub
 
     ''' <summary>Register monitor: a grid row of a parameter that spans several registers (TAG1, three) before another
-    ''' row is read whole, and the next row is read as well.</summary>
+    ''' row is read whole, and the next row is read as well; text written to the TAG1 row from the dialog fills all
+    ''' its registers, and a number written next goes to SV1 alone.</summary>
     Public Sub TestRegisterMonitorRowSpanningSeveralRegisters()
         _dev = New DeviceStandIn("PNO_ETRWR=0", "PNO_SV1=62.5")
         Try
@@ -340,6 +361,11 @@ Public Class MonitorTests
             DeleteRowAndDropAgain(grid, 0, "PNO_TAG1", 2)
             Check(Pump(Function() GridValue(grid, 2) = "FIC-001", 5) AndAlso GridValue(grid, 1) = "62.5",
                   "after deleting the TAG1 row and dropping TAG1 on row 3, the rows show SV1 and TAG1, got '" & GridValue(grid, 1) & "' / '" & GridValue(grid, 2) & "'")
+            WriteFromDialog(grid, 2, "1234")
+            Check(_dev.Reg(219) = &H31323334 AndAlso _dev.Reg(221) = 0 AndAlso _dev.Reg(223) = 0, "text written to the TAG1 row fills its three registers, got " & _dev.Reg(219) & "/" & _dev.Reg(221) & "/" & _dev.Reg(223))
+            Check(Pump(Function() GridValue(grid, 2) = "1234", 5), "the row shows the new tag, got '" & GridValue(grid, 2) & "'")
+            WriteFromDialog(grid, 1, "70.0")
+            Check(_dev.Reg(263) = 700 AndAlso _dev.Reg(219) = &H31323334, "a number written next to the SV1 row goes to SV1 alone, got " & _dev.Reg(263) & "/" & _dev.Reg(219))
             CloseOutsideRun(rm)
         Finally
             StopDevice()

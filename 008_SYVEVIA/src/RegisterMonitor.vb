@@ -304,6 +304,8 @@ Public Class RegisterMonitor
         Dim data As Single
         Dim data1 As Integer
 
+        ' A text write leaves the list spread over its registers, so it starts again from one entry.
+        ReDim Preserve _CommType(CommTypes.DataGridWrite).AdrList(0)
         _CommType(CommTypes.DataGridWrite).AdrList(0) = _CommType(CommTypes.DregGrid).AdrList(DataGridTable(DataSetIndex))
         If _CommType(CommTypes.DataGridWrite).AdrList(0).DataType <> YSSAddin.IYSS_Host.TE_PARA_TYPE.type_STRING Then
             If _CommType(CommTypes.DataGridWrite).AdrList(0).DataType = YSSAddin.IYSS_Host.TE_PARA_TYPE.type_SELECT Then
@@ -338,7 +340,14 @@ Public Class RegisterMonitor
                     byteData = BitConverter.GetBytes(data1)
                 End If
             End If
-
+        Else
+            ' Text fills every register of the parameter, four characters each with the first in
+            ' the top byte (as ExchangeIntDataToString reads it), in BitConverter's byte order.
+            WriteParamSet(_CommType(CommTypes.DataGridWrite))
+            byteData = System.Text.Encoding.ASCII.GetBytes(ReturnDataset.PadRight(_CommType(CommTypes.DataGridWrite).AdrList.Length * 4, Chr(0)))
+            For i As Integer = 0 To _CommType(CommTypes.DataGridWrite).AdrList.Length * 4 - 1 Step 4
+                Array.Reverse(byteData, i, 4)
+            Next
         End If
         RequestCommand(_CommType(CommTypes.DataGridWrite), byteData)
 

@@ -811,6 +811,8 @@ Public Class TuningForm
 
     Private Sub DataSet()
         Dim SendData As Byte() = Nothing
+        ' A text write leaves the list spread over its registers, so it starts again from one entry.
+        ReDim Preserve _CommType(6).AdrList(0)
         _CommType(6).AdrList(0) = _CommType(2).AdrList(DataGridTable(DataSetIndex))
         ' Selection types send the index of the chosen string. Float and integer types are parsed,
         ' and when parsing fails the current value is read back into the window instead of
@@ -823,6 +825,13 @@ Public Class TuningForm
                     End If
                 Next
             Case YSSAddin.IYSS_Host.TE_PARA_TYPE.type_STRING
+                ' Text fills every register of the parameter, four characters each with the first
+                ' in the top byte (as ExchangeIntDataToString reads it), in BitConverter's byte order.
+                WriteParamSet(_CommType(6))
+                SendData = System.Text.Encoding.ASCII.GetBytes(ReturnDataset.PadRight(_CommType(6).AdrList.Length * 4, Chr(0)))
+                For i As Integer = 0 To _CommType(6).AdrList.Length * 4 - 1 Step 4
+                    Array.Reverse(SendData, i, 4)
+                Next
             Case Else
                 If _CommType(6).AdrList(0).IsFloat Then
                     Dim value1 As Single

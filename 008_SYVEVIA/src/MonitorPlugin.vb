@@ -208,17 +208,21 @@ Public Class MonitorPlugin
         If _isRun = False Then
             Return
         End If
-        ' Every reply goes to the register monitor whenever it is running; otherwise it goes to
-        ' the tuning form.
+        ' Each reply goes to the form whose request it answers (SourceId); one for a form that has
+        ' closed is dropped.
+        Dim toRegister As Boolean = (CommReceive.SourceId = YSSAddin.IYSS_Host.CommSourceIDType.RegisterMonitorForm)
+        If IsNothing(If(toRegister, CObj(_regsterForm), _tuningForm)) Then
+            Return
+        End If
         Select Case CommReceive.SourceId_Kbn
             Case RegisterMonitor.CommTypes.CommCycle
-                If _RegisterRun Then
+                If toRegister Then
                     _regsterForm.CommReturn(CommReceive)
                 Else
                     _tuningForm.CommReturn(CommReceive)
                 End If
             Case RegisterMonitor.CommTypes.WindowOpen
-                If _RegisterRun Then
+                If toRegister Then
                     _regsterForm.CommReturnOpen(CommReceive)
                 Else
                     _tuningForm.CommReturnOpen(CommReceive)
@@ -227,43 +231,43 @@ Public Class MonitorPlugin
             ' it never reaches MoveMode.
             Case RegisterMonitor.CommTypes.DregGrid
             Case RegisterMonitor.CommTypes.MoveModeButton
-                If _RegisterRun Then
+                If toRegister Then
                     _regsterForm.Recieved_MoveMode(CommReceive)
                 Else
                     _tuningForm.Recieved_MoveMode(CommReceive)
                 End If
             Case RegisterMonitor.CommTypes.CtlStatusWrite
-                If _RegisterRun Then
+                If toRegister Then
                     _regsterForm.Recieved_Status(CommReceive)
                 Else
                     _tuningForm.Recieved_Status(CommReceive)
                 End If
             Case RegisterMonitor.CommTypes.DataGridWrite
-                If _RegisterRun Then
+                If toRegister Then
                     _regsterForm.Recived_DataGridWrite(CommReceive)
                 Else
                     _tuningForm.Recived_DataGridWrite(CommReceive)
                 End If
             Case RegisterMonitor.CommTypes.GetDPData
-                If _RegisterRun Then
+                If toRegister Then
                     _regsterForm.Recived_GetDP(CommReceive)
                 Else
                     _tuningForm.Recived_GetDP(CommReceive)
                 End If
             Case RegisterMonitor.CommTypes.GetControlFacilit
-                If _RegisterRun Then
+                If toRegister Then
                     _regsterForm.Recived_GetControlFacilit(CommReceive)
                 Else
                     _tuningForm.Recived_GetControlFacilit(CommReceive)
                 End If
             Case RegisterMonitor.CommTypes.DataGrieRead
-                If _RegisterRun Then
+                If toRegister Then
                     _regsterForm.Recived_DataSetWindowRead(CommReceive)
                 Else
                     _tuningForm.Recived_DataSetWindowRead(CommReceive)
                 End If
             Case RegisterMonitor.CommTypes.CtlStatusRead
-                If _RegisterRun Then
+                If toRegister Then
                     _regsterForm.Recived_CTLStatusRead(CommReceive)
                 Else
                     _tuningForm.Recived_CTLStatusRead(CommReceive)

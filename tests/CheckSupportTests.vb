@@ -246,6 +246,21 @@ Public Class CheckSupportTests
             Check(CStr(grid(3, yRow).Value) = "4.013", "the Y1 value shows in the Y1 row, got '" & CStr(grid(3, yRow).Value) & "'")
             Dim customRow As Integer = CInt(Field(list, "CustomRowIndex"))
             Check(String.IsNullOrEmpty(CStr(grid(3, customRow).Value)), "and not in a custom-name row")
+            ' With the temperature edited, saved again over a target that cannot be written (a folder now stands at the
+            ' file's path): the save fails, says so, and the list stays modified.
+            Dim header As DataGridView = Ctl(Of DataGridView)(list, "DataGridView1")
+            header.Focus()
+            header.CurrentCell = header(0, 2)
+            header.BeginEdit(True)
+            header.EditingControl.Text = "24"
+            IO.File.Delete(file)
+            Directory.CreateDirectory(file)
+            _texts.Clear()
+            Dialogs.Reset()
+            Dialogs.Answer(Auto())
+            Ctl(Of ToolStripMenuItem)(list, "SaveToolStripMenuItem").PerformClick()
+            Check(_texts.Contains(AddinText("MSG_ERR_FILEOUTPUT")), "the failed save is reported, got " & String.Join("|", _texts))
+            Check(CBool(Field(list, "Modified")), "the unsaved edit is still marked modified")
         Finally
             StopDevice()
         End Try

@@ -266,6 +266,20 @@ Public Class CheckSupportTests
         End Try
     End Sub
 
+    ''' <summary>Custom names read from the device are compared with the check data's before any check data exists (the
+    ''' comparison a download makes): blank names match the empty slots, nothing is asked and the names are kept.</summary>
+    Public Sub TestCustomNamesComparedBeforeAnyCheckData()
+        Dim mdi As MDIParent = Nothing
+        Dim chk As Object = OpenCheckSupport(mdi)
+        Dim names As String() = Enumerable.Repeat("", 10).ToArray()
+        _texts.Clear()
+        Dialogs.Reset()
+        Dialogs.Answer(Yes())
+        Check(mdi.pluginCHK.CheckCommCustomName(names, True, "Download"), "the comparison passes")
+        Check(_texts.Count = 0, "nothing is asked, got " & String.Join("|", _texts))
+        Check(CType(Field(Field(chk, "CheckData"), "Custom"), String()).SequenceEqual(names), "the check data holds the device's names")
+    End Sub
+
     ''' <summary>A started check (DI1 OK, Y1 0 % typed), dated and signed, saved as .1ck and downloaded into the
     ''' proposed slot (area 1 of an empty device); returns the add-in.</summary>
     Private Function DownloadedCheck(ByRef mdi As MDIParent) As Object

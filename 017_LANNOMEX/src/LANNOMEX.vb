@@ -2932,7 +2932,8 @@ Partial Public Class LANNOMEX
             Return True
         End If
         For CutomNameCnt = 0 To 9
-            If CheckData.Custom(CutomNameCnt).Equals(CustomName(CutomNameCnt)) Then
+            ' String = treats an empty slot (Nothing) as an empty name.
+            If CheckData.Custom(CutomNameCnt) = CustomName(CutomNameCnt) Then
                 CommCustomName(CutomNameCnt) = CustomName(CutomNameCnt)
                 CheckData.Custom(CutomNameCnt) = CustomName(CutomNameCnt)
             Else

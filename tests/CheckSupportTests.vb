@@ -246,9 +246,38 @@ Public Class CheckSupportTests
             Check(CStr(grid(3, yRow).Value) = "4.013", "the Y1 value shows in the Y1 row, got '" & CStr(grid(3, yRow).Value) & "'")
             Dim customRow As Integer = CInt(Field(list, "CustomRowIndex"))
             Check(String.IsNullOrEmpty(CStr(grid(3, customRow).Value)), "and not in a custom-name row")
+            ' With the temperature edited, saved again over a target that cannot be written (a folder now stands at the
+            ' file's path): the save fails, says so, and the list stays modified.
+            Dim header As DataGridView = Ctl(Of DataGridView)(list, "DataGridView1")
+            header.Focus()
+            header.CurrentCell = header(0, 2)
+            header.BeginEdit(True)
+            header.EditingControl.Text = "24"
+            IO.File.Delete(file)
+            Directory.CreateDirectory(file)
+            _texts.Clear()
+            Dialogs.Reset()
+            Dialogs.Answer(Auto())
+            Ctl(Of ToolStripMenuItem)(list, "SaveToolStripMenuItem").PerformClick()
+            Check(_texts.Contains(AddinText("MSG_ERR_FILEOUTPUT")), "the failed save is reported, got " & String.Join("|", _texts))
+            Check(CBool(Field(list, "Modified")), "the unsaved edit is still marked modified")
         Finally
             StopDevice()
         End Try
+    End Sub
+
+    ''' <summary>Custom names read from the device are compared with the check data's before any check data exists (the
+    ''' comparison a download makes): blank names match the empty slots, nothing is asked and the names are kept.</summary>
+    Public Sub TestCustomNamesComparedBeforeAnyCheckData()
+        Dim mdi As MDIParent = Nothing
+        Dim chk As Object = OpenCheckSupport(mdi)
+        Dim names As String() = Enumerable.Repeat("", 10).ToArray()
+        _texts.Clear()
+        Dialogs.Reset()
+        Dialogs.Answer(Yes())
+        Check(mdi.pluginCHK.CheckCommCustomName(names, True, "Download"), "the comparison passes")
+        Check(_texts.Count = 0, "nothing is asked, got " & String.Join("|", _texts))
+        Check(CType(Field(Field(chk, "CheckData"), "Custom"), String()).SequenceEqual(names), "the check data holds the device's names")
     End Sub
 
     ''' <summary>A started check (DI1 OK, Y1 0 % typed), dated and signed, saved as .1ck and downloaded into the

@@ -311,6 +311,24 @@ Public Class FileTests
 
     ' ---- 8. Compare ----
 
+    ''' <summary>Answers Compare's dialogs: compare with a file, that file chosen, then the list's rows collected and
+    ''' finish run on the list.</summary>
+    Private Shared Sub AnswerCompareWithFile(file As String, rows As List(Of String), finish As Action(Of CompareList))
+        Dialogs.Answer(Sub(f)
+                           Dim cf As CompareForm = CType(f, CompareForm)
+                           cf.RadioButton1.Checked = True
+                           cf.BeginInvoke(Sub() cf.OK_Button.PerformClick())
+                       End Sub,
+                       ChooseFile(file),
+                       Sub(f)
+                           Dim list As CompareList = CType(f, CompareList)
+                           For Each r As DataGridViewRow In list.DataGridView1.Rows
+                               rows.Add(String.Join("|", r.Cells.Cast(Of DataGridViewCell).Select(Function(c) CStr(c.Value))))
+                           Next
+                           list.BeginInvoke(Sub() finish(list))
+                       End Sub)
+    End Sub
+
     Public Sub TestCompareListsTheOneChangedParameterAndSavesItAsCsv()
         Dim dir As String = TempFolder()
         Dim first As String = Path.Combine(dir, "first.xip")
@@ -321,23 +339,11 @@ Public Class FileTests
         mdi.SaveAsToolStripMenuItem.PerformClick()
 
         Dim rows As New List(Of String)
-        Dialogs.Answer(Sub(f)
-                           Dim cf As CompareForm = CType(f, CompareForm)
-                           cf.RadioButton1.Checked = True
-                           cf.BeginInvoke(Sub() cf.OK_Button.PerformClick())
-                       End Sub,
-                       ChooseFile(first),
-                       Sub(f)
-                           Dim list As CompareList = CType(f, CompareList)
-                           For Each r As DataGridViewRow In list.DataGridView1.Rows
-                               rows.Add(String.Join("|", r.Cells.Cast(Of DataGridViewCell).Select(Function(c) CStr(c.Value))))
-                           Next
-                           list.BeginInvoke(Sub()
-                                                list.BtnCSV.PerformClick()
-                                                list.BtnOK.PerformClick()
-                                            End Sub)
-                       End Sub,
-                       ChooseFile(csv))
+        AnswerCompareWithFile(first, rows, Sub(list)
+                                               list.BtnCSV.PerformClick()
+                                               list.BtnOK.PerformClick()
+                                           End Sub)
+        Dialogs.Answer(ChooseFile(csv))
         mdi.CompareToolStripMenuItem.PerformClick()
 
         Check(rows.Count = 1 AndAlso rows(0).Contains("SCH1") AndAlso rows(0).Contains("250.0") AndAlso rows(0).Contains("100.0"), "exactly the changed parameter is listed: " & String.Join(" / ", rows))
@@ -367,19 +373,7 @@ Public Class FileTests
         mdi.OpenToolStripMenuItem.PerformClick()
         Check(Not ParameterValues(mdi.m_YSS_Data).Any(Function(v) v.StartsWith("PNO_IPAD1=")), "the plain project has none")
         Dim rows As New List(Of String)
-        Dialogs.Answer(Sub(f)
-                           Dim cf As CompareForm = CType(f, CompareForm)
-                           cf.RadioButton1.Checked = True
-                           cf.BeginInvoke(Sub() cf.OK_Button.PerformClick())
-                       End Sub,
-                       ChooseFile(ethernet),
-                       Sub(f)
-                           Dim list As CompareList = CType(f, CompareList)
-                           For Each r As DataGridViewRow In list.DataGridView1.Rows
-                               rows.Add(String.Join("|", r.Cells.Cast(Of DataGridViewCell).Select(Function(c) CStr(c.Value))))
-                           Next
-                           list.BeginInvoke(Sub() list.BtnOK.PerformClick())
-                       End Sub)
+        AnswerCompareWithFile(ethernet, rows, Sub(list) list.BtnOK.PerformClick())
         mdi.CompareToolStripMenuItem.PerformClick()
         Check(rows.Any(Function(r) r.EndsWith("|IPAD1|||192|")), "a parameter only the compared file has is listed with its value on that side: " & String.Join(" / ", rows))
     End Sub

@@ -867,17 +867,14 @@ Partial Public Class MDIParent
 
             Else
                 ' 比較先に見つからない場合
+                BasePara(iCnt).data = ExPeriodNumberToGlobalNumber(BasePara(iCnt).data.Trim)
                 If CompareMode = CompareForm.BaseCompare.ToolData Then
-
-                    BasePara(iCnt).data = ExPeriodNumberToGlobalNumber(BasePara(iCnt).data.Trim)
 
                     GetParaInfo(BPVer, BasePara(iCnt))
                     ' A key present only on the tool side is recorded with NoCmpData, and one
                     ' present only on the compared side with NoToolData.
                     SetParaErr(BasePara(iCnt), CompareForm.ErrParaMode.NoCmpData, BPVer, Paramerr)
                 Else
-                    BasePara(iCnt).data = ExPeriodNumberToGlobalNumber(BasePara(iCnt).data.Trim)
-
                     GetParaInfo(CPVer, BasePara(iCnt))
                     SetParaErr(BasePara(iCnt), CompareForm.ErrParaMode.NoToolData, CPVer, Paramerr)
                 End If

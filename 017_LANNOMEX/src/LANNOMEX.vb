@@ -1454,8 +1454,8 @@ Partial Public Class LANNOMEX
         Return HeadDataSetting
     End Function
     ''' <summary>
-    ''' True only when the first line has a comma and its first field equals "VELNORIA Rev" exactly
-    ''' as read, with no quotes removed. A missing file or any read error gives False.
+    ''' True only when the first line has a comma and its first field, with the quotes the writer
+    ''' puts around it removed, equals "VELNORIA Rev". A missing file or any read error gives False.
     ''' </summary>
     Public Function FileCheck_Support(ByVal FilePath As String) As Boolean
         If File.Exists(FilePath) Then
@@ -1464,7 +1464,7 @@ Partial Public Class LANNOMEX
                     Dim tmpData As String = sr.ReadLine
                     Dim tmpStrings As String() = Split(tmpData, ",")
                     If tmpStrings.Length > 1 Then
-                        If tmpStrings(0).Equals("VELNORIA Rev") = True Then
+                        If Mid(tmpStrings(0), 2, tmpStrings(0).Length - 2).Equals("VELNORIA Rev") = True Then
                             Return True
                         Else
                             Return False

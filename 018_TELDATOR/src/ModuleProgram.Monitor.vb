@@ -193,10 +193,12 @@ Partial Public Class ModuleProgram
         End If
 
         '書き込みCommTypeのコマンド再指定
+        ReDim Preserve _CommType(CommTypesWrite).AdrList(0)
         _CommType(CommTypesWrite).AdrList(0).KeyName = sender.DRegisterInfo.KeyName
         SetCommAdress(_CommType(CommTypesWrite))
 
         '読込CommTypeのコマンド再指定
+        ReDim Preserve _CommType(CommTypesReRead).AdrList(0)
         _CommType(CommTypesReRead).AdrList(0).KeyName = sender.DRegisterInfo.KeyName
         SetCommAdress(_CommType(CommTypesReRead))
 
